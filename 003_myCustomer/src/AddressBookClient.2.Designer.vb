@@ -1,0 +1,53 @@
+Partial Class AddressBookClient
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolTipLanguage As System.Windows.Forms.ToolTip
+    Friend WithEvents ListViewRemoteDB As System.Windows.Forms.ListView
+    Friend WithEvents ColumnDB As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ListViewInfoDB As System.Windows.Forms.ListView
+    Friend WithEvents ColumnInformation As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnValue As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ImageListPassword As System.Windows.Forms.ImageList
+    Friend WithEvents ListViewRemoteDomains As System.Windows.Forms.ListView
+    Friend WithEvents ColumnDomain As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnDomainCount As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ListViewRemoteCategories As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeaderCategory As System.Windows.Forms.ColumnHeader
+    Friend WithEvents DataGridRemoteData As System.Windows.Forms.DataGridView
+    Friend WithEvents ButtonRemoteRecordList As System.Windows.Forms.Button
+    Friend WithEvents ButtonRemoteRecordSearch As System.Windows.Forms.Button
+    Friend WithEvents CheckAllOrNot As System.Windows.Forms.CheckBox
+    Friend WithEvents PanelRemoteData As System.Windows.Forms.Panel
+    Friend WithEvents ToolCommandTable As System.Windows.Forms.ToolStrip
+    Friend WithEvents ButtonViewRecord As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ButtonImportRecord As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Separator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ButtonExportTable As System.Windows.Forms.ToolStripButton
+    Friend WithEvents LabelRecordCount As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents BrowserResult As System.Windows.Forms.WebBrowser
+    Friend WithEvents Separator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ButtonSearchTable As System.Windows.Forms.ToolStripButton
+    Friend WithEvents StatusInfobar As System.Windows.Forms.StatusStrip
+    Friend WithEvents StatusInfoErrorButton As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusInfoOptionButton As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents StatusInfoOptionServerList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusInfoOptionSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents StatusInfoOptionAutoLoad As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusInfoLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents StatusInfoOptionAutoOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolMainCommand As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolMainCommandAccess As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolMainCommandDB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolMainCommandData As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolMainCommandDisplay As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolMainCommandExit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TabNetworkDB As ControlTabLess.TabLessControl
+    Friend WithEvents TabPageNetworkAccess As System.Windows.Forms.TabPage
+    Friend WithEvents TabPageDBlist As System.Windows.Forms.TabPage
+    Friend WithEvents ListServer As System.Windows.Forms.ListBox
+    Friend WithEvents LabelTitleHostList As System.Windows.Forms.Label
+    Friend WithEvents TextServer As System.Windows.Forms.TextBox
+    Friend WithEvents ButtonCheckServer As System.Windows.Forms.Button
+    Friend WithEvents LabelSeparator As System.Windows.Forms.Label
+End Class

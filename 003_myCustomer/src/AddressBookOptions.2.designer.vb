@@ -1,0 +1,50 @@
+Partial Class AddressBookOptions
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolTipLanguage As ToolTip
+    Friend WithEvents TableLayoutOption As TableLayoutPanel
+    Friend WithEvents ButtonInfo As Button
+    Friend WithEvents ButtonSettings As Button
+    Friend WithEvents TabContactManager As ControlTabLess.TabLessControl
+    Friend WithEvents TabPageAddressBook As TabPage
+    Friend WithEvents TabPageSettings As TabPage
+    Friend WithEvents ButtonAddressBook As Button
+    Friend WithEvents TabPageInfo As TabPage
+    Friend WithEvents LinkWebSite As LinkLabel
+    Friend WithEvents LinkAbout As LinkLabel
+    Friend WithEvents ButtonCheckRelease As Button
+    Friend WithEvents ButtonSystemInfo As Button
+    Friend WithEvents FileMenuRecentFile1 As LinkLabel
+    Friend WithEvents ButtonLaunchCAM As Button
+    Friend WithEvents FileMenuRecentFile3 As LinkLabel
+    Friend WithEvents FileMenuRecentFile2 As LinkLabel
+    Friend WithEvents LabelLastDatabase As Label
+    Friend WithEvents CheckSetProgramRelease As CheckBox
+    Friend WithEvents CheckSetBrowser As CheckBox
+    Friend WithEvents CheckSetTraceActivate As CheckBox
+    Friend WithEvents CheckOpenLastAddressBook As CheckBox
+    Friend WithEvents ButtonOpenTraceView As Button
+    Friend WithEvents ListLanguage As ComboBox
+    Friend WithEvents LabelLanguage As Label
+    Friend WithEvents TabSettings As TabControl
+    Friend WithEvents TabOptions As TabPage
+    Friend WithEvents TabDisplay As TabPage
+    Friend WithEvents TabBackup As TabPage
+    Friend WithEvents CheckSetBackup As CheckBox
+    Friend WithEvents DatabaseBackupFolderLabel As Label
+    Friend WithEvents BackupFolderText As TextBox
+    Friend WithEvents CheckAutoBackupMonth As CheckBox
+    Friend WithEvents OptionAutoBackupValue As Label
+    Friend WithEvents CheckAutoBackup As CheckBox
+    Friend WithEvents OptionNumberAutoBackup As TrackBar
+    Friend WithEvents ButtonBackupFolder As Button
+    Friend WithEvents ButtonOpenLabelDatabase As Button
+    Friend WithEvents LinkBlog As LinkLabel
+    Friend WithEvents CheckTrayAddressBookAccess As CheckBox
+    Friend WithEvents CheckDisplaySplashScreen As CheckBox
+    Friend WithEvents PictureBox1 As PictureBox
+    Friend WithEvents CheckDisplayLastnameUpper As CheckBox
+    Friend WithEvents CheckDisplayFirstnameUpper As CheckBox
+    Friend WithEvents OptionDurationAutoCloseValue As Label
+    Friend WithEvents OptionDurationAutoClose As TrackBar
+End Class

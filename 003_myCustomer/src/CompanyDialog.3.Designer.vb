@@ -1,0 +1,50 @@
+Partial Class CompanyDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DataGridPhone As DataGridView
+    Friend WithEvents ColPhoneNumber As DataGridViewTextBoxColumn
+    Friend WithEvents ColPhoneType As DataGridViewComboBoxColumn
+    Friend WithEvents ToolBarPhone As ToolStrip
+    Friend WithEvents LabelPhone As ToolStripLabel
+    Friend WithEvents ButtonPhoneClear As ToolStripButton
+    Friend WithEvents ButtonPhoneExport As ToolStripButton
+    Friend WithEvents ButtonPhoneImport As ToolStripButton
+    Friend WithEvents PanelNotes As Panel
+    Friend WithEvents DataGridColleague As DataGridView
+    Friend WithEvents ToolBarColleague As ToolStrip
+    Friend WithEvents ToolColleagueLabel As ToolStripLabel
+    Friend WithEvents ToolColleagueAdd As ToolStripButton
+    Friend WithEvents ToolColleagueRemove As ToolStripButton
+    Friend WithEvents ToolColleagueSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolColleagueDisplay As ToolStripButton
+    Friend WithEvents ToolColleagueClear As ToolStripButton
+    Friend WithEvents ToolColleagueSeparator2 As ToolStripSeparator
+    Friend WithEvents ToolColleagueExport As ToolStripButton
+    Friend WithEvents ButtonDetails As ToolStripButton
+    Friend WithEvents ButtonBarAddressSeparator2 As ToolStripSeparator
+    Friend WithEvents ButtonAddressMap As ToolStripSplitButton
+    Friend WithEvents ButtonAddressMapGoogle As ToolStripMenuItem
+    Friend WithEvents ButtonAddressMapRequest As ToolStripMenuItem
+    Friend WithEvents CheckEmail As CheckBox
+    Friend WithEvents id As DataGridViewTextBoxColumn
+    Friend WithEvents Lastname As DataGridViewTextBoxColumn
+    Friend WithEvents Phone As DataGridViewTextBoxColumn
+    Friend WithEvents JobTitle As DataGridViewTextBoxColumn
+    Friend WithEvents Email As DataGridViewTextBoxColumn
+    Friend WithEvents Changed As DataGridViewTextBoxColumn
+    Friend WithEvents ButtonPhoneCall As ToolStripButton
+    Friend WithEvents ToolPhoneSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolColleaguePhone As ToolStripButton
+    Friend WithEvents ButtonImportXmlV3 As ToolStripMenuItem
+    Friend WithEvents LabelTags As Label
+    Friend WithEvents TextTags As TextBox
+    Friend WithEvents OutlookLinked As ToolStripSplitButton
+    Friend WithEvents OutlookLinkedDisplay As ToolStripMenuItem
+    Friend WithEvents OutlookLinkedSynchronize As ToolStripMenuItem
+    Friend WithEvents OutlookLinkedSeparator1 As ToolStripSeparator
+    Friend WithEvents OutlookLinkedImport As ToolStripMenuItem
+    Friend WithEvents OutlookLinkedExport As ToolStripMenuItem
+    Friend WithEvents ButtonImportSeparator1 As ToolStripSeparator
+    Friend WithEvents ButtonImportContact As ToolStripMenuItem
+    Friend WithEvents ButtonExport As ToolStripSplitButton
+End Class

@@ -1,0 +1,54 @@
+Partial Class CompanyDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolBarName As System.Windows.Forms.ToolStrip
+    Friend WithEvents LabelGroup As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents TextGroup As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents LabelCompany As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents TextCompany As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ComboCountry As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboState As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelStatePro As System.Windows.Forms.Label
+    Friend WithEvents LabeCountryPro As System.Windows.Forms.Label
+    Friend WithEvents TextCity As System.Windows.Forms.TextBox
+    Friend WithEvents TextZipCode As System.Windows.Forms.TextBox
+    Friend WithEvents LabelCityPro As System.Windows.Forms.Label
+    Friend WithEvents TextStreet As System.Windows.Forms.TextBox
+    Friend WithEvents LabelStreetPro As System.Windows.Forms.Label
+    Friend WithEvents LabelZipCodePro As System.Windows.Forms.Label
+    Friend WithEvents LabelDateCreate As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents LabelDateChange As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolTipLanguage As System.Windows.Forms.ToolTip
+    Friend WithEvents PictureLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolBarAddress As System.Windows.Forms.ToolStrip
+    Friend WithEvents LabelAddress As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ComboAddressType As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ButtonAddressDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ContextMenuLogo As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuLogoLoad As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuLogoClear As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddressContainer As System.Windows.Forms.SplitContainer
+    Friend WithEvents ButtonStar1 As System.Windows.Forms.Button
+    Friend WithEvents ImageListStar As System.Windows.Forms.ImageList
+    Friend WithEvents ButtonStar4 As System.Windows.Forms.Button
+    Friend WithEvents ButtonStar3 As System.Windows.Forms.Button
+    Friend WithEvents ButtonStar2 As System.Windows.Forms.Button
+    Friend WithEvents ButtonDisplayZipcod As System.Windows.Forms.Button
+    Friend WithEvents ButtonListCompany As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CheckReminder As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckPersonal As System.Windows.Forms.CheckBox
+    Friend WithEvents ButtonAddressEdit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ButtonAddressAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ButtonAddressClear As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ButtonBarAddressSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolBarNameSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ButtonImport As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ButtonImportVCard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ButtonCategorySelect As System.Windows.Forms.Button
+    Friend WithEvents ComboCategory As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelCategory As System.Windows.Forms.Label
+    Friend WithEvents TextWebSite As System.Windows.Forms.LinkLabel
+    Friend WithEvents ButtonWebEditLink As System.Windows.Forms.Button
+    Friend WithEvents ButtonWebClearLink As System.Windows.Forms.Button
+    Friend WithEvents LabelWebSite As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,56 @@
+Partial Class ContactDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DataGridPhone As System.Windows.Forms.DataGridView
+    Friend WithEvents CheckBirthday As System.Windows.Forms.CheckBox
+    Friend WithEvents DateBirthday As System.Windows.Forms.DateTimePicker
+    Friend WithEvents LabelPartner As System.Windows.Forms.Label
+    Friend WithEvents TextPartner As System.Windows.Forms.TextBox
+    Friend WithEvents ButtonSelectPartner As System.Windows.Forms.Button
+    Friend WithEvents LabelCompany As System.Windows.Forms.Label
+    Friend WithEvents TextCompany As System.Windows.Forms.TextBox
+    Friend WithEvents ButtonSelectCompany As System.Windows.Forms.Button
+    Friend WithEvents LabelJob As System.Windows.Forms.Label
+    Friend WithEvents TextJob As System.Windows.Forms.TextBox
+    Friend WithEvents DataGridColleague As System.Windows.Forms.DataGridView
+    Friend WithEvents ToolBarColleague As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolColleagueLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolColleagueSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolColleagueClear As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolColleagueSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolColleagueExport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolColleagueAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolColleagueRemove As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolColleagueDisplay As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ImageListStar As System.Windows.Forms.ImageList
+    Friend WithEvents ContextMenuPhoto As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuLogoLoad As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuLogoClear As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolCustomSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolCustomDefaultValue As System.Windows.Forms.ToolStripButton
+    Friend WithEvents id As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Lastname As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Phone As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents JobTitle As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Email As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents changed As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LinkId As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LinkDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LinkType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LinkCategory As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Link As System.Windows.Forms.DataGridViewLinkColumn
+    Friend WithEvents LinkParameters As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LinkNotes As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents CheckEmail As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolAddressClear As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolAddressAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolAddressEdit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ButtonAddressSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PanelPhone As System.Windows.Forms.Panel
+    Friend WithEvents PanelEmail As System.Windows.Forms.Panel
+    Friend WithEvents ButtonImport As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ButtonImportVCard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColPhone As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ColPhoneType As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents ColEmail As System.Windows.Forms.DataGridViewTextBoxColumn
+End Class

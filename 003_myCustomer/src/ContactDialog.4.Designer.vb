@@ -1,0 +1,59 @@
+Partial Class ContactDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ColEmailType As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents ToolBarSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ImageListGender As System.Windows.Forms.ImageList
+    Friend WithEvents LabelGenderType As Label
+    Friend WithEvents PanelNotes As Panel
+    Friend WithEvents LabelGender As Label
+    Friend WithEvents PanelCustom As Panel
+    Friend WithEvents LabelWebSite As Label
+    Friend WithEvents ButtonWebClearLink As Button
+    Friend WithEvents ButtonWebEditLink As Button
+    Friend WithEvents TextWebSite As LinkLabel
+    Friend WithEvents CheckReminder As CheckBox
+    Friend WithEvents LabelCategory As Label
+    Friend WithEvents ComboCategory As ComboBox
+    Friend WithEvents ButtonCategorySelect As Button
+    Friend WithEvents PanelIdentity As Panel
+    Friend WithEvents ToolBarCommand As ToolStrip
+    Friend WithEvents ButtonIdentity As ToolStripButton
+    Friend WithEvents ButtonHistory As ToolStripButton
+    Friend WithEvents Cancel_Button As ToolStripButton
+    Friend WithEvents OK_Button As ToolStripButton
+    Friend WithEvents ToolBarCommandSeparator As ToolStripSeparator
+    Friend WithEvents ButtonDetails As ToolStripButton
+    Friend WithEvents ButtonLink As ToolStripButton
+    Friend WithEvents TabCustomer As ControlTabLess.TabLessControl
+    Friend WithEvents TabIdentity As TabPage
+    Friend WithEvents TabDetail As TabPage
+    Friend WithEvents TabHistory As TabPage
+    Friend WithEvents TabLink As TabPage
+    Friend WithEvents ButtonAddressSeparator2 As ToolStripSeparator
+    Friend WithEvents ButtonAddressMap As ToolStripSplitButton
+    Friend WithEvents ButtonAddressMapGoogle As ToolStripMenuItem
+    Friend WithEvents ButtonAddressMapRequest As ToolStripMenuItem
+    Friend WithEvents ButtonNationalitySelect As Button
+    Friend WithEvents ToolEmailSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolPhoneSeparator1 As ToolStripSeparator
+    Friend WithEvents DetailContainer As SplitContainer
+    Friend WithEvents ToolPhoneCall As ToolStripButton
+    Friend WithEvents ToolEmailEmail As ToolStripButton
+    Friend WithEvents ToolColleaguePhone As ToolStripButton
+    Friend WithEvents ButtonImportXmlV3 As ToolStripMenuItem
+    Friend WithEvents LabelFirstname As ToolStripLabel
+    Friend WithEvents LabelLastname As ToolStripLabel
+    Friend WithEvents LabelTags As Label
+    Friend WithEvents TextTags As TextBox
+    Friend WithEvents OutlookLinked As ToolStripSplitButton
+    Friend WithEvents OutlookLinkedDisplay As ToolStripMenuItem
+    Friend WithEvents OutlookLinkedSynchronize As ToolStripMenuItem
+    Friend WithEvents OutlookLinkedSeparator1 As ToolStripSeparator
+    Friend WithEvents OutlookLinkedImport As ToolStripMenuItem
+    Friend WithEvents ButtonImportSeparator1 As ToolStripSeparator
+    Friend WithEvents ButtonImportCompany As ToolStripMenuItem
+    Friend WithEvents OutlookLinkedExport As ToolStripMenuItem
+    Friend WithEvents ButtonExport As ToolStripSplitButton
+
+End Class

@@ -1,0 +1,53 @@
+Partial Class InvoiceDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolTipLanguage As System.Windows.Forms.ToolTip
+    Friend WithEvents LabelTotal As Label
+    Friend WithEvents TextTotal As TextBox
+    Friend WithEvents LabelDiscountNoTaxResult As Label
+    Friend WithEvents TextDiscountNoTaxResult As TextBox
+    Friend WithEvents LabelDiscountNoTax As Label
+    Friend WithEvents TextDiscountNoTaxPercent As TextBox
+    Friend WithEvents LabelQuantityList As Label
+    Friend WithEvents TextQuantityList As TextBox
+    Friend WithEvents LabelAmountNoTax As Label
+    Friend WithEvents TextTotalList As TextBox
+    Friend WithEvents LabelRef As Label
+    Friend WithEvents TextRef As TextBox
+    Friend WithEvents LabelTitle As Label
+    Friend WithEvents TextTitle As TextBox
+    Friend WithEvents LabelID As Label
+    Friend WithEvents TextID As TextBox
+    Friend WithEvents LabelDateBilling As Label
+    Friend WithEvents TabInvoiceDetails As TabControl
+    Friend WithEvents TabPageAdress As TabPage
+    Friend WithEvents TabPageType As TabPage
+    Friend WithEvents TabPageProduct As TabPage
+    Friend WithEvents CheckDelivry As CheckBox
+    Friend WithEvents DateTimeBilling As DateTimePicker
+    Friend WithEvents ButtonCreateID As Button
+    Friend WithEvents TextInformation As TextBox
+    Friend WithEvents DataGridCustom As DataGridView
+    Friend WithEvents ToolBarCustom As ToolStrip
+    Friend WithEvents ToolCustomProLabel As ToolStripLabel
+    Friend WithEvents ToolCustomClear As ToolStripButton
+    Friend WithEvents ToolCustomExport As ToolStripButton
+    Friend WithEvents ToolCustomImport As ToolStripButton
+    Friend WithEvents ToolCustomProSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolCustomDefaultValue As ToolStripButton
+    Friend WithEvents DataGridProductService As DataGridView
+    Friend WithEvents ToolProductService As ToolStrip
+    Friend WithEvents ToolLabelAction As ToolStripLabel
+    Friend WithEvents ToolProductServiceAdd As ToolStripButton
+    Friend WithEvents ToolProductServiceDelete As ToolStripButton
+    Friend WithEvents ToolSeparatorProductService1 As ToolStripSeparator
+    Friend WithEvents ToolProductServiceClear As ToolStripButton
+    Friend WithEvents ToolProductServiceExport As ToolStripButton
+    Friend WithEvents ToolProductServiceImport As ToolStripButton
+    Friend WithEvents CheckDiscountNoTax As CheckBox
+    Friend WithEvents TextDiscountNoTaxAmount As TextBox
+    Friend WithEvents TabPageTax As TabPage
+    Friend WithEvents GroupSpecialTax As GroupBox
+    Friend WithEvents CheckSpecialTax1 As CheckBox
+    Friend WithEvents TextSpecialTax1 As TextBox
+End Class

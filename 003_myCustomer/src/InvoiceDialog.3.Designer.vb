@@ -1,0 +1,51 @@
+Partial Class InvoiceDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CheckSpecialTax2 As CheckBox
+    Friend WithEvents TextSpecialTax2 As TextBox
+    Friend WithEvents TextSpecialTaxLabel2 As TextBox
+    Friend WithEvents TextSpecialTaxLabel1 As TextBox
+    Friend WithEvents TextSpecialTaxLabel3 As TextBox
+    Friend WithEvents CheckSpecialTax3 As CheckBox
+    Friend WithEvents TextSpecialTax3 As TextBox
+    Friend WithEvents TextSpecialTaxAmount As TextBox
+    Friend WithEvents CheckInsurance As CheckBox
+    Friend WithEvents TextInsuranceAmount As TextBox
+    Friend WithEvents LabelInsurance As Label
+    Friend WithEvents TextInsurancePercent As TextBox
+    Friend WithEvents CheckDelivryCost As CheckBox
+    Friend WithEvents TextDelivryCostAmount As TextBox
+    Friend WithEvents LabelDelivryCost As Label
+    Friend WithEvents TextDelivryCostPercent As TextBox
+    Friend WithEvents TextOtherCost As TextBox
+    Friend WithEvents CheckOtherCost As CheckBox
+    Friend WithEvents TextOtherCostAmount As TextBox
+    Friend WithEvents TextOtherCostPercent As TextBox
+    Friend WithEvents TextDeposit As TextBox
+    Friend WithEvents CheckDeposit As CheckBox
+    Friend WithEvents TextDepositAmount As TextBox
+    Friend WithEvents TextDepositPercent As TextBox
+    Friend WithEvents TextDelivryCostTotal As TextBox
+    Friend WithEvents TextInsuranceTotal As TextBox
+    Friend WithEvents TextDepositTotal As TextBox
+    Friend WithEvents TextOtherCostTotal As TextBox
+    Friend WithEvents TextSpecialTaxAmount1 As TextBox
+    Friend WithEvents TextSpecialTaxAmount2 As TextBox
+    Friend WithEvents TextSpecialTaxAmount3 As TextBox
+    Friend WithEvents CheckSpecialTaxOver As CheckBox
+    Friend WithEvents CheckDiscountTotal As CheckBox
+    Friend WithEvents TextDiscountTotalAmount As TextBox
+    Friend WithEvents LabelDiscountTotal As Label
+    Friend WithEvents TextDiscountTotalPercent As TextBox
+    Friend WithEvents ToolBarNotes As ToolStrip
+    Friend WithEvents ToolNotesLabel As ToolStripLabel
+    Friend WithEvents ToolNotesFile As ToolStripButton
+    Friend WithEvents ToolProductServiceLabel As ToolStripLabel
+    Friend WithEvents SetShipper As ListView
+    Friend WithEvents LabelAmountTax As Label
+    Friend WithEvents TextAmountSpecialTax As TextBox
+    Friend WithEvents LabelDiscountTotaResult As Label
+    Friend WithEvents TextDiscountTotalResult As TextBox
+    Friend WithEvents LabelTotalTotal As Label
+    Friend WithEvents TextTotalTotal As TextBox
+End Class

@@ -1,0 +1,54 @@
+Partial Class InvoiceDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ContextMenuPhoto As ContextMenuStrip
+    Friend WithEvents MenuLogoLoad As ToolStripMenuItem
+    Friend WithEvents MenuLogoClear As ToolStripMenuItem
+    Friend WithEvents ToolShipperContent As ToolStrip
+    Friend WithEvents ButtonShipperEdit As ToolStripButton
+    Friend WithEvents ButtonShipperDelete As ToolStripButton
+    Friend WithEvents ButtonShipperSetDefault As ToolStripButton
+    Friend WithEvents ToolShipperContentSeparator As ToolStripSeparator
+    Friend WithEvents ButtonShipperClear As ToolStripButton
+    Friend WithEvents ToolRecipientContent As ToolStrip
+    Friend WithEvents ButtonRecipientEdit As ToolStripButton
+    Friend WithEvents ButtonRecipientDelete As ToolStripButton
+    Friend WithEvents ToolRecipientContentSeparator As ToolStripSeparator
+    Friend WithEvents ButtonRecipientClear As ToolStripButton
+    Friend WithEvents ToolDelivryContent As ToolStrip
+    Friend WithEvents ButtonDelivryEdit As ToolStripButton
+    Friend WithEvents ButtonDelivryDelete As ToolStripButton
+    Friend WithEvents ToolDelivryContentSeparator As ToolStripSeparator
+    Friend WithEvents ButtonDelivryClear As ToolStripButton
+    Friend WithEvents ToolShipper As ToolStrip
+    Friend WithEvents ButtonShipperCompany As ToolStripButton
+    Friend WithEvents ButtonShipperContact As ToolStripButton
+    Friend WithEvents ButtonShipperRefresh As ToolStripButton
+    Friend WithEvents ToolShipperSeparator As ToolStripSeparator
+    Friend WithEvents ButtonShipperPhone As ToolStripButton
+    Friend WithEvents PanelShipper As Panel
+    Friend WithEvents ToolRecipient As ToolStrip
+    Friend WithEvents ButtonRecipientCompany As ToolStripButton
+    Friend WithEvents ButtonRecipientContact As ToolStripButton
+    Friend WithEvents ButtonRecipientRefresh As ToolStripButton
+    Friend WithEvents ToolRecipientSeparator As ToolStripSeparator
+    Friend WithEvents ButtonRecipientPhone As ToolStripButton
+    Friend WithEvents PanelRecipient As Panel
+    Friend WithEvents ToolDelivry As ToolStrip
+    Friend WithEvents ButtonDelivryCompany As ToolStripButton
+    Friend WithEvents ButtonDelivryContact As ToolStripButton
+    Friend WithEvents ButtonDelivryRefresh As ToolStripButton
+    Friend WithEvents ToolDelivrySeparator As ToolStripSeparator
+    Friend WithEvents ButtonDelivryPhone As ToolStripButton
+    Friend WithEvents PanelDelivry As Panel
+    Friend WithEvents LabelShipper As ToolStripLabel
+    Friend WithEvents ToolProductCount As ToolStripLabel
+    Friend WithEvents TabRecipientDelivry As TabControl
+    Friend WithEvents LabelRecipient As TabPage
+    Friend WithEvents LabelDelivry As TabPage
+    Friend WithEvents ToolCustomSetDefault As ToolStripButton
+    Friend WithEvents ToolNotesSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolNotesSetDefault As ToolStripButton
+    Friend WithEvents ButtonTaxSetDefault As Button
+    Friend WithEvents ToolBarInvoiceSeparator3 As ToolStripSeparator
+End Class

@@ -1,0 +1,50 @@
+Partial Class InvoiceTemplate
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ButtonHelp As Button
+    Friend WithEvents TableLayoutCommand As TableLayoutPanel
+    Friend WithEvents ButtonOK As Button
+    Friend WithEvents ButtonCancel As Button
+    Friend WithEvents LabelExcel As Label
+    Friend WithEvents ButtonSelectTemplate As Button
+    Friend WithEvents LabelTemplateInvoice As Label
+    Friend WithEvents CheckShipper As CheckBox
+    Friend WithEvents CheckRecipient As CheckBox
+    Friend WithEvents CheckDelivry As CheckBox
+    Friend WithEvents TextColShipper As TextBox
+    Friend WithEvents TextRowShipper As TextBox
+    Friend WithEvents TextRowRecipient As TextBox
+    Friend WithEvents TextColRecipient As TextBox
+    Friend WithEvents TextRowDelivry As TextBox
+    Friend WithEvents TextColDelivry As TextBox
+    Friend WithEvents ToolTipLanguage As ToolTip
+    Friend WithEvents TextRowProductStart As TextBox
+    Friend WithEvents TextRowDate As TextBox
+    Friend WithEvents TextColDate As TextBox
+    Friend WithEvents CheckDate As CheckBox
+    Friend WithEvents TextRowNumber As TextBox
+    Friend WithEvents TextColNumber As TextBox
+    Friend WithEvents CheckNumber As CheckBox
+    Friend WithEvents TextRowType As TextBox
+    Friend WithEvents TextColType As TextBox
+    Friend WithEvents CheckType As CheckBox
+    Friend WithEvents TextRowTitle As TextBox
+    Friend WithEvents TextColTitle As TextBox
+    Friend WithEvents CheckTitle As CheckBox
+    Friend WithEvents TextRowReference As TextBox
+    Friend WithEvents TextColReference As TextBox
+    Friend WithEvents CheckReference As CheckBox
+    Friend WithEvents ButtonSelectDestination As Button
+    Friend WithEvents LabelDestination As Label
+    Friend WithEvents CheckStartProduct As CheckBox
+    Friend WithEvents TextRowNotes As TextBox
+    Friend WithEvents TextColNotes As TextBox
+    Friend WithEvents CheckNotes As CheckBox
+    Friend WithEvents TextRowDeposit As TextBox
+    Friend WithEvents TextColDeposit As TextBox
+    Friend WithEvents CheckDeposit As CheckBox
+    Friend WithEvents CheckColProductRef As CheckBox
+    Friend WithEvents TextColProductRef As TextBox
+    Friend WithEvents TextColProductDesignation As TextBox
+    Friend WithEvents CheckColProductDesignation As CheckBox
+End Class

@@ -1,0 +1,49 @@
+Partial Class InvoiceTemplate
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TextColProductCode As System.Windows.Forms.TextBox
+    Friend WithEvents CheckColProductCode As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColProductPrice As System.Windows.Forms.TextBox
+    Friend WithEvents CheckColProductPrice As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColProductQuantity As System.Windows.Forms.TextBox
+    Friend WithEvents CheckColProductQuantity As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColProductDiscount As System.Windows.Forms.TextBox
+    Friend WithEvents CheckColProductDiscount As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColProductTax As System.Windows.Forms.TextBox
+    Friend WithEvents CheckColProductTax As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColProductDescription As System.Windows.Forms.TextBox
+    Friend WithEvents CheckColProductDescription As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckEndProduct As System.Windows.Forms.CheckBox
+    Friend WithEvents TextRowProductEnd As System.Windows.Forms.TextBox
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ButtonSave As System.Windows.Forms.Button
+    Friend WithEvents ButtonLoad As System.Windows.Forms.Button
+    Friend WithEvents LabelFileTemplate As System.Windows.Forms.Label
+    Friend WithEvents CheckCost As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColCost As System.Windows.Forms.TextBox
+    Friend WithEvents TextRowCost As System.Windows.Forms.TextBox
+    Friend WithEvents CheckDelivryCost As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColDelivryCost As System.Windows.Forms.TextBox
+    Friend WithEvents TextRowDelivryCost As System.Windows.Forms.TextBox
+    Friend WithEvents CheckInsurrance As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColInsurrance As System.Windows.Forms.TextBox
+    Friend WithEvents TextRowInsurrance As System.Windows.Forms.TextBox
+    Friend WithEvents CheckVAT3 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColVAT3 As System.Windows.Forms.TextBox
+    Friend WithEvents TextRowVAT3 As System.Windows.Forms.TextBox
+    Friend WithEvents CheckVAT2 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColVAT2 As System.Windows.Forms.TextBox
+    Friend WithEvents TextRowVAT2 As System.Windows.Forms.TextBox
+    Friend WithEvents CheckVAT1 As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColVAT1 As System.Windows.Forms.TextBox
+    Friend WithEvents TextRowVAT1 As System.Windows.Forms.TextBox
+    Friend WithEvents LabelStep3InfoStep1 As System.Windows.Forms.Label
+    Friend WithEvents LabelStep3InfoStep2 As System.Windows.Forms.Label
+    Friend WithEvents TextTemplateFile As System.Windows.Forms.LinkLabel
+    Friend WithEvents TextDestinationFile As System.Windows.Forms.LinkLabel
+    Friend WithEvents CheckDelivryTax As System.Windows.Forms.CheckBox
+    Friend WithEvents TextColDelivryTax As System.Windows.Forms.TextBox
+    Friend WithEvents TextRowDelivryTax As System.Windows.Forms.TextBox
+    Friend WithEvents TabStepExcel As System.Windows.Forms.TabControl
+    Friend WithEvents TabStep1 As System.Windows.Forms.TabPage
+End Class

@@ -1,0 +1,53 @@
+Partial Class ProductDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolTipLanguage As System.Windows.Forms.ToolTip
+    Friend WithEvents ToolBarCommand As System.Windows.Forms.ToolStrip
+    Friend WithEvents Cancel_Button As System.Windows.Forms.ToolStripButton
+    Friend WithEvents OK_Button As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBarCommandSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolBarName As System.Windows.Forms.ToolStrip
+    Friend WithEvents LabelProduct As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents TextProduct As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents LabelDateCreate As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolBarNameSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LabelDateChange As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ButtonIdentity As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ButtonHistory As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TabProduct As ControlTabLess.TabLessControl
+    Friend WithEvents TabIdenty As System.Windows.Forms.TabPage
+    Friend WithEvents TabHistory As System.Windows.Forms.TabPage
+    Friend WithEvents DataGridHistory As System.Windows.Forms.DataGridView
+    Friend WithEvents ToolAction As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolLabelAction As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolActionAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolActionChange As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolActionDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolSeparatorAction1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolActionClear As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolActionExport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolActionImport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ButtonLink As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TabLink As System.Windows.Forms.TabPage
+    Friend WithEvents DataGridLink As System.Windows.Forms.DataGridView
+    Friend WithEvents LinkId As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LinkDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LinkType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LinkCategory As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Link As System.Windows.Forms.DataGridViewLinkColumn
+    Friend WithEvents LinkParameters As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LinkNotes As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ToolBarLink As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolLabelLink As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolLinkAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolLinkChange As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolLinkDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBarLinkSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolLinkClear As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolLinkExport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolLinkImport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PanelNotes As System.Windows.Forms.Panel
+    Friend WithEvents ToolBarNotes As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolNotesLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolNotesDate As System.Windows.Forms.ToolStripButton
+End Class

@@ -1,0 +1,56 @@
+Partial Class ProductDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolNotesFile As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TextNotes As System.Windows.Forms.TextBox
+    Friend WithEvents ButtonCategorySelect As System.Windows.Forms.Button
+    Friend WithEvents ComboCategory As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelCategory As System.Windows.Forms.Label
+    Friend WithEvents PicturePhoto As Windows.Forms.PictureBox
+    Friend WithEvents ImageListStar As Windows.Forms.ImageList
+    Friend WithEvents ButtonStar4 As Windows.Forms.Button
+    Friend WithEvents ButtonStar3 As Windows.Forms.Button
+    Friend WithEvents ButtonStar2 As Windows.Forms.Button
+    Friend WithEvents ButtonStar1 As Windows.Forms.Button
+    Friend WithEvents Panel1 As Windows.Forms.Panel
+    Friend WithEvents DataGridCustom As Windows.Forms.DataGridView
+    Friend WithEvents ToolBarCustom As Windows.Forms.ToolStrip
+    Friend WithEvents ToolCustomLabel As Windows.Forms.ToolStripLabel
+    Friend WithEvents ButtonCustomClear As Windows.Forms.ToolStripButton
+    Friend WithEvents ButtonCustomExport As Windows.Forms.ToolStripButton
+    Friend WithEvents ButtonCustomImport As Windows.Forms.ToolStripButton
+    Friend WithEvents ToolCustomSeparator1 As Windows.Forms.ToolStripSeparator
+    Friend WithEvents ButtonCustomDefaultValue As Windows.Forms.ToolStripButton
+    Friend WithEvents TextWebSite As Windows.Forms.LinkLabel
+    Friend WithEvents ButtonWebEditLink As Windows.Forms.Button
+    Friend WithEvents ButtonWebClearLink As Windows.Forms.Button
+    Friend WithEvents LabelWebSite As Windows.Forms.Label
+    Friend WithEvents CheckReminder As Windows.Forms.CheckBox
+    Friend WithEvents CheckPersonal As Windows.Forms.CheckBox
+    Friend WithEvents LabelDescription As Windows.Forms.Label
+    Friend WithEvents TextDescription As Windows.Forms.TextBox
+    Friend WithEvents LabelCode As Windows.Forms.Label
+    Friend WithEvents TextCode As Windows.Forms.TextBox
+    Friend WithEvents LabelReference As Windows.Forms.ToolStripLabel
+    Friend WithEvents TextReference As Windows.Forms.ToolStripTextBox
+    Friend WithEvents LabelPrice As Windows.Forms.ToolStripLabel
+    Friend WithEvents TextPrice As Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolBarNameSeparator2 As Windows.Forms.ToolStripSeparator
+    Friend WithEvents LabelPhoto As Windows.Forms.Label
+    Friend WithEvents ContextMenuImage As Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuImageLoad As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuImageClear As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LabelTax As Windows.Forms.ToolStripLabel
+    Friend WithEvents TextTax As Windows.Forms.ToolStripTextBox
+    Friend WithEvents LabelPercentTax As Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolBarNameSeparator3 As Windows.Forms.ToolStripSeparator
+    Friend WithEvents IdentityContainer As Windows.Forms.SplitContainer
+    Friend WithEvents ButtonAddImage As Windows.Forms.Button
+    Friend WithEvents ButtonClearImage As Windows.Forms.Button
+    Friend WithEvents TextTags As Windows.Forms.TextBox
+    Friend WithEvents LabelTags As Windows.Forms.Label
+    Friend WithEvents StatusInfobar As Windows.Forms.StatusStrip
+    Friend WithEvents StatusInfoErrorButton As Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusInfoLabel As Windows.Forms.ToolStripLabel
+    Friend WithEvents HistoryID As Windows.Forms.DataGridViewTextBoxColumn
+End Class

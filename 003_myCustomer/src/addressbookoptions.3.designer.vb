@@ -1,0 +1,52 @@
+Partial Class AddressBookOptions
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CheckBoxDatabaseAutoClose As System.Windows.Forms.CheckBox
+    Friend WithEvents XslFolderLabel As System.Windows.Forms.Label
+    Friend WithEvents XslFolderText As System.Windows.Forms.TextBox
+    Friend WithEvents ButtonXslFolder As System.Windows.Forms.Button
+    Friend WithEvents ImageListIcon As System.Windows.Forms.ImageList
+    Friend WithEvents PictureXslDirConfirm As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBackupDirConfirm As System.Windows.Forms.PictureBox
+    Friend WithEvents TabPageNetWork As System.Windows.Forms.TabPage
+    Friend WithEvents ButtonNetwork As System.Windows.Forms.Button
+    Friend WithEvents ButtonConfHTTP As System.Windows.Forms.Button
+    Friend WithEvents PictureNetwork As PictureBox
+    Friend WithEvents ImageListNetwork As ImageList
+    Friend WithEvents OK_Button As Button
+    Friend WithEvents StatusInfobar As StatusStrip
+    Friend WithEvents StatusInfoErrorButton As ToolStripStatusLabel
+    Friend WithEvents StatusInfoLabel As ToolStripLabel
+    Friend WithEvents ButtonHelp As Button
+    Friend WithEvents CheckDisplaySplitZone As CheckBox
+    Friend WithEvents PictureSplitZone As PictureBox
+    Friend WithEvents TabColor As TabPage
+    Friend WithEvents ButtonDefaultBackgroundColor As Button
+    Friend WithEvents ButtonSelectBackgroundColor As Button
+    Friend WithEvents LabelBackgroundColor As Label
+    Friend WithEvents GroupTableColor As GroupBox
+    Friend WithEvents LabelTableLineColor1 As Label
+    Friend WithEvents ButtonDefaultTableLineColor1 As Button
+    Friend WithEvents ButtonSelectTableLineColor1 As Button
+    Friend WithEvents LabelTableLineColor2 As Label
+    Friend WithEvents ButtonDefaultTableLineColor2 As Button
+    Friend WithEvents ButtonSelectTableLineColor2 As Button
+    Friend WithEvents LabelTablePrivateColor As Label
+    Friend WithEvents ButtonDefaultTablePrivateColor As Button
+    Friend WithEvents ButtonSelectTablePrivateColor As Button
+    Friend WithEvents LabelTableRemindColor As Label
+    Friend WithEvents ButtonDefaultTableRemindColor As Button
+    Friend WithEvents ButtonSelectTableRemindColor As Button
+    Friend WithEvents LabelTableRemindPrivateColor As Label
+    Friend WithEvents ButtonDefaultTableRemindPrivateColor As Button
+    Friend WithEvents ButtonSelectTableRemindPrivateColor As Button
+    Friend WithEvents LabelTableTextColor As Label
+    Friend WithEvents ButtonDefaultTableTextColor As Button
+    Friend WithEvents ButtonSelectTableTextColor As Button
+    Friend WithEvents LinkYoutube As LinkLabel
+    Friend WithEvents TextPhoneProgram As TextBox
+    Friend WithEvents ButtonSelectPhoneProgram As Button
+    Friend WithEvents CheckSetSkypeApp As CheckBox
+    Friend WithEvents GroupNetwork As GroupBox
+    Friend WithEvents GroupPhone As GroupBox
+End Class
