@@ -257,7 +257,14 @@ Namespace LibraryHTTP
                         received.Write(buffer, 0, count)
                         headEnd = latin1.GetString(received.GetBuffer(), 0, CInt(received.Length)).IndexOf(vbCrLf & vbCrLf)
                     Loop
-                    Dim headLines As String() = Split(latin1.GetString(received.GetBuffer(), 0, headEnd), vbCrLf)
+                    ' Header values are UTF-8 (as Mono's client sends them) or, when not valid UTF-8, ISO-8859-1.
+                    Dim headText As String
+                    Try
+                        headText = New Text.UTF8Encoding(False, True).GetString(received.GetBuffer(), 0, headEnd)
+                    Catch ex As Text.DecoderFallbackException
+                        headText = latin1.GetString(received.GetBuffer(), 0, headEnd)
+                    End Try
+                    Dim headLines As String() = Split(headText, vbCrLf)
                     requestLine = headLines(0)
                     Dim headList As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
                     For Each headLine In headLines.Skip(1)
