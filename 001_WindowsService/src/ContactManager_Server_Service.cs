@@ -7,7 +7,7 @@ using System.ComponentModel;
 using System.Configuration.Install;
 using System.IO;
 
-using myCustomer.ContactServerMgnt;
+using static myCustomer.ContactServerMgnt;
 using Library.Tool;
 
 namespace WindowsService

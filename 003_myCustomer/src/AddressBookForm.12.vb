@@ -24,22 +24,6 @@ Partial Public Class AddressBookForm
     'Inner processing
 
     'Base management
-    Private Property TheAddressBook As AddressBookManager
-    Private Property DefaultDataBase As String 'File name of the current database to open automatically
-
-    ''' <summary>
-    ''' Used as a prefix. File and folder names such as "Licence.lic" and "Log" are appended without
-    ''' a separator, so the value must end with one.
-    ''' </summary>
-    Private Property DocumentsMainDir As String
-
-    Private Property LogActivity As Boolean
-    Private Property StopTimer As Boolean
-
-    ''' <summary>
-    ''' Label of the current form
-    ''' </summary>
-    Private Property TheFormName As String
 
     Private Sub HelpMenuLicenseTest_Click(sender As Object, e As EventArgs) Handles HelpMenuLicenseTest.Click
 

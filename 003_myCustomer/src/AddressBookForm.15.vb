@@ -13,16 +13,6 @@ Imports VB = Microsoft.VisualBasic
 Partial Public Class AddressBookForm
     Inherits System.Windows.Forms.Form
 
-    Private Property TheAddressBook As AddressBookManager
-    ''' <summary>
-    ''' Id of the contact last rendered as a web page.
-    ''' </summary>
-    Private Property CurrentContact As String
-    ''' <summary>
-    ''' True while an export or table configuration runs; every handler that sets it clears it in a
-    ''' Finally.
-    ''' </summary>
-    Private Property StopTimer As Boolean
 
 #Region "Events Contact"
 

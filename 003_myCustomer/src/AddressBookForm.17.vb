@@ -2,8 +2,6 @@ Imports LibraryGlobal
 Partial Public Class AddressBookForm
     Inherits System.Windows.Forms.Form
 
-    Private Property TheAddressBook As AddressBookManager
-
     Private Sub ToolCompanyExportVCard_Click(sender As Object, e As EventArgs) Handles ToolCompanyExportVCard.Click
         StopTimer = True
 
@@ -454,7 +452,6 @@ Partial Public Class AddressBookForm
         End Try
     End Function
 
-    Private Property CurrentCompany As String
     Private Sub DataGridCompany_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridCompany.CellContentClick
     End Sub
     Private Sub DataGridCompany_CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridCompany.CellMouseDoubleClick
@@ -484,6 +481,4 @@ Partial Public Class AddressBookForm
         End Try
     End Sub
 
-    Private Property DONT_SHOW_COMPANY As Boolean
-    Private Property StopTimer As Boolean
 End Class

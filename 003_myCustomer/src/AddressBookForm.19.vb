@@ -31,13 +31,6 @@ Partial Public Class AddressBookForm
 
 #Region "Members"
 
-    Private WithEvents TheAddressBook As AddressBookManager
-
-    Private Property LogActivity As Boolean
-    ''' <summary>
-    ''' Set True at the start of each product action and reset to False in its Finally block.
-    ''' </summary>
-    Private Property StopTimer As Boolean
 
 #End Region
 

@@ -26,17 +26,31 @@ Partial Public Class AddressBookForm
 
     Private Property CurrentCompany As String = "0"
     Private Property DONT_SHOW_COMPANY As Boolean = False
+    ''' <summary>
+    ''' Id of the contact last rendered as a web page.
+    ''' </summary>
     Private Property CurrentContact As String = "0"
     Private Property DONT_SHOW_CONTACT As Boolean = False
 
     Private Property DefaultDataBase As String = Nothing
 
+    ''' <summary>
+    ''' Used as a prefix. File and folder names such as "Licence.lic" and "Log" are appended without
+    ''' a separator, so the value must end with one.
+    ''' </summary>
     Private Property DocumentsMainDir As String = Nothing
 
     Private Property LogActivity As Boolean = False
 
+    ''' <summary>
+    ''' True while an export or table configuration runs; every handler that sets it clears it in a
+    ''' Finally.
+    ''' </summary>
     Private Property StopTimer As Boolean = False
 
+    ''' <summary>
+    ''' Label of the current form
+    ''' </summary>
     Private Property TheFormName As String = Nothing
 
     ' '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''

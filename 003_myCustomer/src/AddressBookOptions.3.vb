@@ -2,14 +2,12 @@ Imports System.IO
 Imports LibraryTool
 Imports LibraryGlobal
 Imports LibraryGlobal.ErrorListMgnt
-Imports LibraryGlobal.LanguageMgnt.Language
 Imports LibraryGlobal.LogEventManagement
 Imports LibraryGlobal.DialogMgnt
 Imports LibraryGlobal.BusyMgnt
 Imports LibraryGlobal.XmlDataMgnt
 Imports LibraryGlobal.SQLiteDataMgnt
 Imports LibraryGlobal.PreferencesMgnt
-Imports LibraryGlobal.LogEventManagement.TypeOfLog
 Imports LibraryGlobal.LogEventManagement.Log
 Imports ControlTabLess
 

@@ -1,6 +1,6 @@
 Imports LibraryGlobal
 
-Partial Module ClassProductMgnt
+Partial Public Module ClassProductMgnt
     ''' <summary>
     ''' The product store: products under /Root/Products, column choices under
     ''' /Root/Preferences/Product/&lt;country&gt;, and counters under /Root/Metrics.
@@ -1136,7 +1136,7 @@ Partial Module ClassProductMgnt
         ''' overwritten. This method does not call Save. Returns True when at least one node was
         ''' imported.
         ''' </summary>
-        Public Function ImportXmlNodes(ByVal importNodes As XmlDataMgnt.XmlMgnt, Optional askConfirmation As Boolean = False) As Boolean
+        Public Overloads Function ImportXmlNodes(ByVal importNodes As XmlDataMgnt.XmlMgnt, Optional askConfirmation As Boolean = False) As Boolean
             Dim FunctionResult As Boolean = False
             Dim theRootNodes As Xml.XmlNode = Nothing
             Dim ProductNode As Xml.XmlNode = Nothing

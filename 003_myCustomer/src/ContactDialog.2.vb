@@ -32,6 +32,10 @@ Partial Public Class ContactDialog
     Public Property theProducts As ClassProductDB = Nothing
 
     'Objects lists
+    ''' <summary>
+    ''' One stored address per type label. Every method checks for Nothing first, so without a list
+    ''' the fields change only on screen.
+    ''' </summary>
     Public Property addressList As New Dictionary(Of String, ClassStreetView)
     Public Property linksPro As New Dictionary(Of String, ClassExternalLink)
     Public Property customValueList As Dictionary(Of String, Boolean) = Nothing

@@ -282,8 +282,5 @@ Partial Public Class ContactDialog
 
     '### PROPERTIES ###
 
-    Public Property OutlookValues As Dictionary(Of String, String)
-
-    Private Property logActivity As Boolean
 
 End Class

@@ -8,12 +8,6 @@ Partial Public Class ContactDialog
 
     Inherits System.Windows.Forms.Form
 
-    Private logActivity As Boolean
-
-    Public theCompanies As CompanyMgnt.ClassCompanyDB
-
-    Public OutlookValues As Dictionary(Of String, String)
-
     Private Sub ButtonImportVCard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonImportVCard.Click
 
         Dim saveFileName As String = Nothing

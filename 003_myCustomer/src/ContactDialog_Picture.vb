@@ -101,13 +101,6 @@ Partial Public Class ContactDialog
 
 #Region "Address Type"
 
-#Disable Warning IDE1006 ' Naming Styles
-    ''' <summary>
-    ''' One stored address per type label. Every method checks for Nothing first, so without a list
-    ''' the fields change only on screen.
-    ''' </summary>
-    Public addressList As Dictionary(Of String, ClassPersonMgnt.ClassStreetView)
-#Enable Warning IDE1006 ' Naming Styles
 
     ''' <summary>
     ''' Copies the displayed fields into the entry for the given type. Returns True only when the

@@ -7,7 +7,13 @@ Imports ControlTabLess
 Partial Public Class InvoiceDialog
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' While set, column width changes on SetDelivry are neither clamped nor saved to preferences.
+    ''' </summary>
     Private Property IsLoading As Boolean = True
+    ''' <summary>
+    ''' Passed to the category manager when it is created.
+    ''' </summary>
     Private Property logActivity As Boolean = False
     Public Property acceptNewCategories As Boolean = True
     Public Property myAddressBook As AddressBookManager = Nothing
@@ -15,6 +21,10 @@ Partial Public Class InvoiceDialog
     Public Property theCustomers As ClassContactMgnt.ClassContactDB = Nothing
     Public Property theCompanies As CompanyMgnt.ClassCompanyDB = Nothing
     Public Property theProducts As ClassProductMgnt.ClassProductDB = Nothing
+    ''' <summary>
+    ''' Keys are names taken from the first column of DataGridCustom; new names enter with False and
+    ''' are never overwritten once present.
+    ''' </summary>
     Public Property customValueList As Dictionary(Of String, Boolean) = Nothing
     Public Property ClassInvoiceDefaultCategory As Collection = Nothing
     Public Property ClassProductDefaultCategory As List(Of String) = Nothing

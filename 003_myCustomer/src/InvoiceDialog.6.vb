@@ -3,19 +3,6 @@ Imports LibraryGlobal
 Partial Public Class InvoiceDialog
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' While set, column width changes on SetDelivry are neither clamped nor saved to preferences.
-    ''' </summary>
-    Private IsLoading As Boolean
-    Public theCustomers As Global.ClassContactMgnt.ClassContactDB
-    Public theCompanies As Global.CompanyMgnt.ClassCompanyDB
-    Public theProducts As Global.ClassProductMgnt.ClassProductDB
-    ''' <summary>
-    ''' Keys are names taken from the first column of DataGridCustom; new names enter with False and
-    ''' are never overwritten once present.
-    ''' </summary>
-    Public customValueList As Dictionary(Of String, Boolean)
-
     Private Sub ButtonRecipientDelete_Click(sender As Object, e As EventArgs) Handles ButtonRecipientDelete.Click
 
         Try

@@ -9,11 +9,6 @@ Imports LibraryGlobal.VbGUImgnt
 Partial Public Class InvoiceDialog
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Passed to the category manager when it is created.
-    ''' </summary>
-    Private logActivity As Boolean
-
     Private Sub ToolProductServiceDuplicate_Click(sender As Object, e As EventArgs) Handles ToolProductServiceDuplicate.Click
         Try
             ' Add a new row in the grid Product & Services and copy Selected Row Datas

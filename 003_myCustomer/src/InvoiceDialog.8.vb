@@ -6,7 +6,6 @@ Partial Public Class InvoiceDialog
 
 #Region "vars"
 
-    Private Property logActivity As Boolean
 
 #End Region
 

@@ -234,7 +234,7 @@ Partial Module InvoiceMgnt
                     ' save. ChildNodes counts every child node, including comments and any
                     ' whitespace nodes that are kept.
                     If theXmlNode IsNot Nothing Then SetAttribute(theXmlNode, XmlCount, theXmlNode.ChildNodes.Count.ToString)
-                    If Not SaveIt(True, PasswordValue, prefixValue:=Id.ToString & "_") Then
+                    If Not SaveIt(True, PasswordValue, prefix:=Id.ToString & "_") Then
                         logIt("Unable to save Invoice database content to" & If(Len(PasswordValue) > 0, " encrypted ", " ") & "file.")
                         ' Exit Try leaves the result False when the write fails.
                         Exit Try

@@ -100,7 +100,7 @@ Partial Class ContactServerAdmin
         '
         Me.ButtonHelp.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.ButtonHelp.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.ButtonHelp.Image = My.Resources.Resources.IcoHelp
+        Me.ButtonHelp.Image = Global.myCustomer.My.Resources.Resources.IcoHelp
         Me.ButtonHelp.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.ButtonHelp.Location = New System.Drawing.Point(11, 377)
         Me.ButtonHelp.Name = "ButtonHelp"
@@ -130,7 +130,7 @@ Partial Class ContactServerAdmin
         Me.ButtonOK.Anchor = System.Windows.Forms.AnchorStyles.None
         Me.ButtonOK.AutoSize = True
         Me.ButtonOK.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.ButtonOK.Image = My.Resources.Resources.Yes
+        Me.ButtonOK.Image = Global.myCustomer.My.Resources.Resources.Yes
         Me.ButtonOK.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.ButtonOK.Location = New System.Drawing.Point(5, 5)
         Me.ButtonOK.Name = "ButtonOK"
@@ -145,7 +145,7 @@ Partial Class ContactServerAdmin
         Me.ButtonCancel.AutoSize = True
         Me.ButtonCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.ButtonCancel.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.ButtonCancel.Image = My.Resources.Resources.Cancel
+        Me.ButtonCancel.Image = Global.myCustomer.My.Resources.Resources.Cancel
         Me.ButtonCancel.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.ButtonCancel.Location = New System.Drawing.Point(105, 5)
         Me.ButtonCancel.Name = "ButtonCancel"
@@ -171,7 +171,7 @@ Partial Class ContactServerAdmin
         Me.ButtonSelectFolder.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.ButtonSelectFolder.FlatAppearance.BorderSize = 0
         Me.ButtonSelectFolder.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.ButtonSelectFolder.Image = My.Resources.Resources.folder
+        Me.ButtonSelectFolder.Image = Global.myCustomer.My.Resources.Resources.folder
         Me.ButtonSelectFolder.Location = New System.Drawing.Point(513, 24)
         Me.ButtonSelectFolder.Margin = New System.Windows.Forms.Padding(2)
         Me.ButtonSelectFolder.Name = "ButtonSelectFolder"
@@ -350,7 +350,7 @@ Partial Class ContactServerAdmin
         Me.ButtonBackupFolder.FlatAppearance.BorderSize = 0
         Me.ButtonBackupFolder.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.ButtonBackupFolder.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.ButtonBackupFolder.Image = My.Resources.Resources.folder
+        Me.ButtonBackupFolder.Image = Global.myCustomer.My.Resources.Resources.folder
         Me.ButtonBackupFolder.ImageAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.ButtonBackupFolder.Location = New System.Drawing.Point(515, 266)
         Me.ButtonBackupFolder.Name = "ButtonBackupFolder"
