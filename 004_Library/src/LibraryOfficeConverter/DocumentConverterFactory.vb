@@ -36,7 +36,7 @@ Namespace LibraryOfficeConverter
         ''' The converter working through the office program; Nothing for a program not handled.
         ''' </summary>
         Public Function getConverter(conversion As ConversionType) As IConverter
-            If conversion = ConversionType.MSoffice Then Return New MSofficeConverter
+            If conversion = ConversionType.MSoffice Then Return New MSOfficeConverter
             Return Nothing
         End Function
     End Class
@@ -45,9 +45,12 @@ Namespace LibraryOfficeConverter
     ''' Converts Excel workbooks through the Excel application: to PDF (its fixed format export)
     ''' or to another workbook file (.xlsx, .xlsm).
     ''' </summary>
-    Friend Class MSofficeConverter
+    Public Class MSOfficeConverter
         Implements IConverter
 
+        ''' <summary>
+        ''' Converts an Excel workbook file; see IConverter.MSofficeConvert for the return codes.
+        ''' </summary>
         Public Function MSofficeConvert(sourceFile As String, targetFile As String, sourceType As ContentType) As Integer Implements IConverter.MSofficeConvert
             If Not File.Exists(sourceFile) Then Return 1
             Dim theFormat As String = LCase(Path.GetExtension(targetFile))
