@@ -1489,6 +1489,16 @@ Partial Class AddressBookForm
         Me.SplitContainerContactMetric.Size = New System.Drawing.Size(220, 540)
         Me.SplitContainerContactMetric.SplitterDistance = 300
         '
+        'ColumnMetricLabelContact
+        '
+        Me.ColumnMetricLabelContact.Text = "Metric"
+        Me.ColumnMetricLabelContact.Width = 150
+        '
+        'ColumnMetricValueContact
+        '
+        Me.ColumnMetricValueContact.Text = "Value"
+        Me.ColumnMetricValueContact.Width = 60
+        '
         'ListContactMetric
         '
         ListViewGroup1.Name = "GroupContactGlobal"
@@ -1501,16 +1511,6 @@ Partial Class AddressBookForm
         Me.ListContactMetric.Groups.AddRange(New System.Windows.Forms.ListViewGroup() {ListViewGroup1, ListViewGroup2, ListViewGroup3, ListViewGroup4})
         Me.ListContactMetric.Name = "ListContactMetric"
         Me.ListContactMetric.View = System.Windows.Forms.View.Details
-        '
-        'ColumnMetricLabelContact
-        '
-        Me.ColumnMetricLabelContact.Text = "Metric"
-        Me.ColumnMetricLabelContact.Width = 150
-        '
-        'ColumnMetricValueContact
-        '
-        Me.ColumnMetricValueContact.Text = "Value"
-        Me.ColumnMetricValueContact.Width = 60
         '
         'ChartContact
         '
@@ -1540,6 +1540,11 @@ Partial Class AddressBookForm
         Me.SplitContainerContactTable.Size = New System.Drawing.Size(676, 540)
         Me.SplitContainerContactTable.SplitterDistance = 150
         '
+        'ColumnCategoryContact
+        '
+        Me.ColumnCategoryContact.Text = "Categories"
+        Me.ColumnCategoryContact.Width = 140
+        '
         'ListCategoryContact
         '
         Me.ListCategoryContact.CheckBoxes = True
@@ -1547,11 +1552,6 @@ Partial Class AddressBookForm
         Me.ListCategoryContact.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ListCategoryContact.Name = "ListCategoryContact"
         Me.ListCategoryContact.View = System.Windows.Forms.View.Details
-        '
-        'ColumnCategoryContact
-        '
-        Me.ColumnCategoryContact.Text = "Categories"
-        Me.ColumnCategoryContact.Width = 140
         '
         'SplitContainerContactData
         '
@@ -1892,6 +1892,16 @@ Partial Class AddressBookForm
         Me.SplitContainerCompanyMetric.Size = New System.Drawing.Size(220, 540)
         Me.SplitContainerCompanyMetric.SplitterDistance = 300
         '
+        'ColumnMetricLabelCompany
+        '
+        Me.ColumnMetricLabelCompany.Text = "Metric"
+        Me.ColumnMetricLabelCompany.Width = 150
+        '
+        'ColumnMetricValueCompany
+        '
+        Me.ColumnMetricValueCompany.Text = "Value"
+        Me.ColumnMetricValueCompany.Width = 60
+        '
         'ListCompanyMetric
         '
         ListViewGroup5.Name = "GroupCompanyGlobal"
@@ -1904,16 +1914,6 @@ Partial Class AddressBookForm
         Me.ListCompanyMetric.Groups.AddRange(New System.Windows.Forms.ListViewGroup() {ListViewGroup5, ListViewGroup6, ListViewGroup7, ListViewGroup8})
         Me.ListCompanyMetric.Name = "ListCompanyMetric"
         Me.ListCompanyMetric.View = System.Windows.Forms.View.Details
-        '
-        'ColumnMetricLabelCompany
-        '
-        Me.ColumnMetricLabelCompany.Text = "Metric"
-        Me.ColumnMetricLabelCompany.Width = 150
-        '
-        'ColumnMetricValueCompany
-        '
-        Me.ColumnMetricValueCompany.Text = "Value"
-        Me.ColumnMetricValueCompany.Width = 60
         '
         'ChartCompany
         '
@@ -1943,6 +1943,11 @@ Partial Class AddressBookForm
         Me.SplitContainerCompanyTable.Size = New System.Drawing.Size(676, 540)
         Me.SplitContainerCompanyTable.SplitterDistance = 150
         '
+        'ColumnHeader7
+        '
+        Me.ColumnHeader7.Text = "Categories"
+        Me.ColumnHeader7.Width = 140
+        '
         'ListCategoryCompany
         '
         Me.ListCategoryCompany.CheckBoxes = True
@@ -1950,11 +1955,6 @@ Partial Class AddressBookForm
         Me.ListCategoryCompany.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ListCategoryCompany.Name = "ListCategoryCompany"
         Me.ListCategoryCompany.View = System.Windows.Forms.View.Details
-        '
-        'ColumnHeader7
-        '
-        Me.ColumnHeader7.Text = "Categories"
-        Me.ColumnHeader7.Width = 140
         '
         'SplitContainerCompanyData
         '
@@ -2236,6 +2236,16 @@ Partial Class AddressBookForm
         Me.SplitContainerInvoiceMetric.Size = New System.Drawing.Size(220, 540)
         Me.SplitContainerInvoiceMetric.SplitterDistance = 300
         '
+        'ColumnMetricLabelInvoice
+        '
+        Me.ColumnMetricLabelInvoice.Text = "Metric"
+        Me.ColumnMetricLabelInvoice.Width = 150
+        '
+        'ColumnMetricValueInvoice
+        '
+        Me.ColumnMetricValueInvoice.Text = "Value"
+        Me.ColumnMetricValueInvoice.Width = 60
+        '
         'ListInvoiceMetric
         '
         ListViewGroup9.Name = "GroupInvoiceGlobal"
@@ -2248,16 +2258,6 @@ Partial Class AddressBookForm
         Me.ListInvoiceMetric.Groups.AddRange(New System.Windows.Forms.ListViewGroup() {ListViewGroup9, ListViewGroup10, ListViewGroup11, ListViewGroup12})
         Me.ListInvoiceMetric.Name = "ListInvoiceMetric"
         Me.ListInvoiceMetric.View = System.Windows.Forms.View.Details
-        '
-        'ColumnMetricLabelInvoice
-        '
-        Me.ColumnMetricLabelInvoice.Text = "Metric"
-        Me.ColumnMetricLabelInvoice.Width = 150
-        '
-        'ColumnMetricValueInvoice
-        '
-        Me.ColumnMetricValueInvoice.Text = "Value"
-        Me.ColumnMetricValueInvoice.Width = 60
         '
         'ChartInvoice
         '
@@ -2287,6 +2287,11 @@ Partial Class AddressBookForm
         Me.SplitContainerInvoiceTable.Size = New System.Drawing.Size(676, 540)
         Me.SplitContainerInvoiceTable.SplitterDistance = 150
         '
+        'ColumnHeader8
+        '
+        Me.ColumnHeader8.Text = "Categories"
+        Me.ColumnHeader8.Width = 140
+        '
         'ListCategoryInvoice
         '
         Me.ListCategoryInvoice.CheckBoxes = True
@@ -2294,11 +2299,6 @@ Partial Class AddressBookForm
         Me.ListCategoryInvoice.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ListCategoryInvoice.Name = "ListCategoryInvoice"
         Me.ListCategoryInvoice.View = System.Windows.Forms.View.Details
-        '
-        'ColumnHeader8
-        '
-        Me.ColumnHeader8.Text = "Categories"
-        Me.ColumnHeader8.Width = 140
         '
         'SplitContainerInvoiceData
         '
@@ -2544,6 +2544,16 @@ Partial Class AddressBookForm
         Me.SplitContainerProspectMetric.Size = New System.Drawing.Size(220, 540)
         Me.SplitContainerProspectMetric.SplitterDistance = 300
         '
+        'ColumnMetricLabelProspect
+        '
+        Me.ColumnMetricLabelProspect.Text = "Metric"
+        Me.ColumnMetricLabelProspect.Width = 150
+        '
+        'ColumnMetricValueProspect
+        '
+        Me.ColumnMetricValueProspect.Text = "Value"
+        Me.ColumnMetricValueProspect.Width = 60
+        '
         'ListProspectMetric
         '
         ListViewGroup13.Name = "GroupProspectGlobal"
@@ -2556,16 +2566,6 @@ Partial Class AddressBookForm
         Me.ListProspectMetric.Groups.AddRange(New System.Windows.Forms.ListViewGroup() {ListViewGroup13, ListViewGroup14, ListViewGroup15, ListViewGroup16})
         Me.ListProspectMetric.Name = "ListProspectMetric"
         Me.ListProspectMetric.View = System.Windows.Forms.View.Details
-        '
-        'ColumnMetricLabelProspect
-        '
-        Me.ColumnMetricLabelProspect.Text = "Metric"
-        Me.ColumnMetricLabelProspect.Width = 150
-        '
-        'ColumnMetricValueProspect
-        '
-        Me.ColumnMetricValueProspect.Text = "Value"
-        Me.ColumnMetricValueProspect.Width = 60
         '
         'ChartProspect
         '
@@ -2596,6 +2596,11 @@ Partial Class AddressBookForm
         Me.SplitContainerProspectTable.Size = New System.Drawing.Size(676, 540)
         Me.SplitContainerProspectTable.SplitterDistance = 150
         '
+        'ColumnHeader9
+        '
+        Me.ColumnHeader9.Text = "Categories"
+        Me.ColumnHeader9.Width = 140
+        '
         'ListCategoryProspect
         '
         Me.ListCategoryProspect.CheckBoxes = True
@@ -2603,11 +2608,6 @@ Partial Class AddressBookForm
         Me.ListCategoryProspect.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ListCategoryProspect.Name = "ListCategoryProspect"
         Me.ListCategoryProspect.View = System.Windows.Forms.View.Details
-        '
-        'ColumnHeader9
-        '
-        Me.ColumnHeader9.Text = "Categories"
-        Me.ColumnHeader9.Width = 140
         '
         'DataGridProspect
         '
@@ -2861,6 +2861,16 @@ Partial Class AddressBookForm
         Me.SplitContainerProductMetric.Size = New System.Drawing.Size(220, 540)
         Me.SplitContainerProductMetric.SplitterDistance = 300
         '
+        'ColumnMetricLabelProduct
+        '
+        Me.ColumnMetricLabelProduct.Text = "Metric"
+        Me.ColumnMetricLabelProduct.Width = 150
+        '
+        'ColumnMetricValueProduct
+        '
+        Me.ColumnMetricValueProduct.Text = "Value"
+        Me.ColumnMetricValueProduct.Width = 60
+        '
         'ListProductMetric
         '
         ListViewGroup17.Name = "GroupProductGlobal"
@@ -2873,16 +2883,6 @@ Partial Class AddressBookForm
         Me.ListProductMetric.Groups.AddRange(New System.Windows.Forms.ListViewGroup() {ListViewGroup17, ListViewGroup18, ListViewGroup19, ListViewGroup20})
         Me.ListProductMetric.Name = "ListProductMetric"
         Me.ListProductMetric.View = System.Windows.Forms.View.Details
-        '
-        'ColumnMetricLabelProduct
-        '
-        Me.ColumnMetricLabelProduct.Text = "Metric"
-        Me.ColumnMetricLabelProduct.Width = 150
-        '
-        'ColumnMetricValueProduct
-        '
-        Me.ColumnMetricValueProduct.Text = "Value"
-        Me.ColumnMetricValueProduct.Width = 60
         '
         'ChartProduct
         '
@@ -2912,6 +2912,11 @@ Partial Class AddressBookForm
         Me.SplitContainerProductTable.Size = New System.Drawing.Size(676, 540)
         Me.SplitContainerProductTable.SplitterDistance = 150
         '
+        'ColumnHeader12
+        '
+        Me.ColumnHeader12.Text = "Categories"
+        Me.ColumnHeader12.Width = 140
+        '
         'ListCategoryProduct
         '
         Me.ListCategoryProduct.CheckBoxes = True
@@ -2919,11 +2924,6 @@ Partial Class AddressBookForm
         Me.ListCategoryProduct.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ListCategoryProduct.Name = "ListCategoryProduct"
         Me.ListCategoryProduct.View = System.Windows.Forms.View.Details
-        '
-        'ColumnHeader12
-        '
-        Me.ColumnHeader12.Text = "Categories"
-        Me.ColumnHeader12.Width = 140
         '
         'SplitContainerProductData
         '
