@@ -4,13 +4,3 @@ Partial Public Class AddressBookForm
     Private Sub InitializeComponent()
     End Sub
 End Class
-
-Partial Public Class ContactDialog
-    Private Sub InitializeComponent()
-    End Sub
-End Class
-
-Partial Public Class CompanyDialog
-    Private Sub InitializeComponent()
-    End Sub
-End Class
