@@ -1,0 +1,282 @@
+''' <summary>
+''' Record parts (categories, links, history) written to and read from a record's XML node as the
+''' view classes do, the licence refusing every key, and a mailing reaching a local SMTP listener.
+''' </summary>
+Public Class RecordsTests
+
+    ' Runs showIt, which opens a modal window, and fills that window with fillIt once it shows.
+    ' A window still open after 10 seconds is closed, so a test can't hang.
+    Private Shared Function WithDialog(Of T)(fillIt As Action(Of Form), showIt As Func(Of T)) As T
+        Dim theTicks As Integer = 0
+        Using theTimer As New Timer With {.Interval = 100}
+            AddHandler theTimer.Tick, Sub()
+                                          theTicks += 1
+                                          Dim theForm As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
+                                          If theForm Is Nothing AndAlso theTicks < 100 Then Return
+                                          theTimer.Stop()
+                                          If theForm IsNot Nothing AndAlso theTicks < 100 Then fillIt(theForm) Else If theForm IsNot Nothing Then theForm.Close()
+                                      End Sub
+            theTimer.Start()
+            Return showIt()
+        End Using
+    End Function
+
+    Private Shared Function Find(Of T As Control)(theForm As Form, theName As String) As T
+        Return DirectCast(theForm.Controls.Find(theName, True).Single(), T)
+    End Function
+
+    <Fact>
+    Public Sub CategoryAddedInItsDialogIsSelectedAndKeptInTheRecordNode()
+        Dim theCategory As New LibraryGlobal.ClassCategoryMgnt.ClassCategory(False, "Service")
+        Dim isDone As Boolean = WithDialog(Sub(theForm)
+                                               Find(Of TextBox)(theForm, "TextNewCategory").Text = "VIP"
+                                               Find(Of Button)(theForm, "ButtonAddCategory").PerformClick()
+                                               Dim theList As CheckedListBox = Find(Of CheckedListBox)(theForm, "ListCategory")
+                                               theList.SetItemChecked(theList.Items.IndexOf("Client"), True)
+                                               Find(Of Button)(theForm, "OK_Button").PerformClick()
+                                           End Sub,
+                                           Function() theCategory.DisplaySelected(New List(Of String) From {"Client", "Supplier"}, "Contact categories", Nothing))
+        Assert.True(isDone)
+        Assert.Equal({"Client", "VIP"}, theCategory.CategorySelected)
+        Assert.Equal("Client", theCategory.Category)
+
+        ' The card's combo: its items are the selection, its text the main category.
+        Dim theCombo As New ComboBox
+        Assert.True(theCategory.PushSelectedToStripCombo(theCombo))
+        Assert.Equal("Client", theCombo.Text)
+        theCombo.Text = "VIP"
+        Assert.True(theCategory.SetSelectedFromStripCombo(theCombo))
+        Assert.Equal("VIP", theCategory.Category)
+
+        ' Written under the record node, main category first, then read back from the node.
+        Dim theDoc As New Xml.XmlDocument
+        Dim theNode As Xml.XmlNode = theDoc.CreateElement("Contact")
+        Assert.True(theCategory.PushToXml(Nothing, "Contacts/Contact", theNode))
+        Assert.Equal({"VIP", "Client"}, theNode.SelectNodes("Categories/Category").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
+        Dim theRead As New LibraryGlobal.ClassCategoryMgnt.ClassCategory(False, "Service")
+        Assert.True(theRead.SetFromXmlNode(Nothing, theNode))
+        Assert.Equal("VIP", theRead.Category)
+        Assert.Equal({"VIP", "Client"}, theRead.CategorySelected)
+
+        ' One object is refilled for every record: a record without categories gets the default back.
+        Dim theEmpty As Xml.XmlNode = theDoc.CreateElement("Contact")
+        Assert.True(theRead.SetFromXmlNode(Nothing, theEmpty))
+        Assert.Empty(theRead.CategorySelected)
+        Assert.Equal("Service", theRead.Category)
+        Assert.True(theRead.PushToXml(Nothing, "Contacts/Contact", theEmpty))
+        Assert.Null(theEmpty.SelectSingleNode("Categories"))
+    End Sub
+
+    <Fact>
+    Public Sub LinkAndHistoryEntryAreStoredInTheRecordNodeAndReadBack()
+        Dim theDoc As New Xml.XmlDocument
+        Dim theNode As Xml.XmlNode = theDoc.CreateElement("Company")
+
+        Dim theLinks As New LibraryGlobal.ExternalLinkMgnt.ClassExternalLinkList(False)
+        Assert.True(theLinks.AddLinkValue("Site", "www.example.org", LibraryGlobal.ExternalLinkMgnt.ExternalType.web))
+        Assert.False(theLinks.AddLinkValue("Empty", " ", LibraryGlobal.ExternalLinkMgnt.ExternalType.web))
+        Dim theHistories As New LibraryGlobal.HistoryView.ClassHistoryList(False)
+        Dim theEntry As New LibraryGlobal.HistoryView.ClassHistoryView(False) With {
+            .Status = LibraryGlobal.HistoryView.HistoryStatus.InfoPhone, .StatusLabel = "Phone call",
+            .Information = "Campaign : 00:05:12", .aDate = New Date(2024, 3, 5, 14, 30, 0)}
+        Assert.True(theHistories.Add(theEntry))
+        Assert.True(theLinks.PushToXml(Nothing, "/Root/Companies/Company", theNode, False))
+        Assert.True(theHistories.PushToXml(Nothing, "Companies/Company", theNode, False))
+
+        ' The names the program's own table code reads (CompanyMgnt: ExternalLinks, LinkLabel, Data).
+        Assert.Equal("www.example.org", theNode.SelectSingleNode("ExternalLinks/Link/Data").InnerText)
+        Assert.Equal("Site", theNode.SelectSingleNode("ExternalLinks/Link/LinkLabel").InnerText)
+
+        Dim theReadLinks As New LibraryGlobal.ExternalLinkMgnt.ClassExternalLinkList(False)
+        Assert.True(theReadLinks.SetFromXmlNode(theNode.SelectSingleNode("ExternalLinks")))
+        Dim theLink As LibraryGlobal.ExternalLinkMgnt.ClassExternalLink = theReadLinks.LinkList.Values.Single()
+        Assert.Equal(LibraryGlobal.ExternalLinkMgnt.ExternalType.Website, theLink.Type)
+        Assert.Equal("Site", theLink.Label)
+        Assert.Equal("www.example.org", theLink.Data)
+
+        Dim theReadHistories As New LibraryGlobal.HistoryView.ClassHistoryList(False, False)
+        Assert.True(theReadHistories.SetFromXmlNode(theNode.SelectSingleNode("Historical"), True))
+        Dim theRead As LibraryGlobal.HistoryView.ClassHistoryView = theReadHistories.HistoryList(theEntry.Id)
+        Assert.Equal(LibraryGlobal.HistoryView.HistoryStatus.InfoPhone, theRead.Status)
+        Assert.Equal("Phone call", theRead.StatusLabel)
+        Assert.Equal("Campaign : 00:05:12", theRead.Information)
+        Assert.Equal(theEntry.aDate, theRead.aDate)
+
+        ' An entry whose id is held is added under a new id (merging a company's history into a contact's).
+        Assert.True(theReadHistories.Add(theEntry))
+        Assert.Equal(2, theReadHistories.HistoryList.Count)
+        theReadLinks.Add(theLink)
+        Assert.Equal(2, theReadLinks.LinkList.Count)
+    End Sub
+
+    <Fact>
+    Public Sub CardGridsGiveBackTheHistoryAndTheLinks()
+        Dim theStatusList As New Collection From {"Untracked", "New", "Current", "Out of date", "Deprecated", "Obsolete", "Phone call"}
+        Dim theHistories As New LibraryGlobal.HistoryView.ClassHistoryList(False)
+        theHistories.Add(New LibraryGlobal.HistoryView.ClassHistoryView(False) With {.Status = LibraryGlobal.HistoryView.HistoryStatus.InfoPhone, .Information = "Called"})
+        Dim theGrid As New DataGridView
+        theGrid.Columns.Add("HistoryID", "Id")
+        theGrid.Columns.Add("ColActionDate", "Date")
+        Dim theColumn As New DataGridViewComboBoxColumn With {.Name = "ColActionStatus"}
+        theColumn.Items.AddRange(theStatusList.Cast(Of Object).ToArray())
+        theGrid.Columns.Add(theColumn)
+        theGrid.Columns.Add("ColActionInfo", "Information")
+        theHistories.PushToGrid(theGrid, theStatusList)
+        Assert.Equal("Phone call", theGrid.Rows(0).Cells(2).Value)
+        theGrid.Rows(0).Cells(2).Value = "Obsolete"
+        Assert.True(theHistories.SetHistoryListFromGrid(theGrid, theStatusList))
+        Dim theEntry As LibraryGlobal.HistoryView.ClassHistoryView = theHistories.HistoryList.Values.Single()
+        Assert.Equal(LibraryGlobal.HistoryView.HistoryStatus.Obsolete, theEntry.Status)
+        Assert.Equal("Called", theEntry.Information)
+
+        ' A link row keeps its label (not a grid column) when it comes back to the list.
+        Dim theLinks As New LibraryGlobal.ExternalLinkMgnt.ClassExternalLinkList(False)
+        theLinks.AddLinkValue("Report", "/tmp/report.odt", LibraryGlobal.ExternalLinkMgnt.ExternalType.ItFile)
+        Dim theLinkGrid As New DataGridView
+        For Each theName As String In {"LinkId", "LinkDate", "LinkType", "LinkCategory", "Link", "LinkParameters", "LinkNotes"}
+            theLinkGrid.Columns.Add(theName, theName)
+        Next
+        theLinkGrid.Rows.Add(theLinks.LinkList.Values.Single().GetRow)
+        theLinkGrid.Rows(0).Cells(5).Value = "--read-only"
+        Assert.True(theLinks.SetLinkListFromGrid(theLinkGrid))
+        Dim theLink As LibraryGlobal.ExternalLinkMgnt.ClassExternalLink = theLinks.LinkList.Values.Single()
+        Assert.Equal(LibraryGlobal.ExternalLinkMgnt.ExternalType.File, theLink.Type)
+        Assert.Equal("Report", theLink.Label)
+        Assert.Equal("--read-only", theLink.Parameters)
+    End Sub
+
+    <Fact>
+    Public Sub EveryLicenceKeyIsRefusedAndTheFreeEditionStays()
+        Dim theFolder As String = Path.Combine(Path.GetTempPath(), "records-licence-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(theFolder)
+        Try
+            Dim theLicence As New LibraryGlobal.LicenceKeyManagement.ClassLicence(False)
+            Assert.True(theLicence.IsNone)
+            Assert.Equal("0", theLicence.Id.ToString)
+            Assert.StartsWith("Shareware", theLicence.GetLabelEdition())
+
+            ' The key-entry window keeps what was entered; SaveKeys writes it.
+            Dim isEntered As Boolean = WithDialog(Sub(theForm)
+                                                      Find(Of TextBox)(theForm, "TextLabel1").Text = "Ann Smith"
+                                                      Find(Of TextBox)(theForm, "TextKey1").Text = "ABCD-1234"
+                                                      Find(Of TextBox)(theForm, "TextKey2").Text = "EFGH-5678"
+                                                      Find(Of Button)(theForm, "OK_Button").PerformClick()
+                                                  End Sub,
+                                                  Function() theLicence.GetDialog(AddUser:=True, AddDemo:=True, CancelAdvert:=True, RemoveDurationProtection:=False,
+                                                                                  VersionMention:=Nothing, BuyAdress:=Nothing))
+            Assert.True(isEntered)
+            Dim theKeyFile As String = Path.Combine(theFolder, "Licence.lic")
+            Assert.True(theLicence.SaveKeys(theKeyFile))
+            Assert.Contains("ABCD-1234", File.ReadAllText(theKeyFile))
+
+            ' No file, key or signature validates.
+            File.WriteAllText(Path.Combine(theFolder, "Other.lic"), "<Licence><Key1>X</Key1><Signature>00</Signature></Licence>")
+            Dim theCurrent As New LibraryGlobal.LicenceKeyManagement.ClassLicence(False)
+            For Each theFile As String In {theKeyFile, Path.Combine(theFolder, "Other.lic"), Path.Combine(theFolder, "Missing.lic")}
+                Assert.False(theCurrent.OpenKeys(theFile))
+            Next
+            Assert.False(theCurrent.CheckLicence("Contacts"))
+            Assert.True(theCurrent.IsNone)
+
+            ' The Help menu's edition test changes the edition in memory only: still the free edition.
+            theCurrent.AppEditionIndex = LibraryGlobal.LicenceKeyManagement.EditionIndex.ContactAddressLogo
+            Assert.True(theCurrent.IsNone)
+            Assert.StartsWith("Shareware", theCurrent.GetLabelEdition())
+            Assert.Equal(2, theCurrent.GetLabelEditionListPremium.Count)
+
+            ' Edition rules: the server passes the filters; a Personal licence opens no invoices.
+            Dim theServer As New LibraryGlobal.LicenceKeyManagement.ClassLicence With {.IsNone = False, .AppEditionIndex = LibraryGlobal.LicenceKeyManagement.EditionIndex.Server}
+            Assert.True(theServer.IsProfessional AndAlso theServer.IsEnterprise)
+            Dim thePersonal As New LibraryGlobal.LicenceKeyManagement.ClassLicence With {.IsNone = False, .AppEditionIndex = LibraryGlobal.LicenceKeyManagement.EditionIndex.Personal}
+            Assert.False(thePersonal.IsProfessional OrElse thePersonal.IsEnterprise)
+        Finally
+            Directory.Delete(theFolder, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MailingReachesTheLocalSmtpListenerWithTheFreeEditionFooter()
+        Dim theListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        theListener.Start()
+        Dim theMails As New List(Of String)
+        Dim theServer As Threading.Tasks.Task = Threading.Tasks.Task.Run(Sub() ServeSmtp(theListener, theMails))
+        Try
+            ' The mailing window as the program fills it (ClassContactDB.DisplayEmailing).
+            Using theDialog As New LibraryGlobal.DialogEmailing(False, False, Nothing)
+                theDialog.TextSmtpServer.Text = "127.0.0.1"
+                theDialog.NumericSmtpPort.Value = CType(theListener.LocalEndpoint, Net.IPEndPoint).Port
+                theDialog.TextFrom.Text = "office@example.org"
+                theDialog.TextSubject.Text = "News"
+                theDialog.TextMessage.Text = "Hello <First name>,"
+                theDialog.TextSignature.Text = "The office"
+                theDialog.EmailTagList.Items.Add("First name")
+                LibraryGlobal.LicenceKeyManagement.currentLicence = New LibraryGlobal.LicenceKeyManagement.ClassLicence(False)
+
+                Dim theMailing As New LibraryGlobal.EmailMgnt.ClassEmailMngt(False, False)
+                theMailing.theSmtpAccess.SetValueFrom(theDialog)
+                For Each theReceiver As String() In {({"ann@example.org", "Ann"}), ({"bob@example.org", "Bob"})}
+                    Dim theMessage As New LibraryGlobal.EmailMgnt.ClassEmailMessage
+                    theMessage.SetValueFrom(theDialog)
+                    theMessage.theReceiver = theReceiver(0)
+                    For Each theTag As String In theDialog.EmailTagList.Items
+                        theMessage.theMessage = Replace(theMessage.theMessage, "<" & theTag & ">", theReceiver(1))
+                    Next
+                    theMessage.theMessage &= vbCrLf & vbCrLf & theDialog.TextSignature.Text
+                    If LibraryGlobal.LicenceKeyManagement.currentLicence.IsNone Then theMessage.theMessage &= vbCrLf & "send with " & Application.ProductName
+                    theMailing.theMessageList.Add(theMessage)
+                Next
+                Assert.True(LibraryGlobal.EmailMgnt.SendMailling(theMailing, False))
+            End Using
+        Finally
+            theListener.Stop()
+            theServer.Wait(5000)
+        End Try
+        Assert.Equal(2, theMails.Count)
+        Assert.Contains("RCPT TO:<ann@example.org>", theMails(0))
+        Assert.Contains("Hello Ann,", theMails(0))
+        Assert.Contains("Hello Bob,", theMails(1))
+        Assert.All(theMails, Sub(theMail) Assert.Contains("send with " & Application.ProductName, theMail))
+    End Sub
+
+    ' A minimal SMTP server: each mail's commands and data are kept as one text, until the listener stops.
+    Private Shared Sub ServeSmtp(theListener As Net.Sockets.TcpListener, theMails As List(Of String))
+        Try
+            Do
+                Using theClient As Net.Sockets.TcpClient = theListener.AcceptTcpClient(), theStream As Net.Sockets.NetworkStream = theClient.GetStream(),
+                      theReader As New StreamReader(theStream, Text.Encoding.ASCII), theWriter As New StreamWriter(theStream, Text.Encoding.ASCII) With {.AutoFlush = True, .NewLine = vbCrLf}
+                    theWriter.WriteLine("220 localhost ready")
+                    Dim theMail As New Text.StringBuilder
+                    Do
+                        Dim theLine As String = theReader.ReadLine()
+                        If theLine Is Nothing Then Exit Do
+                        theMail.AppendLine(theLine)
+                        Select Case True
+                            Case theLine.StartsWith("EHLO"), theLine.StartsWith("HELO") : theWriter.WriteLine("250 localhost")
+                            Case theLine.StartsWith("DATA")
+                                theWriter.WriteLine("354 end with .")
+                                Do
+                                    theLine = theReader.ReadLine()
+                                    If theLine Is Nothing OrElse theLine = "." Then Exit Do
+                                    theMail.AppendLine(theLine)
+                                Loop
+                                SyncLock theMails
+                                    theMails.Add(theMail.ToString)
+                                End SyncLock
+                                theMail.Clear()
+                                theWriter.WriteLine("250 queued")
+                            Case theLine.StartsWith("QUIT")
+                                theWriter.WriteLine("221 bye")
+                                Exit Do
+                            Case Else : theWriter.WriteLine("250 OK")
+                        End Select
+                    Loop
+                End Using
+            Loop
+        Catch ex As Net.Sockets.SocketException
+            ' The listener was stopped.
+        Catch ex As ObjectDisposedException
+            ' The listener was stopped.
+        End Try
+    End Sub
+
+End Class
