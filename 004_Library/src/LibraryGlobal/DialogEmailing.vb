@@ -52,7 +52,7 @@ Namespace LibraryGlobal
             theTable.ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
             theTable.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
             theTable.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 180))
-            Dim theServer As New FlowLayoutPanel With {.AutoSize = True, .Dock = DockStyle.Fill}
+            Dim theServer As New FlowLayoutPanel With {.AutoSize = True, .Dock = DockStyle.Fill, .WrapContents = False}
             theServer.Controls.AddRange({TextSmtpServer, NumericSmtpPort, CheckSmtpSsl})
             TextSmtpServer.Width = 240
             NumericSmtpPort.Width = 80
