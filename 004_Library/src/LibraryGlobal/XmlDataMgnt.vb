@@ -252,6 +252,13 @@ Namespace LibraryGlobal
             Public Property backupMonth As Boolean = False
 
             ''' <summary>
+            ''' A store without a file or document yet.
+            ''' </summary>
+            Public Sub New()
+                Me.InfoLabel = "XmlMgnt"
+            End Sub
+
+            ''' <summary>
             ''' A store without a file yet: the document comes from theDocument, CreateRoot,
             ''' CreateDefaultRoot or LoadTheFile.
             ''' </summary>
@@ -683,18 +690,24 @@ Namespace LibraryGlobal
             ''' </summary>
             Public Function AddElement(ByVal theParent As XmlNode, ByVal theName As String, ByVal theValue As String, Optional ByVal theAttributeValue As String = Nothing, Optional ByVal theAttributeName As String = "id") As Boolean
                 Dim theNewNode As XmlNode = Nothing
-                Return AddElement(theParent, theName, theValue, theNewNode, theAttributeValue, theAttributeName)
+                If Not AddElement(theParent, theName, theValue, theNewNode) Then Return False
+                If Len(theAttributeValue) > 0 AndAlso Len(theAttributeName) > 0 Then DirectCast(theNewNode, XmlElement).SetAttribute(theAttributeName, theAttributeValue)
+                Return True
             End Function
 
             ''' <summary>
-            ''' Same as above, and returns the new element in theNewNode.
+            ''' Adds the element theName with theValue under theParent, at thePosition among its
+            ''' children (-1: last), and returns it in theNewNode.
             ''' </summary>
-            Public Function AddElement(ByVal theParent As XmlNode, ByVal theName As String, ByVal theValue As String, ByRef theNewNode As XmlNode, Optional ByVal theAttributeValue As String = Nothing, Optional ByVal theAttributeName As String = "id") As Boolean
+            Public Function AddElement(ByVal theParent As XmlNode, ByVal theName As String, ByVal theValue As String, ByRef theNewNode As XmlNode, Optional ByVal thePosition As Integer = -1, Optional ByVal theAttributeName As String = "id") As Boolean
                 If theParent Is Nothing OrElse Len(theName) <= 0 Then Return False
                 Dim theElement As XmlElement = theParent.OwnerDocument.CreateElement(theName)
                 theElement.InnerText = If(theValue, "")
-                If Len(theAttributeValue) > 0 AndAlso Len(theAttributeName) > 0 Then theElement.SetAttribute(theAttributeName, theAttributeValue)
-                theNewNode = theParent.AppendChild(theElement)
+                If thePosition >= 0 AndAlso thePosition < theParent.ChildNodes.Count Then
+                    theNewNode = theParent.InsertBefore(theElement, theParent.ChildNodes(thePosition))
+                Else
+                    theNewNode = theParent.AppendChild(theElement)
+                End If
                 AfterChange()
                 Return True
             End Function
