@@ -373,7 +373,7 @@ Public Class AddressBookOutlookImport
     Private Sub ListOutlookContact_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ListOutlookContact.ColumnClick
         Try
             ' Specify the sorting of the ListView according to the clicked column
-            ListOutlookContact.ListViewItemSorter = New ListViewMgnt.ListViewItemComparer(e.Column)
+            ListOutlookContact.ListViewItemSorter = New AboutSoftwareDialog.ListViewItemComparer(e.Column + 1)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("OutlookImportDlg- clicking list column operation failed." & "|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)

@@ -391,7 +391,7 @@ Done:
             theButtonList.Add(ButtonPhoneClear)
             theButtonList.Add(ButtonPhoneExport)
             theButtonList.Add(ButtonPhoneCall)
-            EnableToolButtonFromGrid(DataGridPhone, theButtonList)
+            GridViewMgnt.EnableToolButtonFromGrid(DataGridPhone, theButtonList)
             theButtonList.Clear()
 
         Catch ex As Exception

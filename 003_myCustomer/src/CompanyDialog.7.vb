@@ -271,7 +271,7 @@ Partial Public Class CompanyDialog
                 toolList.Add(ToolActionDelete)
                 toolList.Add(ToolActionClear)
                 toolList.Add(ToolActionExport)
-                EnableToolButtonFromGrid(DataGridHistory, toolList)
+                GridViewMgnt.EnableToolButtonFromGrid(DataGridHistory, toolList)
                 ' The list is used only for this call and is emptied afterward.
                 toolList.Clear()
 
@@ -507,7 +507,7 @@ Partial Public Class CompanyDialog
                 toolList.Add(ToolColleagueExport)
                 ' The buttons are enabled or disabled from the colleague grid's state in a single
                 ' call.
-                EnableToolButtonFromGrid(DataGridColleague, toolList)
+                GridViewMgnt.EnableToolButtonFromGrid(DataGridColleague, toolList)
                 toolList.Clear()
             End If
             toolList = Nothing

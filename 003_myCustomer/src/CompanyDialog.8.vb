@@ -317,7 +317,7 @@ Partial Public Class CompanyDialog
                 buttonList.Add(ButtonCustomClear)
                 buttonList.Add(ButtonCustomExport)
                 ' The helper sets the enabled state of the listed buttons from the grid's state.
-                EnableToolButtonFromGrid(DataGridCustom, buttonList)
+                GridViewMgnt.EnableToolButtonFromGrid(DataGridCustom, buttonList)
                 ' Only the local collection is emptied. The buttons themselves are not touched.
                 buttonList.Clear()
             End If
