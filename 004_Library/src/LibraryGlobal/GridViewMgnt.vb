@@ -67,7 +67,11 @@ Namespace LibraryGlobal
         Public Function AddRow(theGrid As DataGridView, theValues As String(), Optional selectIt As Boolean = False) As Integer
             Try
                 If theGrid Is Nothing OrElse theValues Is Nothing Then Return -1
-                Dim theIndex As Integer = theGrid.Rows.Add(theValues.Take(theGrid.ColumnCount).Cast(Of Object).ToArray)
+                ' The cells get their values before the row joins the grid, so a selection handler
+                ' that runs on the first row (Mono) reads them.
+                Dim theRow As DataGridViewRow = CType(theGrid.RowTemplate.Clone(), DataGridViewRow)
+                theRow.CreateCells(theGrid, theValues.Take(theGrid.ColumnCount).Cast(Of Object).ToArray)
+                Dim theIndex As Integer = theGrid.Rows.Add(theRow)
                 If selectIt Then SelectOnly(theGrid, theIndex)
                 Return theIndex
             Catch ex As Exception

@@ -3,23 +3,23 @@ Namespace LibraryGlobal
     ''' <summary>WinForms control helpers (combo and list box values, decimal keys) and the modes of a record dialog.</summary>
     Public Module VbGUImgnt
 
-        ''' <summary>Mode of a record dialog; the several spellings of a mode share its value.</summary>
+        ''' <summary>Mode of a record dialog; the several spellings of a mode share its value (adding is 1: the contact list passes it as a number).</summary>
         Public Enum displayDialogType
-            addDialog = 0
-            Add = 0
-            Adding = 0
-            ADD_CARD = 0
-            [NEW] = 0
-            displayNew = 0
-            dlgAdd = 0
-            EditAdd = 0
-            changeDialog = 1
-            CHANGE = 1
-            modify = 1
-            Modifying = 1
-            EDIT_CARD = 1
-            displayChange = 1
-            dlgEdit = 1
+            addDialog = 1
+            Add = 1
+            Adding = 1
+            ADD_CARD = 1
+            [NEW] = 1
+            displayNew = 1
+            dlgAdd = 1
+            EditAdd = 1
+            changeDialog = 0
+            CHANGE = 0
+            modify = 0
+            Modifying = 0
+            EDIT_CARD = 0
+            displayChange = 0
+            dlgEdit = 0
             viewDialog = 2
             DISPLAY = 2
             VIEW_CARD = 2
