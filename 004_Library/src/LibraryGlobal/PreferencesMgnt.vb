@@ -221,11 +221,13 @@ Namespace LibraryGlobal
         ''' <summary>
         ''' The preference theKey of theSection, converted to the type of theDefault (theDefault
         ''' when it is missing; it is then stored with recordDefault). With a Collection as
-        ''' theDefault, the stored list is added to it and the result tells whether it exists.
+        ''' theDefault, the stored list is added to it; with a PictureBox, the stored image is
+        ''' shown in it (its Base64 text in the Tag); the result then tells whether it exists.
         ''' </summary>
         Public Function GetPreferences(ByVal theKey As String, Optional ByVal theDefault As Object = Nothing, Optional ByVal theSection As String = DefaultSection, Optional ByVal recordDefault As Boolean = False) As Object
             Try
                 Dim thePrefs As ClassPreferences = theAppPrefs
+                If TypeOf theDefault Is PictureBox Then Return GetPicture(theKey, DirectCast(theDefault, PictureBox), theSection)
                 If TypeOf theDefault Is Collection Then
                     Dim theValues As List(Of Object) = thePrefs.GetList(theKey, theSection)
                     For Each theValue As Object In theValues
@@ -252,10 +254,13 @@ Namespace LibraryGlobal
 
         ''' <summary>
         ''' Stores theValue as the preference theKey of theSection (a Collection or another list
-        ''' is stored as a list); saved at once.
+        ''' is stored as a list); saved at once. The image of a PictureBox is stored as the
+        ''' preference named theSection in the section theKey (a window's name), where
+        ''' GetPreferences(name, picture, window) reads it.
         ''' </summary>
         Public Function SetPreferences(ByVal theKey As String, ByVal theValue As Object, Optional ByVal theSection As String = DefaultSection) As Boolean
             Try
+                If TypeOf theValue Is PictureBox Then Return SetPicture(theSection, DirectCast(theValue, PictureBox), theKey)
                 If TypeOf theValue Is Collections.IEnumerable AndAlso Not TypeOf theValue Is String Then
                     theAppPrefs.SetList(theKey, DirectCast(theValue, Collections.IEnumerable), theSection)
                 Else
@@ -264,44 +269,6 @@ Namespace LibraryGlobal
                 Return True
             Catch ex As Exception
                 AddError("PreferencesMgnt- setting preference operation failed: " & theSection & "/" & theKey & "|" & ex.Message, False, False, True, True, TypeOfLog.File)
-            End Try
-            Return False
-        End Function
-
-        ''' <summary>
-        ''' Stores the image of thePicture (Base64) as the preference theKey of theSection.
-        ''' </summary>
-        Public Function SetPreferences(ByVal theSection As String, ByVal thePicture As PictureBox, ByVal theKey As String) As Boolean
-            Try
-                Dim theValue As String = Nothing
-                If thePicture IsNot Nothing AndAlso thePicture.Image IsNot Nothing Then
-                    Using theStream As New MemoryStream()
-                        thePicture.Image.Save(theStream, Imaging.ImageFormat.Png)
-                        theValue = Convert.ToBase64String(theStream.ToArray)
-                    End Using
-                End If
-                Return SetPreferences(theKey, theValue, theSection)
-            Catch ex As Exception
-                AddError("PreferencesMgnt- setting image preference operation failed: " & theSection & "/" & theKey & "|" & ex.Message, False, False, True, True, TypeOfLog.File)
-            End Try
-            Return False
-        End Function
-
-        ''' <summary>
-        ''' Shows the image stored as the preference theKey of theSection in thePicture (its Base64
-        ''' text in the Tag); False when there is none.
-        ''' </summary>
-        Public Function GetPreferences(ByVal theKey As String, ByVal thePicture As PictureBox, ByVal theSection As String) As Boolean
-            Try
-                Dim theValue As String = theAppPrefs.GetValue(theKey, theSection)
-                If Len(theValue) <= 0 OrElse thePicture Is Nothing Then Return False
-                Using theStream As New MemoryStream(Convert.FromBase64String(theValue))
-                    thePicture.Image = New Bitmap(Image.FromStream(theStream))
-                End Using
-                thePicture.Tag = theValue
-                Return True
-            Catch ex As Exception
-                AddError("PreferencesMgnt- getting image preference operation failed: " & theSection & "/" & theKey & "|" & ex.Message, False, False, True, True, TypeOfLog.File)
             End Try
             Return False
         End Function
@@ -340,6 +307,37 @@ Namespace LibraryGlobal
                 theList.Items.Add(New ListViewItem(AsTexts(row)))
             Next
             Return True
+        End Function
+
+        Private Function SetPicture(ByVal theKey As String, ByVal thePicture As PictureBox, ByVal theSection As String) As Boolean
+            Try
+                Dim theValue As String = Nothing
+                If thePicture IsNot Nothing AndAlso thePicture.Image IsNot Nothing Then
+                    Using theStream As New MemoryStream()
+                        thePicture.Image.Save(theStream, Imaging.ImageFormat.Png)
+                        theValue = Convert.ToBase64String(theStream.ToArray)
+                    End Using
+                End If
+                Return SetPreferences(theKey, theValue, theSection)
+            Catch ex As Exception
+                AddError("PreferencesMgnt- setting image preference operation failed: " & theSection & "/" & theKey & "|" & ex.Message, False, False, True, True, TypeOfLog.File)
+            End Try
+            Return False
+        End Function
+
+        Private Function GetPicture(ByVal theKey As String, ByVal thePicture As PictureBox, ByVal theSection As String) As Boolean
+            Try
+                Dim theValue As String = theAppPrefs.GetValue(theKey, theSection)
+                If Len(theValue) <= 0 OrElse thePicture Is Nothing Then Return False
+                Using theStream As New MemoryStream(Convert.FromBase64String(theValue))
+                    thePicture.Image = New Bitmap(Image.FromStream(theStream))
+                End Using
+                thePicture.Tag = theValue
+                Return True
+            Catch ex As Exception
+                AddError("PreferencesMgnt- getting image preference operation failed: " & theSection & "/" & theKey & "|" & ex.Message, False, False, True, True, TypeOfLog.File)
+            End Try
+            Return False
         End Function
 
         Private Function AsTexts(ByVal theValue As Object) As String()
