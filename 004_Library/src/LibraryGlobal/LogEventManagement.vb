@@ -109,6 +109,7 @@ Namespace LibraryGlobal
                 SetDefaultLabels()
             End Sub
 
+            ' Default labels of the log window and table (kept when already there).
             Private Sub SetDefaultLabels()
                 If LanguageMgnt.currentLanguage Is Nothing Then Exit Sub
                 Dim labels As String()() = {New String() {"France", "Journal d'activité", "Num.", "Heure", "Date", "Information", "Domaine"},
@@ -189,6 +190,7 @@ Namespace LibraryGlobal
             Friend Function GetTable(ByVal localized As Boolean, ByVal theCountry As String) As DataTable
                 Dim names As String() = {"Id", "Hour", "Date", "Info", "Domain"}
                 If localized Then
+                    SetDefaultLabels()
                     For i As Integer = 1 To 5
                         Dim theLabel As String = LanguageMgnt.GetClassLabel("DialogLogEvent", i, theCountry, False)
                         If Len(theLabel) > 0 AndAlso Not names.Contains(theLabel) Then names(i - 1) = theLabel
