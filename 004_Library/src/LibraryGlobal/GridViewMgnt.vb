@@ -1,3 +1,5 @@
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("Library.Tests")>
+
 Namespace LibraryGlobal
 
     ''' <summary>
@@ -616,10 +618,10 @@ Namespace LibraryGlobal
             Return theText
         End Function
 
-        ''' <summary>Writes the header and the rows of the shown columns of a grid to a CSV file (UTF-8).</summary>
+        ''' <summary>Writes the header and the rows of the shown columns of a grid to a CSV file (UTF-8, lines ended by CR LF).</summary>
         Friend Sub WriteGridCSV(theGrid As DataGridView, theFile As String, theSeparator As String, splitCells As Boolean)
             Dim theColumns As List(Of DataGridViewColumn) = VisibleColumns(theGrid)
-            Using theWriter As New StreamWriter(theFile, False, New Text.UTF8Encoding(True))
+            Using theWriter As New StreamWriter(theFile, False, New Text.UTF8Encoding(True)) With {.NewLine = vbCrLf}
                 theWriter.WriteLine(String.Join(theSeparator, theColumns.Select(Function(c) CsvField(c.HeaderText, theSeparator, splitCells))))
                 For Each theRow As DataGridViewRow In theGrid.Rows
                     If theRow.IsNewRow Then Continue For
