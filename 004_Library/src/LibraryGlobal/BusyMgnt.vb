@@ -80,6 +80,12 @@ Namespace LibraryGlobal
             End If
         End Sub
 
+        ''' <summary>True on the thread of theControl, or of the first window when there is no control (the cursor belongs to it).</summary>
+        Private Function OnUiThread(theControl As Control) As Boolean
+            If theControl Is Nothing AndAlso Application.OpenForms.Count > 0 Then theControl = Application.OpenForms(0)
+            Return theControl Is Nothing OrElse Not theControl.IsHandleCreated OrElse Not theControl.InvokeRequired
+        End Function
+
         ''' <summary>Wait cursor, message and progress step.</summary>
         Private Sub SetBusy(theLabel As ToolStripLabel, theMessage As String, displayIt As Boolean, stepProgress As Boolean)
             If Not DialogMgnt.CanShowDialog() Then Exit Sub
@@ -88,7 +94,7 @@ Namespace LibraryGlobal
                 theLabel = Nothing
             End If
             Dim theStrip As ToolStrip = If(theLabel IsNot Nothing, theLabel.Owner, Nothing)
-            If theStrip Is Nothing OrElse Not theStrip.InvokeRequired Then Cursor.Current = Cursors.WaitCursor
+            If OnUiThread(theStrip) Then Cursor.Current = Cursors.WaitCursor
             OnUi(theStrip, Sub()
                                If theLabel IsNot Nothing AndAlso theMessage IsNot Nothing Then theLabel.Text = theMessage
                                If stepProgress AndAlso mainProgressBar IsNot Nothing AndAlso Not mainProgressBar.IsDisposed AndAlso
@@ -107,7 +113,7 @@ Namespace LibraryGlobal
             If Not DialogMgnt.CanShowDialog() Then Exit Sub
             If theLabel IsNot Nothing AndAlso theLabel.IsDisposed Then theLabel = Nothing
             Dim theStrip As ToolStrip = If(theLabel IsNot Nothing, theLabel.Owner, Nothing)
-            If theStrip Is Nothing OrElse Not theStrip.InvokeRequired Then Cursor.Current = Cursors.Default
+            If OnUiThread(theStrip) Then Cursor.Current = Cursors.Default
             OnUi(theStrip, Sub()
                                If theLabel IsNot Nothing Then theLabel.Text = theMessage
                                If theLabel Is mainLabel AndAlso mainProgressBar IsNot Nothing AndAlso Not mainProgressBar.IsDisposed Then

@@ -81,6 +81,7 @@ Namespace LibraryGlobal
                 Body.Padding = New Padding(0, 0, 8, 8)
                 Controls.Add(Body)
                 ButtonPanel.AutoSize = True
+                ButtonPanel.WrapContents = False
                 ButtonPanel.FlowDirection = FlowDirection.RightToLeft
                 ButtonPanel.Anchor = AnchorStyles.Right
                 If Len(theMessage) > 0 Then
@@ -104,11 +105,10 @@ Namespace LibraryGlobal
                 Return theButton
             End Function
 
-            ''' <summary>Adds the OK and Cancel buttons.</summary>
+            ''' <summary>Adds the OK and Cancel buttons (OK on the left); returns OK.</summary>
             Friend Function AddOkCancel() As Button
-                Dim theOk As Button = AddButton("OK_Button", GuiLabel(1, "OK"), DialogResult.OK)
                 AddButton("Cancel_Button", GuiLabel(2, "Cancel"), DialogResult.Cancel)
-                Return theOk
+                Return AddButton("OK_Button", GuiLabel(1, "OK"), DialogResult.OK)
             End Function
 
             ''' <summary>Shows the window modal; Cancel without a display.</summary>
@@ -619,7 +619,7 @@ Namespace LibraryGlobal
                     Dim theOr As New RadioButton With {.Name = "RadioOr", .AutoSize = True, .Text = GuiLabel(13, "One of the words"), .Checked = orMode AndAlso Not andMode}
                     Dim thePhrase As New RadioButton With {.Name = "RadioPhrase", .AutoSize = True, .Text = GuiLabel(14, "The exact phrase"), .Checked = Not (andMode OrElse orMode)}
                     Dim theContains As New CheckBox With {.Name = "CheckContains", .AutoSize = True, .Text = GuiLabel(15, "Part of a value"), .Checked = containsMode}
-                    Dim theModes As New FlowLayoutPanel With {.AutoSize = True, .FlowDirection = FlowDirection.TopDown}
+                    Dim theModes As New FlowLayoutPanel With {.AutoSize = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = False}
                     theModes.Controls.AddRange({theAnd, theOr, thePhrase, theContains})
                     theWindow.AddRow(theModes)
                     Dim theOk As Button = theWindow.AddOkCancel()

@@ -24,8 +24,8 @@ Namespace LibraryGlobal
             Public Property TSVexport As Boolean = False
 
             Private ReadOnly ListCategories As New CheckedListBox With {.Name = "ListCategories", .Location = New Point(12, 28), .Size = New Size(220, 210), .CheckOnClick = True, .IntegralHeight = False}
-            Private ReadOnly RadioCSV As New RadioButton With {.Name = "RadioCSV", .Location = New Point(248, 28), .AutoSize = True, .Text = "CSV", .Checked = True}
-            Private ReadOnly TextSeparator As New TextBox With {.Name = "TextSeparator", .Location = New Point(320, 26), .Width = 40, .MaxLength = 3, .Text = ";"}
+            Private ReadOnly RadioCSV As New RadioButton With {.Name = "RadioCSV", .Location = New Point(248, 28), .Size = New Size(64, 22), .Text = "CSV", .Checked = True}
+            Private ReadOnly TextSeparator As New TextBox With {.Name = "TextSeparator", .Location = New Point(318, 27), .Width = 40, .MaxLength = 3, .Text = ";"}
             Private ReadOnly RadioTSV As New RadioButton With {.Name = "RadioTSV", .Location = New Point(248, 56), .AutoSize = True, .Text = "TSV"}
             Private ReadOnly CheckHeader As New CheckBox With {.Name = "CheckHeader", .Location = New Point(248, 92), .AutoSize = True, .Checked = True}
             Private ReadOnly CheckOpen As New CheckBox With {.Name = "CheckOpen", .Location = New Point(248, 120), .AutoSize = True}
