@@ -108,7 +108,7 @@ Partial Public Class AddressBookForm
             Dim TheEmail As String = GetSelectedEmail(DataGridContact)
             ' Hands the ";"-joined list to the shell as a mailto link, which the default mail
             ' program opens. Nothing happens with no address.
-            If Len(TheEmail) > 0 Then Process.Start("mailto:" & TheEmail)
+            If Len(TheEmail) > 0 Then AppMgnt.OpenWithDefaultHandler("mailto:" & TheEmail)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("AddressBookDlg- displaying Contact email dialog operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)

@@ -28,12 +28,12 @@ Partial Public Class AddressBookForm
                     ' The page is rewritten to the same file on every call and opened with the
                     ' program that handles .html files.
                     Dim contactFile As String = TheAddressBook.theDataDir & "Contact.html"
-                    Dim contactContent As String = BrowserContact.DocumentText
+                    Dim contactContent As String = TheAddressBook.GetHtmlFromXmlContact(CurrentContact, Nothing, ToolContactOptionHidePrivate.Checked)
                     ' An empty page writes no file and opens no browser.
                     If Len(contactContent) > 0 Then
                         If PutTextToFile(contactContent, contactFile) Then
                             ' Launch browser
-                            Process.Start(contactFile)
+                            AppMgnt.OpenWithDefaultHandler(contactFile)
                         End If
                     End If
                 End If
@@ -257,7 +257,7 @@ Partial Public Class AddressBookForm
             ' get selected item
             If DataGridContact.SelectedRows.Count > 0 Then itemId = DataGridContact.SelectedRows(0).Cells("id").Value.ToString
             ' display content
-            SetContactTableContent(Nothing, Nothing, True)
+            SetContactTable(False, Nothing, Nothing, True, False)
             ' sort table
             ReadSortConfDGV(DataGridContact, Nothing, False)
             ' reselect previous item
@@ -315,9 +315,9 @@ Partial Public Class AddressBookForm
                 End If
                 ' recheck selected item to update view
                 If Not ToolContactOptionHidePrivate.Checked Then
-                    ' The view is refreshed only while private contacts are shown, and only for
-                    ' the first selected row.
-                    SetContactTableContent(Nothing, DataGridContact.SelectedRows(0).Cells("id").Value.ToString, True)
+                    ' The table is read again only while private contacts are hidden, so the
+                    ' rows made private leave it.
+                    SetContactTable(False, Nothing, Nothing, True, False)
                 End If
             End If
 

@@ -1417,7 +1417,7 @@ Partial Class AddressBookForm
         '
         Me.ToolContactOptionHidePrivate.Image = Global.myCustomer.My.Resources.Resources.Shieldx16
         Me.ToolContactOptionHidePrivate.Name = "ToolContactOptionHidePrivate"
-        Me.ToolContactOptionHidePrivate.Text = "Hide the private records"
+        Me.ToolContactOptionHidePrivate.Text = "Show the private records"
         '
         'ToolContactOptionSeparator2
         '

@@ -524,7 +524,7 @@ Partial Public Module ClassContactMgnt
                     ' writing. The caller must call Save later.
                     If dontSaveDB Then
                         isDone = True
-                        Exit Function
+                        Return isDone
                     End If
 
                     ' Saving Contact savings from Xml File

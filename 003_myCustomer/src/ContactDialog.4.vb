@@ -474,7 +474,7 @@ Partial Public Class ContactDialog
                     If IsWebLink(DataGridLink.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString(), linkUri) Then
                         ' AbsoluteUri passes the parsed, escaped form of the value rather than the
                         ' raw cell text.
-                        Process.Start(linkUri.AbsoluteUri)
+                        AppMgnt.OpenWithDefaultHandler(linkUri.AbsoluteUri)
                     End If
                 End If
             End If

@@ -355,7 +355,7 @@ Partial Public Class ContactDialog
 
             EmailText = DataGridEmail.SelectedRows(0).Cells(0).Value.ToString
             ' The mailto: link is opened by the default mail handler registered with the shell.
-            System.Diagnostics.Process.Start("mailto:" & EmailText)
+            AppMgnt.OpenWithDefaultHandler("mailto:" & EmailText)
 
         Catch ex As Exception
             AddError("ContactDialog- launching email tool from selected email operation failed." & "|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.[Error])

@@ -586,9 +586,9 @@ Partial Public Class ContactDialog
             'open browser
             TextWebSite.LinkVisited = True
             ' The text is handed to the shell, which opens it with the default handler for its
-            ' form. An empty text makes Start throw, and the Catch below logs it. LinkVisited is
+            ' form. An empty text opens nothing. LinkVisited is
             ' set first, so the link shows as visited even when the launch fails.
-            System.Diagnostics.Process.Start(TextWebSite.Text)
+            AppMgnt.OpenWithDefaultHandler(TextWebSite.Text)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("ContactDialog- clicking url operation failed." & "|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)

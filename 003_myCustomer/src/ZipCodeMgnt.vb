@@ -47,7 +47,7 @@ Public Module ZipCodeMgnt
 
             ' Launch command if any element to search for..
             If Len(myString) > 0 Then
-                Process.Start("https://www.mapquest.fr/mq/maps/mapAddress.do?" & myString)
+                AppMgnt.OpenWithDefaultHandler("https://www.mapquest.fr/mq/maps/mapAddress.do?" & myString)
             End If
 
         Catch ex As Exception
@@ -98,7 +98,7 @@ Public Module ZipCodeMgnt
             End If
 
             ' Launch command
-            Process.Start(myMapString.ToString)
+            AppMgnt.OpenWithDefaultHandler(myMapString.ToString)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("Zipcode- displaying Google maps operation failed: " & _

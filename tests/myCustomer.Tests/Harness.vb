@@ -17,12 +17,20 @@ Friend Module Harness
     Private ReadOnly handled As New HashSet(Of Form)
     Private ReadOnly firstSeen As New Dictionary(Of Form, Date)
     Private watcher As Timer
+    ' The system's handler of pages, mails and calls (xdg-open) found first on the PATH: a recorder
+    ' that writes what it is asked to open to Recorder.txt beside it.
+    Private ReadOnly recorder As String = Path.Combine(Path.GetTempPath(), "mc-open-" & Process.GetCurrentProcess().Id)
 
     ''' <summary>
     ''' Sets what the program's start sets: the documents main folder (a new temp folder), the
     ''' preferences and the labels in it, the free licence (its key file refused), English labels.
     ''' </summary>
     Friend Sub Start()
+        ' The program's window stops half built when DetectUsing finds another copy running: its lock
+        ' file is named after the entry program, the same for every test process of the machine. This
+        ' process holds a lock of its own, so it is the copy that runs.
+        Dim theLock As Reflection.FieldInfo = GetType(Library.Tool.DetectUsing).GetField("lockFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        If theLock.GetValue(Nothing) Is Nothing Then theLock.SetValue(Nothing, New FileStream(Path.GetTempFileName(), FileMode.Open))
         If mainForm IsNot Nothing AndAlso Not mainForm.IsDisposed Then mainForm.Dispose()
         mainForm = Nothing
         MainDir = Path.Combine(Path.GetTempPath(), "mc-" & Guid.NewGuid.ToString("N").Substring(0, 8)) & Path.DirectorySeparatorChar
@@ -39,6 +47,13 @@ Friend Module Harness
         answers.Clear()
         handled.Clear()
         firstSeen.Clear()
+        If Not Directory.Exists(recorder) Then
+            Directory.CreateDirectory(recorder)
+            File.WriteAllText(Path.Combine(recorder, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$*"" >> """ & Path.Combine(recorder, "Recorder.txt") & """" & vbLf)
+            Process.Start("chmod", "+x """ & Path.Combine(recorder, "xdg-open") & """").WaitForExit()
+            Environment.SetEnvironmentVariable("PATH", recorder & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+        End If
+        File.Delete(Path.Combine(recorder, "Recorder.txt"))
         If watcher Is Nothing Then
             watcher = New Timer With {.Interval = 50}
             AddHandler watcher.Tick, AddressOf Watch
@@ -116,6 +131,18 @@ Friend Module Harness
 
     Private Function Texts(theControl As Control) As IEnumerable(Of String)
         Return theControl.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is Label OrElse TypeOf c Is TextBox, {c.Text}, Texts(c)))
+    End Function
+
+    ''' <summary>What the program asked the system to open (pages, mailto:, tel:) since Start, once theCount requests came (or after 5 seconds).</summary>
+    Friend Function Opened(theCount As Integer) As String()
+        Dim theFile As String = Path.Combine(recorder, "Recorder.txt")
+        Dim theLines As String() = {}
+        For i As Integer = 1 To 50
+            If File.Exists(theFile) Then theLines = File.ReadAllLines(theFile)
+            If theLines.Length >= theCount Then Exit For
+            Pump(100)
+        Next
+        Return theLines
     End Function
 
     ''' <summary>Lets the windows work (and the watcher answer) for a while.</summary>

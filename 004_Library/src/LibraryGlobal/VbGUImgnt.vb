@@ -3,7 +3,7 @@ Namespace LibraryGlobal
     ''' <summary>WinForms control helpers (combo and list box values, decimal keys) and the modes of a record dialog.</summary>
     Public Module VbGUImgnt
 
-        ''' <summary>Mode of a record dialog; the several spellings of a mode share its value (adding is 1: the contact list passes it as a number).</summary>
+        ''' <summary>Mode of a record dialog; the several spellings of a mode share its value (adding is 1 and duplicating 3: the contact list passes them as numbers).</summary>
         Public Enum displayDialogType
             addDialog = 1
             Add = 1
@@ -25,14 +25,14 @@ Namespace LibraryGlobal
             VIEW_CARD = 2
             displayView = 2
             modal = 2
-            deleteDialog = 3
-            DELETE = 3
-            DELETE_CARD = 3
-            displayDelete = 3
-            duplicateDialog = 4
-            Duplicate = 4
-            DUPLICATE_CARD = 4
-            displayDuplicate = 4
+            deleteDialog = 4
+            DELETE = 4
+            DELETE_CARD = 4
+            displayDelete = 4
+            duplicateDialog = 3
+            Duplicate = 3
+            DUPLICATE_CARD = 3
+            displayDuplicate = 3
         End Enum
 
         ''' <summary>
