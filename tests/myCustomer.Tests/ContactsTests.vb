@@ -226,4 +226,222 @@ Public Class ContactsTests
         Assert.Equal(0, theMain.DataGridContact.Rows.Count)
     End Sub
 
+    Private Shared Function Descendants(theControl As Control) As IEnumerable(Of Control)
+        Return theControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Descendants(c)))
+    End Function
+
+    ' The names of the selected rows.
+    Private Function Selected() As String()
+        Return theMain.DataGridContact.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).OrderBy(Function(n) n).ToArray
+    End Function
+
+    ' Answers the next window that asks a text with theValue and OK.
+    Private Sub AnswerText(theValue As String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextValue").Text = theValue
+                                    Harness.Click(f, "OK_Button")
+                                End Sub)
+    End Sub
+
+    ' Answers the next check list window: checks the items named, unchecks the others, OK.
+    Private Sub AnswerCheckList(ParamArray theChecked() As String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
+                                    For i As Integer = 0 To theList.Items.Count - 1
+                                        theList.SetItemChecked(i, theChecked.Contains(CStr(theList.Items(i))))
+                                    Next
+                                    Harness.Click(f, "OK_Button")
+                                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub B09_QuickAdvancedAndTypeAheadSearchSelectTheRows()
+        AddContact("Martin", "Anne", Sub(d) d.TextJob.Text = "Baker")
+        AddContact("Durand", "Paul", Sub(d) d.TextJob.Text = "Banker")
+        AddContact("Petit", "Lea", Sub(d) d.TextJob.Text = "Florist")
+        AnswerText("ker")
+        Dim theCount As Func(Of String) = AnswerMessage()
+        theMain.ToolContactSearch.PerformButtonClick()
+        Assert.Equal({"DURAND", "MARTIN"}, Selected())
+        Assert.EndsWith("2", theCount())
+
+        ' Advanced: in one column, whole value.
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextValue").Text = "Florist"
+                                    Dim theColumns As ComboBox = Harness.Find(Of ComboBox)(f, "ComboColumn")
+                                    theColumns.SelectedIndex = theColumns.Items.IndexOf("Job")
+                                    Harness.Find(Of CheckBox)(f, "CheckWholeText").Checked = True
+                                    Harness.Click(f, "OK_Button")
+                                End Sub)
+        theMain.ToolContactSearchAdvanced.PerformClick()
+        Assert.Equal({"PETIT"}, Selected())
+
+        ' Typing in the grid selects the first row of the sorted column starting with the letters.
+        theMain.DataGridContact.Sort(theMain.DataGridContact.Columns(0), ComponentModel.ListSortDirection.Ascending)
+        Dim onKeyUp As Reflection.MethodInfo = GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each theKey As Keys In {Keys.M, Keys.A}
+            onKeyUp.Invoke(theMain.DataGridContact, {New KeyEventArgs(theKey)})
+        Next
+        Assert.Equal({"MARTIN"}, Selected())
+    End Sub
+
+    <Fact>
+    Public Sub B10_ExtendedSearchOpensTheChosenContact()
+        AddContact("Martin", "Anne", Sub(d) d.TextNotes.Text = "met at the flower show")
+        AddContact("Durand", "Paul")
+        ' The words asked in the system's input box.
+        Harness.Answer(Of Form)(Sub(f)
+                                    Descendants(f).OfType(Of TextBox).Single.Text = "flower"
+                                    DirectCast(f.AcceptButton, Button).PerformClick()
+                                End Sub)
+        Dim theFound As String() = Nothing
+        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(f)
+                                                                         theFound = f.DataGVlist.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray
+                                                                         f.DataGVlist.Rows(0).Selected = True
+                                                                         f.OK_Button.PerformClick()
+                                                                     End Sub)
+        Dim theOpened As String = Nothing
+        Harness.Answer(Of ContactDialog)(Sub(d)
+                                             theOpened = d.TextLastname.Text
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolContactSearchExtended.PerformClick()
+        Assert.Equal({"MARTIN"}, theFound)
+        Assert.Equal("MARTIN", theOpened)
+    End Sub
+
+    <Fact>
+    Public Sub B11_B12_TagSearchAndDuplicatesSelectTheRows()
+        AddContact("Martin", "Anne", Sub(d) d.TextTags.Text = "vip client")
+        AddContact("Durand", "Paul", Sub(d) d.TextTags.Text = "supplier;VIP")
+        AddContact("Petit", "Lea", Sub(d) d.TextTags.Text = "vips")
+        AddContact("Petit", "Lea", Sub(d) d.TextTags.Text = "vips")
+        AnswerText("vip")
+        Dim theCount As Func(Of String) = AnswerMessage()
+        theMain.ToolContactSearchTags.PerformClick()
+        Assert.Equal({"DURAND", "MARTIN"}, Selected())
+        Assert.EndsWith("2", theCount())
+
+        theCount = AnswerMessage()
+        theMain.ToolContactSearchDuplicate.PerformClick()
+        Assert.Equal({"PETIT", "PETIT"}, Selected())
+        Assert.EndsWith("2", theCount())
+    End Sub
+
+    <Fact>
+    Public Sub B13_ThePrintOfTheListIsOffered()
+        AddContact("Martin", "Anne")
+        Dim theShown As String = Nothing
+        If Drawing.Printing.PrinterSettings.InstalledPrinters.Count > 0 Then
+            Harness.Answer(Of PrintPreviewDialog)(Sub(f)
+                                                      theShown = f.Document.DocumentName
+                                                      f.Close()
+                                                  End Sub)
+            theMain.ToolContactPrint.PerformClick()
+            Assert.NotNull(theShown)
+        Else
+            ' No printer on the machine: the program says so.
+            Dim theMessage As Func(Of String) = AnswerMessage()
+            theMain.ToolContactPrint.PerformClick()
+            Assert.False(String.IsNullOrEmpty(theMessage()))
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub B14_TheChosenColumnsAreShownAndKeptInTheBook()
+        AddContact("Martin", "Anne", Sub(d) AddEmailAndPhone(d, "anne@example.org", "0102"))
+        AnswerCheckList("Lastame", "Email")
+        theMain.ToolContactOption.PerformButtonClick()
+        Dim theShown As String() = theMain.DataGridContact.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray
+        Assert.Equal({"Lastame", "Email"}, theShown.Take(2))
+        Assert.DoesNotContain("City", theShown)
+        Assert.Equal("anne@example.org", CStr(Row("MARTIN").Cells(1).Value))
+        Assert.Equal({"Lastame", "Email"}, ContactFile().SelectNodes("/Root/Preferences/Contact/English/Columns/*").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
+        ' The book opened again shows the same columns.
+        Harness.ShowMain(theBook)
+        Assert.Equal(theShown, theMain.DataGridContact.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub B15_CheckedCategoriesFilterTheList()
+        AddContact("Martin", "Anne", Sub(d) d.ComboCategory.Text = "Client")
+        AddContact("Durand", "Paul", Sub(d) d.ComboCategory.Text = "Supplier")
+        Dim theCategories As List(Of String) = theMain.ListCategoryContact.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList
+        Assert.Contains("Client", theCategories)
+        Assert.Contains("Supplier", theCategories)
+        theMain.ListCategoryContact.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Client").Checked = True
+        Assert.Equal({"MARTIN"}, theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+        AnswerCheckList("Supplier")
+        theMain.ToolContactOptionChooseCategory.PerformClick()
+        Assert.Equal({"DURAND"}, theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+        theMain.ToolContactOptionUnselectCategory.PerformClick()
+        Assert.Equal(2, theMain.DataGridContact.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub B21_MassMailingReachesTheContactsWhoAcceptIt()
+        AddContact("Martin", "Anne", Sub(d)
+                                         AddEmailAndPhone(d, "anne@example.org", "0102")
+                                         d.CheckEmail.Checked = True
+                                     End Sub)
+        AddContact("Durand", "Paul", Sub(d) AddEmailAndPhone(d, "paul@example.org", "0103"))
+        Dim theListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        theListener.Start()
+        Dim theMails As New List(Of String)
+        Dim theServer As Threading.Tasks.Task = Threading.Tasks.Task.Run(Sub() ServeSmtp(theListener, theMails))
+        Try
+            SelectRows("MARTIN", "DURAND")
+            Harness.Answer(Of LibraryGlobal.DialogEmailing)(Sub(f)
+                                                                Assert.Equal("anne@example.org", f.TextReceivers.Text)
+                                                                f.TextSmtpServer.Text = "127.0.0.1"
+                                                                f.NumericSmtpPort.Value = CType(theListener.LocalEndpoint, Net.IPEndPoint).Port
+                                                                f.TextFrom.Text = "office@example.org"
+                                                                f.TextSubject.Text = "News"
+                                                                f.TextMessage.Text = "Hello <" & CStr(f.EmailTagList.Items(5)) & ">,"
+                                                                f.OK_Button.PerformClick()
+                                                            End Sub)
+            theMain.ToolContactEmailEmailing.PerformClick()
+        Finally
+            theListener.Stop()
+            theServer.Wait(5000)
+        End Try
+        Assert.Single(theMails)
+        Assert.Contains("RCPT TO:<anne@example.org>", theMails(0))
+        Assert.Contains("Hello Anne,", theMails(0))
+        Assert.Contains("send with", theMails(0))
+    End Sub
+
+    ' A minimal SMTP server on the test's own port: each mail's commands and data as one text.
+    Private Shared Sub ServeSmtp(theListener As Net.Sockets.TcpListener, theMails As List(Of String))
+        Try
+            Do
+                Using theClient As Net.Sockets.TcpClient = theListener.AcceptTcpClient(), theStream As Net.Sockets.NetworkStream = theClient.GetStream(),
+                      theReader As New StreamReader(theStream, Text.Encoding.ASCII), theWriter As New StreamWriter(theStream, Text.Encoding.ASCII) With {.AutoFlush = True, .NewLine = vbCrLf}
+                    theWriter.WriteLine("220 localhost")
+                    Dim theMail As New Text.StringBuilder
+                    Dim theLine As String = theReader.ReadLine()
+                    Do While theLine IsNot Nothing
+                        theMail.AppendLine(theLine)
+                        If theLine.StartsWith("DATA") Then
+                            theWriter.WriteLine("354 go")
+                            Do
+                                theLine = theReader.ReadLine()
+                                If theLine Is Nothing OrElse theLine = "." Then Exit Do
+                                theMail.AppendLine(theLine)
+                            Loop
+                            SyncLock theMails
+                                theMails.Add(theMail.ToString)
+                            End SyncLock
+                        End If
+                        theWriter.WriteLine(If(theLine IsNot Nothing AndAlso theLine.StartsWith("QUIT"), "221 bye", "250 ok"))
+                        If theLine Is Nothing OrElse theLine.StartsWith("QUIT") Then Exit Do
+                        theLine = theReader.ReadLine()
+                    Loop
+                End Using
+            Loop
+        Catch ex As Net.Sockets.SocketException
+            ' The listener stopped.
+        End Try
+    End Sub
+
 End Class

@@ -6,11 +6,12 @@ Namespace LibraryGlobal
     Public Module TableMgnt
 
         ''' <summary>
-        ''' MD5 (hex) of the values of theRow: of the columns in theColumns, or of all the others
-        ''' with excludeColumns; without theColumns, of every column but "hash". Two rows with
-        ''' the same values give the same hash.
+        ''' MD5 (hex) of the values of theRow: of all the columns but those in theColumns (the ids
+        ''' and dates the callers list), or of theColumns only when excludeColumns is False;
+        ''' without theColumns, of every column but "hash". Two rows with the same values give
+        ''' the same hash.
         ''' </summary>
-        Public Function RowHashCode(ByVal theRow As DataRow, Optional ByVal theColumns As List(Of String) = Nothing, Optional ByVal excludeColumns As Boolean = False) As String
+        Public Function RowHashCode(ByVal theRow As DataRow, Optional ByVal theColumns As List(Of String) = Nothing, Optional ByVal excludeColumns As Boolean = True) As String
             Try
                 If theRow Is Nothing Then Return Nothing
                 Dim content As New StringBuilder
