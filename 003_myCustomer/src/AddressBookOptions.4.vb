@@ -383,11 +383,10 @@ Partial Public Class AddressBookOptions
             If HttpServerMod.WebServer Is Nothing Then
                 logIt("Unable to display HTTP configuration. Server is not allocated.")
             Else
-                ' DisplayConfiguration reports failure through its return value rather than by
-                ' throwing, so a False result is logged here.
-                If Not HttpServerMod.WebServer.DisplayConfiguration() Then
-                    logIt("Unable to set HTTP configuration from Options dialog.")
-                End If
+                ' The server's administration window; its own button shows the HTTP configuration.
+                Using theServerAdmin As New talvaVo.ContactServerAdmin(logActivity)
+                    theServerAdmin.ShowDialog(Me)
+                End Using
             End If
 
         Catch ex As Exception

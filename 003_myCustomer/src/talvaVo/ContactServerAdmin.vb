@@ -115,6 +115,9 @@ Public Class ContactServerAdmin
 	Private Sub ContactServerAdmin_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Try
 			PreferencesMgnt.LoadFormSizePrefs(Me)
+			' The server's data folder and the address books in it.
+			LabelDirectoryData.Text = PreferencesMgnt.GetPreferences("Directory", LabelDirectoryData.Text, "Global")
+			ToolDbRefreshList_Click(sender, e)
 
 		Catch ex As Exception
 			ErrorListMgnt.AddError("ServerAdminDlg- loading window operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
@@ -142,12 +145,116 @@ Public Class ContactServerAdmin
 		End Try
 	End Sub
 
+	' ====================================================================
+	' Validating the dialog: the data folder is the one value not saved as it changes.
+	' ====================================================================
 	Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
+		Try
+			' The server reads it at its next start.
+			If IO.Directory.Exists(LabelDirectoryData.Text) Then
+				PreferencesMgnt.SetPreferences("Directory", FileSystemLib.CheckPath(LabelDirectoryData.Text), "Global")
+			End If
+			Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
+		Catch ex As Exception
+			ErrorListMgnt.AddError("ServerAdminDlg- validating window dialog operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
+		End Try
 	End Sub
 
+	' ====================================================================
+	' Closing the dialog without saving the data folder.
+	' ====================================================================
 	Private Sub ButtonCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCancel.Click
+		Try
+			Me.Close()
 
+		Catch ex As Exception
+			ErrorListMgnt.AddError("ServerAdminDlg- closing window dialog operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
+		End Try
+	End Sub
+
+	' ====================================================================
+	' Listing the address books of the data folder: the server serves them when the folder is
+	' the one saved in the preferences. Counts are readable in a book without password.
+	' ====================================================================
+	Private Sub ToolDbRefreshList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolDbRefreshList.Click
+		Try
+			DataGridDbList.Rows.Clear()
+			If Not IO.Directory.Exists(LabelDirectoryData.Text) Then Exit Sub
+			Dim isServed As Boolean = (FileSystemLib.CheckPath(LabelDirectoryData.Text) = FileSystemLib.CheckPath(PreferencesMgnt.GetPreferences("Directory", Nothing, "Global")))
+			For Each theFolder As String In IO.Directory.GetDirectories(LabelDirectoryData.Text)
+				Dim theBook As String = FileSystemLib.CheckPath(theFolder) & "AddressBook.xml"
+				If Not IO.File.Exists(theBook) Then Continue For
+				Dim theRow As DataGridViewRow = DataGridDbList.Rows(DataGridDbList.Rows.Add(IO.Path.GetFileName(theFolder), isServed))
+				theRow.Tag = FileSystemLib.CheckPath(theFolder)
+				If XmlDataMgnt.IsXmlFile(theBook) Then
+					Dim theXml As New Xml.XmlDocument
+					theXml.Load(theBook)
+					theRow.Cells(DbContactCount.Index).Value = XmlDataMgnt.GetAttribute(theXml.SelectSingleNode("/Root/AddressBook/Contact"), "count")
+					theRow.Cells(DbCompanyCount.Index).Value = XmlDataMgnt.GetAttribute(theXml.SelectSingleNode("/Root/AddressBook/Company"), "count")
+					theRow.Cells(DbProductCount.Index).Value = XmlDataMgnt.GetAttribute(theXml.SelectSingleNode("/Root/AddressBook/Product"), "count")
+					theRow.Cells(DbInvoiceCount.Index).Value = XmlDataMgnt.GetAttribute(theXml.SelectSingleNode("/Root/AddressBook/Invoice"), "count")
+				End If
+			Next
+
+		Catch ex As Exception
+			ErrorListMgnt.AddError("ServerAdminDlg- listing address books operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
+		End Try
+	End Sub
+
+	' ====================================================================
+	' Adding an address book: a chosen folder without one gets a new book, named in its
+	' properties dialog.
+	' ====================================================================
+	Private Sub ButtonDbAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDbAdd.Click
+		Try
+			Dim folderString As String = DialogMgnt.DialogFolderSelect(ButtonDbAdd.ToolTipText, Environment.SpecialFolder.Desktop, LabelDirectoryData.Text, True, False)
+			If Len(folderString) > 0 Then DisplayDbProperties(FileSystemLib.CheckPath(folderString))
+
+		Catch ex As Exception
+			ErrorListMgnt.AddError("ServerAdminDlg- adding address book operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
+		End Try
+	End Sub
+
+	' ====================================================================
+	' Deleting the selected address book's folder, once confirmed.
+	' ====================================================================
+	Private Sub ButtonDbDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDbDelete.Click
+		Try
+			If DataGridDbList.CurrentRow Is Nothing OrElse DataGridDbList.CurrentRow.Tag Is Nothing Then Exit Sub
+			Dim theFolder As String = DataGridDbList.CurrentRow.Tag.ToString
+			If DialogMgnt.DialogYesNo(ButtonDbDelete.ToolTipText & " ?" & vbCrLf & vbCrLf & theFolder, Me.Text) = MsgBoxResult.Yes Then
+				IO.Directory.Delete(theFolder, True)
+				ToolDbRefreshList_Click(sender, e)
+			End If
+
+		Catch ex As Exception
+			ErrorListMgnt.AddError("ServerAdminDlg- deleting address book operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
+		End Try
+	End Sub
+
+	' ====================================================================
+	' Displaying the selected address book's properties.
+	' ====================================================================
+	Private Sub ButtonDbProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDbProperties.Click
+		Try
+			If DataGridDbList.CurrentRow Is Nothing OrElse DataGridDbList.CurrentRow.Tag Is Nothing Then Exit Sub
+			DisplayDbProperties(DataGridDbList.CurrentRow.Tag.ToString)
+
+		Catch ex As Exception
+			ErrorListMgnt.AddError("ServerAdminDlg- displaying address book properties operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
+		End Try
+	End Sub
+
+	' Opens the address book of a folder (a new one when it has none), shows its properties
+	' dialog, which saves it on OK, then lists the books again.
+	Private Sub DisplayDbProperties(ByVal theFolder As String)
+		Dim isNew As Boolean = Not IO.File.Exists(theFolder & "AddressBook.xml")
+		Dim theAddressBook As New AddressBookManager(Nothing, 0, False, logActivity)
+		If theAddressBook.SetDatabaseDirectory(theFolder, Nothing, Nothing, Nothing, False, True, True, False) Then
+			theAddressBook.Display(isNew)
+		End If
+		ToolDbRefreshList_Click(Nothing, Nothing)
 	End Sub
 
 	' ====================================================================
