@@ -1,0 +1,247 @@
+Imports System.Reflection
+Imports myCustomer
+Imports myCustomer.ContactServerMgnt
+
+''' <summary>
+''' The contact server (service mode) on a free loopback port over an address book made by the
+''' test, asked as the client asks it: the book commands of each domain, a missing book, the
+''' admin commands, and the client window itself.
+''' </summary>
+<Collection("Core")>
+Public Class ServerTests
+    Implements IDisposable
+
+    Private ReadOnly testFolder As String = Path.Combine(Path.GetTempPath(), "server-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+    Private ReadOnly rootFolder As String = testFolder & "data" & Path.DirectorySeparatorChar
+    Private ReadOnly bookFolder As String = rootFolder & "book" & Path.DirectorySeparatorChar
+    Private port As Integer
+    Private ReadOnly theServer As ContactServer
+    Private ReadOnly theHeaders As New Dictionary(Of String, String) From {{"Licence-ID", "ServerTests"}}
+    ' Per domain: the record's id and a word of it.
+    Private ReadOnly theRecords As New Dictionary(Of String, String())
+
+    Public Sub New()
+        Directory.CreateDirectory(bookFolder)
+        ' The service's data folder has its web folder (HttpRoot) for the admin pages.
+        Directory.CreateDirectory(rootFolder & "www")
+        Environment.SetEnvironmentVariable("HTTP_SERVER_ADDRESS", "127.0.0.1")
+        theServer = New ContactServer(False, rootFolder, "ServerTests", True)
+        port = FreePort()
+        LibraryGlobal.PreferencesMgnt.SetPreferences("Port", port, "HttpNetwork")
+        MakeBook()
+        Assert.True(theServer.StartServer())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        theServer.StopServer()
+        Directory.Delete(testFolder, True)
+    End Sub
+
+    Private Shared Function FreePort() As Integer
+        Dim theListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        theListener.Start()
+        FreePort = CType(theListener.LocalEndpoint, Net.IPEndPoint).Port
+        theListener.Stop()
+    End Function
+
+    ' A book with one contact, one company, one product and one invoice, each in category
+    ' "Friends", made through the program's own classes.
+    Private Sub MakeBook()
+        Dim theBook As New AddressBookManager(Nothing, 0, False, False, False)
+        Assert.True(theBook.SetDatabaseDirectory(bookFolder, Nothing, Nothing, Nothing, True, False, False, False))
+        theBook.SetElementValue(LibraryGlobal.XmlDataMgnt.CheckXmlPath("/Root/AddressBook") & "Title", "North customers", True)
+        ' The record cards' style sheets, copied into the book as a new book gets them.
+        For Each theFile As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "xsl"))
+            File.Copy(theFile, bookFolder & Path.GetFileName(theFile))
+        Next
+        Dim theContact As New ClassContactView()
+        theContact.Contact = New ClassPersonMgnt.ClassPersonView() With {.firstName = "Ada", .lastName = "Lovelace"}
+        theContact.theCategory.SetSelectedFromListString(New List(Of String) From {"Friends"})
+        Assert.True(theBook.theContacts.Import(theContact))
+        Assert.True(theBook.theContacts.Save())
+        theRecords("CONTACT") = {theContact.Id.ToString, "Lovelace"}
+        Dim theCompany As New ClassCompanyView() With {.companyName = "Analytical Engines"}
+        theCompany.theCategory.SetSelectedFromListString(New List(Of String) From {"Friends"})
+        Assert.True(theBook.theCompanies.Import(theCompany))
+        Assert.True(theBook.theCompanies.Save())
+        theRecords("COMPANY") = {theCompany.Id.ToString, "Analytical"}
+        Assert.True(theBook.SetCategories("Contact", "Friends"))
+        Assert.True(theBook.SaveDB())
+        ' Invoices and products open as the server opens them, in its own edition.
+        Assert.Null(theServer.OpenNetRequestDB(Nothing, bookFolder, Nothing))
+        theBook = New AddressBookManager(Nothing, 0, False, False, False)
+        Assert.True(theBook.SetDatabaseDirectory(bookFolder, Nothing, Nothing, Nothing, False, False, False, False))
+        Dim theProduct As New ClassProductMgnt.ClassProductView(False, 12D) With {.Name = "Difference engine", .Reference = "DE-1"}
+        theProduct.theCategory.SetSelectedFromListString(New List(Of String) From {"Friends"})
+        Assert.True(theBook.theProducts.Import(theProduct))
+        Assert.True(theBook.theProducts.Save())
+        theRecords("PRODUCT") = {theProduct.Id.ToString, "Difference"}
+    End Sub
+
+    ' A POST as the client sends it (AddressBookClient.ServerPOSTrequest).
+    Private Function Post(ByVal theBody As String, Optional ByVal theRole As String = "LOGIN", Optional ByVal thePassword As String = Nothing) As String
+        theHeaders("CAM-ROLE") = localCode(theRole)
+        theHeaders("CAM-ACCESS") = localCode(thePassword)
+        Return LibraryHTTP.HttpClientMod.POSTrequest("https://127.0.0.1:" & port, theBody, Nothing, Nothing, 0, 30000, "application/x-www-form-urlencoded", Nothing, Nothing, theHeaders, "", "")
+    End Function
+
+    Private Function [Get](ByVal theFile As String) As String
+        Return LibraryHTTP.HttpClientMod.GETrequest("https://127.0.0.1:" & port & "/" & theFile, Nothing, Nothing, 0, 30000, theHeaders, "", "")
+    End Function
+
+    <Fact>
+    Public Sub DbListAndDbAnswerFromTheBookAndAMissingBookIsNotFound()
+        Assert.Equal("]|[SERVICE]|[True]|[False]|[" & vbCrLf & "]|[" & bookFolder & "]|[True]|[", Post("DBLIST").Trim())
+        Dim theProperties As New Xml.XmlDocument
+        theProperties.LoadXml(Post("DB]|[" & bookFolder & "]|[]|["))
+        Assert.Equal("North customers", theProperties.SelectSingleNode("/AddressBook/Title").InnerText)
+        Assert.Equal("Friends", theProperties.SelectSingleNode("/AddressBook/ContactCategory").InnerText.Trim(";"c))
+        Assert.NotNull(theProperties.SelectSingleNode("/AddressBook/Product[@count>0]"))
+
+        Dim missingBook As String = rootFolder & "missing" & Path.DirectorySeparatorChar
+        Assert.Equal("ERROR 404 NOT FOUND", Post("DB]|[" & missingBook & "]|[]|[").Trim())
+        Assert.Equal("ERROR 404 NOT FOUND", Post("DBCATEGORYCONTACT]|[" & missingBook & "]|[]|[]|[").Trim())
+        Dim theRequest As Net.HttpWebRequest = CType(Net.WebRequest.Create("http://127.0.0.1:" & port), Net.HttpWebRequest)
+        theRequest.Method = "POST"
+        theRequest.Headers("Licence-ID") = "ServerTests"
+        Using theStream As Stream = theRequest.GetRequestStream()
+            Dim theBody As Byte() = Text.Encoding.UTF8.GetBytes("DBIDCONTACT]|[" & missingBook & "]|[]|[1]|[")
+            theStream.Write(theBody, 0, theBody.Length)
+        End Using
+        Dim theError As Net.WebException = Assert.Throws(Of Net.WebException)(Function() theRequest.GetResponse())
+        Assert.Equal(Net.HttpStatusCode.NotFound, CType(theError.Response, Net.HttpWebResponse).StatusCode)
+    End Sub
+
+    <Fact>
+    Public Sub CategorySearchRecordAndIdAnswerEachDomain()
+        For Each theDomain In theRecords
+            Dim theId As String = theDomain.Value(0)
+            Dim theTable As New DataSet
+            theTable.ReadXml(New StringReader(Post("DBCATEGORY" & theDomain.Key & "]|[" & bookFolder & "]|[]|[Friends;]|[")))
+            Assert.Equal(theId, theTable.Tables(0).Rows(0)("id").ToString)
+            Assert.Equal("ERROR 404 NOT FOUND - CATEGORY", Post("DBCATEGORY" & theDomain.Key & "]|[" & bookFolder & "]|[]|[Enemies;]|[").Trim())
+
+            Dim theFound As New DataSet
+            theFound.ReadXml(New StringReader(Post("DBSEARCH" & theDomain.Key & "]|[" & theDomain.Value(1) & ";False;False;True]|[" & bookFolder & "]|[]|[]|[")))
+            Assert.Equal(theId, theFound.Tables(0).Rows(0)("id").ToString)
+
+            Assert.Contains(theDomain.Value(1), Post("DBRECORD" & theDomain.Key & "]|[" & bookFolder & "]|[]|[" & theId & "]|["))
+
+            Dim theNode As New Xml.XmlDocument
+            theNode.LoadXml(Post("DBID" & theDomain.Key & "]|[" & bookFolder & "]|[]|[" & theId & "]|["))
+            Assert.Equal(theId, theNode.DocumentElement.GetAttribute("id"))
+            Assert.Equal("ERROR 404 NOT FOUND - ID", Post("DBID" & theDomain.Key & "]|[" & bookFolder & "]|[]|[42]|[").Trim())
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AdminNeedsItsPasswordAndManagesSettingsUsersLogsAndFiles()
+        Assert.Equal("ACCESS=True]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN").Trim())
+        Assert.Equal("ERROR 404 NOT FOUND", Post("ADMIN]|[ACCESS_CHECK=]|[").Trim())
+
+        ' A password is set through the headers of a request; the server restarts on its port.
+        theHeaders("CAM-ACCESS1") = localCode("secret")
+        theHeaders("CAM-ACCESS2") = localCode("other")
+        Assert.Equal("ACCESS=False]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN", "").Trim())
+        theHeaders("CAM-ACCESS2") = localCode("secret")
+        Assert.Equal("REBOOT=True]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN", "").Trim())
+        theHeaders.Remove("CAM-ACCESS1")
+        theHeaders.Remove("CAM-ACCESS2")
+        Assert.StartsWith("]|[SERVICE]|[True]|[True]|[", Post("DBLIST"))
+        Assert.Equal("ACCESS=False]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN").Trim())
+        Assert.Equal("ACCESS=False]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN", "wrong").Trim())
+        Assert.Equal("ACCESS=True]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN", "secret").Trim())
+
+        Assert.Equal("200 OK", Post("ADMIN]|[BACKUP=True]|[BACKUPVALUE=4]|[TRACE=True]|[", "ADMIN", "secret").Trim())
+        Dim theSettings As String = Post("ADMIN]|[ACCESS=" & localCode("secret") & "]|[", "ADMIN", "secret")
+        Assert.StartsWith("ACCESS=True]|[FOLDER=", theSettings)
+        For Each theSetting In {"PORT=" & port, "TRACE=True", "BACKUP=True", "BACKUPVALUE=4"}
+            Assert.Contains("]|[" & theSetting & "]|[", theSettings)
+        Next
+
+        Dim theUsersPage As String = Post("ADMIN]|[LISTLOGIN]|[", "ADMIN", "secret")
+        Assert.Equal("UsersList.html", theUsersPage.Trim())
+        Assert.Contains("ADMIN", [Get](theUsersPage))
+        Dim theLogsPage As String = Post("ADMIN]|[LISTTRACE]|[", "ADMIN", "secret")
+        Assert.Equal("LogsList.html", theLogsPage.Trim())
+        Assert.Contains("</table>", [Get](theLogsPage))
+
+        File.WriteAllText(rootFolder & "www" & Path.DirectorySeparatorChar & "hello.txt", "Hello from the server")
+        Assert.Equal("Hello from the server", [Get]("hello.txt"))
+        Assert.Equal("ERROR 404 NOT FOUND", [Get]("nothing.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub FolderAndPortChangesRestartTheServerWhereTheySay()
+        Dim otherFolder As String = rootFolder & "other" & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(otherFolder)
+        Assert.Equal("REBOOT=True]|[", Post("ADMIN]|[FOLDER=" & otherFolder & "]|[", "ADMIN").Trim())
+        Assert.Equal("]|[SERVICE]|[True]|[False]|[", Post("DBLIST").Trim())
+
+        Dim oldPort As Integer = port
+        Dim newPort As Integer = FreePort()
+        Assert.Equal("REBOOT=True]|[", Post("ADMIN]|[PORT=" & newPort & "]|[", "ADMIN").Trim())
+        Assert.Null(Post("DBLIST"))
+        port = newPort
+        Assert.StartsWith("]|[SERVICE]|[True]|[", Post("DBLIST"))
+        port = oldPort
+    End Sub
+
+    ' Runs a private member of the client window, as its buttons do.
+    Private Shared Function Run(ByVal theClient As AddressBookClient, ByVal theMember As String, ParamArray theArguments As Object()) As Object
+        Return GetType(AddressBookClient).GetMethod(theMember, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(theClient, theArguments)
+    End Function
+
+    ' Runs theAction, answering Yes (or OK) to each modal window it opens.
+    Private Shared Sub AnsweringYes(ByVal theAction As Action)
+        Using theTimer As New Timer With {.Interval = 200}
+            AddHandler theTimer.Tick, Sub()
+                                          Dim theDialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
+                                          If theDialog Is Nothing Then Return
+                                          Dim theButton As Button = theDialog.Controls.Find("Yes_Button", True).Concat(theDialog.Controls.Find("OK_Button", True)).OfType(Of Button)().FirstOrDefault()
+                                          If theButton IsNot Nothing Then theButton.PerformClick() Else theDialog.Close()
+                                      End Sub
+            theTimer.Start()
+            theAction()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClientWindowListsOpensViewsImportsAndAdministers()
+        Dim localFolder As String = testFolder & "local" & Path.DirectorySeparatorChar
+        Dim localBook As New AddressBookManager(Nothing, 0, False, False, False)
+        Assert.True(localBook.SetDatabaseDirectory(localFolder, Nothing, Nothing, Nothing, True, False, False, False))
+        Using theClient As New AddressBookClient(rootFolder)
+            theClient.CurrentAddressBook = localBook
+            theClient.Show()
+            theClient.TextServer.Text = "127.0.0.1"
+            theClient.TextPort.Text = port.ToString
+            Run(theClient, "ButtonCheckServer_Click", Nothing, EventArgs.Empty)
+            Assert.Equal({"book"}, theClient.ListViewRemoteDB.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Run(theClient, "ToolMainCommandAccess_Click", Nothing, EventArgs.Empty)
+            Assert.True(theClient.ButtonAdminServer.Visible)
+
+            theClient.ListViewRemoteDB.Items(0).Selected = True
+            Run(theClient, "ListViewRemoteDB_MouseDoubleClick", Nothing, Nothing)
+            Application.DoEvents()
+            Assert.True(theClient.ToolMainCommandData.Enabled)
+            Assert.Equal("North customers", theClient.ListViewInfoDB.Items(0).SubItems(1).Text)
+            Assert.Equal({"Friends"}, theClient.ListViewRemoteCategories.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+
+            theClient.ListViewRemoteCategories.Items(0).Checked = True
+            Run(theClient, "ButtonRemoteRecordList_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("1", theClient.LabelRecordCount.Text)
+            theClient.DataGridRemoteData.Rows(0).Selected = True
+            Assert.True(CBool(Run(theClient, "ViewSelectedRecord", New Object() {Nothing})))
+
+            AnsweringYes(Sub() Run(theClient, "ImportSelectedRecord", New Object() {Nothing}))
+            Assert.NotNull(localBook.theContacts.FindElement("/Root/Contacts", "Contact", "id", theRecords("CONTACT")(0)))
+
+            Run(theClient, "ButtonAdminServer_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(port.ToString, theClient.TextNetworkConfPort.Text)
+            Run(theClient, "ButtonNetworkUserList_Click", Nothing, EventArgs.Empty)
+            Assert.True(theClient.ToolMainCommandAdmin.Visible)
+        End Using
+    End Sub
+
+End Class
