@@ -49,7 +49,7 @@ namespace WindowsService.Tests
             string url = "http://127.0.0.1:" + port;
             int stopped = LogCount(serverLog, "service is stopped.");
 
-            var start = new ProcessStartInfo(MonoService, "--no-daemon -l:" + lockFile + " -d:" + work + " " + service.Location)
+            var start = new ProcessStartInfo(MonoService, "--no-daemon -l:" + lockFile + " -d:" + work + " " + Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "WindowsService.exe"))
             {
                 UseShellExecute = false,
                 RedirectStandardOutput = true,
