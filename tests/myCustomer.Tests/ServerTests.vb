@@ -66,6 +66,8 @@ Public Class ServerTests
         Assert.True(theBook.theCompanies.Save())
         theRecords("COMPANY") = {theCompany.Id.ToString, "Analytical"}
         Assert.True(theBook.SetCategories("Contact", "Friends"))
+        ' The counts kept in the book's properties, as its properties dialog saves them.
+        theBook.CheckRecordCount()
         Assert.True(theBook.SaveDB())
         ' Invoices and products open as the server opens them, in its own edition.
         Assert.Null(theServer.OpenNetRequestDB(Nothing, bookFolder, Nothing))
@@ -96,7 +98,9 @@ Public Class ServerTests
         theProperties.LoadXml(Post("DB]|[" & bookFolder & "]|[]|["))
         Assert.Equal("North customers", theProperties.SelectSingleNode("/AddressBook/Title").InnerText)
         Assert.Equal("Friends", theProperties.SelectSingleNode("/AddressBook/ContactCategory").InnerText.Trim(";"c))
-        Assert.NotNull(theProperties.SelectSingleNode("/AddressBook/Product[@count>0]"))
+        For Each theDomain In {"Contact", "Company", "Product"}
+            Assert.Equal("1", theProperties.SelectSingleNode("/AddressBook/" & theDomain & "/@count").Value)
+        Next
 
         Dim missingBook As String = rootFolder & "missing" & Path.DirectorySeparatorChar
         Assert.Equal("ERROR 404 NOT FOUND", Post("DB]|[" & missingBook & "]|[]|[").Trim())
@@ -241,6 +245,46 @@ Public Class ServerTests
             Assert.Equal(port.ToString, theClient.TextNetworkConfPort.Text)
             Run(theClient, "ButtonNetworkUserList_Click", Nothing, EventArgs.Empty)
             Assert.True(theClient.ToolMainCommandAdmin.Visible)
+        End Using
+    End Sub
+
+    ' Runs a private member of a window, as its buttons do.
+    Private Shared Function RunOn(ByVal theForm As Form, ByVal theMember As String, ParamArray theArguments As Object()) As Object
+        Return theForm.GetType().GetMethod(theMember, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(theForm, theArguments)
+    End Function
+
+    <Fact>
+    Public Sub ServerAdminWindowOpensFromTheOptionsListsDeletesAndSavesTheFolder()
+        ' The Options' server configuration button opens the server's administration window:
+        ' it lists the book with its counts, and OK saves the data folder it shows.
+        Dim otherFolder As String = testFolder & "other" & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(otherFolder)
+        Dim theListed As String = Nothing
+        Using theOptions As New AddressBookOptions(testFolder), theTimer As New Timer With {.Interval = 200}
+            AddHandler theTimer.Tick, Sub()
+                                          Dim theAdmin As talvaVo.ContactServerAdmin = Application.OpenForms.OfType(Of talvaVo.ContactServerAdmin)().FirstOrDefault(Function(f) f.Visible)
+                                          If theAdmin Is Nothing Then Return
+                                          theTimer.Stop()
+                                          theListed = theAdmin.DataGridDbList.Rows(0).Cells(0).Value & "|" & theAdmin.DataGridDbList.Rows(0).Cells(1).Value & "|" & theAdmin.DataGridDbList.Rows(0).Cells(2).Value
+                                          theAdmin.LabelDirectoryData.Text = otherFolder
+                                          theAdmin.ButtonOK.PerformClick()
+                                      End Sub
+            theTimer.Start()
+            RunOn(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
+        End Using
+        Assert.Equal("book|True|1", theListed)
+        Assert.Equal(otherFolder, LibraryGlobal.PreferencesMgnt.GetPreferences("Directory", Nothing, "Global"))
+
+        ' Its tool bar deletes the selected book, once confirmed.
+        Using theAdmin As New talvaVo.ContactServerAdmin()
+            theAdmin.Show()
+            theAdmin.LabelDirectoryData.Text = rootFolder
+            RunOn(theAdmin, "ToolDbRefreshList_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("False", theAdmin.DataGridDbList.Rows(0).Cells(1).Value.ToString)
+            theAdmin.DataGridDbList.CurrentCell = theAdmin.DataGridDbList.Rows(0).Cells(0)
+            AnsweringYes(Sub() RunOn(theAdmin, "ButtonDbDelete_Click", Nothing, EventArgs.Empty))
+            Assert.False(Directory.Exists(bookFolder))
+            Assert.Equal(0, theAdmin.DataGridDbList.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
         End Using
     End Sub
 
