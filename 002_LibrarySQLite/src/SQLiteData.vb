@@ -109,6 +109,11 @@ Public Module SQLiteData
                     Dim theValueheader As String = StrBefore(StrAfter(theHeader, "("), ")")
                     Dim theColumns As String() = Split(theValueheader.Replace(vbCrLf, "").Replace(vbTab, ""), ",")
 
+                    ' A column can change its type only while its table has no rows: the copy is typed
+                    ' below, then the rows are added to it.
+                    Dim theRecords As DataTable = myDatatable
+                    myDatatable = theRecords.Clone()
+
                     ' create columns from header
                     For c As Integer = 0 To myDatatable.Columns.Count - 1
                         ' Relies on SELECT * returning columns in declaration order. The unnamed
@@ -129,6 +134,10 @@ Public Module SQLiteData
                             Case Else
                                 myDatatable.Columns(c).DataType = Type.GetType("System.String")
                         End Select
+                    Next
+                    ' An empty text (NULL) goes into a DATE or BOOL column as DBNull.
+                    For Each theRecord As DataRow In theRecords.Rows
+                        myDatatable.Rows.Add(theRecord.ItemArray.Select(Function(v, i) If(CStr(v) = "" AndAlso myDatatable.Columns(i).DataType IsNot GetType(String), DBNull.Value, v)).ToArray)
                     Next
 
                     ' In single-file mode each table is collected into one DataSet, and the file
@@ -1048,7 +1057,7 @@ Public Module SQLiteData
     Public Function GetSQLiteTableContentList(ByRef theDBfile As String,
                                               ByVal passwordDB As String,
                                               ByVal tableName As String,
-                                              Optional ByVal OneLineOneRecord As Boolean = False) As Dictionary(Of String, String)
+                                              Optional ByVal OneLineOneRecord As Boolean = True) As Dictionary(Of String, String)
 
         Dim functionReturnValue As Dictionary(Of String, String) = Nothing
 
@@ -1600,7 +1609,7 @@ Public Module SQLiteData
             ' open file
             mySQLconnection.Open()
             ' DBscheme goes between BEGIN and COMMIT as is, so it must end with its own ";".
-            If ExecSQLiteCommand(mySQLconnection, "BEGIN TRANSACTION;" & DBscheme & "COMMIT;") <= 1 Then
+            If ExecSQLiteCommand(mySQLconnection, "BEGIN TRANSACTION;" & DBscheme & "COMMIT;") <= -1 Then
                 AddError("SQLite- building SQLite content operation failed. DB scheme is empty!" & "|" & theDBfile, False, False, True, True, TypeOfLog.Error)
                 Exit Try
             End If
@@ -1994,7 +2003,7 @@ Public Module SQLiteData
                 ' The match is on SQLite's message text. A file that is not a SQLite database at
                 ' all gives the same message and also returns True. Any other error is logged and
                 ' returns False, as does a query that runs.
-                If InStr(ex.Message, "file is encrypted or is not a database") > 0 Then
+                If InStr(ex.Message, "is not a database") > 0 Then
                     functionReturnValue = True
                 Else
                     AddError("SQLite- executing password DB check operation failed: " & theDBfile & "|" & ex.Message, False, False, True, True, TypeOfLog.Error)
@@ -2048,6 +2057,7 @@ Public Module SQLiteData
 
         Catch ex As Exception
             AddError("SQLite- connecting SQLite DB operation failed: " & theDBfile & "|" & ex.Message, False, False, True, True, TypeOfLog.Error)
+            functionReturnValue = Nothing
         End Try
 
         Return functionReturnValue
