@@ -197,9 +197,12 @@ Public Class SqliteDataTests
     Public Sub Password_functions_report_failure_the_provider_cant_encrypt()
         Dim theDBfile As String = SampleDb()
 
+        Dim errorCount As Integer = LibraryGlobal.ErrorListMgnt.theErrorList.Items.Count
         Assert.False(SQLiteData.SetSQLiteDbPassword(theDBfile, "secret"))
         Assert.False(SQLiteData.ChangeSQLiteDbPassword(theDBfile, "", "secret"))
         Assert.False(SQLiteData.ChangeSQLiteDbPassword(theDBfile, "old", "new"))
+        Assert.Equal({"SQLite- setting SQLite password operation failed.", "SQLite- changing SQLite password operation failed.", "SQLite- changing SQLite password operation failed."},
+                     LibraryGlobal.ErrorListMgnt.theErrorList.Items.Skip(errorCount).Select(Function(e) e.Message))
         Assert.Null(SQLiteData.GetSQLiteConnection(theDBfile, "secret"))
 
         ' the file was left as it was: open without password
