@@ -356,6 +356,7 @@ Public Module ClassProspectingMgnt
 
                 ''' --------------
                 ''' --------------
+                If theCategory Is Nothing Then theCategory = New ClassCategory(logActivity, XmlProspect)
                 If Not theCategory.SetFromXmlNode(theXml, theNode) Then
 
                     logIt("Unable to set category data from Xml database.")
@@ -383,6 +384,8 @@ Public Module ClassProspectingMgnt
                     logIt("Unable to load Xml customs list.")
 
                 End If
+
+                SetFromXmlNodeDetails(theNode)
 
                 ''' --------------
                 ''' --------------
@@ -840,7 +843,7 @@ Public Module ClassProspectingMgnt
         End Function
 
         ''' <summary>
-        ''' Rebuilds the "Prospects" table on each call. The old table is removed first because
+        ''' Rebuilds the "Prospect" table on each call. The old table is removed first because
         ''' DataSet.Tables.Add throws on a duplicate table name.
         ''' </summary>
         Public Function GetTable(Optional ByVal upCaseCustom As Boolean = True,
@@ -862,9 +865,9 @@ Public Module ClassProspectingMgnt
 
                 End If
 
-                If DisplayTableProcess.Tables.Contains(XmlProspects) Then DisplayTableProcess.Tables.Remove(XmlProspects)
+                If DisplayTableProcess.Tables.Contains(XmlProspect) Then DisplayTableProcess.Tables.Remove(XmlProspect)
 
-                Dim theTable As New DataTable(XmlProspects)
+                Dim theTable As New DataTable(XmlProspect)
 
                 If theTable Is Nothing Then Exit Function
 
@@ -881,6 +884,7 @@ Public Module ClassProspectingMgnt
                     ' A unique id column makes adding a second row with the same id throw a
                     ' ConstraintException.
                     theTable.Columns("id").Unique = True
+                    SetTableContent(theTable, If(GetNode(XmlProspectPath) Is Nothing, Nothing, GetNode(XmlProspectPath).ChildNodes), onlyThisRecord)
 
                     If .Rows.Count > 0 Then GetTable = True
 
@@ -1161,6 +1165,7 @@ Public Module ClassProspectingMgnt
 
                 ''' --------------
                 ''' --------------
+                Import = theProspect.PushToXml(Me, dontDeletePrevious)
                 If Import Then
 
                     ''' --------------------------------
