@@ -243,7 +243,7 @@ Done:
     End Sub
 
     '----- Event open company dialog
-    Private Sub CompanyDialog_Activated(sender As Object, e As EventArgs)
+    Private Sub CompanyDialog_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Try
             'define customs button behaviors
             ButtonCustomDefaultValue.Enabled = (DataGridCustom.Rows.Count > 0)
@@ -268,7 +268,7 @@ Done:
     End Sub
 
     '----- Event close Company dialog
-    Private Sub CompanyDialog_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub CompanyDialog_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
 
             'save form properties
@@ -282,7 +282,7 @@ Done:
     End Sub
 
     '----- Write company with language catched by default
-    Private Sub CompanyDialog_KeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub CompanyDialog_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         Try
 
             ' Finally ends the busy state after every key release, whether or not the labels
@@ -296,7 +296,7 @@ Done:
     End Sub
 
     '----- Load company dialog
-    Private Sub CompanyDialog_Load(sender As Object, e As EventArgs)
+    Private Sub CompanyDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             'load form properties
             PreferencesMgnt.LoadFormSizePrefs(Me)

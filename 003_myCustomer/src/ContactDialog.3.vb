@@ -231,10 +231,7 @@ Partial Public Class ContactDialog
 
     End Sub
 
-    ''' <summary>
-    ''' Has no Handles clause, so it runs only if attached with AddHandler.
-    ''' </summary>
-    Private Sub ContactDialog_Activated(sender As Object, e As EventArgs)
+    Private Sub ContactDialog_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Try
             ' Rows.Count also counts the new-row placeholder when the grid shows one.
             ToolCustomDefaultValue.Enabled = If(DataGridCustom.Rows.Count <= 0, False, True)
@@ -273,7 +270,7 @@ Partial Public Class ContactDialog
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub CustomerDialog_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub CustomerDialog_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' Enregistrer les préférences de dimensions de la fenêtre
             SaveFormSizePrefs(Me)
@@ -285,7 +282,7 @@ Partial Public Class ContactDialog
 
     End Sub
 
-    Private Sub CustomerDialog_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CustomerDialog_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         Try
             ' If user is pressing Windows Language key then...
             If Not LanguageMgnt.CheckDisplayLanguageKeyPress(Me, components, e, False, False) Then logIt("Unable to reload Windows' Labels: " & Me.Name, False)
@@ -297,10 +294,7 @@ Partial Public Class ContactDialog
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Has no Handles clause, so it runs only if attached with AddHandler.
-    ''' </summary>
-    Private Sub ContactDialog_Load(sender As Object, e As EventArgs)
+    Private Sub ContactDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             ' Load Form size
             LoadFormSizePrefs(Me)
