@@ -289,7 +289,7 @@ Partial Public Class AddressBookForm
 
     End Sub
 
-    Private Sub ToolApplicationClose_Click(sender As Object, e As EventArgs) Handles ToolApplicationQuit.Click
+    Private Sub ToolApplicationClose_Click(sender As Object, e As EventArgs) Handles ToolApplicationQuit.Click, ToolButtonQuit.Click
 
         Try
 

@@ -42,8 +42,10 @@ Partial Public Class AddressBookForm
         End Try
     End Sub
     Private Sub ToolProspectOptionSetPrivate_Click(sender As Object, e As EventArgs) Handles ToolProspectOptionSetPrivate.Click
+        SetProspectsFlag(True)
     End Sub
     Private Sub ToolProspectOptionSetReminder_Click(sender As Object, e As EventArgs) Handles ToolProspectOptionSetReminder.Click
+        SetProspectsFlag(False)
     End Sub
     Private Sub ListProspectMetric_ItemSelectionChanged(sender As Object, e As ListViewItemSelectionChangedEventArgs) Handles ListProspectMetric.ItemSelectionChanged
         Try
@@ -137,6 +139,12 @@ Partial Public Class AddressBookForm
                     If File.Exists(XslFileAccess) = False Then
                         ErrorListMgnt.AddError("AddressBookDlg- unable to build Prospect view, XSL file does not exist." & "|" & XslFileAccess)
                         Exit Function
+                    End If
+                    ' The prospect's node is written to a file and shown through the XSL file.
+                    Dim theNode As Xml.XmlNode = TheAddressBook.theProspects.FindElement("/Root/" & ClassProspectingMgnt.XmlProspects, ClassProspectingMgnt.XmlProspect, "id", CurrentProspect)
+                    If theNode IsNot Nothing AndAlso XmlDataMgnt.WriteNodeToFile(theNode, TheAddressBook.theDataDir & "ProspectNode.xml") Then
+                        BrowserProspect.DocumentText = XsltDataMgnt.GetFromXSLTfile(TheAddressBook.theDataDir & "ProspectNode.xml", XslFileAccess)
+                        DisplaySelectedProspect = True
                     End If
                 Else
                     LogIt("Unable to get Xml Prospect data, id access operation failed: " & CurrentProspect)

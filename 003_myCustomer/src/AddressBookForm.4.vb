@@ -325,9 +325,11 @@ Partial Public Class AddressBookForm
 
                 BusyMgnt.Busy()
 
-                ' A numeric prospect id reloads the invoice grid, cleared before the fill, with no
-                ' invoice id given.
-                SetInvoiceTable(, , , True)
+                ' The prospect is changed in its dialog, then its row is shown again.
+                If Len(TheAddressBook.theProspects.Display(CLng(Me.CurrentProspect), VbGUImgnt.displayDialogType.displayChange, TheAddressBook)) > 0 Then
+                    SetProspectTable(True)
+                    SelectProspectRow(Me.CurrentProspect)
+                End If
 
             Else
                 Me.LogIt("Unable to change Prospect data, id access operation failed: " & CurrentProspect, False)

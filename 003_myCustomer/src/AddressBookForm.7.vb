@@ -255,8 +255,7 @@ Partial Public Class AddressBookForm
                 ReadSortConfDGV(DataGridProduct)
                 If ListProductMetric.Items.Count > 0 Then ListProductMetric.Items(0).Selected = True
 
-                If TabDatabase.SelectedTab.Name = TabPageProspect.Name Then
-                End If
+                SetProspectTable()
 
                 Busy(LabelStatusInfo, ToolButtonInvoice.Text & "...")
                 DataGridInvoice.BackgroundColor = TheBackColor

@@ -546,13 +546,18 @@ Public Class AddressBookManager
                         Me.theBills.backupFolderTarget = Me.backupFolderTarget
                         Me.SetElementValue(tmpXmlParentPath & "Invoice", Me.theBills.theXmlFile, True)
                     End If
-                    ' The prospect DB is never created in this method; backup settings are applied
-                    ' to it only when some other code has already assigned it.
+                    tmpFile = Me.GetElementValuePath(tmpXmlParentPath & "Prospect")
+                    If Not System.IO.File.Exists(tmpFile) Then
+                        tmpFile = Me._dataDir & "Prospect.xml"
+                    End If
+                    logIt("Loading Prospect file: " & tmpFile)
+                    Me.theProspects = New ClassProspectingMgnt.ClassProspectDB(tmpFile, Me.theDataDir, Me.PasswordValue, Me.logActivity, Me.isReadOnlyAccess)
                     If Not Me.theProspects Is Nothing Then
                         Me.theProspects.backupMonth = Me.backupMonth
                         Me.theProspects.backupRotation = Me.backupRotation
                         Me.theProspects.backupBeforeSaving = Me.backupBeforeSaving
                         Me.theProspects.backupFolderTarget = Me.backupFolderTarget
+                        Me.SetElementValue(tmpXmlParentPath & "Prospect", Me.theProspects.theXmlFile, True)
                     End If
                     ' -----------------
                     ' Product DB

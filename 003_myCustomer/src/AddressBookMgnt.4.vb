@@ -147,6 +147,10 @@ Partial Public Module AddressBookMgnt
                 If theGrid.ColumnCount > 0 Then theGrid.Columns.Clear()
             End If
 
+            ' The record columns are headed with the labels of the prospecting dialog.
+            For Each aColumn As String() In {({"Campaign", "LabelCampaign"}), ({"Status", "LabelStatus"}), ({"Quality", "LabelQuality"}), ({"Category", "LabelCategory"}), ({"Recall", "CheckRecall"})}
+                AddColumn(theGrid, GetControlLabel("ProspectingDialog", aColumn(1)), aColumn(0), True)
+            Next
             ' GetGridRowProspect and SetProspectGridView find rows through this "id" column.
             AddColumn(theGrid, "id", Nothing, True)
             AddColumn(theGrid, "hash", Nothing, True)
@@ -212,11 +216,13 @@ Partial Public Module AddressBookMgnt
             For Each c As DataGridViewColumn In theColumns
                 theRow(theIndex) = " "
 
-                ' The id column is matched case-insensitively. Other headers are looked up
-                ' upper-cased in the "Customs" table, so its column names must be upper case to
-                ' match.
+                ' The id column is matched case-insensitively, a record column by its name. Other
+                ' headers are looked up upper-cased in the "Customs" table, so its column names must
+                ' be upper case to match.
                 If c.HeaderText.ToUpper = "id".ToUpper Then
                     theRow(theIndex) = theDataRow("id").ToString
+                ElseIf theDataRow.Table.Columns.Contains(c.Name) Then
+                    theRow(theIndex) = theDataRow(c.Name).ToString
                 ElseIf srcData.Tables.Contains("Customs") AndAlso srcData.Tables("Customs").Columns.Contains(c.HeaderText.ToUpper) Then
                     theRow(theIndex) = srcData.Tables("Customs").Columns(c.HeaderText.ToUpper).ToString
                 End If
