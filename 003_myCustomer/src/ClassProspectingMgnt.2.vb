@@ -219,9 +219,10 @@ Partial Public Module ClassProspectingMgnt
                     Dim theParentNode As Xml.XmlNode = GetParentNode(aNode, XmlProspect)
                     If theParentNode IsNot Nothing AndAlso Not theNodes.Contains(theParentNode) Then theNodes.Add(theParentNode)
                 Next
-                DisplaySearch = New DataSet
-                DisplaySearch.Tables.Add(XmlProspect).Columns.Add("id", Type.GetType("System.String"))
-                SetTableContent(DisplaySearch.Tables(XmlProspect), theNodes)
+                Dim theResult As New DataSet
+                theResult.Tables.Add(XmlProspect).Columns.Add("id", Type.GetType("System.String"))
+                SetTableContent(theResult.Tables(XmlProspect), theNodes)
+                DisplaySearch = theResult
             Catch ex As Exception
                 LibraryGlobal.ErrorListMgnt.AddError(InfoLabel & "- searching Prospect data from Dialog operation failed.|" & ex.Message)
             End Try
@@ -229,8 +230,8 @@ Partial Public Module ClassProspectingMgnt
 
         ''' <summary>The prospect of this id, or Nothing.</summary>
         Public Function GetProspect(ByVal idProspect As Long) As ClassProspectView
-            GetProspect = New ClassProspectView(logActivity)
-            If Not GetProspect.SetFromXml(Me, Nothing, idProspect) Then GetProspect = Nothing
+            Dim theProspect As New ClassProspectView(logActivity)
+            Return If(theProspect.SetFromXml(Me, Nothing, idProspect), theProspect, Nothing)
         End Function
 
         ''' <summary>
