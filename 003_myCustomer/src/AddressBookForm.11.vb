@@ -443,9 +443,9 @@ Partial Public Class AddressBookForm
             ' Non-French users get version-EN.html and French users get version.html. Both go to
             ' the #price anchor on the host returned by LanguageMgnt.GetMessage(100).
             If LanguageMgnt.isFrenchLanguage() = False Then
-                Process.Start("https://" & LanguageMgnt.GetMessage(100) & "/ContactManager/version-EN.html#price")
+                AppMgnt.OpenWithDefaultHandler("https://" & LanguageMgnt.GetMessage(100) & "/ContactManager/version-EN.html#price")
             Else
-                Process.Start("https://" & LanguageMgnt.GetMessage(100) & "/ContactManager/version.html#price")
+                AppMgnt.OpenWithDefaultHandler("https://" & LanguageMgnt.GetMessage(100) & "/ContactManager/version.html#price")
             End If
 
         Catch ex As Exception

@@ -89,10 +89,9 @@ Partial Public Class AddressBookForm
     Private Sub LabelStatusDir_Click(sender As System.Object, e As System.EventArgs) Handles LabelStatusDir.Click
 
         Try
-            ' Only an existing folder is started; Process.Start on a folder path opens it in the
-            ' shell's file browser.
+            ' Only an existing folder is opened, in the system's file browser.
             If IO.Directory.Exists(LabelStatusDir.Text) _
-            Then System.Diagnostics.Process.Start(LabelStatusDir.Text)
+            Then AppMgnt.OpenWithDefaultHandler(LabelStatusDir.Text)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("AddressBookDlg- opening default folder link operation failed.|" & ex.Message)

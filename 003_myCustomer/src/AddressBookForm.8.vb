@@ -309,6 +309,7 @@ Partial Public Class AddressBookForm
             SetIconProductSplit()
 
             'connect to last current default database
+            If Len(DefaultDataBase) <= 0 Then DefaultDataBase = PreferencesMgnt.GetPreferences("LastDatabase", Nothing, "Global")
             If (Len(DefaultDataBase) > 0) And (ButtonStatusOpenLastFile.Checked) Then
                 BusyMgnt.Busy(Nothing, False, False)
 

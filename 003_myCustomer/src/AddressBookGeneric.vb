@@ -526,7 +526,7 @@ Public Module AddressBookGeneric
                                                      My.Application.Info.Version.Revision), Nothing,
                                        logActivity) Then
         ' The version page opens only when the dialog returns True.
-        Process.Start($"https://{LanguageMgnt.GetMessage(100)}/ContactManager/version.html#version")
+        AppMgnt.OpenWithDefaultHandler($"https://{LanguageMgnt.GetMessage(100)}/ContactManager/version.html#version")
       End If
 
     Catch ex As Exception
@@ -543,9 +543,9 @@ Public Module AddressBookGeneric
     Try
       ' Any language other than French gets the English page.
       If Not LanguageMgnt.isFrenchLanguage Then
-        System.Diagnostics.Process.Start($"https://{LanguageMgnt.GetMessage(100)}/ContactManager/index-EN.html")
+        AppMgnt.OpenWithDefaultHandler($"https://{LanguageMgnt.GetMessage(100)}/ContactManager/index-EN.html")
       Else
-        System.Diagnostics.Process.Start($"https://{LanguageMgnt.GetMessage(100)}/ContactManager/")
+        AppMgnt.OpenWithDefaultHandler($"https://{LanguageMgnt.GetMessage(100)}/ContactManager/")
       End If
 
     Catch ex As Exception

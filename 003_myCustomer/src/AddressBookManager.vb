@@ -612,10 +612,9 @@ Public Class AddressBookManager
                 If Not Me._theXmlDoc Is Nothing Then
                     tmpValueStr = Me.GetElementValuePath(CheckXmlPath("/Root/AddressBook") & "Backup")
                 End If
-                ' The preference default is Nothing, so backupFolderTarget can become Nothing
-                ' here.
+                ' A missing preference keeps the folder set so far.
                 If Len(tmpValueStr) <= 0 Then
-                    Me.backupFolderTarget = GetPreferences("BackupFolder", Nothing, "Backup")
+                    Me.backupFolderTarget = GetPreferences("BackupFolder", Me.backupFolderTarget, "Backup")
                 End If
             End If
             ' Update databases backup values

@@ -514,7 +514,8 @@ Namespace LibraryGlobal
                 If theForm Is Nothing Then Exit Sub
                 Dim theFiles As List(Of String) = RecentFiles()
                 Dim strips As List(Of ToolStrip) = AllControls(theForm).OfType(Of ToolStrip).ToList
-                Dim findItem = Function(theName As String) strips.Select(Function(s) s.Items.Find(theName, True).FirstOrDefault).FirstOrDefault(Function(f) f IsNot Nothing)
+                Dim theItems As List(Of ToolStripItem) = strips.SelectMany(Function(s) AllItems(s.Items)).ToList
+                Dim findItem = Function(theName As String) theItems.FirstOrDefault(Function(f) String.Equals(f.Name, theName, StringComparison.OrdinalIgnoreCase))
                 For i As Integer = 1 To MaxRecentFiles
                     Dim item As ToolStripItem = findItem(itemPrefix & i)
                     If item Is Nothing Then Continue For
@@ -528,6 +529,11 @@ Namespace LibraryGlobal
                 AddError("PreferencesMgnt- loading recent files operation failed.|" & ex.Message, False, False, True, True, TypeOfLog.Error)
             End Try
         End Sub
+
+        ' The items of a tool strip and of its drop-downs (Mono's Items.Find does not search the drop-downs).
+        Private Function AllItems(ByVal theItems As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
+            Return theItems.Cast(Of ToolStripItem).SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, AllItems(DirectCast(i, ToolStripDropDownItem).DropDownItems), Enumerable.Empty(Of ToolStripItem))))
+        End Function
 
         Private Function AllControls(ByVal theParent As Control) As IEnumerable(Of Control)
             Dim result As New List(Of Control)
