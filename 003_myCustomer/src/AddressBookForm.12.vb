@@ -678,11 +678,13 @@ Partial Public Class AddressBookForm
                     SetCompanyMetrics(True)
                     SetContactMetrics(True)
 
-                    'Selection changed
-                    ContactSelectionChanged()
-                    CompanySelectionChanged()
-                    ProductSelectionChanged()
-                    InvoiceSelectionChanged()
+                    'Selection changed (the cards of an open book)
+                    If TheAddressBook IsNot Nothing Then
+                        ContactSelectionChanged()
+                        CompanySelectionChanged()
+                        ProductSelectionChanged()
+                        InvoiceSelectionChanged()
+                    End If
 
                 End If
 

@@ -28,11 +28,17 @@ Public Class AppTests
                                 End Sub, Function(f) TypeOf DialogOf(f) Is FolderBrowserDialog)
     End Sub
 
-    ' The file window (OpenFileDialog) answers theFile with OK (Nothing: Cancel).
+    ' The file window (OpenFileDialog) answers theFile through its name box and Open button (Nothing: Cancel).
     Private Shared Sub AnswerFile(theFile As String)
         Harness.Answer(Of Form)(Sub(f)
-                                    If theFile IsNot Nothing Then DirectCast(DialogOf(f), OpenFileDialog).FileName = theFile
-                                    f.DialogResult = If(theFile Is Nothing, DialogResult.Cancel, DialogResult.OK)
+                                    If theFile Is Nothing Then
+                                        f.DialogResult = DialogResult.Cancel
+                                        Return
+                                    End If
+                                    Dim theDialog As CommonDialog = DialogOf(f)
+                                    Dim theField = Function(theName As String) GetType(FileDialog).GetField(theName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(theDialog)
+                                    DirectCast(theField("fileNameComboBox"), ComboBox).Text = theFile
+                                    DirectCast(theField("openSaveButton"), Button).PerformClick()
                                 End Sub, Function(f) TypeOf DialogOf(f) Is OpenFileDialog)
     End Sub
 
@@ -375,6 +381,183 @@ Public Class AppTests
         ' The book's folder, opened in the file browser.
         theMain.LabelStatusDir.PerformClick()
         Assert.Equal(theBook, Opened(theOpened, 1).Single())
+    End Sub
+
+    <Fact>
+    Public Sub A17_TheDocumentsFolderIsChosen()
+        Harness.Start()
+        Dim theMain As AddressBookForm = ShowEmpty()
+        Assert.True(theMain.ButtonStatusMyDocuments.Checked)
+        ' Cancelled: nothing changes.
+        AnswerFolder(Nothing)
+        theMain.ButtonStatusMyDocuments.PerformClick()
+        Assert.True(theMain.ButtonStatusMyDocuments.Checked)
+        Assert.Equal(Harness.MainDir, theMain.LabelStatusDir.Text)
+        ' Another folder: the window, the log and the preference read at the next start follow it.
+        Dim theDocuments As String = Harness.MainDir & "Documents" & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(theDocuments)
+        AnswerFolder(theDocuments)
+        theMain.ButtonStatusMyDocuments.PerformClick()
+        Assert.False(theMain.ButtonStatusMyDocuments.Checked)
+        Assert.Equal(theDocuments, theMain.LabelStatusDir.Text)
+        Assert.Equal(theDocuments, CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("DefaultMainDirectory", Nothing, "Global")))
+        Assert.False(CBool(LibraryGlobal.PreferencesMgnt.GetPreferences("ButtonStatusMyDocuments", True, "Global")))
+        Assert.True(Directory.Exists(theDocuments & "Log"))
+    End Sub
+
+    <Fact>
+    Public Sub A18_A19_TheBrowserAndTheReleaseCheckOptions()
+        Harness.Start()
+        Dim theMain As AddressBookForm = ShowEmpty()
+        ' The system's browser, then a browser program chosen.
+        Assert.False(theMain.ButtonStatusBrowser.Checked)
+        theMain.ButtonStatusBrowser.PerformClick()
+        Assert.True(theMain.ButtonStatusBrowser.Checked)
+        Assert.Equal("", CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("DefaultBrowser", Nothing, "Global")))
+        Dim theBrowser As String = Harness.MainDir & "browser"
+        File.WriteAllText(theBrowser, "")
+        AnswerFile(theBrowser)
+        theMain.ButtonStatusBrowser.PerformClick()
+        Assert.False(theMain.ButtonStatusBrowser.Checked)
+        Assert.Equal(theBrowser, CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("DefaultBrowser", Nothing, "Global")))
+        ' No program chosen: back to the system's browser.
+        theMain.ButtonStatusBrowser.PerformClick()
+        AnswerFile(Nothing)
+        theMain.ButtonStatusBrowser.PerformClick()
+        Assert.True(theMain.ButtonStatusBrowser.Checked)
+        Assert.Equal("", CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("DefaultBrowser", Nothing, "Global")))
+        ' The release check at start, turned off.
+        Assert.True(theMain.ButtonStatusCheckRelease.Checked)
+        theMain.ButtonStatusCheckRelease.PerformClick()
+        Assert.False(theMain.ButtonStatusCheckRelease.Checked)
+        Assert.False(CBool(LibraryGlobal.PreferencesMgnt.GetPreferences("AutomaticLastCheckRelease", True, "Global")))
+        Assert.Equal(Format(Date.Now, "yyyy/MM/dd"), CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("LastCheckRelease", Nothing, "Global")))
+    End Sub
+
+    <Fact>
+    Public Sub A20_TheLanguageIsChangedInTheOptions()
+        Harness.Start()
+        Dim theMain As AddressBookForm = ShowEmpty()
+        Harness.Answer(Of AddressBookOptions)(Sub(d)
+                                                  d.ListLanguage.SelectedItem = "France"
+                                                  d.OK_Button.PerformClick()
+                                              End Sub)
+        theMain.ButtonStatusOptionsDisplay.PerformClick()
+        Assert.Equal("France", LibraryGlobal.LanguageMgnt.currentLanguage.currentCountry)
+        Assert.Equal("France", CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("Language", Nothing, "Global")))
+        ' The main window now asks in French.
+        Dim theText As New List(Of String)
+        AnswerFolder(Nothing, theText)
+        theMain.ToolApplicationNew.PerformClick()
+        Assert.StartsWith("Sélectionnez le dossier", theText.Single())
+    End Sub
+
+    <Fact>
+    Public Sub A21_A24_HelpPagesAndOpinionGoToTheSystemOpener()
+        Harness.Start()
+        Dim theOpened As String = FakeOpener()
+        Dim theMain As AddressBookForm = ShowEmpty()
+        theMain.HelpMenuManual.PerformClick()
+        theMain.ToolApplicationHelp.PerformClick()
+        theMain.HelpMenuItemInternetBlog.PerformClick()
+        theMain.HelpMenuItemInternetBuy.PerformClick()
+        theMain.HelpMenuOpinion.PerformClick()
+        Dim thePages As String() = Opened(theOpened, 5)
+        ' The openers run side by side: their lines come in any order.
+        Assert.Equal({"https://localhost/ContactManager/index-EN.html", "https://localhost/ContactManager/index-EN.html",
+                      "https://localhost/ContactManager/version-EN.html#price", "https://localhost/blog/"}.OrderBy(Function(p) p, StringComparer.Ordinal),
+                     thePages.Where(Function(p) p.StartsWith("https:")).OrderBy(Function(p) p, StringComparer.Ordinal))
+        Assert.StartsWith("mailto:?subject=Opinion", thePages.Single(Function(p) p.StartsWith("mailto:")))
+        ' In French, the French pages.
+        LibraryGlobal.LanguageMgnt.currentLanguage.SetCountryUsing("France")
+        theMain.HelpMenuManual.PerformClick()
+        Assert.Equal("https://localhost/ContactManager/", Opened(theOpened, 6)(5))
+    End Sub
+
+    <Fact>
+    Public Sub A22_TheReleaseCheckAsksTheHostOfTheLabels()
+        Harness.Start()
+        ' The host of the program's pages is a label (message 100): here a listener of the test.
+        Dim theListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        theListener.Start()
+        Dim theHost As String = "127.0.0.1:" & DirectCast(theListener.LocalEndpoint, Net.IPEndPoint).Port
+        Dim theLabels As String = Harness.MainDir & "Language.xml"
+        File.WriteAllText(theLabels, "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Labels><Label kind=""Message"" owner="""" id=""100"" culture=""English"">" &
+                          theHost & "</Label></Labels></Root>")
+        LibraryGlobal.LanguageMgnt.LoadAppLanguage(theLabels)
+        Dim theCall As Threading.Tasks.Task(Of Net.Sockets.TcpClient) = theListener.AcceptTcpClientAsync()
+        Dim theMain As AddressBookForm = ShowEmpty()
+        Dim theText As New List(Of String)
+        AnswerMessage("OK_Button", theText)
+        theCall.ContinueWith(Sub(t) t.Result.Close())
+        theMain.HelpMenuItemInternetVersion.PerformClick()
+        theListener.Stop()
+        Assert.True(theCall.IsCompleted)
+        Assert.Contains("Unable to reach https://" & theHost & "/ContactManager/release.html", theText.Single())
+    End Sub
+
+    <Fact>
+    Public Sub A23_AboutTheProgramAndTheSystem()
+        Harness.Start()
+        Dim theMain As AddressBookForm = ShowEmpty()
+        Dim theAssemblies As New List(Of String)
+        Dim theSystem As String = Nothing
+        Harness.Answer(Of AboutSoftwareDialog)(Sub(d)
+                                                   theAssemblies.AddRange(d.AssemblyNamesComboBox.Items.Cast(Of Object).Select(Function(i) i.ToString))
+                                                   d.MSButton.PerformClick()
+                                                   d.OKButton.PerformClick()
+                                               End Sub)
+        Harness.Answer(Of Form)(Sub(f)
+                                    theSystem = Harness.Find(Of TextBox)(f, "TextMessage").Text
+                                    Harness.Click(f, "OK_Button")
+                                End Sub)
+        theMain.HelpMenuAbout.PerformClick()
+        Assert.Contains(theAssemblies, Function(a) a.StartsWith("myCustomer"))
+        Assert.Contains(theAssemblies, Function(a) a.StartsWith("Library"))
+        Assert.StartsWith("OS: ", theSystem)
+        ' The test host's application name is no file: its hash is missing (the program's own is its exe).
+        Dim theHost As String = AppDomain.CurrentDomain.SetupInformation.ApplicationName
+        Assert.All(LibraryGlobal.ErrorListMgnt.theErrorList.Items(), Sub(e) Assert.EndsWith(theHost, e.Message))
+        LibraryGlobal.ErrorListMgnt.theErrorList.Clear()
+    End Sub
+
+    <Fact>
+    Public Sub A25_AKeyEnteredIsRefused()
+        Harness.Start()
+        Dim theMain As AddressBookForm = ShowEmpty()
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextLabel1").Text = "Anne Martin"
+                                    Harness.Find(Of TextBox)(f, "TextKey1").Text = "AAAA-BBBB"
+                                    Harness.Find(Of TextBox)(f, "TextKey2").Text = "CCCC-DDDD"
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.Text.StartsWith("Licence"))
+        theMain.HelpMenuLicense.PerformClick()
+        ' The key is written, then refused: the free edition goes on.
+        Assert.True(File.Exists(Harness.MainDir & "Licence.lic"))
+        Assert.True(LibraryGlobal.LicenceKeyManagement.currentLicence.IsNone)
+        Assert.EndsWith("Shareware", theMain.Text)
+        Assert.True(theMain.HelpMenuLicenseTest.Available)
+        Dim theErrors = LibraryGlobal.ErrorListMgnt.theErrorList.Items()
+        Assert.StartsWith("AddressBookDlg- ", theErrors.Single().Message)
+        LibraryGlobal.ErrorListMgnt.theErrorList.Clear()
+    End Sub
+
+    <Fact>
+    Public Sub A27_AnEditionIsTriedInMemoryOnly()
+        Harness.Start()
+        Dim theMain As AddressBookForm = ShowEmpty()
+        Assert.True(theMain.HelpMenuLicenseTest.Available)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of ListBox)(f, "ListChoice").SelectedIndex = 1
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.Controls.Find("ListChoice", True).Length > 0)
+        theMain.HelpMenuLicenseTest.PerformClick()
+        With LibraryGlobal.LicenceKeyManagement.currentLicence
+            Assert.Equal(LibraryGlobal.LicenceKeyManagement.EditionIndex.ContactAddressLogo, .AppEditionIndex)
+            Assert.True(.IsNone)
+        End With
+        Assert.EndsWith("Shareware. Trying the Contact and logo edition", theMain.Text)
+        Assert.False(File.Exists(Harness.MainDir & "Licence.lic"))
     End Sub
 
 End Class
