@@ -2313,8 +2313,8 @@ Optional linkType As LibraryGlobal.ExternalLinkMgnt.ExternalType = Nothing) As B
                 '----------------------------------
                 If initializeBefore = True Then Email = Nothing
                 acceptEmailing = theContact.Contact.acceptEmailing
-                ' Only the contact's e-mail at 1 is kept. Other addresses are not carried over.
-                If theContact.Contact.Emails Is Nothing = False AndAlso theContact.Contact.Emails.Count > 0 Then Email = theContact.Contact.Emails(1).anEmail
+                ' Only the contact's first e-mail is kept. Other addresses are not carried over.
+                If theContact.Contact.Emails Is Nothing = False AndAlso theContact.Contact.Emails.Count > 0 Then Email = theContact.Contact.Emails.Values.First.anEmail
 
                 '-------------------------------------------------------
                 If initializeBefore = True Then Phones = Nothing

@@ -314,6 +314,41 @@ Partial Public Class CompanyDialog
         End Try
     End Sub
     Private Sub OutlookLinkedSynchronize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OutlookLinkedSynchronize.Click
+        Dim objViewContact As ClassContactView = Nothing
+        Dim objViewCompany As ClassCompanyView = Nothing
+        Try
+            BusyMgnt.Busy(StatusInfoLabel, "MS Outlook Synchronize: " & TextCompany.Text & " - " & TextGroup.Text, False, Nothing)
+            objViewCompany = New ClassCompanyView(logActivity)
+            If Not objViewCompany.SetFromWindow(Me) Then
+                ErrorListMgnt.AddError("Initializing Company object operation failed." & "|" & "Unable to synchronize company content with MS Outlook.", False, False, True, True, LogEventManagement.TypeOfLog.Error)
+                Exit Sub
+            End If
+            ' The company goes to Outlook as a contact item (as in the export), so it is synchronized
+            ' as a contact that keeps the card's Outlook link and dates, then read back into the card.
+            objViewContact = New ClassContactView(logActivity)
+            If Not objViewContact.SetFromCompany(objViewCompany, True) Then
+                ErrorListMgnt.AddError("Unable to set Contact with Company data.", True, False, True, True, LogEventManagement.TypeOfLog.Error)
+                Exit Sub
+            End If
+            objViewContact.OutlookEntryID = objViewCompany.OutlookEntryID
+            objViewContact.OutlookStoreID = objViewCompany.OutlookStoreID
+            objViewContact.OutlookDateSync = objViewCompany.OutlookDateSync
+            If Not OutlookLib.OutlookSyncContact(objViewContact, logActivity) Then
+                ErrorListMgnt.AddError("Error on synchronizing company with MS Outlook." & "|" & objViewCompany.companyName & " - " & objViewCompany.groupName, False, False, True, True, LogEventManagement.TypeOfLog.Error)
+                Exit Sub
+            End If
+            If Not objViewCompany.SetFromContact(objViewContact, False) OrElse Not objViewCompany.PushToWindow(Me, True) Then
+                ErrorListMgnt.AddError("Unable to set Company dialog window with synchronized MS Outlook data.", True, False, True, True, LogEventManagement.TypeOfLog.Error)
+                Exit Sub
+            End If
+            logIt("Synchronizing company values with MS Outlook operation succeeded: " & objViewCompany.companyName & " - " & objViewCompany.groupName)
+        Catch ex As Exception
+            ErrorListMgnt.AddError(InfoLabel & "- synchronizing Company with Microsoft Outlook operation failed." & "|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
+        Finally
+            objViewContact = Nothing
+            objViewCompany = Nothing
+            BusyMgnt.NotBusy(StatusInfoLabel, False)
+        End Try
     End Sub
     Private Sub OutlookLinkedImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OutlookLinkedImport.Click
         Dim objViewContact As ClassContactView = Nothing
@@ -321,7 +356,7 @@ Partial Public Class CompanyDialog
         Try
             BusyMgnt.Busy(Nothing, False, False)
             BusyMgnt.Busy(OutlookLinkedImport.Text, False, False)
-            If objViewContact IsNot Nothing Then
+            If OutlookLib.DisplayOutlookImportOne(objViewContact, logActivity) AndAlso objViewContact IsNot Nothing Then
                 objViewCompany = New ClassCompanyView(logActivity)
                 If objViewCompany Is Nothing Then
                     ErrorListMgnt.AddError("Unable to allocate new Company object.", True, False, True, True, LogEventManagement.TypeOfLog.Error)

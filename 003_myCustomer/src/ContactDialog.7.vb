@@ -214,6 +214,38 @@ Partial Public Class ContactDialog
 
     Private Sub OutlookLinkedSynchronize_Click(sender As System.Object, e As System.EventArgs) Handles OutlookLinkedSynchronize.Click
 
+      Dim contactview As ClassContactView = Nothing
+
+      Try
+
+         BusyMgnt.Busy(Me.StatusInfoLabel, "MS Outlook Synchronize: " & TextLastname.Text & " " & TextFirstname.Text)
+
+         contactview = New ClassContactView(logActivity)
+         If Not contactview.SetFromWindow(Me) Then
+            ErrorListMgnt.AddError("Initializing Contact object operation failed.|Unable to synchronize contact content with MS Outlook.")
+            Exit Sub
+         End If
+
+         ' The newer side wins: the card is written to the linked Outlook contact, or the Outlook
+         ' contact is read into the card, which is then shown again.
+         If Not OutlookLib.OutlookSyncContact(contactview, logActivity) Then
+            ErrorListMgnt.AddError("Error on synchronizing contact with MS Outlook." & "|" & contactview.Contact.lastName & " " & contactview.Contact.firstName)
+            Exit Sub
+         End If
+
+         If Not contactview.PushToWindow(Me, True) Then
+            ErrorListMgnt.AddError("Unable to set Contact dialog window with synchronized MS Outlook data.")
+            Exit Sub
+         End If
+         logIt("Synchronizing contact values with MS Outlook operation succeeded: " & contactview.Contact.lastName & " " & contactview.Contact.firstName)
+
+      Catch ex As Exception
+         ErrorListMgnt.AddError("ContactDialog- synchronizing Contact with Microsoft Outlook operation failed." & "|" & ex.Message, True)
+      Finally
+         contactview = Nothing
+         BusyMgnt.NotBusy(Me.StatusInfoLabel)
+      End Try
+
     End Sub
 
 
@@ -222,6 +254,14 @@ Partial Public Class ContactDialog
       Dim contactview As ClassContactView = Nothing
 
       Try
+
+         BusyMgnt.Busy(OutlookLinkedImport.Text, False, False)
+         ' The chosen Outlook contact replaces the card's content and links the card to it.
+         If OutlookLib.DisplayOutlookImportOne(contactview, logActivity) Then
+            If Not contactview.PushToWindow(Me, True) Then
+               ErrorListMgnt.AddError("Unable to set Contact dialog window with imported Contact from MS Outlook data.")
+            End If
+         End If
 
       Catch ex As Exception
          ErrorListMgnt.AddError("ContactDialog- importing selected Microsoft Outlook Contact operation failed." & "|" & ex.Message, True)

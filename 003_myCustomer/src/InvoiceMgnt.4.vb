@@ -382,13 +382,13 @@ Partial Public Module InvoiceMgnt
                         ' quit, in order sheet, workbook, application. Releasing the application
                         ' first would leave the sheet and workbook wrappers pointing at a process
                         ' that is already shutting down.
-                        If xlsSheet IsNot Nothing Then
+                        If xlsSheet IsNot Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(xlsSheet) Then
                             Runtime.InteropServices.Marshal.ReleaseComObject(xlsSheet)
                         End If
-                        If xlsDoc IsNot Nothing Then
+                        If xlsDoc IsNot Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(xlsDoc) Then
                             Runtime.InteropServices.Marshal.ReleaseComObject(xlsDoc)
                         End If
-                        If xlsApp IsNot Nothing Then
+                        If xlsApp IsNot Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(xlsApp) Then
                             Runtime.InteropServices.Marshal.ReleaseComObject(xlsApp)
                         End If
                     Catch ex As Exception
