@@ -501,23 +501,23 @@ Optional linkType As LibraryGlobal.ExternalLinkMgnt.ExternalType = Nothing) As B
                     ' none are left out of the card.
                     If InStr(LibraryGlobal.LanguageMgnt.GetClassLabel("Street", 7,
                                                                       , False), theKeyName) > 0 Then
-                        ' The two empty leading parts are the post-office box and the extended
-                        ' address, so the street lands in the third ADR part as the vCard order
-                        ' requires.
-                        theValue &= "ADR;HOME:;;"
+                        ' After the type (and PREF for the default address), the two empty leading
+                        ' parts are the post-office box and the extended address, so the street
+                        ' lands in the third ADR part as the vCard order requires.
+                        theValue &= "ADR;HOME"
                     ElseIf InStr(LibraryGlobal.LanguageMgnt.GetClassLabel("Street", 8,
                                                                           , False), theKeyName) > 0 Then
-                        theValue &= "ADR;WORK:;;"
+                        theValue &= "ADR;WORK"
                     ElseIf InStr(LibraryGlobal.LanguageMgnt.GetClassLabel("Street", 9,
                                                                           , False), theKeyName) > 0 Then
-                        theValue &= "ADR;POSTAL:;;"
+                        theValue &= "ADR;POSTAL"
                     ElseIf InStr(LibraryGlobal.LanguageMgnt.GetClassLabel("Street", 11,
                                                                           , False), theKeyName) > 0 Then
-                        theValue &= "ADR;POSTAL:;;"
+                        theValue &= "ADR;POSTAL"
                     Else
                         Continue For
                     End If
-                    theValue &= If(Streets(theKeyName).defaultStreet, "PREF:;", "") & '<pref-value>
+                    theValue &= If(Streets(theKeyName).defaultStreet, ";PREF", "") & ":;;" & '<pref-value>
                                   Streets(theKeyName).Street & ";" & ' street address
                                   Streets(theKeyName).City & ";" & ' city
                                   Streets(theKeyName).State & ";" & ' state

@@ -635,7 +635,7 @@ Public Class ClassContactView
 
             If Not Me.Contact Is Nothing Then
                 GetBasicVCard &= "N:" & Me.Contact.lastName & ";" & Me.Contact.firstName & ";" &
-                                 Me.Contact.Title & ";" & Me.Contact.suffixeName & vbNewLine
+                                 Me.Contact.secondFirstName & ";" & Me.Contact.Title & ";" & Me.Contact.suffixeName & vbNewLine
                 GetBasicVCard &= "FN:" & Trim(
                     Contact.Title & " " & Contact.firstName & " " & Contact.lastName _
                     & " " & Contact.suffixeName) & vbNewLine
@@ -696,17 +696,17 @@ Public Class ClassContactView
                         ' and labels 9 and 11 both give a postal address. Any other key is
                         ' skipped.
                         If InStr(GetClassLabel("Street", 7), theAddressKey) > 0 Then
-                            GetBasicVCard &= "ADR;HOME:;;"
+                            GetBasicVCard &= "ADR;HOME"
                         ElseIf InStr(GetClassLabel("Street", 8), theAddressKey) > 0 Then
-                            GetBasicVCard &= "ADR;WORK:;;"
+                            GetBasicVCard &= "ADR;WORK"
                         ElseIf InStr(GetClassLabel("Street", 9), theAddressKey) > 0 Then
-                            GetBasicVCard &= "ADR;POSTAL:;;"
+                            GetBasicVCard &= "ADR;POSTAL"
                         ElseIf InStr(GetClassLabel("Street", 11), theAddressKey) > 0 Then
-                            GetBasicVCard &= "ADR;POSTAL:;;"
+                            GetBasicVCard &= "ADR;POSTAL"
                         Else
                             Continue For
                         End If
-                        GetBasicVCard &= (If(Me.Contact.Streets(theAddressKey).defaultStreet, "PREF:;", "")) &
+                        GetBasicVCard &= (If(Me.Contact.Streets(theAddressKey).defaultStreet, ";PREF", "")) & ":;;" &
                                          Me.Contact.Streets(theAddressKey).Street & ";" &
                                          Me.Contact.Streets(theAddressKey).City & ";" &
                                          Me.Contact.Streets(theAddressKey).State & ";" &
@@ -731,8 +731,8 @@ Public Class ClassContactView
                                 Continue For
                         End Select
                         GetBasicVCard &= Me.Contact.Celebration(theKey).Year _
-                            & Me.Contact.Celebration(theKey).Month _
-                            & Me.Contact.Celebration(theKey).Day & vbNewLine
+                            & Format(Me.Contact.Celebration(theKey).Month, "00") _
+                            & Format(Me.Contact.Celebration(theKey).Day, "00") & vbNewLine
                     Next
                 End If
 
