@@ -1962,11 +1962,12 @@ Public Class ClassContactView
              End If
 
             If Not Me.Contact.Emails is nothing then
-                ' The company e-mail goes under the next Count key with the type "Email".
+                ' The company e-mail goes under the next Count key with the type of the first
+                ' e-mail (label 1), the one Outlook keeps as its first address.
                 Dim theIndex as integer=Me.Contact.Emails.Count
                 Me.Contact.Emails.Add(theIndex, New ClassEmailView(Me.logActivity))
                 Me.Contact.Emails(theIndex).anEmail=theCompany.Email
-                Me.Contact.Emails(theIndex).aType="Email"
+                Me.Contact.Emails(theIndex).aType=GetClassLabel("Email", 1)
             End If
         End If
 

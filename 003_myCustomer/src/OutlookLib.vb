@@ -554,6 +554,9 @@ Public Module OutlookLib
             If Date.Compare(contactView.Changed, olChanged) > 0 Then
                 OutlookSyncContact = SetOutlookFromContact(outlookItem, contactView, logActivity)
             Else
+                ' The pull adds Outlook's phones, e-mails and dates to the lists, so the old ones go
+                ' first (a birthday already there would make the pull fail).
+                If contactView.Contact IsNot Nothing Then contactView.Contact.Phones = Nothing : contactView.Contact.Emails = Nothing : contactView.Contact.Celebration = Nothing
                 OutlookSyncContact = SetContactFromOutlook(contactView, outlookItem, v2Categories, PreferencesMgnt.GetPreferences("Lastname", True), PreferencesMgnt.GetPreferences("Firstname", True), logActivity)
             End If
 

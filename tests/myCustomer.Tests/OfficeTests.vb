@@ -196,4 +196,94 @@ Public Class OfficeTests
         AssertCompany(theCompanyCard)
     End Sub
 
+    ''' <summary>The items of the Outlook stand-in's contacts folder.</summary>
+    Private Shared Function OutlookItems() As List(Of Microsoft.Office.Interop.Outlook.ContactItem)
+        Return New Microsoft.Office.Interop.Outlook.Application().Session.GetDefaultFolder(Microsoft.Office.Interop.Outlook.OlDefaultFolders.olFolderContacts).Items.ToList
+    End Function
+
+    ''' <summary>Answers the Outlook import window with its first contact.</summary>
+    Private Shared Sub ChooseFirstOutlookContact(theForm As Form)
+        CType(theForm.Controls.Find("ListOutlookContact", True).Single, ListView).Items(0).Selected = True
+        CType(theForm.AcceptButton, Button).PerformClick()
+    End Sub
+
+    ''' <summary>Clicks the button named theName of a window.</summary>
+    Private Shared Sub Click(theForm As Form, theName As String)
+        CType(theForm.Controls.Find(theName, True).Single, Button).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub A_contact_card_exported_to_Outlook_is_imported_into_a_card_and_synchronized_both_ways()
+        Dim theContact As myCustomer.ClassContactView = NewContact()
+        theContact.Contact.Celebration = New Dictionary(Of myCustomer.ClassPersonMgnt.CelebrationType, Date) From {{myCustomer.ClassPersonMgnt.CelebrationType.Birthday, #1980-03-05#}}
+        Dim theCard As New myCustomer.ContactDialog(0)
+        Assert.True(theContact.PushToWindow(theCard, True))
+        Answer(Sub() Handle(theCard, "OutlookLinkedExport_Click"), Sub(f) Click(f, "No_Button"))
+        Dim theItem As Microsoft.Office.Interop.Outlook.ContactItem = OutlookItems.Single
+        Assert.Equal({"Alice", "MARTIN", "North Tools", "alice@martin.example"}, {theItem.FirstName, theItem.LastName, theItem.CompanyName, theItem.Email1Address})
+
+        ' The import links the card to the Outlook contact it copies.
+        Dim theOther As New myCustomer.ContactDialog(0)
+        Assert.True(New myCustomer.ClassContactView().PushToWindow(theOther, True))
+        Answer(Sub() Handle(theOther, "OutlookLinkedImport_Click"), AddressOf ChooseFirstOutlookContact)
+        Dim theResult As New myCustomer.ClassContactView()
+        Assert.True(theResult.SetFromWindow(theOther))
+        Assert.Equal(theItem.EntryID, theResult.OutlookEntryID)
+        Assert.Equal({"Alice", "MARTIN", "Met at the fair", "North Tools", "Buyer"}, {theResult.Contact.firstName, theResult.Contact.lastName, theResult.Contact.Notes, theResult.Professional.CompanyName, theResult.Professional.jobTitle})
+        Assert.Equal({"alice@martin.example"}, theResult.Contact.Emails.Values.Select(Function(m) m.anEmail))
+        Assert.Equal({"+33 1 23 45 67 89"}, theResult.Contact.Phones.Values.Select(Function(p) p.aPhone))
+        Assert.Equal(#1980-03-05#, theResult.Contact.Celebration(myCustomer.ClassPersonMgnt.CelebrationType.Birthday))
+
+        ' Outlook changed later: the card takes its values.
+        Threading.Thread.Sleep(20)
+        theItem = OutlookItems.Single
+        theItem.Body = "Moved to Lyon"
+        theItem.Save()
+        Handle(theOther, "OutlookLinkedSynchronize_Click")
+        theResult = New myCustomer.ClassContactView()
+        Assert.True(theResult.SetFromWindow(theOther))
+        Assert.Equal("Moved to Lyon", theResult.Contact.Notes)
+        Assert.Equal({"+33 1 23 45 67 89"}, theResult.Contact.Phones.Values.Select(Function(p) p.aPhone))
+        Assert.Equal(#1980-03-05#, theResult.Contact.Celebration(myCustomer.ClassPersonMgnt.CelebrationType.Birthday))
+
+        ' The card changed later: Outlook takes its values.
+        Threading.Thread.Sleep(20)
+        CType(theOther.Controls.Find("TextNotes", True).Single, TextBox).Text = "Back in Paris"
+        Handle(theOther, "OutlookLinkedSynchronize_Click")
+        Assert.Equal("Back in Paris", OutlookItems.Single.Body)
+    End Sub
+
+    <Fact>
+    Public Sub A_company_card_exported_to_Outlook_is_imported_into_a_card_and_synchronized_both_ways()
+        Dim theCard As New myCustomer.CompanyDialog(0)
+        Assert.True(NewCompany().PushToWindow(theCard, True))
+        Answer(Sub() Handle(theCard, "OutlookLinkedExport_Click"), Sub(f) Click(f, "No_Button"))
+        Dim theItem As Microsoft.Office.Interop.Outlook.ContactItem = OutlookItems.Single
+        Assert.Equal({"NORTH TOOLS", "contact@north.example"}, {theItem.LastName.ToUpperInvariant, theItem.Email1Address})
+
+        Dim theOther As New myCustomer.CompanyDialog(0)
+        Assert.True(New myCustomer.ClassCompanyView().PushToWindow(theOther, True))
+        Answer(Sub() Handle(theOther, "OutlookLinkedImport_Click"), AddressOf ChooseFirstOutlookContact)
+        Dim theResult As New myCustomer.ClassCompanyView()
+        Assert.True(theResult.SetFromWindow(theOther))
+        Assert.Equal(theItem.EntryID, theResult.OutlookEntryID)
+        Assert.Equal({"NORTH TOOLS", "Pays at 30 days", "contact@north.example"}, {theResult.companyName.ToUpperInvariant, theResult.Notes, theResult.Email})
+        Assert.Equal({"+33 4 00 00 00 01"}, theResult.Phones.Values.Select(Function(p) p.aPhone))
+
+        Threading.Thread.Sleep(20)
+        theItem = OutlookItems.Single
+        theItem.Body = "Pays at 60 days"
+        theItem.Save()
+        Handle(theOther, "OutlookLinkedSynchronize_Click")
+        theResult = New myCustomer.ClassCompanyView()
+        Assert.True(theResult.SetFromWindow(theOther))
+        Assert.Equal({"Pays at 60 days", "contact@north.example"}, {theResult.Notes, theResult.Email})
+        Assert.Equal({"+33 4 00 00 00 01"}, theResult.Phones.Values.Select(Function(p) p.aPhone))
+
+        Threading.Thread.Sleep(20)
+        CType(theOther.Controls.Find("TextNotes", True).Single, TextBox).Text = "Pays at once"
+        Handle(theOther, "OutlookLinkedSynchronize_Click")
+        Assert.Equal("Pays at once", OutlookItems.Single.Body)
+    End Sub
+
 End Class
