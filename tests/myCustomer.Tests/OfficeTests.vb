@@ -286,4 +286,37 @@ Public Class OfficeTests
         Assert.Equal("Pays at once", OutlookItems.Single.Body)
     End Sub
 
+    <Fact>
+    Public Sub The_contact_statistics_chart_keeps_and_paints_a_slice_per_title()
+        Dim theBook As New myCustomer.AddressBookManager(theDir & "Backup", 2, True, False, False)
+        Assert.True(theBook.SetDatabaseDirectory(theDir, Nothing, Nothing, Nothing, True, False, False, False))
+        For Each theTitle As String In {"Mrs", "Mrs", "Mr"}
+            Dim theContact As myCustomer.ClassContactView = NewContact()
+            theContact.Contact.Title = theTitle
+            Assert.True(theBook.theContacts.Import(theContact))
+        Next
+        Dim theValues As Double() = Nothing
+        Dim theLegend As String() = Nothing
+        Dim theColors As New HashSet(Of Integer)
+        Answer(Sub() theBook.theContacts.DisplayMetrics(),
+               Sub(f)
+                   Dim theChart = CType(f.Controls.Find("ChartDataContact", True).Single, System.Windows.Forms.DataVisualization.Charting.Chart)
+                   theValues = theChart.Series(0).Points.Select(Function(p) p.YValues(0)).ToArray
+                   theLegend = theChart.Legends(0).CustomItems.Select(Function(i) i.Name).ToArray
+                   Using theImage As New Drawing.Bitmap(theChart.Width, theChart.Height)
+                       theChart.DrawToBitmap(theImage, New Drawing.Rectangle(0, 0, theChart.Width, theChart.Height))
+                       For x As Integer = 0 To theImage.Width - 1 Step 2
+                           For y As Integer = 0 To theImage.Height - 1 Step 2
+                               theColors.Add(theImage.GetPixel(x, y).ToArgb)
+                           Next
+                       Next
+                       theColors.IntersectWith(theChart.Series(0).Points.Select(Function(p) p.Color.ToArgb))
+                   End Using
+                   f.Close()
+               End Sub)
+        Assert.Equal({66.7, 33.3}, theValues)
+        Assert.Equal({"Mrs 66.7%", "Mr 33.3%"}, theLegend)
+        Assert.Equal(2, theColors.Count)
+    End Sub
+
 End Class
