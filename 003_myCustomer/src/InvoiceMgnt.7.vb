@@ -450,21 +450,20 @@ Partial Public Module InvoiceMgnt
                     logIt("Customs list is empty.")
                 End If
 
-                ' Each address element is named by its role: the Tag of its list (id]|[changed]|[Contact
-                ' or Company), the role it copies, then one Item per line with its group and values.
+                ' Each address element is named by its role, in the layout ListViewStore reads: the Tag of
+                ' its list (id]|[changed]|[Contact or Company), the role it copies, then one Item per line
+                ' with its text, group and label.
                 If Addresses IsNot Nothing AndAlso Addresses.Count > 0 Then
                     Dim theAddresses As Xml.XmlElement = AddChild(theNode, "Addresses")
                     For Each aRole As String In Addresses.Keys
                         Dim theAddress As Xml.XmlElement = AddChild(theAddresses, aRole)
-                        If Len(Addresses(aRole).Tag) > 0 Then theAddress.SetAttribute("tag", Addresses(aRole).Tag)
+                        If Len(Addresses(aRole).Tag) > 0 Then theAddress.SetAttribute("Tag", Addresses(aRole).Tag)
                         If Len(Addresses(aRole).equalContentThan) > 0 Then theAddress.SetAttribute("equalContentThan", Addresses(aRole).equalContentThan)
                         If Addresses(aRole).Items Is Nothing Then Continue For
                         For Each anItem As ListViewItem In Addresses(aRole).Items
-                            Dim theItem As Xml.XmlElement = AddChild(theAddress, "Item")
-                            If anItem.Group IsNot Nothing Then theItem.SetAttribute("group", anItem.Group.Name)
-                            For Each aSubItem As ListViewItem.ListViewSubItem In anItem.SubItems
-                                AddChild(theItem, "Value", aSubItem.Text)
-                            Next
+                            Dim theItem As Xml.XmlElement = AddChild(theAddress, "Item", anItem.Text)
+                            If anItem.Group IsNot Nothing Then theItem.SetAttribute("Group", anItem.Group.Name) : theItem.SetAttribute("GroupHeader", anItem.Group.Header)
+                            If anItem.SubItems.Count > 1 Then theItem.SetAttribute("Label", anItem.SubItems(1).Text) : theItem.SetAttribute("Field", If(anItem.SubItems(1).Tag, "").ToString)
                         Next
                     Next
                 End If

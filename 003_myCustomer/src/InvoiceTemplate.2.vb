@@ -173,216 +173,216 @@ Partial Public Class InvoiceTemplate
                 ' TextDestinationFile's name. Configuration mode below uses TextTemplateFile's and
                 ' ButtonSelectDestination's names. Renaming any of these four controls changes the
                 ' key, and the saved path is no longer found.
-                TextTemplateFile.Text = theAppPrefs.GetOption(ButtonSelectTemplate.Name,
+                TextTemplateFile.Text = thePrefs.GetOption(ButtonSelectTemplate.Name,
                                                     If(Len(theTemplateFile) > 0, theTemplateFile, TextTemplateFile.Text),
                                                     InfoLabel)
-                TextDestinationFile.Text = theAppPrefs.GetOption(TextDestinationFile.Name,
+                TextDestinationFile.Text = thePrefs.GetOption(TextDestinationFile.Name,
                                                     TextDestinationFile.Text,
                                                     InfoLabel)
             Else
                 ' In configuration mode, theTemplateFile is only the fallback passed to GetOption,
                 ' not a value forced onto the control.
-                TextTemplateFile.Text = theAppPrefs.GetOption(TextTemplateFile.Name,
+                TextTemplateFile.Text = thePrefs.GetOption(TextTemplateFile.Name,
                                                     If(Len(theTemplateFile) > 0, theTemplateFile, TextTemplateFile.Text),
                                                     InfoLabel)
-                TextDestinationFile.Text = theAppPrefs.GetOption(ButtonSelectDestination.Name,
+                TextDestinationFile.Text = thePrefs.GetOption(ButtonSelectDestination.Name,
                                                     TextDestinationFile.Text,
                                                     InfoLabel)
             End If
 
             ' The PDF option uses the same key in both modes, unlike the two paths above.
-            CheckConvertToPdf.Checked = theAppPrefs.GetOptionCheck(CheckConvertToPdf.Name, CheckConvertToPdf.Checked, InfoLabel)
+            CheckConvertToPdf.Checked = thePrefs.GetOptionCheck(CheckConvertToPdf.Name, CheckConvertToPdf.Checked, InfoLabel)
 
             ' Every field follows the same rule. The key is the control's name, the section is
             ' InfoLabel, and the fallback is the control's current value. A missing entry
             ' therefore leaves the control as it is. Renaming a control makes its saved value
             ' unreachable.
-            TextColDate.Text = theAppPrefs.GetOption(TextColDate.Name,
+            TextColDate.Text = thePrefs.GetOption(TextColDate.Name,
                                                     TextColDate.Text,
                                                     InfoLabel)
-            TextRowDate.Text = theAppPrefs.GetOption(TextRowDate.Name,
+            TextRowDate.Text = thePrefs.GetOption(TextRowDate.Name,
                                                     TextRowDate.Text,
                                                     InfoLabel)
-            CheckDate.Checked = theAppPrefs.GetOptionCheck(CheckDate.Name, CheckDate.Checked, InfoLabel)
+            CheckDate.Checked = thePrefs.GetOptionCheck(CheckDate.Name, CheckDate.Checked, InfoLabel)
 
-            TextColNotes.Text = theAppPrefs.GetOption(TextColNotes.Name,
+            TextColNotes.Text = thePrefs.GetOption(TextColNotes.Name,
                                                     TextColNotes.Text,
                                                     InfoLabel)
-            TextRowNotes.Text = theAppPrefs.GetOption(TextRowNotes.Name,
+            TextRowNotes.Text = thePrefs.GetOption(TextRowNotes.Name,
                                                     TextRowNotes.Text,
                                                     InfoLabel)
-            CheckNotes.Checked = theAppPrefs.GetOptionCheck(CheckNotes.Name, CheckNotes.Checked, InfoLabel)
+            CheckNotes.Checked = thePrefs.GetOptionCheck(CheckNotes.Name, CheckNotes.Checked, InfoLabel)
 
-            TextColType.Text = theAppPrefs.GetOption(TextColType.Name,
+            TextColType.Text = thePrefs.GetOption(TextColType.Name,
                                                     TextColType.Text,
                                                     InfoLabel)
-            TextRowType.Text = theAppPrefs.GetOption(TextRowType.Name,
+            TextRowType.Text = thePrefs.GetOption(TextRowType.Name,
                                                     TextRowType.Text,
                                                     InfoLabel)
-            CheckType.Checked = theAppPrefs.GetOptionCheck(CheckType.Name, CheckType.Checked, InfoLabel)
+            CheckType.Checked = thePrefs.GetOptionCheck(CheckType.Name, CheckType.Checked, InfoLabel)
 
-            TextColTitle.Text = theAppPrefs.GetOption(TextColTitle.Name,
+            TextColTitle.Text = thePrefs.GetOption(TextColTitle.Name,
                                                     TextColTitle.Text,
                                                     InfoLabel)
-            TextRowTitle.Text = theAppPrefs.GetOption(TextRowTitle.Name,
+            TextRowTitle.Text = thePrefs.GetOption(TextRowTitle.Name,
                                                     TextRowTitle.Text,
                                                     InfoLabel)
-            CheckTitle.Checked = theAppPrefs.GetOptionCheck(CheckTitle.Name, CheckTitle.Checked, InfoLabel)
+            CheckTitle.Checked = thePrefs.GetOptionCheck(CheckTitle.Name, CheckTitle.Checked, InfoLabel)
 
-            TextColNumber.Text = theAppPrefs.GetOption(TextColNumber.Name,
+            TextColNumber.Text = thePrefs.GetOption(TextColNumber.Name,
                                                     TextColNumber.Text,
                                                     InfoLabel)
-            TextRowNumber.Text = theAppPrefs.GetOption(TextRowNumber.Name,
+            TextRowNumber.Text = thePrefs.GetOption(TextRowNumber.Name,
                                                     TextRowNumber.Text,
                                                     InfoLabel)
-            CheckNumber.Checked = theAppPrefs.GetOptionCheck(CheckNumber.Name, CheckNumber.Checked, InfoLabel)
+            CheckNumber.Checked = thePrefs.GetOptionCheck(CheckNumber.Name, CheckNumber.Checked, InfoLabel)
 
-            TextColReference.Text = theAppPrefs.GetOption(TextColReference.Name,
+            TextColReference.Text = thePrefs.GetOption(TextColReference.Name,
                                                     TextColReference.Text,
                                                     InfoLabel)
-            TextRowReference.Text = theAppPrefs.GetOption(TextRowReference.Name,
+            TextRowReference.Text = thePrefs.GetOption(TextRowReference.Name,
                                                     TextRowReference.Text,
                                                     InfoLabel)
-            CheckReference.Checked = theAppPrefs.GetOptionCheck(CheckReference.Name, CheckReference.Checked, InfoLabel)
+            CheckReference.Checked = thePrefs.GetOptionCheck(CheckReference.Name, CheckReference.Checked, InfoLabel)
 
-            TextColShipper.Text = theAppPrefs.GetOption(TextColShipper.Name,
+            TextColShipper.Text = thePrefs.GetOption(TextColShipper.Name,
                                                     TextColShipper.Text,
                                                     InfoLabel)
-            TextRowShipper.Text = theAppPrefs.GetOption(TextRowShipper.Name,
+            TextRowShipper.Text = thePrefs.GetOption(TextRowShipper.Name,
                                                     TextRowShipper.Text,
                                                     InfoLabel)
-            CheckShipper.Checked = theAppPrefs.GetOptionCheck(CheckShipper.Name, CheckShipper.Checked, InfoLabel)
+            CheckShipper.Checked = thePrefs.GetOptionCheck(CheckShipper.Name, CheckShipper.Checked, InfoLabel)
 
-            TextColRecipient.Text = theAppPrefs.GetOption(TextColRecipient.Name,
+            TextColRecipient.Text = thePrefs.GetOption(TextColRecipient.Name,
                                                     TextColRecipient.Text,
                                                     InfoLabel)
-            TextRowRecipient.Text = theAppPrefs.GetOption(TextRowRecipient.Name,
+            TextRowRecipient.Text = thePrefs.GetOption(TextRowRecipient.Name,
                                                     TextRowRecipient.Text,
                                                     InfoLabel)
-            CheckRecipient.Checked = theAppPrefs.GetOptionCheck(CheckRecipient.Name, CheckRecipient.Checked, InfoLabel)
+            CheckRecipient.Checked = thePrefs.GetOptionCheck(CheckRecipient.Name, CheckRecipient.Checked, InfoLabel)
 
-            TextColDelivry.Text = theAppPrefs.GetOption(TextColDelivry.Name,
+            TextColDelivry.Text = thePrefs.GetOption(TextColDelivry.Name,
                                                     TextColDelivry.Text,
                                                     InfoLabel)
-            TextRowDelivry.Text = theAppPrefs.GetOption(TextRowDelivry.Name,
+            TextRowDelivry.Text = thePrefs.GetOption(TextRowDelivry.Name,
                                                     TextRowDelivry.Text,
                                                     InfoLabel)
-            CheckDelivry.Checked = theAppPrefs.GetOptionCheck(CheckDelivry.Name, CheckDelivry.Checked, InfoLabel)
+            CheckDelivry.Checked = thePrefs.GetOptionCheck(CheckDelivry.Name, CheckDelivry.Checked, InfoLabel)
 
             ' Product fields store only a column and an include flag. Their rows come from the
             ' product start and end rows loaded below.
-            TextColProductRef.Text = theAppPrefs.GetOption(TextColProductRef.Name,
+            TextColProductRef.Text = thePrefs.GetOption(TextColProductRef.Name,
                                                     TextColProductRef.Text,
                                                     InfoLabel)
-            CheckColProductRef.Checked = theAppPrefs.GetOptionCheck(CheckColProductRef.Name, CheckColProductRef.Checked, InfoLabel)
+            CheckColProductRef.Checked = thePrefs.GetOptionCheck(CheckColProductRef.Name, CheckColProductRef.Checked, InfoLabel)
 
-            TextColProductCode.Text = theAppPrefs.GetOption(TextColProductCode.Name,
+            TextColProductCode.Text = thePrefs.GetOption(TextColProductCode.Name,
                                                     TextColProductCode.Text,
                                                     InfoLabel)
-            CheckColProductCode.Checked = theAppPrefs.GetOptionCheck(CheckColProductCode.Name, CheckColProductCode.Checked, InfoLabel)
+            CheckColProductCode.Checked = thePrefs.GetOptionCheck(CheckColProductCode.Name, CheckColProductCode.Checked, InfoLabel)
 
-            TextColProductDesignation.Text = theAppPrefs.GetOption(TextColProductDesignation.Name,
+            TextColProductDesignation.Text = thePrefs.GetOption(TextColProductDesignation.Name,
                                                     TextColProductDesignation.Text,
                                                     InfoLabel)
-            CheckColProductDesignation.Checked = theAppPrefs.GetOptionCheck(CheckColProductDesignation.Name, CheckColProductDesignation.Checked, InfoLabel)
+            CheckColProductDesignation.Checked = thePrefs.GetOptionCheck(CheckColProductDesignation.Name, CheckColProductDesignation.Checked, InfoLabel)
 
-            TextColProductPrice.Text = theAppPrefs.GetOption(TextColProductPrice.Name,
+            TextColProductPrice.Text = thePrefs.GetOption(TextColProductPrice.Name,
                                                     TextColProductPrice.Text,
                                                     InfoLabel)
-            CheckColProductPrice.Checked = theAppPrefs.GetOptionCheck(CheckColProductPrice.Name, CheckColProductPrice.Checked, InfoLabel)
+            CheckColProductPrice.Checked = thePrefs.GetOptionCheck(CheckColProductPrice.Name, CheckColProductPrice.Checked, InfoLabel)
 
-            TextColProductQuantity.Text = theAppPrefs.GetOption(TextColProductQuantity.Name,
+            TextColProductQuantity.Text = thePrefs.GetOption(TextColProductQuantity.Name,
                                                     TextColProductQuantity.Text,
                                                     InfoLabel)
-            CheckColProductQuantity.Checked = theAppPrefs.GetOptionCheck(CheckColProductQuantity.Name, CheckColProductQuantity.Checked, InfoLabel)
+            CheckColProductQuantity.Checked = thePrefs.GetOptionCheck(CheckColProductQuantity.Name, CheckColProductQuantity.Checked, InfoLabel)
 
-            TextColProductDiscount.Text = theAppPrefs.GetOption(TextColProductDiscount.Name,
+            TextColProductDiscount.Text = thePrefs.GetOption(TextColProductDiscount.Name,
                                                     TextColProductDiscount.Text,
                                                     InfoLabel)
-            CheckColProductDiscount.Checked = theAppPrefs.GetOptionCheck(CheckColProductDiscount.Name, CheckColProductDiscount.Checked, InfoLabel)
+            CheckColProductDiscount.Checked = thePrefs.GetOptionCheck(CheckColProductDiscount.Name, CheckColProductDiscount.Checked, InfoLabel)
 
-            TextColProductTax.Text = theAppPrefs.GetOption(TextColProductTax.Name,
+            TextColProductTax.Text = thePrefs.GetOption(TextColProductTax.Name,
                                                     TextColProductTax.Text,
                                                     InfoLabel)
-            CheckColProductTax.Checked = theAppPrefs.GetOptionCheck(CheckColProductTax.Name, CheckColProductTax.Checked, InfoLabel)
-            TextColProductDescription.Text = theAppPrefs.GetOption(TextColProductDescription.Name,
+            CheckColProductTax.Checked = thePrefs.GetOptionCheck(CheckColProductTax.Name, CheckColProductTax.Checked, InfoLabel)
+            TextColProductDescription.Text = thePrefs.GetOption(TextColProductDescription.Name,
                                                     TextColProductDescription.Text,
                                                     InfoLabel)
-            CheckColProductDescription.Checked = theAppPrefs.GetOptionCheck(CheckColProductDescription.Name, CheckColProductDescription.Checked, InfoLabel)
+            CheckColProductDescription.Checked = thePrefs.GetOptionCheck(CheckColProductDescription.Name, CheckColProductDescription.Checked, InfoLabel)
 
             ' The product start and end entries store only a row and an include flag, with no
             ' column.
-            TextRowProductStart.Text = theAppPrefs.GetOption(TextRowProductStart.Name,
+            TextRowProductStart.Text = thePrefs.GetOption(TextRowProductStart.Name,
                                                     TextRowProductStart.Text,
                                                     InfoLabel)
-            CheckStartProduct.Checked = theAppPrefs.GetOptionCheck(CheckStartProduct.Name, CheckStartProduct.Checked, InfoLabel)
+            CheckStartProduct.Checked = thePrefs.GetOptionCheck(CheckStartProduct.Name, CheckStartProduct.Checked, InfoLabel)
 
-            TextRowProductEnd.Text = theAppPrefs.GetOption(TextRowProductEnd.Name,
+            TextRowProductEnd.Text = thePrefs.GetOption(TextRowProductEnd.Name,
                                                     TextRowProductEnd.Text,
                                                     InfoLabel)
-            CheckEndProduct.Checked = theAppPrefs.GetOptionCheck(CheckEndProduct.Name, CheckEndProduct.Checked, InfoLabel)
+            CheckEndProduct.Checked = thePrefs.GetOptionCheck(CheckEndProduct.Name, CheckEndProduct.Checked, InfoLabel)
 
-            TextColVAT1.Text = theAppPrefs.GetOption(TextColVAT1.Name,
+            TextColVAT1.Text = thePrefs.GetOption(TextColVAT1.Name,
                                                     TextColVAT1.Text,
                                                     InfoLabel)
-            TextRowVAT1.Text = theAppPrefs.GetOption(TextRowVAT1.Name,
+            TextRowVAT1.Text = thePrefs.GetOption(TextRowVAT1.Name,
                                                     TextRowVAT1.Text,
                                                     InfoLabel)
-            CheckVAT1.Checked = theAppPrefs.GetOptionCheck(CheckVAT1.Name, CheckVAT1.Checked, InfoLabel)
-            TextColVAT2.Text = theAppPrefs.GetOption(TextColVAT2.Name,
+            CheckVAT1.Checked = thePrefs.GetOptionCheck(CheckVAT1.Name, CheckVAT1.Checked, InfoLabel)
+            TextColVAT2.Text = thePrefs.GetOption(TextColVAT2.Name,
                                                     TextColVAT2.Text,
                                                     InfoLabel)
-            TextRowVAT2.Text = theAppPrefs.GetOption(TextRowVAT2.Name,
+            TextRowVAT2.Text = thePrefs.GetOption(TextRowVAT2.Name,
                                                     TextRowVAT2.Text,
                                                     InfoLabel)
-            CheckVAT2.Checked = theAppPrefs.GetOptionCheck(CheckVAT2.Name, CheckVAT2.Checked, InfoLabel)
-            TextColVAT3.Text = theAppPrefs.GetOption(TextColVAT3.Name,
+            CheckVAT2.Checked = thePrefs.GetOptionCheck(CheckVAT2.Name, CheckVAT2.Checked, InfoLabel)
+            TextColVAT3.Text = thePrefs.GetOption(TextColVAT3.Name,
                                                     TextColVAT3.Text,
                                                     InfoLabel)
-            TextRowVAT3.Text = theAppPrefs.GetOption(TextRowVAT3.Name,
+            TextRowVAT3.Text = thePrefs.GetOption(TextRowVAT3.Name,
                                                     TextRowVAT3.Text,
                                                     InfoLabel)
-            CheckVAT3.Checked = theAppPrefs.GetOptionCheck(CheckVAT3.Name, CheckVAT3.Checked, InfoLabel)
+            CheckVAT3.Checked = thePrefs.GetOptionCheck(CheckVAT3.Name, CheckVAT3.Checked, InfoLabel)
 
-            TextColInsurrance.Text = theAppPrefs.GetOption(TextColInsurrance.Name,
+            TextColInsurrance.Text = thePrefs.GetOption(TextColInsurrance.Name,
                                                      TextColInsurrance.Text,
                                                      InfoLabel)
-            TextRowInsurrance.Text = theAppPrefs.GetOption(TextRowInsurrance.Name,
+            TextRowInsurrance.Text = thePrefs.GetOption(TextRowInsurrance.Name,
                                                      TextRowInsurrance.Text,
                                                      InfoLabel)
-            CheckInsurrance.Checked = theAppPrefs.GetOptionCheck(CheckInsurrance.Name, CheckInsurrance.Checked, InfoLabel)
+            CheckInsurrance.Checked = thePrefs.GetOptionCheck(CheckInsurrance.Name, CheckInsurrance.Checked, InfoLabel)
 
-            TextColDelivryCost.Text = theAppPrefs.GetOption(TextColDelivryCost.Name,
+            TextColDelivryCost.Text = thePrefs.GetOption(TextColDelivryCost.Name,
                                                      TextColDelivryCost.Text,
                                                      InfoLabel)
-            TextRowDelivryCost.Text = theAppPrefs.GetOption(TextRowDelivryCost.Name,
+            TextRowDelivryCost.Text = thePrefs.GetOption(TextRowDelivryCost.Name,
                                                      TextRowDelivryCost.Text,
                                                      InfoLabel)
-            CheckDelivryCost.Checked = theAppPrefs.GetOptionCheck(CheckDelivryCost.Name, CheckDelivryCost.Checked, InfoLabel)
+            CheckDelivryCost.Checked = thePrefs.GetOptionCheck(CheckDelivryCost.Name, CheckDelivryCost.Checked, InfoLabel)
 
-            TextColDelivryTax.Text = theAppPrefs.GetOption(TextColDelivryTax.Name,
+            TextColDelivryTax.Text = thePrefs.GetOption(TextColDelivryTax.Name,
                                      TextColDelivryTax.Text,
                                      InfoLabel)
-            TextRowDelivryTax.Text = theAppPrefs.GetOption(TextRowDelivryTax.Name,
+            TextRowDelivryTax.Text = thePrefs.GetOption(TextRowDelivryTax.Name,
                                                      TextRowDelivryTax.Text,
                                                      InfoLabel)
-            CheckDelivryTax.Checked = theAppPrefs.GetOptionCheck(CheckDelivryTax.Name, CheckDelivryTax.Checked, InfoLabel)
+            CheckDelivryTax.Checked = thePrefs.GetOptionCheck(CheckDelivryTax.Name, CheckDelivryTax.Checked, InfoLabel)
 
-            TextColCost.Text = theAppPrefs.GetOption(TextColCost.Name,
+            TextColCost.Text = thePrefs.GetOption(TextColCost.Name,
                                                      TextColCost.Text,
                                                      InfoLabel)
-            TextRowCost.Text = theAppPrefs.GetOption(TextRowCost.Name,
+            TextRowCost.Text = thePrefs.GetOption(TextRowCost.Name,
                                                      TextRowCost.Text,
                                                      InfoLabel)
-            CheckCost.Checked = theAppPrefs.GetOptionCheck(CheckCost.Name, CheckCost.Checked, InfoLabel)
+            CheckCost.Checked = thePrefs.GetOptionCheck(CheckCost.Name, CheckCost.Checked, InfoLabel)
 
-            TextColDeposit.Text = theAppPrefs.GetOption(TextColDeposit.Name,
+            TextColDeposit.Text = thePrefs.GetOption(TextColDeposit.Name,
                                                      TextColDeposit.Text,
                                                      InfoLabel)
-            TextRowDeposit.Text = theAppPrefs.GetOption(TextRowDeposit.Name,
+            TextRowDeposit.Text = thePrefs.GetOption(TextRowDeposit.Name,
                                                      TextRowDeposit.Text,
                                                      InfoLabel)
-            CheckDeposit.Checked = theAppPrefs.GetOptionCheck(CheckDeposit.Name, CheckDeposit.Checked, InfoLabel)
+            CheckDeposit.Checked = thePrefs.GetOptionCheck(CheckDeposit.Name, CheckDeposit.Checked, InfoLabel)
 
 
         Catch ex As Exception

@@ -282,4 +282,77 @@ Public Class OfficeTests
         Assert.Equal(2, theColors.Count)
     End Sub
 
+    ''' <summary>An invoice with its title, number, reference, notes, recipient and one product line.</summary>
+    Private Shared Function NewInvoice() As InvoiceMgnt.ClassInvoiceView
+        Dim theInvoice As New InvoiceMgnt.ClassInvoiceView()
+        theInvoice.Title = "Spring order"
+        theInvoice.DocumentId = "F-2024-07"
+        theInvoice.InternalRef = "REF-9"
+        theInvoice.OfficialDate = #2024-03-05#
+        theInvoice.Notes = "Paid by transfer"
+        Dim theList As New ListView
+        theList.Groups.Add("Identity", "Identity")
+        theList.Groups.Add("Address", "Address")
+        theList.Items.Add(New ListViewItem("Alice MARTIN", theList.Groups("Identity")))
+        theList.Items.Add(New ListViewItem("12 rue Haute", theList.Groups("Address")))
+        theList.Items.Add(New ListViewItem("75001 PARIS", theList.Groups("Address")))
+        theInvoice.Addresses = New Dictionary(Of String, LibraryGlobal.ListViewMgnt.ListViewStore) From {{InvoiceMgnt.XmlRecipient, New LibraryGlobal.ListViewMgnt.ListViewStore(theList, InvoiceMgnt.XmlRecipient, False)}}
+        ' The columns of the card's product grid, in its order.
+        theInvoice.ProductService = New DataTable(InvoiceMgnt.XmlService)
+        For Each theName As String In {"ID", "DateCreated", "DateChanged", "InternalRef", "LabelProduct", "Code", "Quantity", "Price", "Discount", "Vat", "Total", "Category", "CategoryList", "Description"}
+            theInvoice.ProductService.Columns.Add(theName)
+        Next
+        theInvoice.ProductService.Rows.Add("1", "", "", "P-12", "Hammer", "HM1", "3", "12.5", "0", "20", "37.5", "", "", "Steel")
+        Return theInvoice
+    End Function
+
+    <Fact>
+    Public Sub E06_E07_An_invoice_is_exported_into_the_cells_of_its_template_map()
+        Dim theBook As New AddressBookManager(Harness.MainDir & "Backup", 2, True, False, False)
+        Assert.True(theBook.SetDatabaseDirectory(Harness.NewBook(), Nothing, Nothing, Nothing, False, False, False, False))
+        Dim theInvoice As InvoiceMgnt.ClassInvoiceView = NewInvoice()
+        Assert.True(theBook.theBills.Import(theInvoice))
+        Dim theTemplate As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "InvoiceTemplate.xlsx")
+        Dim theMap As String = Harness.MainDir & "map.txt"
+
+        ' The cell map, set in the configuration window: the title moves to A3.
+        Harness.Answer(Of InvoiceTemplate)(Sub(f)
+                                               f.TextColTitle.Text = "A"
+                                               f.TextRowTitle.Text = "3"
+                                               f.TextTemplateFile.Text = theTemplate
+                                               f.TextDestinationFile.Text = Harness.MainDir
+                                               f.ButtonOK.PerformClick()
+                                           End Sub)
+        Assert.True(theBook.theBills.ExportToExcel(Nothing, False, Harness.MainDir, False))
+
+        ' The export, with its PDF copy; its window keeps the map in a file, read again by the next
+        ' export.
+        Dim theResult As String = Harness.MainDir & "Invoice.xlsx"
+        File.WriteAllText(theResult, "")
+        Harness.Answer(Of InvoiceTemplate)(Sub(f)
+                                               f.TextTemplateFile.Text = theTemplate
+                                               f.TextDestinationFile.Text = theResult
+                                               f.CheckConvertToPdf.Checked = True
+                                               AnswerFile(theMap)
+                                               f.ButtonSave.PerformClick()
+                                               f.ButtonOK.PerformClick()
+                                           End Sub)
+        Assert.True(theBook.theBills.ExportToExcel(theInvoice.Id.ToString, True, Harness.MainDir, False))
+        Assert.Contains("TextColTitle", File.ReadAllText(theMap))
+        LibraryGlobal.PreferencesMgnt.theAppPrefs.SetOption("TextColTitle", "J", "InvoiceTemplate")
+        Harness.Answer(Of InvoiceTemplate)(Sub(f)
+                                               Assert.Equal({theMap, "A"}, {f.LabelFileTemplate.Text, f.TextColTitle.Text})
+                                               f.ButtonOK.PerformClick()
+                                           End Sub)
+        Assert.True(theBook.theBills.ExportToExcel(theInvoice.Id.ToString, True, Harness.MainDir, False))
+        Assert.True(File.Exists(Harness.MainDir & "Invoice.pdf"))
+        Using theBookXls As New ClosedXML.Excel.XLWorkbook(theResult)
+            Dim theSheet As ClosedXML.Excel.IXLWorksheet = theBookXls.Worksheet(1)
+            Dim theCells As String() = {"A3", "B1", "F1", "I1", "B26", "C5", "E7", "F7", "G7"}
+            Assert.Equal({"Spring order", #2024-03-05#.ToShortDateString, "F-2024-07", "REF-9", "Paid by transfer", "Alice MARTIN" & vbLf & "12 rue Haute" & vbLf & "75001 PARIS", "P-12", "HM1", "Hammer"},
+                         theCells.Select(Function(c) theSheet.Cell(c).GetString))
+            Assert.Equal({12.5, 3.0}, {theSheet.Cell("H7").GetDouble, theSheet.Cell("I7").GetDouble})
+        End Using
+    End Sub
+
 End Class
