@@ -14,7 +14,7 @@ Namespace LibraryGlobal
         ''' <summary>
         ''' Separates the two parts of a compound key (an Outlook entry and its store).
         ''' </summary>
-        Public Const cTagKey As String = "]#["
+        Public Const cTagKey As String = "]|["
 
         Private _errorButton As ToolStripItem = Nothing
 
