@@ -1398,14 +1398,14 @@ Partial Class AddressBookOptions
         '
         'ImageListIcon
         '
-        Me.ImageListIcon.Images.AddRange(New System.Drawing.Image() {My.Resources.Resources.Cancel, My.Resources.Resources.Yes})
+        Me.ImageListIcon.ImageStream = CType(resources.GetObject("ImageListIcon.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ImageListIcon.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageListIcon.Images.SetKeyName(0, "Bad")
         Me.ImageListIcon.Images.SetKeyName(1, "Good")
         '
         'ImageListNetwork
         '
-        Me.ImageListNetwork.Images.AddRange(New System.Drawing.Image() {My.Resources.Resources.Network1_x32, My.Resources.Resources.Network1_x32})
+        Me.ImageListNetwork.ImageStream = CType(resources.GetObject("ImageListNetwork.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ImageListNetwork.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageListNetwork.Images.SetKeyName(0, "Network1_x32.ico")
         Me.ImageListNetwork.Images.SetKeyName(1, "Network1_x32grey.ico")

@@ -1479,7 +1479,7 @@ Partial Class AddressBookProperties
         '
         'ImageListTabPage
         '
-        Me.ImageListTabPage.Images.AddRange(New System.Drawing.Image() {My.Resources.Resources.IcoInfo, My.Resources.Resources.databases, My.Resources.Resources.table, My.Resources.Resources.Category})
+        Me.ImageListTabPage.ImageStream = CType(resources.GetObject("ImageListTabPage.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ImageListTabPage.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageListTabPage.Images.SetKeyName(0, "Info")
         Me.ImageListTabPage.Images.SetKeyName(1, "Database")
