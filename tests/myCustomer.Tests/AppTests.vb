@@ -9,6 +9,10 @@ Public Class AppTests
     ' run of another worktree would hold it and leave this run's main windows half made. This run holds
     ' a lock of its own.
     Public Sub New()
+        HoldTheProgramLock()
+    End Sub
+
+    Friend Shared Sub HoldTheProgramLock()
         Dim theLock As Reflection.FieldInfo = GetType(Library.Tool.DetectUsing).GetField("lockFile", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
         If theLock.GetValue(Nothing) Is Nothing Then theLock.SetValue(Nothing, New FileStream(Path.GetTempFileName(), FileMode.Open))
     End Sub

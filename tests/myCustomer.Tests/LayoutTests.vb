@@ -1,0 +1,93 @@
+''' <summary>
+''' The layouts of the main window, the contact card and the company card (issue 10): each is built from the
+''' program's start and shows each of its pages, with the page's grids on screen, without an error.
+''' </summary>
+Public Class LayoutTests
+    Implements IDisposable
+
+    Public Sub New()
+        AppTests.HoldTheProgramLock()
+    End Sub
+
+    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Harness.Finish()
+    End Sub
+
+    ' thePage is the page shown, and each grid of it is shown whole inside its window.
+    Private Shared Sub Shows(theWindow As Form, thePage As TabPage, ParamArray theGrids As DataGridView())
+        Harness.Pump(50)
+        Assert.Same(thePage, DirectCast(thePage.Parent, TabControl).SelectedTab)
+        Assert.True(thePage.Visible, thePage.Name)
+        Dim theArea As System.Drawing.Rectangle = theWindow.RectangleToScreen(theWindow.ClientRectangle)
+        For Each theGrid As DataGridView In theGrids
+            Assert.True(theGrid.Visible AndAlso theGrid.Width > 100 AndAlso theGrid.Height > 40, thePage.Name & "/" & theGrid.Name)
+            Assert.True(theArea.Contains(theGrid.RectangleToScreen(theGrid.ClientRectangle)), thePage.Name & "/" & theGrid.Name & " off the window")
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TheMainWindowShowsItsFivePages()
+        Harness.Start()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
+        Assert.Same(theMain.MenuApplication, theMain.MainMenuStrip)
+        Assert.True(theMain.KeyPreview)
+        Dim thePages = {(theMain.ToolButtonContact, theMain.TabPageContact, theMain.DataGridContact),
+                        (theMain.ToolButtonCompany, theMain.TabPageCompany, theMain.DataGridCompany),
+                        (theMain.ToolButtonInvoice, theMain.TabPageInvoice, theMain.DataGridInvoice),
+                        (theMain.ToolButtonProspect, theMain.TabPageProspect, theMain.DataGridProspect),
+                        (theMain.ToolButtonProduct, theMain.TabPageProduct, theMain.DataGridProduct)}
+        For Each thePage In thePages.Reverse()
+            thePage.Item1.PerformClick()
+            Shows(theMain, thePage.Item2, thePage.Item3)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TheContactCardShowsItsPagesToAddAndToChange()
+        Harness.Start()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
+        For Each theName As String In {"MARTIN", "DURAND"}
+            Harness.Answer(Of ContactDialog)(Sub(d)
+                                                 d.ButtonDetails.PerformClick()
+                                                 Shows(d, d.TabDetail, d.DataGridColleague, d.DataGridCustom)
+                                                 d.ButtonHistory.PerformClick()
+                                                 Shows(d, d.TabHistory, d.DataGridHistory)
+                                                 d.ButtonLink.PerformClick()
+                                                 Shows(d, d.TabLink, d.DataGridLink)
+                                                 d.ButtonInvoice.PerformClick()
+                                                 Shows(d, d.TabInvoice, d.DataGridInvoice)
+                                                 d.ButtonIdentity.PerformClick()
+                                                 Shows(d, d.TabIdentity, d.DataGridEmail, d.DataGridPhone)
+                                                 d.TextLastname.Text = theName
+                                                 d.OK_Button.PerformClick()
+                                             End Sub)
+            If theName = "MARTIN" Then theMain.ToolContactAdd.PerformClick() Else theMain.ToolContactChange.PerformClick()
+        Next
+        Assert.Equal("DURAND", theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Single().Cells(0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub TheCompanyCardShowsItsPagesToAddAndToChange()
+        Harness.Start()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
+        theMain.ToolButtonCompany.PerformClick()
+        For Each theName As String In {"Acme", "Acme Ltd"}
+            Harness.Answer(Of CompanyDialog)(Sub(d)
+                                                 d.ButtonDetails.PerformClick()
+                                                 Shows(d, d.TabDetail, d.DataGridColleague, d.DataGridCustom)
+                                                 d.ButtonHistory.PerformClick()
+                                                 Shows(d, d.TabHistory, d.DataGridHistory)
+                                                 d.ButtonInvoice.PerformClick()
+                                                 Shows(d, d.TabInvoice, d.DataGridInvoice)
+                                                 d.ButtonIdentity.PerformClick()
+                                                 Shows(d, d.TabIdentity, d.DataGridPhone)
+                                                 d.TextCompany.Text = theName
+                                                 d.OK_Button.PerformClick()
+                                             End Sub)
+            If theName = "Acme" Then theMain.ToolCompanyAdd.PerformClick() Else theMain.ToolCompanyChange.PerformClick()
+        Next
+        Assert.Contains(theMain.DataGridCompany.Rows.Cast(Of DataGridViewRow).Single().Cells.Cast(Of DataGridViewCell), Function(c) "Acme Ltd".Equals(c.Value))
+    End Sub
+
+End Class
