@@ -96,16 +96,12 @@ Public Class AppTests
         Assert.True(File.Exists(theDir & "style.css"))
         Assert.NotEmpty(Directory.GetFiles(theDir, "Contact*.xsl"))
         Assert.True(Directory.Exists(theDir & "Log"))
-        Assert.Equal(theDir, PreferencesMgntLast())
+        Assert.Equal(theDir, CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("LastDatabase", Nothing, "Global")))
         Assert.Equal(theDir, theMain.LabelStatusDir.Text)
         Dim theBook As New Xml.XmlDocument
         theBook.Load(theDir & "AddressBook.xml")
         Assert.Equal("My customers", theBook.SelectSingleNode("/Root/AddressBook/Title").InnerText)
     End Sub
-
-    Private Shared Function PreferencesMgntLast() As String
-        Return CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("LastDatabase", Nothing, "Global"))
-    End Function
 
     <Fact>
     Public Sub A02_OpenAnAddressBook()
@@ -120,22 +116,41 @@ Public Class AppTests
         Assert.Equal(theBook, theMain.LabelStatusDir.Text)
         Assert.True(theMain.ToolButtonCompany.Enabled)
         Assert.Same(theMain.TabPageContact, theMain.TabDatabase.SelectedTab)
+        ' A folder without a book: said so, and no book stays open.
+        Dim theText As New List(Of String)
+        AnswerFolder(Harness.MainDir)
+        AnswerMessage("OK_Button", theText)
+        AnswerShareware()
+        theMain.ToolApplicationOpen.PerformClick()
+        Assert.Equal("The selected folder does not include a Contact Manager Database.", theText.Single())
+        Assert.False(theMain.ToolButtonCompany.Enabled)
     End Sub
 
     <Fact>
     Public Sub A03_A05_CloseAndReopenFromTheRecentFiles()
         Harness.Start()
+        Dim theOld As String = Harness.NewBook("Old")
         Dim theBook As String = Harness.NewBook()
-        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
-        Assert.True(theMain.FileMenuRecentFile1.Available, theMain.FileMenuRecentFile1.Text & "|" & LibraryGlobal.PreferencesMgnt.GetPreferences("File1", "", "RecentFiles"))
+        Dim theMain As AddressBookForm = Harness.ShowMain(theOld)
+        AnswerShareware()
+        theMain.OpenDataBase(theBook, False)
+        Assert.Equal("&1 " & theBook, theMain.FileMenuRecentFile1.Text)
+        Assert.Equal("&2 " & theOld, theMain.FileMenuRecentFile2.Text)
         theMain.ToolApplicationClose.PerformClick()
         Assert.Equal(Harness.MainDir, theMain.LabelStatusDir.Text)
         Assert.False(theMain.ToolButtonCompany.Enabled)
+        Assert.Equal(0, theMain.ListContactMetric.Items.Count)
         AnswerShareware()
         theMain.FileMenuRecentFile1.PerformClick()
         Harness.Pump()
         Assert.Equal(theBook, theMain.LabelStatusDir.Text)
         Assert.True(theMain.ToolButtonCompany.Enabled)
+        ' A book gone from its folder: said so, and it leaves the recent files.
+        Directory.Delete(theOld, True)
+        AnswerMessage("OK_Button")
+        theMain.FileMenuRecentFile2.PerformClick()
+        Assert.False(theMain.FileMenuRecentFile2.Available)
+        Assert.Equal(theBook, theMain.LabelStatusDir.Text)
     End Sub
 
     <Fact>
@@ -143,12 +158,18 @@ Public Class AppTests
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        ' Not confirmed: nothing is deleted.
+        AnswerMessage("No_Button")
+        theMain.BaseMenuItemDelete.PerformClick()
+        Assert.True(File.Exists(theBook & "AddressBook.xml"))
+        Assert.Equal(theBook, theMain.LabelStatusDir.Text)
         AnswerMessage("Yes_Button")
         Dim theText As New List(Of String)
         AnswerMessage("OK_Button", theText)
         theMain.BaseMenuItemDelete.PerformClick()
         Harness.Pump()
         Assert.False(Directory.Exists(theBook))
+        Assert.Equal("Successful of Database Windows folder deletion.", theText.Single())
         Assert.False(theMain.FileMenuRecentFile1.Available)
         Assert.Equal(Harness.MainDir, theMain.LabelStatusDir.Text)
     End Sub
@@ -205,6 +226,7 @@ Public Class AppTests
         Dim theLog As New Xml.XmlDocument
         theLog.Load(Path.Combine(theDocuments, "Log", "Logs.xml"))
         Assert.DoesNotContain("failed", theLog.OuterXml)
+        ' The harness's end checks (Dispose) run on a start of their own.
         Harness.Start()
     End Sub
 
@@ -303,7 +325,17 @@ Public Class AppTests
                                      mainForm.ToolApplicationExit.PerformClick()
                                  End Sub
         theExit.Start()
+        ' A loop that the exit does not end is ended after 20 seconds, and the test fails.
+        Dim theLimit As New Timer With {.Interval = 20000}
+        Dim theLimitReached As Boolean = False
+        AddHandler theLimit.Tick, Sub()
+                                      theLimitReached = True
+                                      Application.ExitThread()
+                                  End Sub
+        theLimit.Start()
         Application.Run()
+        theLimit.Stop()
+        Assert.False(theLimitReached, "the message loop went on after Exit")
         Assert.True(mainForm.IsDisposed)
         Assert.Contains("exit", theText.Single())
     End Sub
