@@ -289,7 +289,7 @@ Partial Public Class AddressBookForm
 
     End Sub
 
-    Private Sub ToolApplicationClose_Click(sender As Object, e As EventArgs) Handles ToolApplicationQuit.Click
+    Private Sub ToolApplicationClose_Click(sender As Object, e As EventArgs) Handles ToolApplicationQuit.Click, ToolButtonQuit.Click
 
         Try
 
@@ -678,11 +678,13 @@ Partial Public Class AddressBookForm
                     SetCompanyMetrics(True)
                     SetContactMetrics(True)
 
-                    'Selection changed
-                    ContactSelectionChanged()
-                    CompanySelectionChanged()
-                    ProductSelectionChanged()
-                    InvoiceSelectionChanged()
+                    'Selection changed (the cards of an open book)
+                    If TheAddressBook IsNot Nothing Then
+                        ContactSelectionChanged()
+                        CompanySelectionChanged()
+                        ProductSelectionChanged()
+                        InvoiceSelectionChanged()
+                    End If
 
                 End If
 

@@ -1,3 +1,5 @@
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("Library.Tests")>
+
 Namespace LibraryGlobal
 
     ''' <summary>
@@ -67,7 +69,11 @@ Namespace LibraryGlobal
         Public Function AddRow(theGrid As DataGridView, theValues As String(), Optional selectIt As Boolean = False) As Integer
             Try
                 If theGrid Is Nothing OrElse theValues Is Nothing Then Return -1
-                Dim theIndex As Integer = theGrid.Rows.Add(theValues.Take(theGrid.ColumnCount).Cast(Of Object).ToArray)
+                ' The cells get their values before the row joins the grid, so a selection handler
+                ' that runs on the first row (Mono) reads them.
+                Dim theRow As DataGridViewRow = CType(theGrid.RowTemplate.Clone(), DataGridViewRow)
+                theRow.CreateCells(theGrid, theValues.Take(theGrid.ColumnCount).Cast(Of Object).ToArray)
+                Dim theIndex As Integer = theGrid.Rows.Add(theRow)
                 If selectIt Then SelectOnly(theGrid, theIndex)
                 Return theIndex
             Catch ex As Exception
@@ -616,10 +622,10 @@ Namespace LibraryGlobal
             Return theText
         End Function
 
-        ''' <summary>Writes the header and the rows of the shown columns of a grid to a CSV file (UTF-8).</summary>
+        ''' <summary>Writes the header and the rows of the shown columns of a grid to a CSV file (UTF-8, lines ended by CR LF).</summary>
         Friend Sub WriteGridCSV(theGrid As DataGridView, theFile As String, theSeparator As String, splitCells As Boolean)
             Dim theColumns As List(Of DataGridViewColumn) = VisibleColumns(theGrid)
-            Using theWriter As New StreamWriter(theFile, False, New Text.UTF8Encoding(True))
+            Using theWriter As New StreamWriter(theFile, False, New Text.UTF8Encoding(True)) With {.NewLine = vbCrLf}
                 theWriter.WriteLine(String.Join(theSeparator, theColumns.Select(Function(c) CsvField(c.HeaderText, theSeparator, splitCells))))
                 For Each theRow As DataGridViewRow In theGrid.Rows
                     If theRow.IsNewRow Then Continue For
