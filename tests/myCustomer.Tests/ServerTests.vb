@@ -7,7 +7,6 @@ Imports myCustomer.ContactServerMgnt
 ''' test, asked as the client asks it: the book commands of each domain, a missing book, the
 ''' admin commands, and the client window itself.
 ''' </summary>
-<Collection("Core")>
 Public Class ServerTests
     Implements IDisposable
 
@@ -21,6 +20,7 @@ Public Class ServerTests
     Private ReadOnly theRecords As New Dictionary(Of String, String())
 
     Public Sub New()
+        Harness.Start()
         Directory.CreateDirectory(bookFolder)
         ' The service's data folder has its web folder (HttpRoot) for the admin pages.
         Directory.CreateDirectory(rootFolder & "www")
@@ -35,6 +35,7 @@ Public Class ServerTests
     Public Sub Dispose() Implements IDisposable.Dispose
         theServer.StopServer()
         Directory.Delete(testFolder, True)
+        Harness.Finish()
     End Sub
 
     Private Shared Function FreePort() As Integer
@@ -78,6 +79,12 @@ Public Class ServerTests
         Assert.True(theBook.theProducts.Import(theProduct))
         Assert.True(theBook.theProducts.Save())
         theRecords("PRODUCT") = {theProduct.Id.ToString, "Difference"}
+        Dim theInvoice As New InvoiceMgnt.ClassInvoiceView() With {.Title = "Spring order", .DocumentId = "F-7"}
+        theInvoice.theCategory = New LibraryGlobal.ClassCategoryMgnt.ClassCategory(False, "Service")
+        theInvoice.theCategory.SetSelectedFromListString(New List(Of String) From {"Friends"})
+        Assert.True(theBook.theBills.Import(theInvoice))
+        Assert.True(theBook.theBills.Save())
+        theRecords("INVOICE") = {theInvoice.Id.ToString, "Spring"}
     End Sub
 
     ' A POST as the client sends it (AddressBookClient.ServerPOSTrequest).
@@ -91,6 +98,12 @@ Public Class ServerTests
         Return LibraryHTTP.HttpClientMod.GETrequest("https://127.0.0.1:" & port & "/" & theFile, Nothing, Nothing, 0, 30000, theHeaders, "", "")
     End Function
 
+    ' The error the program recorded for a refused request; the list is emptied for the harness's check.
+    Private Shared Sub Recorded(ByVal theText As String)
+        Assert.Contains(LibraryGlobal.ErrorListMgnt.theErrorList.Items(), Function(i) (i.Message & i.Detail).Contains(theText))
+        LibraryGlobal.ErrorListMgnt.theErrorList.Clear()
+    End Sub
+
     <Fact>
     Public Sub DbListAndDbAnswerFromTheBookAndAMissingBookIsNotFound()
         Assert.Equal("]|[SERVICE]|[True]|[False]|[" & vbCrLf & "]|[" & bookFolder & "]|[True]|[", Post("DBLIST").Trim())
@@ -98,7 +111,7 @@ Public Class ServerTests
         theProperties.LoadXml(Post("DB]|[" & bookFolder & "]|[]|["))
         Assert.Equal("North customers", theProperties.SelectSingleNode("/AddressBook/Title").InnerText)
         Assert.Equal("Friends", theProperties.SelectSingleNode("/AddressBook/ContactCategory").InnerText.Trim(";"c))
-        For Each theDomain In {"Contact", "Company", "Product"}
+        For Each theDomain In {"Contact", "Company", "Product", "Invoice"}
             Assert.Equal("1", theProperties.SelectSingleNode("/AddressBook/" & theDomain & "/@count").Value)
         Next
 
@@ -142,6 +155,7 @@ Public Class ServerTests
     Public Sub AdminNeedsItsPasswordAndManagesSettingsUsersLogsAndFiles()
         Assert.Equal("ACCESS=True]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN").Trim())
         Assert.Equal("ERROR 404 NOT FOUND", Post("ADMIN]|[ACCESS_CHECK=]|[").Trim())
+        Recorded("Uncompatible role mode")
 
         ' A password is set through the headers of a request; the server restarts on its port.
         theHeaders("CAM-ACCESS1") = localCode("secret")
@@ -186,29 +200,16 @@ Public Class ServerTests
         Dim newPort As Integer = FreePort()
         Assert.Equal("REBOOT=True]|[", Post("ADMIN]|[PORT=" & newPort & "]|[", "ADMIN").Trim())
         Assert.Null(Post("DBLIST"))
+        Recorded("Connection refused")
         port = newPort
         Assert.StartsWith("]|[SERVICE]|[True]|[", Post("DBLIST"))
         port = oldPort
     End Sub
 
-    ' Runs a private member of the client window, as its buttons do.
-    Private Shared Function Run(ByVal theClient As AddressBookClient, ByVal theMember As String, ParamArray theArguments As Object()) As Object
-        Return GetType(AddressBookClient).GetMethod(theMember, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(theClient, theArguments)
+    ' Runs a private member of a window, as its buttons do.
+    Private Shared Function RunOn(ByVal theForm As Form, ByVal theMember As String, ParamArray theArguments As Object()) As Object
+        Return theForm.GetType().GetMethod(theMember, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(theForm, theArguments)
     End Function
-
-    ' Runs theAction, answering Yes (or OK) to each modal window it opens.
-    Private Shared Sub AnsweringYes(ByVal theAction As Action)
-        Using theTimer As New Timer With {.Interval = 200}
-            AddHandler theTimer.Tick, Sub()
-                                          Dim theDialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
-                                          If theDialog Is Nothing Then Return
-                                          Dim theButton As Button = theDialog.Controls.Find("Yes_Button", True).Concat(theDialog.Controls.Find("OK_Button", True)).OfType(Of Button)().FirstOrDefault()
-                                          If theButton IsNot Nothing Then theButton.PerformClick() Else theDialog.Close()
-                                      End Sub
-            theTimer.Start()
-            theAction()
-        End Using
-    End Sub
 
     <Fact>
     Public Sub ClientWindowListsOpensViewsImportsAndAdministers()
@@ -220,38 +221,42 @@ Public Class ServerTests
             theClient.Show()
             theClient.TextServer.Text = "127.0.0.1"
             theClient.TextPort.Text = port.ToString
-            Run(theClient, "ButtonCheckServer_Click", Nothing, EventArgs.Empty)
+            RunOn(theClient, "ButtonCheckServer_Click", Nothing, EventArgs.Empty)
             Assert.Equal({"book"}, theClient.ListViewRemoteDB.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
-            Run(theClient, "ToolMainCommandAccess_Click", Nothing, EventArgs.Empty)
+            RunOn(theClient, "ToolMainCommandAccess_Click", Nothing, EventArgs.Empty)
             Assert.True(theClient.ButtonAdminServer.Visible)
 
             theClient.ListViewRemoteDB.Items(0).Selected = True
-            Run(theClient, "ListViewRemoteDB_MouseDoubleClick", Nothing, Nothing)
-            Application.DoEvents()
+            RunOn(theClient, "ListViewRemoteDB_MouseDoubleClick", Nothing, Nothing)
+            Harness.Pump()
             Assert.True(theClient.ToolMainCommandData.Enabled)
             Assert.Equal("North customers", theClient.ListViewInfoDB.Items(0).SubItems(1).Text)
             Assert.Equal({"Friends"}, theClient.ListViewRemoteCategories.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
 
             theClient.ListViewRemoteCategories.Items(0).Checked = True
-            Run(theClient, "ButtonRemoteRecordList_Click", Nothing, EventArgs.Empty)
+            RunOn(theClient, "ButtonRemoteRecordList_Click", Nothing, EventArgs.Empty)
             Assert.Equal("1", theClient.LabelRecordCount.Text)
+            theClient.DataGridRemoteData.Rows.Clear()
+            Harness.Answer(Of Form)(Sub(f)
+                                        Harness.Find(Of TextBox)(f, "TextValue").Text = "Lovelace"
+                                        Harness.Click(f, "OK_Button")
+                                    End Sub)
+            RunOn(theClient, "ButtonRemoteRecordSearch_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(theRecords("CONTACT")(0), theClient.DataGridRemoteData.Rows(0).Cells("id").Value.ToString)
             theClient.DataGridRemoteData.Rows(0).Selected = True
-            Assert.True(CBool(Run(theClient, "ViewSelectedRecord", New Object() {Nothing})))
+            Assert.True(CBool(RunOn(theClient, "ViewSelectedRecord", New Object() {Nothing})))
 
-            AnsweringYes(Sub() Run(theClient, "ImportSelectedRecord", New Object() {Nothing}))
+            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "Yes_Button"))
+            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"))
+            RunOn(theClient, "ImportSelectedRecord", New Object() {Nothing})
             Assert.NotNull(localBook.theContacts.FindElement("/Root/Contacts", "Contact", "id", theRecords("CONTACT")(0)))
 
-            Run(theClient, "ButtonAdminServer_Click", Nothing, EventArgs.Empty)
+            RunOn(theClient, "ButtonAdminServer_Click", Nothing, EventArgs.Empty)
             Assert.Equal(port.ToString, theClient.TextNetworkConfPort.Text)
-            Run(theClient, "ButtonNetworkUserList_Click", Nothing, EventArgs.Empty)
+            RunOn(theClient, "ButtonNetworkUserList_Click", Nothing, EventArgs.Empty)
             Assert.True(theClient.ToolMainCommandAdmin.Visible)
         End Using
     End Sub
-
-    ' Runs a private member of a window, as its buttons do.
-    Private Shared Function RunOn(ByVal theForm As Form, ByVal theMember As String, ParamArray theArguments As Object()) As Object
-        Return theForm.GetType().GetMethod(theMember, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(theForm, theArguments)
-    End Function
 
     <Fact>
     Public Sub ServerAdminWindowOpensFromTheOptionsListsDeletesAndSavesTheFolder()
@@ -260,16 +265,12 @@ Public Class ServerTests
         Dim otherFolder As String = testFolder & "other" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(otherFolder)
         Dim theListed As String = Nothing
-        Using theOptions As New AddressBookOptions(testFolder), theTimer As New Timer With {.Interval = 200}
-            AddHandler theTimer.Tick, Sub()
-                                          Dim theAdmin As talvaVo.ContactServerAdmin = Application.OpenForms.OfType(Of talvaVo.ContactServerAdmin)().FirstOrDefault(Function(f) f.Visible)
-                                          If theAdmin Is Nothing Then Return
-                                          theTimer.Stop()
-                                          theListed = theAdmin.DataGridDbList.Rows(0).Cells(0).Value & "|" & theAdmin.DataGridDbList.Rows(0).Cells(1).Value & "|" & theAdmin.DataGridDbList.Rows(0).Cells(2).Value
-                                          theAdmin.LabelDirectoryData.Text = otherFolder
-                                          theAdmin.ButtonOK.PerformClick()
-                                      End Sub
-            theTimer.Start()
+        Harness.Answer(Of talvaVo.ContactServerAdmin)(Sub(a)
+                                                          theListed = a.DataGridDbList.Rows(0).Cells(0).Value & "|" & a.DataGridDbList.Rows(0).Cells(1).Value & "|" & a.DataGridDbList.Rows(0).Cells(2).Value
+                                                          a.LabelDirectoryData.Text = otherFolder
+                                                          a.ButtonOK.PerformClick()
+                                                      End Sub)
+        Using theOptions As New AddressBookOptions(testFolder)
             RunOn(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.Equal("book|True|1", theListed)
@@ -282,7 +283,8 @@ Public Class ServerTests
             RunOn(theAdmin, "ToolDbRefreshList_Click", Nothing, EventArgs.Empty)
             Assert.Equal("False", theAdmin.DataGridDbList.Rows(0).Cells(1).Value.ToString)
             theAdmin.DataGridDbList.CurrentCell = theAdmin.DataGridDbList.Rows(0).Cells(0)
-            AnsweringYes(Sub() RunOn(theAdmin, "ButtonDbDelete_Click", Nothing, EventArgs.Empty))
+            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "Yes_Button"))
+            RunOn(theAdmin, "ButtonDbDelete_Click", Nothing, EventArgs.Empty)
             Assert.False(Directory.Exists(bookFolder))
             Assert.Equal(0, theAdmin.DataGridDbList.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
         End Using
