@@ -270,18 +270,33 @@ Public Class ServerTests
                                                           a.LabelDirectoryData.Text = otherFolder
                                                           a.ButtonOK.PerformClick()
                                                       End Sub)
+        ' Cancel closes it without saving the folder.
+        Harness.Answer(Of talvaVo.ContactServerAdmin)(Sub(a)
+                                                          a.LabelDirectoryData.Text = rootFolder
+                                                          a.ButtonCancel.PerformClick()
+                                                      End Sub)
         Using theOptions As New AddressBookOptions(testFolder)
             RunOn(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("book|True|1", theListed)
+            Assert.Equal(otherFolder, LibraryGlobal.PreferencesMgnt.GetPreferences("Directory", Nothing, "Global"))
+            RunOn(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(otherFolder, LibraryGlobal.PreferencesMgnt.GetPreferences("Directory", Nothing, "Global"))
         End Using
-        Assert.Equal("book|True|1", theListed)
-        Assert.Equal(otherFolder, LibraryGlobal.PreferencesMgnt.GetPreferences("Directory", Nothing, "Global"))
 
-        ' Its tool bar deletes the selected book, once confirmed.
+        ' Its tool bar shows the selected book's properties dialog, which saves it, and deletes
+        ' the book once confirmed.
         Using theAdmin As New talvaVo.ContactServerAdmin()
             theAdmin.Show()
             theAdmin.LabelDirectoryData.Text = rootFolder
             RunOn(theAdmin, "ToolDbRefreshList_Click", Nothing, EventArgs.Empty)
             Assert.Equal("False", theAdmin.DataGridDbList.Rows(0).Cells(1).Value.ToString)
+            theAdmin.DataGridDbList.CurrentCell = theAdmin.DataGridDbList.Rows(0).Cells(0)
+            Harness.Answer(Of AddressBookProperties)(Sub(d)
+                                                         d.PropertyTitle.Text = "South customers"
+                                                         d.ButtonOK.PerformClick()
+                                                     End Sub)
+            RunOn(theAdmin, "ButtonDbProperties_Click", Nothing, EventArgs.Empty)
+            Assert.Contains("<Title>South customers</Title>", File.ReadAllText(bookFolder & "AddressBook.xml"))
             theAdmin.DataGridDbList.CurrentCell = theAdmin.DataGridDbList.Rows(0).Cells(0)
             Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "Yes_Button"))
             RunOn(theAdmin, "ButtonDbDelete_Click", Nothing, EventArgs.Empty)
