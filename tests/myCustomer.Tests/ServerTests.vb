@@ -107,6 +107,15 @@ Public Class ServerTests
     <Fact>
     Public Sub DbListAndDbAnswerFromTheBookAndAMissingBookIsNotFound()
         Assert.Equal("]|[SERVICE]|[True]|[False]|[" & vbCrLf & "]|[" & bookFolder & "]|[True]|[", Post("DBLIST").Trim())
+        ' A book with a password is listed as encrypted and opens only with its password.
+        Dim lockedFolder As String = rootFolder & "locked" & Path.DirectorySeparatorChar
+        Dim lockedBook As New AddressBookManager(Nothing, 0, False, False, False)
+        Assert.True(lockedBook.SetDatabaseDirectory(lockedFolder, Nothing, Nothing, "s3cret", True, False, False, False))
+        Assert.True(lockedBook.SaveDB())
+        Assert.Contains("]|[" & lockedFolder & "]|[False]|[", Post("DBLIST"))
+        Assert.Equal("ERROR 401 UNAUTHORIZED", Post("DB]|[" & lockedFolder & "]|[wrong]|[").Trim())
+        Recorded("Wrong password")
+        Assert.Contains("<AddressBook ", Post("DB]|[" & lockedFolder & "]|[s3cret]|["))
         Dim theProperties As New Xml.XmlDocument
         theProperties.LoadXml(Post("DB]|[" & bookFolder & "]|[]|["))
         Assert.Equal("North customers", theProperties.SelectSingleNode("/AddressBook/Title").InnerText)
