@@ -226,10 +226,6 @@ Public Class ContactsTests
         Assert.Equal(0, theMain.DataGridContact.Rows.Count)
     End Sub
 
-    Private Shared Function Descendants(theControl As Control) As IEnumerable(Of Control)
-        Return theControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Descendants(c)))
-    End Function
-
     ' The names of the selected rows.
     Private Function Selected() As String()
         Return theMain.DataGridContact.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).OrderBy(Function(n) n).ToArray
@@ -291,7 +287,7 @@ Public Class ContactsTests
         AddContact("Durand", "Paul")
         ' The words asked in the system's input box.
         Harness.Answer(Of Form)(Sub(f)
-                                    Descendants(f).OfType(Of TextBox).Single.Text = "flower"
+                                    Harness.Descendants(f).OfType(Of TextBox).Single.Text = "flower"
                                     DirectCast(f.AcceptButton, Button).PerformClick()
                                 End Sub)
         Dim theFound As String() = Nothing
@@ -442,6 +438,83 @@ Public Class ContactsTests
         Catch ex As Net.Sockets.SocketException
             ' The listener stopped.
         End Try
+    End Sub
+
+    ' Raises an event of a control as the user would (a double-click, a lost focus).
+    Private Shared Sub Raise(theControl As Control, theMethod As String)
+        GetType(Control).GetMethod(theMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(theControl, {EventArgs.Empty})
+    End Sub
+
+    ' Answers the next picker of records: selects the row holding theValue, OK.
+    Private Sub AnswerPick(theValue As String)
+        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(f)
+                                                                         f.DataGVlist.ClearSelection()
+                                                                         f.DataGVlist.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) String.Equals(Convert.ToString(c.Value), theValue, StringComparison.OrdinalIgnoreCase))).Selected = True
+                                                                         f.OK_Button.PerformClick()
+                                                                     End Sub)
+    End Sub
+
+    ' Answers the next check list window that takes new items: adds theNew, OK.
+    Private Sub AnswerNewItem(theNew As String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextNewValue").Text = theNew
+                                    Harness.Click(f, "Add_Button")
+                                    Harness.Click(f, "OK_Button")
+                                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub B25_TheIdentityEnteredInTheCardIsStored()
+        AddContact("Durand", "Paul")
+        Harness.Answer(Of CompanyDialog)(Sub(d)
+                                             d.TextCompany.Text = "Flowers Ltd"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolCompanyAdd.PerformClick()
+        Dim thePhoto As String = Harness.MainDir & "photo.png"
+        Using theImage As New Drawing.Bitmap(40, 30)
+            theImage.Save(thePhoto, Drawing.Imaging.ImageFormat.Png)
+        End Using
+
+        AddContact("Martin", "Anne", Sub(d)
+                                         d.ComboTitle.Text = "Mrs"
+                                         d.TextSecondName.Text = "Marie"
+                                         Raise(d.LabelGenderType, "OnDoubleClick")
+                                         AnswerNewItem("Belgian")
+                                         d.ButtonNationalitySelect.PerformClick()
+                                         AnswerNewItem("Client")
+                                         d.ButtonCategorySelect.PerformClick()
+                                         d.ButtonStar3.PerformClick()
+                                         d.TextNotes.Text = "Likes roses"
+                                         Harness.AnswerFile(thePhoto)
+                                         d.MenuLogoLoad.PerformClick()
+                                         ' The partner, the company and the dates are on the card's details.
+                                         d.ButtonDetails.PerformClick()
+                                         d.CheckBirthday.Checked = True
+                                         d.DateBirthday.Value = New Date(1980, 5, 17)
+                                         AnswerPick("DURAND")
+                                         d.ButtonSelectPartner.PerformClick()
+                                         AnswerPick("Flowers Ltd")
+                                         d.ButtonSelectCompany.PerformClick()
+                                     End Sub)
+        Dim theCard As Xml.XmlNode = Stored("MARTIN")
+        Dim theText = Function(thePath As String) theCard.SelectSingleNode(thePath).InnerText
+        Assert.Equal("Mrs", theText("Contact/Title"))
+        Assert.Equal("Marie", theText("Contact/Secondname"))
+        Assert.Equal("1", theText("Contact/@Gender"))
+        Assert.Equal("Belgian", theText("Contact/Nationality"))
+        Assert.Equal("Client", theText("Categories/Category"))
+        Assert.Equal("DURAND Paul", theText("Contact/Partner"))
+        Assert.Equal(CStr(Stored("DURAND").Attributes("id").Value), theText("Contact/Partner/@id"))
+        Assert.Equal("Flowers Ltd", theText("Professional/Company"))
+        Assert.Equal(New Date(1980, 5, 17), CDate(theText("Contact/Celebrations/Celebration[@value='Birthday']/Data")))
+        Assert.Equal("3", theText("Contact/Rank"))
+        Assert.Equal("Likes roses", theText("Contact/Notes"))
+        Using theLogo As New IO.MemoryStream(Convert.FromBase64String(theText("Contact/Logo"))), theImage As Drawing.Image = Drawing.Image.FromStream(theLogo)
+            Assert.Equal(40, theImage.Width)
+        End Using
+        ' The new category joins the list of the main window.
+        Assert.Contains("Client", theMain.ListCategoryContact.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
     End Sub
 
 End Class

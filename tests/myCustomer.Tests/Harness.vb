@@ -98,6 +98,22 @@ Friend Module Harness
                     Sub(f) fillIt(DirectCast(f, T))))
     End Sub
 
+    ''' <summary>
+    ''' When the next file window (open or save) shows, gives it thePath and presses its Open or Save button.
+    ''' </summary>
+    Friend Sub AnswerFile(thePath As String)
+        Answer(Of Form)(Sub(f)
+                            Dim theControls As List(Of Control) = Descendants(f).ToList
+                            theControls.OfType(Of ComboBox).Single(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = thePath
+                            theControls.OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                        End Sub, Function(f) f.GetType.Name = "DialogForm")
+    End Sub
+
+    ''' <summary>The controls of a window and of its children.</summary>
+    Friend Function Descendants(theControl As Control) As IEnumerable(Of Control)
+        Return theControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Descendants(c)))
+    End Function
+
     ' The next answer goes to a window shown over the main one; a modal window that no answer
     ' takes is closed after 5 seconds, and told as a problem.
     Private Sub Watch(sender As Object, e As EventArgs)
