@@ -318,6 +318,8 @@ Partial Public Class ContactDialog
                     End If
 
 
+                    ' The shown address is kept under its type before the new type is shown.
+                    SetAddress(ToolAddressListType.Text)
                     'modify object 
                     ToolAddressListType.SelectedIndex = ToolAddressListType.Items.Add(ObjectName)
 

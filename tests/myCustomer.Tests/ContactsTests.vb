@@ -156,6 +156,12 @@ Public Class ContactsTests
         Assert.Contains("25", theMessage())
         Assert.Equal(25, theMain.DataGridContact.Rows.Count)
         Assert.Equal(25, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
+        ' Nor can a copy be made.
+        SelectRows("NAME1")
+        theMessage = AnswerMessage()
+        theMain.ToolContactDuplicate.PerformClick()
+        Assert.Contains("25", theMessage())
+        Assert.Equal(25, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
         Assert.True(LibraryGlobal.LicenceKeyManagement.currentLicence.IsNone)
     End Sub
 
@@ -173,6 +179,13 @@ Public Class ContactsTests
         Assert.Equal("Annie", CStr(Row("MARTIN").Cells(1).Value))
         Assert.Equal("Annie", Stored("MARTIN").SelectSingleNode("Contact/Firstname").InnerText)
         Assert.Equal(1, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
+        ' Cancel keeps the contact as it was.
+        Harness.Answer(Of ContactDialog)(Sub(d)
+                                             d.TextFirstname.Text = "Other"
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolContactChange.PerformClick()
+        Assert.Equal("Annie", Stored("MARTIN").SelectSingleNode("Contact/Firstname").InnerText)
     End Sub
 
     <Fact>
@@ -435,7 +448,7 @@ Public Class ContactsTests
                     Loop
                 End Using
             Loop
-        Catch ex As Net.Sockets.SocketException
+        Catch ex As Exception When TypeOf ex Is Net.Sockets.SocketException OrElse TypeOf ex Is ObjectDisposedException
             ' The listener stopped.
         End Try
     End Sub
@@ -515,6 +528,165 @@ Public Class ContactsTests
         End Using
         ' The new category joins the list of the main window.
         Assert.Contains("Client", theMain.ListCategoryContact.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+    End Sub
+
+    <Fact>
+    Public Sub B26_AddressesWithTheZipLookupAndTheMap()
+        ' A zip code known to the book's postal codes (entered in their window from the main menu).
+        Harness.Answer(Of ZipCodeDialog)(Sub(z)
+                                             z.DataGridZipCod.Rows.Add("75001", "PARIS", "ILE-DE-FRANCE", "FRANCE")
+                                             z.DataGridZipCod.Rows.Add("69001", "LYON", "RHONE", "FRANCE")
+                                             z.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.BaseMenuItemZipCod.PerformClick()
+
+        AddContact("Martin", "Anne", Sub(d)
+                                         AnswerText("Home")
+                                         d.ToolAddressAdd.PerformClick()
+                                         d.TextStreet.Text = "1 rue de Rivoli"
+                                         d.TextZipCode.Text = "75001"
+                                         Raise(d.TextZipCode, "OnLostFocus")
+                                         Assert.Equal("PARIS", d.TextCity.Text)
+                                         d.ButtonAddressMapGoogle.PerformClick()
+                                         ' A second address, its city picked in the postal codes.
+                                         AnswerText("Office")
+                                         d.ToolAddressAdd.PerformClick()
+                                         Harness.Answer(Of ZipCodeDialog)(Sub(z)
+                                                                              z.DataGridZipCod.ClearSelection()
+                                                                              z.DataGridZipCod.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "LYON").Selected = True
+                                                                              z.OK_Button.PerformClick()
+                                                                          End Sub)
+                                         d.ButtonDisplayZipcod.PerformClick()
+                                         Assert.Equal("69001", d.TextZipCode.Text)
+                                     End Sub)
+        Dim theAddresses As Xml.XmlNode = Stored("MARTIN").SelectSingleNode("Contact/Addresses")
+        Assert.Equal("1 rue de Rivoli", theAddresses.SelectSingleNode("Address[@key='Home']/Street").InnerText)
+        Assert.Equal("PARIS", theAddresses.SelectSingleNode("Address[@key='Home']/City").InnerText)
+        Assert.Equal("LYON", theAddresses.SelectSingleNode("Address[@key='Office']/City").InnerText)
+        Dim theMap As String = Harness.Opened(1).Single
+        Assert.StartsWith("https://www.google.com/maps?q=", theMap)
+        Assert.Contains("PARIS", theMap)
+        Assert.Contains("75001", theMap)
+    End Sub
+
+    Private Sub AnswerNo()
+        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "No_Button"))
+    End Sub
+
+    ' Exports a list of the card to a CSV file, clears it and reads it back from the file (the
+    ' program's own buttons); gives back the file's lines.
+    Private Function ExportClearImport(theGrid As DataGridView, theExport As ToolStripButton, theClear As ToolStripButton, theImport As ToolStripButton, theFile As String,
+                                       Optional askedOnImport As Boolean = True) As String()
+        AnswerNo()
+        Harness.AnswerFile(theFile)
+        theExport.PerformClick()
+        AnswerYes()
+        theClear.PerformClick()
+        Assert.Equal(0, theGrid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        If askedOnImport Then AnswerNo()
+        Harness.AnswerFile(theFile)
+        theImport.PerformClick()
+        Return File.ReadAllLines(theFile)
+    End Function
+
+    <Fact>
+    Public Sub B27_PhonesAndEmailsAreCalledMailedAndGoThroughCsv()
+        Dim thePhones As String() = Nothing, theEmails As String() = Nothing
+        AddContact("Martin", "Anne", Sub(d)
+                                         d.DataGridPhone.Rows.Add("+33 1 11 11 11 11")
+                                         d.DataGridPhone.Rows.Add("06 22 22 22 22")
+                                         d.DataGridEmail.Rows.Add("anne@example.org")
+                                         d.DataGridPhone.ClearSelection()
+                                         d.DataGridPhone.Rows(1).Selected = True
+                                         d.ToolPhoneCall.PerformClick()
+                                         d.DataGridEmail.Rows(0).Selected = True
+                                         d.ToolEmailEmail.PerformClick()
+                                         thePhones = ExportClearImport(d.DataGridPhone, d.ToolPhoneExport, d.ToolPhoneClear, d.ToolPhoneImport, Harness.MainDir & "phones.csv")
+                                         theEmails = ExportClearImport(d.DataGridEmail, d.ToolEmailExport, d.ToolEmailClear, d.ToolEmailImport, Harness.MainDir & "emails.csv")
+                                     End Sub)
+        Assert.Contains(thePhones, Function(l) l.StartsWith("06 22 22 22 22"))
+        Assert.Contains(theEmails, Function(l) l.StartsWith("anne@example.org"))
+        Dim theCard As Xml.XmlNode = Stored("MARTIN")
+        Assert.Equal({"+33 1 11 11 11 11", "06 22 22 22 22"}, theCard.SelectNodes("Contact/Phones/Phone/Data").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
+        Assert.Equal({"anne@example.org"}, theCard.SelectNodes("Contact/Emails/Email/Data").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
+        Dim theOpened As String() = Harness.Opened(2)
+        Assert.Contains("tel:0622222222", theOpened)
+        Assert.Contains("mailto:anne@example.org", theOpened)
+    End Sub
+
+    <Fact>
+    Public Sub B28_HistoryEntriesAreAddedChangedDeletedAndGoThroughCsv()
+        Dim theLines As String() = Nothing
+        AddContact("Martin", "Anne", Sub(d)
+                                         d.ButtonHistory.PerformClick()
+                                         For Each theText As String In {"Called about the order", "Sent the catalogue"}
+                                             Harness.Answer(Of Form)(Sub(f)
+                                                                         Harness.Find(Of TextBox)(f, "TextInformation").Text = theText
+                                                                         Harness.Find(Of ComboBox)(f, "ComboStatus").SelectedIndex = 1
+                                                                         Harness.Click(f, "OK_Button")
+                                                                     End Sub)
+                                             d.ToolActionAdd.PerformClick()
+                                         Next
+                                         d.DataGridHistory.ClearSelection()
+                                         d.DataGridHistory.Rows(0).Selected = True
+                                         Harness.Answer(Of Form)(Sub(f)
+                                                                     Harness.Find(Of TextBox)(f, "TextInformation").Text = "Called twice about the order"
+                                                                     Harness.Click(f, "OK_Button")
+                                                                 End Sub)
+                                         d.ToolActionChange.PerformClick()
+                                         theLines = ExportClearImport(d.DataGridHistory, d.ToolActionExport, d.ToolActionClear, d.ToolActionImport, Harness.MainDir & "history.csv", False)
+                                         d.DataGridHistory.ClearSelection()
+                                         d.DataGridHistory.Rows(1).Selected = True
+                                         AnswerYes()
+                                         d.ToolActionDelete.PerformClick()
+                                     End Sub)
+        Assert.Equal(3, theLines.Length)
+        Assert.Equal({"Called twice about the order"}, Stored("MARTIN").SelectNodes("Historical/*").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub B29_LinksAndColleaguesOfTheCard()
+        AddContact("Durand", "Paul", Sub(d) d.DataGridPhone.Rows.Add("01 44 44 44 44"))
+        Dim theLinks As String() = Nothing
+        AddContact("Martin", "Anne", Sub(d)
+                                         d.ButtonLink.PerformClick()
+                                         Harness.Answer(Of Form)(Sub(f)
+                                                                     Harness.Find(Of TextBox)(f, "TextLabel").Text = "Shop"
+                                                                     Harness.Find(Of TextBox)(f, "TextData").Text = "https://shop.example.org/"
+                                                                     Harness.Click(f, "OK_Button")
+                                                                 End Sub)
+                                         d.ToolLinkAdd.PerformClick()
+                                         theLinks = ExportClearImport(d.DataGridLink, d.ToolLinkExport, d.ToolLinkClear, d.ToolLinkImport, Harness.MainDir & "links.csv", False)
+                                         ' The colleague picked among the contacts, and called.
+                                         d.ButtonDetails.PerformClick()
+                                         AnswerPick("DURAND")
+                                         d.ToolColleagueAdd.PerformClick()
+                                         d.DataGridColleague.ClearSelection()
+                                         d.DataGridColleague.Rows(0).Selected = True
+                                         d.ToolColleaguePhone.PerformClick()
+                                     End Sub)
+        Assert.Contains(theLinks, Function(l) l.Contains("https://shop.example.org/"))
+        Dim theCard As Xml.XmlNode = Stored("MARTIN")
+        Assert.Equal("https://shop.example.org/", theCard.SelectSingleNode("Contact/ExternalLinks/Link/Data").InnerText)
+        Assert.Equal(Stored("DURAND").Attributes("id").Value, theCard.SelectSingleNode("Professional/Colleagues/Colleague/@id").Value)
+        Assert.Contains("tel:0144444444", Harness.Opened(1))
+    End Sub
+
+    <Fact>
+    Public Sub B30_CustomFieldsAreStoredAndTheirLabelsOfferedToTheNextCard()
+        Dim theLines As String() = Nothing
+        AddContact("Martin", "Anne", Sub(d)
+                                         d.ButtonDetails.PerformClick()
+                                         d.DataGridCustom.Rows.Add("Shoe size", "38")
+                                         d.DataGridCustom.Rows.Add("Pet", "Cat")
+                                         d.ToolCustomDefaultLabel.PerformClick()
+                                         theLines = ExportClearImport(d.DataGridCustom, d.ToolCustomExport, d.ToolCustomClear, d.ToolCustomImport, Harness.MainDir & "custom.csv")
+                                     End Sub)
+        Assert.Equal(3, theLines.Length)
+        Assert.Equal({"Shoe size=38", "Pet=Cat"}, Stored("MARTIN").SelectNodes("Contact/Customs/Custom").Cast(Of Xml.XmlNode).Select(Function(n) n.SelectSingleNode("Label").InnerText & "=" & n.SelectSingleNode("Data").InnerText))
+        Dim theLabels As String() = Nothing
+        AddContact("Durand", "Paul", Sub(d) theLabels = d.DataGridCustom.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray)
+        Assert.Equal({"Shoe size", "Pet"}, theLabels)
     End Sub
 
 End Class
