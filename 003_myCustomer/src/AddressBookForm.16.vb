@@ -361,10 +361,11 @@ Partial Public Class AddressBookForm
                     ' The page text is written to a fixed Company.html in the data directory,
                     ' replacing any earlier copy, then opened with its default handler.
                     Dim fileName As String = TheAddressBook.theDataDir & "Company.html"
-                    Dim theText As String = BrowserCompany.DocumentText
-                    ' Nothing is written or opened when the browser holds no text.
+                    ' Where no browser engine keeps the text (Mono), the page is built again.
+                    Dim theText As String = If(Len(BrowserCompany.DocumentText) > 0, BrowserCompany.DocumentText, TheAddressBook.GetHtmlFromXmlCompany(CurrentCompany, Nothing, True))
+                    ' Nothing is written or opened when there is no text.
                     If Len(theText) > 0 Then
-                        If FileMgnt.PutTextToFile(theText, fileName) Then Process.Start(fileName)
+                        If FileMgnt.PutTextToFile(theText, fileName) Then AppMgnt.OpenWithDefaultHandler(fileName)
                     End If
                 End If
             End If

@@ -1819,8 +1819,9 @@ Partial Class AddressBookForm
         'ToolCompanyOptionHidePrivate
         '
         Me.ToolCompanyOptionHidePrivate.Image = Global.myCustomer.My.Resources.Resources.Shieldx16
+        Me.ToolCompanyOptionHidePrivate.Checked = True
         Me.ToolCompanyOptionHidePrivate.Name = "ToolCompanyOptionHidePrivate"
-        Me.ToolCompanyOptionHidePrivate.Text = "Hide the private records"
+        Me.ToolCompanyOptionHidePrivate.Text = "Show the private records"
         '
         'ToolCompanyOptionSeparator2
         '

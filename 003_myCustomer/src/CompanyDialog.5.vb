@@ -41,7 +41,7 @@ Partial Public Class CompanyDialog
             TextEmail.LinkVisited = True
             ' The "mailto:" prefix makes the shell hand the address to the default mail client
             ' instead of treating it as a path.
-            System.Diagnostics.Process.Start("mailto:" & TextEmail.Text)
+            AppMgnt.OpenWithDefaultHandler("mailto:" & TextEmail.Text)
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- clicking email operation failed" & "|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
         End Try
@@ -87,10 +87,10 @@ Partial Public Class CompanyDialog
     Private Sub TextWebSite_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles TextWebSite.LinkClicked
         Try
             logIt("Launching of web site display with external default browser: " & TextWebSite.Text)
-            ' An empty address launches nothing. Process.Start throws on an empty file name.
+            ' An empty address launches nothing.
             If Len(TextWebSite.Text) > 0 Then
                 TextWebSite.LinkVisited = True
-                System.Diagnostics.Process.Start(TextWebSite.Text)
+                AppMgnt.OpenWithDefaultHandler(TextWebSite.Text)
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- clicking url operation failed" & "|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
@@ -273,7 +273,7 @@ Partial Public Class CompanyDialog
                     ' parameters.
                     Case ExternalLinkMgnt.ExternalType.Onedrive
                 End Select
-                Diagnostics.Process.Start(Arg)
+                AppMgnt.OpenWithDefaultHandler(Arg)
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- external link launching operation failed." & "|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)

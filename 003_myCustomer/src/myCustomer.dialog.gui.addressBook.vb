@@ -511,7 +511,7 @@ Partial Public Class AddressBookForm
             Dim myMail As String = GetSelectedEmail(DataGridCompany)
 
             ' A mailto link is started only when the selection yields at least one address.
-            If Len(myMail) > 0 Then Process.Start("mailto:" & myMail)
+            If Len(myMail) > 0 Then AppMgnt.OpenWithDefaultHandler("mailto:" & myMail)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("AddressBookDlg- displaying Company email dialog operation failed." & "|" & ex.Message,, , True)

@@ -137,6 +137,37 @@ Friend Module Harness
         Find(Of Button)(theForm, theName).PerformClick()
     End Sub
 
+    Private Declare Function setenv Lib "libc" (theName As String, theValue As String, overwrite As Integer) As Integer
+    Private openerDir As String
+
+    ''' <summary>
+    ''' What the program gave the system's opener (xdg-open) since the last call, one target a
+    ''' line: pages, files, mailto: and tel: links. The first call puts a stand-in opener first on
+    ''' the PATH of this run (also for the runtime's own shell start), which only records them.
+    ''' </summary>
+    Friend Function Opened(Optional theMilliseconds As Integer = 1000) As List(Of String)
+        If openerDir Is Nothing Then
+            openerDir = Path.Combine(Path.GetTempPath(), "mc-opener-" & Process.GetCurrentProcess.Id)
+            Directory.CreateDirectory(openerDir)
+            File.WriteAllText(Path.Combine(openerDir, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" >> """ & Path.Combine(openerDir, "opened.txt") & """" & vbLf)
+            Process.Start("chmod", "+x """ & Path.Combine(openerDir, "xdg-open") & """").WaitForExit()
+            Dim thePath As String = openerDir & ":" & Environment.GetEnvironmentVariable("PATH")
+            Environment.SetEnvironmentVariable("PATH", thePath)
+            setenv("PATH", thePath, 1)
+            Return New List(Of String)
+        End If
+        Dim theFile As String = Path.Combine(openerDir, "opened.txt")
+        Dim theEnd As Date = Now.AddMilliseconds(theMilliseconds)
+        Do While Not File.Exists(theFile) AndAlso Now < theEnd
+            Pump(50)
+        Loop
+        Pump(100)
+        If Not File.Exists(theFile) Then Return New List(Of String)
+        Dim theLines As List(Of String) = File.ReadAllLines(theFile).ToList
+        File.Delete(theFile)
+        Return theLines
+    End Function
+
     ''' <summary>
     ''' Ends the run: closes the main window; fails when an answer was not used, a window was not
     ''' answered or the program recorded an error.

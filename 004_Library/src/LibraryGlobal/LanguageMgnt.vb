@@ -426,13 +426,14 @@ Namespace LibraryGlobal
         End Function
 
         ''' <summary>
-        ''' Text of the control theControl of the form theForm.
+        ''' Text of the control theControl of the form theForm (theControl itself when the form's
+        ''' labels are not kept yet, as for a window never opened).
         ''' </summary>
         Public Function GetControlLabel(ByVal theForm As String, ByVal theControl As String, Optional ByVal theCountry As String = Nothing, Optional ByVal logMissing As Boolean = True) As String
             If currentLanguage Is Nothing Then Return Nothing
             Dim theText As String = currentLanguage.GetControlText(theForm, theControl, theCountry)
             If theText Is Nothing Then NoteMissingLabel(theForm & "/" & theControl, logMissing)
-            Return theText
+            Return If(theText, theControl)
         End Function
 
         ''' <summary>
