@@ -221,6 +221,8 @@ Partial Public Class AddressBookForm
                             ErrorListMgnt.AddError("AddressBookDlg- setting private Company value operation failed.|" & CStr(CLng(row.Cells("id").Value)), False, False, True, True, LogEventManagement.TypeOfLog.ApplicationError)
                         Else
                             aValue = True
+                            ' The listed table follows, for the next display of the list.
+                            TheAddressBook.theCompanies.UpdateTable(CStr(row.Cells("id").Value))
                             ' A company that also has a reminder gets the combined
                             ' reminder/private colour instead of the private one.
                             row.DefaultCellStyle.BackColor = System.Drawing.Color.FromArgb(CInt(If(myCompany.Reminder, AddressBookGeneric.GetTableRemindPrivateColor.ToArgb.ToString, AddressBookGeneric.GetTablePrivateColor.ToArgb.ToString)))
@@ -264,6 +266,7 @@ Partial Public Class AddressBookForm
                             ErrorListMgnt.AddError("AddressBookDlg- setting reminder Company value operation failed.|" & CStr(CLng(row.Cells("id").Value)), False, False, True, True, LogEventManagement.TypeOfLog.ApplicationError)
                         Else
                             aValue = True
+                            TheAddressBook.theCompanies.UpdateTable(CStr(row.Cells("id").Value))
                             ' A company that is already private gets the combined reminder/private
                             ' colour.
                             row.DefaultCellStyle.BackColor = System.Drawing.Color.FromArgb(CInt(If(myCompany.Personal, AddressBookGeneric.GetTableRemindPrivateColor.ToArgb.ToString, AddressBookGeneric.GetTableRemindColor.ToArgb.ToString)))

@@ -178,4 +178,354 @@ Public Class CompaniesTests
         Assert.Equal(0, Saved().SelectNodes("/Root/Companies/Company").Count)
     End Sub
 
+    ' Answers the next stock text question with theValue.
+    Private Shared Sub Type(theValue As String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextValue").Text = theValue
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.Controls.Find("TextValue", True).Length > 0)
+    End Sub
+
+    ' Selected companies, in the order of the grid.
+    Private Function Selected() As String()
+        Return theMain.DataGridCompany.SelectedRows.Cast(Of DataGridViewRow).OrderBy(Function(r) r.Index).Select(Function(r) CStr(r.Cells("Company").Value)).ToArray
+    End Function
+
+    <Fact>
+    Public Sub C09_QuickAndAdvancedSearch()
+        StartOnNewBook()
+        AddCompany("Acme", Sub(d) d.TextGroup.Text = "North")
+        AddCompany("Beta", Sub(d) d.TextGroup.Text = "South")
+        AddCompany("Gamma", Sub(d) d.TextGroup.Text = "North side")
+        ' Quick search: part of a value, in every shown column; the count is told.
+        Type("north")
+        Press("OK_Button", "2")
+        theMain.ToolCompanySearch.PerformButtonClick()
+        Assert.Equal({"Acme", "Gamma"}, Selected())
+        ' Advanced search: whole value in one column.
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextValue").Text = "north"
+                                    Dim theColumns As ComboBox = Harness.Find(Of ComboBox)(f, "ComboColumn")
+                                    theColumns.SelectedIndex = theColumns.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.ToString = "Group")
+                                    Harness.Find(Of CheckBox)(f, "CheckWholeText").Checked = True
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.Controls.Find("ComboColumn", True).Length > 0)
+        theMain.ToolCompanySearchAdvanced.PerformClick()
+        Assert.Equal({"Acme"}, Selected())
+    End Sub
+
+    <Fact>
+    Public Sub C10_ExtendedSearchOpensTheChosenCompany()
+        StartOnNewBook()
+        AddCompany("Acme", Sub(d) d.TextNotes.Text = "makes anvils")
+        AddCompany("Beta")
+        Harness.Answer(Of Form)(Sub(f)
+                                    f.Controls.OfType(Of TextBox).First.Text = "anvils"
+                                    f.AcceptButton.PerformClick()
+                                End Sub, Function(f) f.GetType.Name <> "DialogWindow" AndAlso f.Controls.OfType(Of TextBox).Any)
+        Dim theFound As String() = Nothing
+        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(d)
+                                                                           theFound = d.DataGVlist.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Company").Value)).ToArray
+                                                                           d.DataGVlist.Rows(0).Selected = True
+                                                                           d.OK_Button.PerformClick()
+                                                                       End Sub)
+        Harness.Answer(Of CompanyDialog)(Sub(d)
+                                             Assert.Equal("Acme", d.TextCompany.Text)
+                                             d.TextTags.Text = "found"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolCompanySearchExtended.PerformClick()
+        Assert.Equal({"Acme"}, theFound)
+        Assert.Equal("found", SavedCompany("Acme").SelectSingleNode("Tags").InnerText)
+        ' Nothing found: told so.
+        Harness.Answer(Of Form)(Sub(f)
+                                    f.Controls.OfType(Of TextBox).First.Text = "zeppelin"
+                                    f.AcceptButton.PerformClick()
+                                End Sub, Function(f) f.GetType.Name <> "DialogWindow" AndAlso f.Controls.OfType(Of TextBox).Any)
+        theMain.ToolCompanySearchExtended.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub C11_SearchByTagAndFindDuplicates()
+        StartOnNewBook()
+        AddCompany("Acme", Sub(d) d.TextTags.Text = "vip;paris")
+        AddCompany("Beta", Sub(d) d.TextTags.Text = "VIP lyon")
+        AddCompany("Gamma", Sub(d) d.TextTags.Text = "lyon")
+        AddCompany("Acme")
+        Type("vip")
+        Press("OK_Button", "2")
+        theMain.ToolCompanySearchTags.PerformClick()
+        Assert.Equal({"Acme", "Beta"}, Selected())
+        Press("OK_Button")
+        theMain.ToolCompanySearchDuplicates.PerformClick()
+        Assert.Equal(2, Selected().Count(Function(n) n = "Acme"))
+    End Sub
+
+    <Fact>
+    Public Sub C12_PrintCompanyList()
+        StartOnNewBook()
+        AddCompany("Acme")
+        ' This machine has no printer: the program says so instead of printing.
+        Press("OK_Button", "No printer")
+        theMain.ToolCompanyPrint.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub C13_ColumnSetOfTheList()
+        StartOnNewBook()
+        AddCompany("Acme", Sub(d)
+                               d.ComboAddressType.Text = "Office"
+                               d.TextCity.Text = "Lyon"
+                               d.ComboCountry.Text = "France"
+                           End Sub)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
+                                    theList.SetItemChecked(theList.Items.IndexOf("Country"), True)
+                                    theList.SetItemChecked(theList.Items.IndexOf("Web Site"), False)
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.Controls.Find("CheckListValues", True).Length > 0)
+        theMain.ToolCompanyConfiguration.PerformButtonClick()
+        Dim theHeaders As String() = theMain.DataGridCompany.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray
+        Assert.Contains("Country", theHeaders)
+        Assert.DoesNotContain("Web Site", theHeaders)
+        Assert.Equal("France", Row("Acme").Cells("Country").Value)
+        ' The set is kept with the book.
+        theMain.Dispose()
+        theMain = Harness.ShowMain(theBook)
+        Assert.Contains("Country", theMain.DataGridCompany.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
+    End Sub
+
+    ' Companies listed, in the order of the grid.
+    Private Function Listed() As String()
+        Return theMain.DataGridCompany.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Company").Value)).OrderBy(Function(n) n).ToArray
+    End Function
+
+    <Fact>
+    Public Sub C14_FilterByCategories()
+        StartOnNewBook()
+        AddCompany("Acme", Sub(d) d.ComboCategory.Text = "Customer")
+        AddCompany("Beta", Sub(d) d.ComboCategory.Text = "Supplier")
+        AddCompany("Gamma", Sub(d) d.ComboCategory.Text = "Customer")
+        Dim theItems As List(Of ListViewItem) = theMain.ListCategoryCompany.Items.Cast(Of ListViewItem).ToList
+        Assert.Contains("Supplier", theItems.Select(Function(i) i.Text))
+        ' A checked category shows only its companies.
+        theItems.First(Function(i) i.Text = "Customer").Checked = True
+        Assert.Equal({"Acme", "Gamma"}, Listed())
+        ' The choice window replaces the checked set.
+        Harness.Answer(Of Form)(Sub(f)
+                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
+                                    theList.SetItemChecked(theList.Items.IndexOf("Customer"), False)
+                                    theList.SetItemChecked(theList.Items.IndexOf("Supplier"), True)
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.Controls.Find("CheckListValues", True).Length > 0)
+        theMain.ToolCompanyOptionChooseCategory.PerformClick()
+        Assert.Equal({"Beta"}, Listed())
+        ' Unselecting every category lists them all again.
+        theMain.ToolCompanyOptionUnselectCategory.PerformClick()
+        Assert.Equal({"Acme", "Beta", "Gamma"}, Listed())
+    End Sub
+
+    <Fact>
+    Public Sub C15_PrivateAndReminder()
+        StartOnNewBook()
+        AddCompany("Acme")
+        AddCompany("Beta")
+        ' Set private: saved, row coloured, still listed while private companies are shown.
+        SelectOnly("Acme")
+        theMain.ToolCompanyOptionSetPrivate.PerformClick()
+        Assert.Equal("True", SavedCompany("Acme").Attributes("Personal").Value)
+        Assert.Equal(AddressBookGeneric.GetTablePrivateColor.ToArgb, Row("Acme").DefaultCellStyle.BackColor.ToArgb)
+        ' Set reminder on a private company: both colours in one.
+        SelectOnly("Acme", "Beta")
+        theMain.ToolCompanyOptionSetReminder.PerformClick()
+        Assert.Equal("True", SavedCompany("Beta").Attributes("Reminder").Value)
+        Assert.Equal(AddressBookGeneric.GetTableRemindPrivateColor.ToArgb, Row("Acme").DefaultCellStyle.BackColor.ToArgb)
+        Assert.Equal(AddressBookGeneric.GetTableRemindColor.ToArgb, Row("Beta").DefaultCellStyle.BackColor.ToArgb)
+        ' Hiding private companies takes them out of the list, and the choice is kept.
+        theMain.ToolCompanyOptionHidePrivate.PerformClick()
+        Assert.Equal({"Beta"}, Listed())
+        Assert.Equal(AddressBookGeneric.GetTableRemindColor.ToArgb, Row("Beta").DefaultCellStyle.BackColor.ToArgb)
+        theMain.Dispose()
+        theMain = Harness.ShowMain(theBook)
+        Assert.Equal({"Beta"}, Listed())
+        theMain.ToolCompanyOptionHidePrivate.PerformClick()
+        Assert.Equal({"Acme", "Beta"}, Listed())
+    End Sub
+
+    <Fact>
+    Public Sub C16_EmailTheSelectedCompanies()
+        StartOnNewBook()
+        Harness.Opened()
+        AddCompany("Acme", Sub(d) d.TextEmail.Text = "info@acme.example")
+        AddCompany("Beta", Sub(d) d.TextEmail.Text = "desk@beta.example")
+        AddCompany("Gamma")
+        SelectOnly("Acme", "Beta", "Gamma")
+        ' Compose and mail program: a new mail to the selected addresses.
+        theMain.ToolCompanyEmail.PerformButtonClick()
+        theMain.ToolCompanyEmailEmail.PerformClick()
+        Dim theMails As List(Of String) = Harness.Opened()
+        Assert.Equal(2, theMails.Count)
+        Assert.All(theMails, Sub(m)
+                                 Assert.StartsWith("mailto:", m)
+                                 Assert.Contains("info@acme.example", m)
+                                 Assert.Contains("desk@beta.example", m)
+                             End Sub)
+        ' Copy: the addresses on the clipboard.
+        theMain.ToolCompanyEmailCopy.PerformClick()
+        Assert.Equal({"desk@beta.example", "info@acme.example"}, Clipboard.GetText().Split(";"c).OrderBy(Function(m) m).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub C17_MassEmailing()
+        StartOnNewBook()
+        AddCompany("Acme", Sub(d)
+                               d.TextEmail.Text = "info@acme.example"
+                               d.CheckEmail.Checked = True
+                           End Sub)
+        AddCompany("Beta", Sub(d)
+                               d.TextEmail.Text = "desk@beta.example"
+                               d.CheckEmail.Checked = False
+                           End Sub)
+        Using theServer As New SmtpListener
+            SelectOnly("Acme", "Beta")
+            Harness.Answer(Of LibraryGlobal.DialogEmailing)(Sub(d)
+                                                                Assert.Equal("info@acme.example", d.TextReceivers.Text)
+                                                                d.TextSmtpServer.Text = "127.0.0.1"
+                                                                d.NumericSmtpPort.Value = theServer.Port
+                                                                d.TextFrom.Text = "me@example.org"
+                                                                d.TextSubject.Text = "News"
+                                                                d.TextMessage.Text = "Dear <Company name>,"
+                                                                d.OK_Button.PerformClick()
+                                                            End Sub)
+            theMain.ToolCompanyEmailEmailing.PerformClick()
+            Dim theMails As List(Of String) = theServer.Mails(1)
+            Assert.Single(theMails)
+            Assert.Contains("RCPT TO:<info@acme.example>", theMails(0))
+            Assert.Contains("Dear Acme,", theMails(0))
+            ' The free edition signs its mails.
+            Assert.Contains("send with", theMails(0))
+        End Using
+        ' No selected company takes mails: told so, nothing sent.
+        SelectOnly("Beta")
+        Press("OK_Button", "0")
+        theMain.ToolCompanyEmailEmailing.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub C18_CallAndCopyPhones()
+        StartOnNewBook()
+        Harness.Opened()
+        AddCompany("Acme", Sub(d) d.DataGridPhone.Rows.Add("01 23 45 67 89", Nothing))
+        AddCompany("Beta", Sub(d) d.DataGridPhone.Rows.Add("+33 4 00 00 00 00", Nothing))
+        SelectOnly("Acme")
+        theMain.ToolCompanyPhone.PerformButtonClick()
+        Assert.Equal({"tel:0123456789"}, Harness.Opened())
+        SelectOnly("Acme", "Beta")
+        theMain.ToolCompanyPhoneCopy.PerformClick()
+        Assert.Equal({"+33 4 00 00 00 00", "01 23 45 67 89"}, Clipboard.GetText().Split(";"c).OrderBy(Function(m) m).ToArray)
+        ' A company without a phone: told so, nothing dialled.
+        AddCompany("Gamma")
+        SelectOnly("Gamma")
+        Press("OK_Button")
+        theMain.ToolCompanyPhone.PerformButtonClick()
+        Assert.Empty(Harness.Opened(300))
+    End Sub
+
+    <Fact>
+    Public Sub FreeEditionRefusesThe26thCompany()
+        StartOnNewBook()
+        For i As Integer = 1 To 26
+            AddCompany("Company " & i)
+        Next
+        Assert.Equal(26, theMain.DataGridCompany.Rows.Count)
+        ' Over 25: adding and duplicating are refused with the edition's message, no card shown.
+        Press("OK_Button", "26")
+        theMain.ToolCompanyAdd.PerformClick()
+        SelectOnly("Company 1")
+        Press("OK_Button", "26")
+        theMain.ToolCompanyDuplicate.PerformClick()
+        Assert.Equal(26, theMain.DataGridCompany.Rows.Count)
+        Assert.Equal(26, Saved().SelectNodes("/Root/Companies/Company").Count)
+    End Sub
+
+End Class
+
+' A one-shot SMTP server on 127.0.0.1 that keeps each mail's dialogue (envelope and data).
+Friend Class SmtpListener
+    Implements IDisposable
+
+    Private ReadOnly theListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+    Private ReadOnly theMails As New List(Of String)
+    Private ReadOnly theThread As Threading.Thread
+
+    Friend Sub New()
+        theListener.Start()
+        theThread = New Threading.Thread(AddressOf Serve) With {.IsBackground = True}
+        theThread.Start()
+    End Sub
+
+    Friend ReadOnly Property Port As Integer
+        Get
+            Return CType(theListener.LocalEndpoint, Net.IPEndPoint).Port
+        End Get
+    End Property
+
+    ' The mails received, once theCount have come (or after 5 seconds).
+    Friend Function Mails(theCount As Integer) As List(Of String)
+        Dim theEnd As Date = Now.AddSeconds(5)
+        Do While Now < theEnd
+            SyncLock theMails
+                If theMails.Count >= theCount Then Return theMails.ToList
+            End SyncLock
+            Harness.Pump(50)
+        Loop
+        SyncLock theMails
+            Return theMails.ToList
+        End SyncLock
+    End Function
+
+    Private Sub Serve()
+        Try
+            Do
+                Using theClient As Net.Sockets.TcpClient = theListener.AcceptTcpClient(), theStream As Net.Sockets.NetworkStream = theClient.GetStream(),
+                      theReader As New StreamReader(theStream), theWriter As New StreamWriter(theStream) With {.AutoFlush = True, .NewLine = vbCrLf}
+                    theWriter.WriteLine("220 localhost")
+                    Dim theMail As New Text.StringBuilder
+                    Dim inData As Boolean = False
+                    Do
+                        Dim theLine As String = theReader.ReadLine()
+                        If theLine Is Nothing Then Exit Do
+                        If inData Then
+                            If theLine = "." Then
+                                inData = False
+                                SyncLock theMails
+                                    theMails.Add(theMail.ToString)
+                                End SyncLock
+                                theMail.Clear()
+                                theWriter.WriteLine("250 OK")
+                            Else
+                                theMail.AppendLine(theLine)
+                            End If
+                        ElseIf theLine.StartsWith("DATA", StringComparison.OrdinalIgnoreCase) Then
+                            inData = True
+                            theWriter.WriteLine("354 go on")
+                        ElseIf theLine.StartsWith("QUIT", StringComparison.OrdinalIgnoreCase) Then
+                            theWriter.WriteLine("221 bye")
+                            Exit Do
+                        Else
+                            If theLine.StartsWith("RCPT", StringComparison.OrdinalIgnoreCase) Then theMail.AppendLine(theLine)
+                            theWriter.WriteLine("250 OK")
+                        End If
+                    Loop
+                End Using
+            Loop
+        Catch ex As Exception
+            ' The listener was stopped.
+        End Try
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        theListener.Stop()
+    End Sub
+
 End Class

@@ -28,6 +28,10 @@ Friend Module Harness
         MainDir = Path.Combine(Path.GetTempPath(), "mc-" & Guid.NewGuid.ToString("N").Substring(0, 8)) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(MainDir)
         ProgramMainDir = MainDir
+        ' The main window stays half set up when another copy of the program runs (DetectUsing's
+        ' lock in the temp folder): a test run of another worktree must not count as one.
+        Dim theLock As Reflection.FieldInfo = GetType(Library.Tool.DetectUsing).GetField("lockFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        If theLock.GetValue(Nothing) Is Nothing Then theLock.SetValue(Nothing, New FileStream(Path.Combine(Path.GetTempPath(), "mc-run-" & Process.GetCurrentProcess.Id & ".lock"), FileMode.Create))
         LibraryGlobal.PreferencesMgnt.ChangePrefsDirectory(MainDir)
         LibraryGlobal.PreferencesMgnt.SetPreferences("Language", "English", "Global")
         LibraryGlobal.LogEventManagement.ChangeLogDirectory(MainDir & "Log")
