@@ -71,7 +71,7 @@ Done:
                 If datasetGrid.Tables("Companies").Columns.Contains("Notes") Then datasetGrid.Tables("Companies").Columns.Remove("Notes")
 
                 ' display grid
-                If datasetGrid.Tables("Contacts").Columns.Contains("Category") Then datasetGrid.Tables("Contacts").Columns.Remove("Category")
+                If datasetGrid.Tables("Companies").Columns.Contains("Category") Then datasetGrid.Tables("Companies").Columns.Remove("Category")
                 ' The split yields one field per column of the Companies table, and a column's
                 ' Ordinal is used to index it. Any column removal must therefore happen before
                 ' this call so that ordinals match the fields.

@@ -448,6 +448,165 @@ Public Class CompaniesTests
         Assert.Equal(26, Saved().SelectNodes("/Root/Companies/Company").Count)
     End Sub
 
+    ' Opens the card of theName from the main window (Change), lets fillIt work in it, then OK.
+    Private Sub ChangeCard(theName As String, fillIt As Action(Of CompanyDialog))
+        Harness.Answer(Of CompanyDialog)(Sub(d)
+                                             fillIt(d)
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        SelectOnly(theName)
+        theMain.ToolCompanyChange.PerformClick()
+    End Sub
+
+    ' Answers the next window built from labelled fields (link, history entry) with these values.
+    Private Shared Sub FillRecord(ParamArray theFields As String())
+        Harness.Answer(Of Form)(Sub(f)
+                                    For i As Integer = 0 To theFields.Length - 1 Step 2
+                                        Dim theControl As Control = Harness.Find(Of Control)(f, theFields(i))
+                                        If TypeOf theControl Is ComboBox Then
+                                            Dim theCombo As ComboBox = DirectCast(theControl, ComboBox)
+                                            theCombo.SelectedIndex = theCombo.Items.IndexOf(theFields(i + 1))
+                                        Else
+                                            theControl.Text = theFields(i + 1)
+                                        End If
+                                    Next
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.Controls.Find(theFields(0), True).Length > 0)
+    End Sub
+
+    <Fact>
+    Public Sub C20_CardIdentityGroupCategoryRankLogoNotes()
+        StartOnNewBook()
+        AddCompany("Acme", Sub(d) d.TextGroup.Text = "Acme Holding")
+        Dim theLogo As String = Harness.MainDir & "logo.png"
+        Using theImage As New Drawing.Bitmap(40, 20)
+            theImage.Save(theLogo, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        File.WriteAllText(Harness.MainDir & "note.txt", "from a file")
+        AddCompany("Beta", Sub(d)
+                               ' The group is picked among the companies of the book.
+                               Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(g)
+                                                                                                  g.DataGVlist.Rows(0).Selected = True
+                                                                                                  g.OK_Button.PerformClick()
+                                                                                              End Sub)
+                               d.ButtonListCompany.PerformClick()
+                               Assert.Equal("Acme Holding", d.TextGroup.Text)
+                               ' Categories: the book's one unchecked, two new ones.
+                               Harness.Answer(Of Form)(Sub(f)
+                                                           Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
+                                                           theList.SetItemChecked(theList.Items.IndexOf("Service"), False)
+                                                           For Each theNew As String In {"Customer", "Partner"}
+                                                               Harness.Find(Of TextBox)(f, "TextNewValue").Text = theNew
+                                                               Harness.Click(f, "Add_Button")
+                                                           Next
+                                                           Harness.Click(f, "OK_Button")
+                                                       End Sub, Function(f) f.Controls.Find("CheckListValues", True).Length > 0)
+                               d.ButtonCategorySelect.PerformClick()
+                               d.ButtonStar3.PerformClick()
+                               PickFile(theLogo)
+                               d.MenuLogoLoad.PerformClick()
+                               d.TextNotes.Text = "Met at the fair. "
+                               d.TextNotes.SelectionStart = d.TextNotes.TextLength
+                               PickFile(Harness.MainDir & "note.txt")
+                               d.ButtonNotesFile.PerformClick()
+                               d.CheckPersonal.Checked = True
+                           End Sub)
+        Dim theCompany As Xml.XmlNode = SavedCompany("Beta")
+        Assert.Equal("Acme Holding", theCompany.SelectSingleNode("GroupName").InnerText)
+        Assert.Equal(SavedCompany("Acme").Attributes("id").Value, theCompany.SelectSingleNode("GroupName").Attributes("id").Value)
+        Dim theCategories As String() = theCompany.SelectNodes("Categories/Category").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).ToArray
+        Assert.Equal({"Customer", "Partner"}, theCategories.OrderBy(Function(c) c).ToArray)
+        Assert.Equal("3", theCompany.SelectSingleNode("Rank").InnerText)
+        Assert.Equal(Convert.ToBase64String(File.ReadAllBytes(theLogo)), theCompany.SelectSingleNode("Logo").InnerText)
+        Assert.Equal("Met at the fair. from a file", theCompany.SelectSingleNode("Notes").InnerText)
+        Assert.Equal("True", theCompany.Attributes("Personal").Value)
+        ' The card shows what was saved; the logo is cleared and rank lowered, the date noted.
+        ChangeCard("Beta", Sub(d)
+                               Assert.Equal(1, d.ButtonStar3.ImageIndex)
+                               Assert.Equal(0, d.ButtonStar4.ImageIndex)
+                               Assert.NotNull(d.PictureLogo.Image)
+                               Press("Yes_Button")
+                               d.MenuLogoClear.PerformClick()
+                               d.ButtonStar2.PerformClick()
+                               d.TextNotes.SelectionStart = 0
+                               d.ButtonNotesDate.PerformClick()
+                           End Sub)
+        theCompany = SavedCompany("Beta")
+        Assert.Equal("1", theCompany.SelectSingleNode("Rank").InnerText)
+        Assert.True(theCompany.SelectSingleNode("Logo") Is Nothing OrElse theCompany.SelectSingleNode("Logo").InnerText = "")
+        Assert.EndsWith(" : Met at the fair. from a file", theCompany.SelectSingleNode("Notes").InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub C21_CardAddressesZipLookupAndMap()
+        StartOnNewBook()
+        Harness.Opened()
+        AddCompany("Acme", Sub(d)
+                               Type("Office")
+                               d.ButtonAddressAdd.PerformClick()
+                               Assert.Equal("Office", d.ComboAddressType.Text)
+                               d.TextStreet.Text = "1 rue Neuve"
+                               d.TextZipCode.Text = "69001"
+                               d.TextCity.Text = "LYON"
+                               d.ComboCountry.Text = "France"
+                               ' Maps of the address.
+                               d.ButtonAddressMap.PerformButtonClick()
+                               d.ButtonAddressMapRequest.PerformClick()
+                               ' A new label keeps the address shown.
+                               Type("Head office")
+                               d.ButtonAddressEdit.PerformClick()
+                               Assert.Equal({"Head office"}, d.ComboAddressType.Items.Cast(Of String).ToArray)
+                               Assert.Equal("LYON", d.TextCity.Text)
+                           End Sub)
+        Dim theLinks As List(Of String) = Harness.Opened()
+        Assert.Equal(2, theLinks.Count)
+        Assert.StartsWith("https://", theLinks(0))
+        Assert.Contains("LYON", theLinks(0))
+        Assert.Contains("69001", theLinks(0))
+        Assert.StartsWith("https://www.mapquest.fr/", theLinks(1))
+        Assert.Contains("txtCity=LYON", theLinks(1))
+        Dim theAddress As Xml.XmlNode = SavedCompany("Acme").SelectSingleNode("Addresses")
+        Assert.Contains("1 rue Neuve", theAddress.InnerXml)
+        Assert.Contains("Head office", theAddress.InnerXml)
+        ' The new zip code joined the book's zip codes: the next card finds its city from it, by
+        ' typing the zip code or by the zip code window.
+        AddCompany("Beta", Sub(d)
+                               d.TextZipCode.Text = "69001"
+                               d.TextZipCode.Focus()
+                               d.TextStreet.Focus()
+                               Harness.Pump(100)
+                               Assert.Equal("LYON", d.TextCity.Text)
+                               Harness.Answer(Of ZipCodeDialog)(Sub(z)
+                                                                    Dim theRow As DataGridViewRow = z.DataGridZipCod.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "69001")
+                                                                    z.DataGridZipCod.ClearSelection()
+                                                                    theRow.Selected = True
+                                                                    z.OK_Button.PerformClick()
+                                                                End Sub)
+                               d.TextCity.Text = ""
+                               d.TextZipCode.Text = ""
+                               d.ButtonDisplayZipcod.PerformClick()
+                               Assert.Equal("69001", d.TextZipCode.Text)
+                               Assert.Equal("LYON", d.TextCity.Text)
+                               ' Deleting the only address empties the fields.
+                               Type("Depot")
+                               d.ButtonAddressAdd.PerformClick()
+                               d.TextCity.Text = "NICE"
+                               Press("Yes_Button")
+                               d.ButtonAddressDelete.PerformClick()
+                               Assert.Empty(d.ComboAddressType.Items)
+                               Assert.Equal("", d.TextCity.Text)
+                               ' Clearing asks first.
+                               d.TextCity.Text = "PARIS"
+                               Press("No_Button")
+                               d.ButtonAddressClear.PerformClick()
+                               Assert.Equal("PARIS", d.TextCity.Text)
+                               Press("Yes_Button")
+                               d.ButtonAddressClear.PerformClick()
+                               Assert.Equal("", d.TextCity.Text)
+                           End Sub)
+        Assert.NotNull(SavedCompany("Beta"))
+    End Sub
+
 End Class
 
 ' A one-shot SMTP server on 127.0.0.1 that keeps each mail's dialogue (envelope and data).
