@@ -354,7 +354,7 @@ Done:
                 BusyMgnt.Busy(ButtonInvoice.Text & "...")
 
                 'update invoice table
-                If theInvoices.UpdateColumnsTable(DataGridInvoice) Then GridViewMgnt.AddColumn(DataGridInvoice, "id")
+                If theInvoices.UpdateColumnsTable(DataGridInvoice) Then GridViewMgnt.AddColumn(DataGridInvoice, "id") Else AddressBookMgnt.SetDefaultInvoiceTable(DataGridInvoice)
 
                 'List invoice type
                 ToolInvoiceTypeList.Items.Add(LanguageMgnt.GetControlLabel("InvoiceDialog", "LabelShipper"))
@@ -443,7 +443,7 @@ Done:
             If Len(DataGridPhone.SelectedRows(0).Cells(0).Value.ToString) <= 0 Then Exit Sub
 
             'call
-            AppMgnt.CallThisNumber(DataGridPhone.SelectedRows(0).Cells(0).Value.ToString)
+            AppMgnt.CallThisNumber(DataGridPhone.SelectedRows(0).Cells(0).Value.ToString, Nothing, True, Nothing)
 
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel + "- launching phone dial tool operation failed." & "|" & ex.Message)

@@ -21,6 +21,14 @@ Public Class CompaniesTests
         theMain = Harness.ShowMain(theBook)
     End Sub
 
+    ' The program started again on the same book: it opens the last book at its start too (the
+    ' option is on by default), so the free edition's message shows twice.
+    Private Sub Reopen()
+        theMain.Dispose()
+        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
+        theMain = Harness.ShowMain(theBook)
+    End Sub
+
     ' Adds a company through the main window's Add button and its card.
     Private Sub AddCompany(theName As String, Optional fillIt As Action(Of CompanyDialog) = Nothing)
         Harness.Answer(Of CompanyDialog)(Sub(d)
@@ -75,8 +83,7 @@ Public Class CompaniesTests
         StartOnNewBook()
         AddCompany("Beta", Sub(d) d.CheckPersonal.Checked = True)
         AddCompany("Acme", Sub(d) d.CheckReminder.Checked = True)
-        theMain.Dispose()
-        theMain = Harness.ShowMain(theBook)
+        Reopen()
         Assert.Equal(2, theMain.DataGridCompany.Rows.Count)
         Assert.Equal("2", theMain.ToolCompanyCount.Text)
         Assert.Equal(AddressBookGeneric.GetTablePrivateColor.ToArgb, Row("Beta").DefaultCellStyle.BackColor.ToArgb)
@@ -290,8 +297,7 @@ Public Class CompaniesTests
         Assert.DoesNotContain("Web Site", theHeaders)
         Assert.Equal("France", Row("Acme").Cells("Country").Value)
         ' The set is kept with the book.
-        theMain.Dispose()
-        theMain = Harness.ShowMain(theBook)
+        Reopen()
         Assert.Contains("Country", theMain.DataGridCompany.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
     End Sub
 
@@ -345,8 +351,7 @@ Public Class CompaniesTests
         theMain.ToolCompanyOptionHidePrivate.PerformClick()
         Assert.Equal({"Beta"}, Listed())
         Assert.Equal(AddressBookGeneric.GetTableRemindColor.ToArgb, Row("Beta").DefaultCellStyle.BackColor.ToArgb)
-        theMain.Dispose()
-        theMain = Harness.ShowMain(theBook)
+        Reopen()
         Assert.Equal({"Beta"}, Listed())
         theMain.ToolCompanyOptionHidePrivate.PerformClick()
         Assert.Equal({"Acme", "Beta"}, Listed())
@@ -605,6 +610,235 @@ Public Class CompaniesTests
                                Assert.Equal("", d.TextCity.Text)
                            End Sub)
         Assert.NotNull(SavedCompany("Beta"))
+    End Sub
+
+    ' Raises a link label's click on its link, as a click of the user does.
+    Private Shared Sub ClickLink(theLink As LinkLabel)
+        Dim theRaise As Reflection.MethodInfo = GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        theRaise.Invoke(theLink, {New LinkLabelLinkClickedEventArgs(theLink.Links(0))})
+    End Sub
+
+    <Fact>
+    Public Sub C22_CardPhones()
+        StartOnNewBook()
+        Harness.Opened()
+        Dim theExport As String = Harness.MainDir & "phones.csv"
+        AddCompany("Acme", Sub(d)
+                               d.DataGridPhone.Rows.Add("04 78 00 00 01", Nothing)
+                               d.DataGridPhone.Rows.Add("04 78 00 00 02", Nothing)
+                               Assert.Equal("2", d.ToolPhoneCount.Text)
+                               ' Call the selected number.
+                               d.DataGridPhone.ClearSelection()
+                               d.DataGridPhone.Rows(1).Selected = True
+                               d.ButtonPhoneCall.PerformClick()
+                               ' Export, clear (asked), import back.
+                               Press("No_Button")
+                               PickFile(theExport)
+                               d.ButtonPhoneExport.PerformClick()
+                               Press("Yes_Button")
+                               d.ButtonPhoneClear.PerformClick()
+                               Assert.Equal(0, d.DataGridPhone.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                               Press("No_Button")
+                               PickFile(theExport)
+                               d.ButtonPhoneImport.PerformClick()
+                           End Sub)
+        Assert.Equal({"tel:0478000002"}, Harness.Opened())
+        Assert.Contains("04 78 00 00 01", File.ReadAllText(theExport))
+        Dim thePhones As String() = SavedCompany("Acme").SelectNodes("Phones/*").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).ToArray
+        Assert.Equal(2, thePhones.Length)
+        Assert.Contains(thePhones, Function(p) p.Contains("04 78 00 00 02"))
+    End Sub
+
+    <Fact>
+    Public Sub C23_CardEmailAndWebLinks()
+        StartOnNewBook()
+        Harness.Opened()
+        AddCompany("Acme", Sub(d)
+                               Type("info@acme.example")
+                               d.ButtonEmailEditLink.PerformClick()
+                               Assert.Equal("info@acme.example", d.TextEmail.Text)
+                               ClickLink(d.TextEmail)
+                               Type("www.acme.example")
+                               d.ButtonWebEditLink.PerformClick()
+                               ClickLink(d.TextWebSite)
+                           End Sub)
+        Assert.Equal({"mailto:info@acme.example", "www.acme.example"}, Harness.Opened())
+        Dim theCompany As Xml.XmlNode = SavedCompany("Acme")
+        Assert.Equal("info@acme.example", theCompany.SelectSingleNode("Email").InnerText)
+        ' A web address is kept with its scheme.
+        Assert.Equal("https://www.acme.example", theCompany.SelectSingleNode("Web").InnerText)
+        ' Clearing asks first.
+        ChangeCard("Acme", Sub(d)
+                               Press("No_Button")
+                               d.ButtonEmailClearLink.PerformClick()
+                               Assert.Equal("info@acme.example", d.TextEmail.Text)
+                               Press("Yes_Button")
+                               d.ButtonEmailClearLink.PerformClick()
+                               Press("Yes_Button")
+                               d.ButtonWebClearLink.PerformClick()
+                           End Sub)
+        theCompany = SavedCompany("Acme")
+        Assert.True(theCompany.SelectSingleNode("Email") Is Nothing OrElse theCompany.SelectSingleNode("Email").InnerText = "")
+        Assert.True(theCompany.SelectSingleNode("Web") Is Nothing OrElse theCompany.SelectSingleNode("Web").InnerText = "")
+    End Sub
+
+    <Fact>
+    Public Sub C24_CardExternalLinks()
+        StartOnNewBook()
+        Harness.Opened()
+        Dim theDocument As String = Harness.MainDir & "offer.pdf"
+        File.WriteAllText(theDocument, "offer")
+        AddCompany("Acme", Sub(d)
+                               d.ButtonDetails.PerformClick()
+                               Type("Offer")
+                               FillRecord("ComboType", "File", "TextData", theDocument)
+                               d.ButtonLinkNew.PerformClick()
+                               Type("Site")
+                               FillRecord("ComboType", "Internet", "TextData", "https://acme.example/shop")
+                               d.ButtonLinkNew.PerformClick()
+                               Assert.Equal({"Offer", "Site"}, d.ComboLink.Items.Cast(Of String).ToArray)
+                               d.ComboLink.SelectedItem = "Offer"
+                               d.ButtonLinkOpen.PerformClick()
+                               ' Renamed, and its target changed.
+                               Type("Price offer")
+                               FillRecord("TextData", theDocument & ".old")
+                               d.ButtonLinkEdit.PerformClick()
+                               Assert.Equal({"Site", "Price offer"}, d.ComboLink.Items.Cast(Of String).ToArray)
+                               ' A missing file opens nothing.
+                               d.ButtonLinkOpen.PerformClick()
+                               d.ComboLink.SelectedItem = "Site"
+                               d.ButtonLinkOpen.PerformClick()
+                           End Sub)
+        Dim theOpened As List(Of String) = Harness.Opened()
+        Assert.Equal(2, theOpened.Count)
+        Assert.Equal(theDocument, theOpened(0))
+        Assert.StartsWith("https://acme.example/shop", theOpened(1))
+        Dim theLinks As String = SavedCompany("Acme").SelectSingleNode("ExternalLinks").InnerXml
+        Assert.Contains("https://acme.example/shop", theLinks)
+        Assert.Contains(theDocument & ".old", theLinks)
+        ' Deleting asks first.
+        ChangeCard("Acme", Sub(d)
+                               d.ButtonDetails.PerformClick()
+                               Assert.Equal(2, d.ComboLink.Items.Count)
+                               d.ComboLink.SelectedItem = "Site"
+                               Press("Yes_Button")
+                               d.ButtonLinkDelete.PerformClick()
+                               Assert.Equal({"Price offer"}, d.ComboLink.Items.Cast(Of String).ToArray)
+                           End Sub)
+        Assert.DoesNotContain("acme.example/shop", SavedCompany("Acme").SelectSingleNode("ExternalLinks").InnerXml)
+    End Sub
+
+    <Fact>
+    Public Sub C25_CardColleaguesHistoryAndCustomFields()
+        StartOnNewBook()
+        Harness.Opened()
+        Harness.Answer(Of ContactDialog)(Sub(d)
+                                             d.TextLastname.Text = "Martin"
+                                             d.TextFirstname.Text = "Anne"
+                                             d.DataGridPhone.Rows.Add("06 00 00 00 01", Nothing)
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolContactAdd.PerformClick()
+        Dim theExport As String = Harness.MainDir & "colleagues.csv"
+        AddCompany("Acme", Sub(d)
+                               d.ButtonDetails.PerformClick()
+                               ' A colleague is picked among the contacts of the book.
+                               Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(g)
+                                                                                                  g.DataGVlist.Rows(0).Selected = True
+                                                                                                  g.OK_Button.PerformClick()
+                                                                                              End Sub)
+                               d.ToolColleagueAdd.PerformClick()
+                               Dim theColleague As DataGridViewRow = d.DataGridColleague.Rows(0)
+                               Assert.Equal("MARTIN Anne", theColleague.Cells("Lastname").Value)
+                               ' Call and show the colleague, export the list.
+                               d.ToolColleaguePhone.PerformClick()
+                               Harness.Answer(Of ContactDialog)(Sub(c)
+                                                                    Assert.Equal("MARTIN", c.TextLastname.Text)
+                                                                    c.Cancel_Button.PerformClick()
+                                                                End Sub)
+                               d.ToolColleagueDisplay.PerformClick()
+                               Press("No_Button")
+                               PickFile(theExport)
+                               d.ToolColleagueExport.PerformClick()
+                               ' Custom fields: a value, the labels kept as defaults.
+                               Dim theEmployees As DataGridViewRow = d.DataGridCustom.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Employees")
+                               theEmployees.Cells(1).Value = "50"
+                               d.DataGridCustom.Rows.Add("Account manager", "Paul")
+                               d.ToolCustomDefaultLabel.PerformClick()
+                               ' History: an entry added, then changed.
+                               d.ButtonHistory.PerformClick()
+                               FillRecord("ComboStatus", "Current", "TextInformation", "Called about the offer")
+                               d.ToolActionAdd.PerformClick()
+                               FillRecord("TextInformation", "Called twice")
+                               d.ToolActionChange.PerformClick()
+                               Assert.Equal("Called twice", d.DataGridHistory.Rows(0).Cells("ColActionInfo").Value)
+                           End Sub)
+        Assert.Equal({"tel:0600000001"}, Harness.Opened())
+        Assert.Contains("MARTIN Anne", File.ReadAllText(theExport))
+        Dim theCompany As Xml.XmlNode = SavedCompany("Acme")
+        Assert.Contains("MARTIN Anne", theCompany.InnerXml)
+        Assert.Contains("Called twice", theCompany.InnerXml)
+        Assert.Contains("Current", theCompany.InnerXml)
+        Assert.Contains("Paul", theCompany.InnerXml)
+        ' The next card starts with the labels kept; history and colleagues are cleared on asking.
+        AddCompany("Beta", Sub(d)
+                               Assert.Contains("Account manager", d.DataGridCustom.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                           End Sub)
+        ChangeCard("Acme", Sub(d)
+                               Assert.Equal(1, d.DataGridColleague.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                               d.ButtonDetails.PerformClick()
+                               Press("Yes_Button")
+                               d.ToolColleagueClear.PerformClick()
+                               d.ButtonHistory.PerformClick()
+                               d.DataGridHistory.Rows(0).Selected = True
+                               Press("Yes_Button")
+                               d.ToolActionDelete.PerformClick()
+                           End Sub)
+        theCompany = SavedCompany("Acme")
+        Assert.DoesNotContain("MARTIN Anne", theCompany.InnerXml)
+        Assert.DoesNotContain("Called twice", theCompany.InnerXml)
+    End Sub
+
+    <Fact>
+    Public Sub C29_CardInvoiceListAndItsExport()
+        StartOnNewBook()
+        AddCompany("Acme")
+        AddCompany("Beta")
+        Dim theAcme As String = SavedCompany("Acme").Attributes("id").Value
+        theMain.Dispose()
+        ' Two documents of the book's invoices, one addressed to Acme, written by the program's
+        ' invoice store.
+        Dim theBooks As New AddressBookManager(theBook & "Backup", 3, True, False)
+        Assert.True(theBooks.SetDatabaseDirectory(theBook, Nothing, Harness.MainDir & "Zipcode.xml", Nothing, False))
+        For Each theTitle As String In {"Audit", "Repair"}
+            Dim theInvoice As New InvoiceMgnt.ClassInvoiceView() With {.Title = theTitle, .DocumentId = "F-" & theTitle}
+            Dim theCompany As String = If(theTitle = "Audit", theAcme, SavedCompany("Beta").Attributes("id").Value)
+            theInvoice.Addresses = New Dictionary(Of String, LibraryGlobal.ListViewMgnt.ListViewStore) From {
+                {InvoiceMgnt.XmlRecipient, New LibraryGlobal.ListViewMgnt.ListViewStore(False) With {.Tag = theCompany & "]|[]|[Company", .Items = New List(Of ListViewItem)}}}
+            Assert.True(theBooks.theBills.Import(theInvoice))
+        Next
+        Assert.True(theBooks.theBills.Save())
+        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
+        theMain = Harness.ShowMain(theBook)
+        Dim theExport As String = Harness.MainDir & "invoices.csv"
+        ChangeCard("Acme", Sub(d)
+                               d.ButtonInvoice.PerformClick()
+                               ' Every document addressed to the company, then those where it is the
+                               ' shipper (none) or the recipient.
+                               Assert.Equal({"Audit"}, d.DataGridInvoice.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Title").Value)).ToArray)
+                               d.ToolInvoiceTypeList.SelectedIndex = 0
+                               Assert.Equal(0, d.DataGridInvoice.Rows.Count)
+                               d.ToolInvoiceTypeList.SelectedIndex = 1
+                               Assert.Equal(1, d.DataGridInvoice.Rows.Count)
+                               Press("No_Button")
+                               PickFile(theExport)
+                               d.ToolInvoiceExport.PerformClick()
+                           End Sub)
+        Dim theLines As String() = File.ReadAllLines(theExport)
+        Assert.Equal(2, theLines.Length)
+        Assert.Contains("Title", theLines(0))
+        Assert.Contains("Audit", theLines(1))
+        Assert.Contains("F-Audit", theLines(1))
     End Sub
 
 End Class
