@@ -25,9 +25,9 @@ Partial Public Class CompanyDialog
             ' Leaves the busy state before the row is built. The Finally block leaves it again in
             ' every case.
             BusyMgnt.Busy(Nothing, False, False)
-            ' Len returns 0 for Nothing as well as for an empty string, so no row is added unless
-            ' the first returned field has text.
-            If Len(resultArray(0)) > 0 Then
+            ' Nothing comes back when the book has no contact. Len returns 0 for Nothing as well as
+            ' for an empty string, so no row is added unless the first returned field has text.
+            If resultArray IsNot Nothing AndAlso Len(resultArray(0)) > 0 Then
                 'ID;Company;Lastname;Firstname;Email
                 'Integrate values in columns of grid
                 Dim index As Integer = 0

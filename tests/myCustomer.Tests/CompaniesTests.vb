@@ -244,7 +244,7 @@ Public Class CompaniesTests
         theMain.ToolCompanySearchExtended.PerformClick()
         Assert.Equal({"Acme"}, theFound)
         Assert.Equal("found", SavedCompany("Acme").SelectSingleNode("Tags").InnerText)
-        ' Nothing found: told so.
+        ' Nothing found: no list, no card.
         Harness.Answer(Of Form)(Sub(f)
                                     f.Controls.OfType(Of TextBox).First.Text = "zeppelin"
                                     f.AcceptButton.PerformClick()
@@ -839,6 +839,47 @@ Public Class CompaniesTests
         Assert.Contains("Title", theLines(0))
         Assert.Contains("Audit", theLines(1))
         Assert.Contains("F-Audit", theLines(1))
+    End Sub
+
+    <Fact>
+    Public Sub CardRulesAndErrorPaths()
+        StartOnNewBook()
+        ' A card needs a group or a company name before it can be saved.
+        Harness.Answer(Of CompanyDialog)(Sub(d)
+                                             Assert.False(d.OK_Button.Enabled)
+                                             d.TextGroup.Text = "Group only"
+                                             Assert.True(d.OK_Button.Enabled)
+                                             d.TextGroup.Text = ""
+                                             d.OK_Button.PerformClick()
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolCompanyAdd.PerformClick()
+        Assert.Equal(0, theMain.DataGridCompany.Rows.Count)
+        ' An address without a label is questioned: No keeps the card open, Yes saves without it.
+        AddCompany("Acme", Sub(d)
+                               d.TextCity.Text = "LYON"
+                               Press("No_Button")
+                               d.OK_Button.PerformClick()
+                               Assert.True(d.Visible)
+                               Press("Yes_Button")
+                           End Sub)
+        Assert.DoesNotContain("LYON", SavedCompany("Acme").OuterXml)
+        ' No contact in the book: adding a colleague offers nothing and adds nothing.
+        ChangeCard("Acme", Sub(d)
+                               d.ButtonDetails.PerformClick()
+                               d.ToolColleagueAdd.PerformClick()
+                               Assert.Equal(0, d.DataGridColleague.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                           End Sub)
+        ' Mass e-mailing needs the Email column: the program offers the column set, declined here.
+        Harness.Answer(Of Form)(Sub(f)
+                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
+                                    theList.SetItemChecked(theList.Items.IndexOf("Email"), False)
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.Controls.Find("CheckListValues", True).Length > 0)
+        theMain.ToolCompanyConfiguration.PerformButtonClick()
+        SelectOnly("Acme")
+        Press("No_Button", "Email")
+        theMain.ToolCompanyEmailEmailing.PerformClick()
     End Sub
 
 End Class
