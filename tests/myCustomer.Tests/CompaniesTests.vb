@@ -94,7 +94,7 @@ Public Class CompaniesTests
     Public Sub C03_CompanyWebPage()
         StartOnNewBook()
         Harness.Opened()
-        AddCompany("Acme", Sub(d) d.TextWebSite.Text = "acme.example")
+        AddCompany("Acme")
         SelectOnly("Acme")
         theMain.ToolCompanyDisplayWeb.PerformClick()
         Assert.Equal({theBook & "Company.html"}, Harness.Opened())
@@ -104,10 +104,7 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C04_AddCompany()
         StartOnNewBook()
-        AddCompany("Acme", Sub(d)
-                               d.TextGroup.Text = "Acme Group"
-                               d.TextTags.Text = "vip"
-                           End Sub)
+        AddCompany("Acme", Sub(d) d.TextGroup.Text = "Acme Group")
         Assert.Equal(1, theMain.DataGridCompany.Rows.Count)
         Assert.Equal("Acme Group", Row("Acme").Cells("Group").Value)
         Dim theCompany As Xml.XmlNode = SavedCompany("Acme")
@@ -126,13 +123,10 @@ Public Class CompaniesTests
     Public Sub C05_ChangeCompany()
         StartOnNewBook()
         AddCompany("Acme")
-        SelectOnly("Acme")
-        Harness.Answer(Of CompanyDialog)(Sub(d)
-                                             Assert.Equal("Acme", d.TextCompany.Text)
-                                             d.TextCompany.Text = "Acme Ltd"
-                                             d.OK_Button.PerformClick()
-                                         End Sub)
-        theMain.ToolCompanyChange.PerformClick()
+        ChangeCard("Acme", Sub(d)
+                               Assert.Equal("Acme", d.TextCompany.Text)
+                               d.TextCompany.Text = "Acme Ltd"
+                           End Sub)
         Assert.NotNull(Row("Acme Ltd"))
         Assert.Equal(1, theMain.DataGridCompany.Rows.Count)
         Assert.NotNull(SavedCompany("Acme Ltd"))
