@@ -112,7 +112,7 @@ Public Class ContactsTests
         AddContact("Martin", "Anne", Sub(d) d.TextJob.Text = "Florist")
         SelectRows("MARTIN")
         theMain.ToolContactDisplayWeb.PerformClick()
-        Assert.Equal({theBook & "Contact.html"}, Harness.Opened(1))
+        Assert.Equal({theBook & "Contact.html"}, Harness.Opened())
         Assert.Contains("Florist", File.ReadAllText(theBook & "Contact.html"))
     End Sub
 
@@ -131,7 +131,7 @@ Public Class ContactsTests
         SelectRows("MARTIN")
         theMain.ToolContactPhone.PerformButtonClick()
         ' The compose window and the mail program get the addresses, the dialler the number.
-        Dim theOpened As String() = Harness.Opened(3)
+        Dim theOpened As String() = Harness.Opened(5000, 3).ToArray
         Assert.Equal(3, theOpened.Length)
         Assert.Single(theOpened, Function(o) o Like "mailto:*@example.org,*@example.org")
         Assert.Single(theOpened, Function(o) o Like "mailto:*@example.org;*@example.org")
@@ -142,7 +142,7 @@ Public Class ContactsTests
         Dim theMessage As Func(Of String) = AnswerMessage()
         theMain.ToolContactPhone.PerformButtonClick()
         Assert.NotNull(theMessage())
-        Assert.Equal(3, Harness.Opened(4).Length)
+        Assert.Empty(Harness.Opened(300))
     End Sub
 
     <Fact>
@@ -563,7 +563,7 @@ Public Class ContactsTests
         Assert.Equal("1 rue de Rivoli", theAddresses.SelectSingleNode("Address[@key='Home']/Street").InnerText)
         Assert.Equal("PARIS", theAddresses.SelectSingleNode("Address[@key='Home']/City").InnerText)
         Assert.Equal("LYON", theAddresses.SelectSingleNode("Address[@key='Office']/City").InnerText)
-        Dim theMap As String = Harness.Opened(1).Single
+        Dim theMap As String = Harness.Opened().Single
         Assert.StartsWith("https://www.google.com/maps?q=", theMap)
         Assert.Contains("PARIS", theMap)
         Assert.Contains("75001", theMap)
@@ -609,7 +609,7 @@ Public Class ContactsTests
         Dim theCard As Xml.XmlNode = Stored("MARTIN")
         Assert.Equal({"+33 1 11 11 11 11", "06 22 22 22 22"}, theCard.SelectNodes("Contact/Phones/Phone/Data").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
         Assert.Equal({"anne@example.org"}, theCard.SelectNodes("Contact/Emails/Email/Data").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
-        Dim theOpened As String() = Harness.Opened(2)
+        Dim theOpened As String() = Harness.Opened(5000, 2).ToArray
         Assert.Contains("tel:0622222222", theOpened)
         Assert.Contains("mailto:anne@example.org", theOpened)
     End Sub
@@ -669,7 +669,7 @@ Public Class ContactsTests
         Dim theCard As Xml.XmlNode = Stored("MARTIN")
         Assert.Equal("https://shop.example.org/", theCard.SelectSingleNode("Contact/ExternalLinks/Link/Data").InnerText)
         Assert.Equal(Stored("DURAND").Attributes("id").Value, theCard.SelectSingleNode("Professional/Colleagues/Colleague/@id").Value)
-        Assert.Contains("tel:0144444444", Harness.Opened(1))
+        Assert.Contains("tel:0144444444", Harness.Opened())
     End Sub
 
     <Fact>

@@ -17,20 +17,12 @@ Friend Module Harness
     Private ReadOnly handled As New HashSet(Of Form)
     Private ReadOnly firstSeen As New Dictionary(Of Form, Date)
     Private watcher As Timer
-    ' The system's handler of pages, mails and calls (xdg-open) found first on the PATH: a recorder
-    ' that writes what it is asked to open to Recorder.txt beside it.
-    Private ReadOnly recorder As String = Path.Combine(Path.GetTempPath(), "mc-open-" & Process.GetCurrentProcess().Id)
 
     ''' <summary>
     ''' Sets what the program's start sets: the documents main folder (a new temp folder), the
     ''' preferences and the labels in it, the free licence (its key file refused), English labels.
     ''' </summary>
     Friend Sub Start()
-        ' The program's window stops half built when DetectUsing finds another copy running: its lock
-        ' file is named after the entry program, the same for every test process of the machine. This
-        ' process holds a lock of its own, so it is the copy that runs.
-        Dim theLock As Reflection.FieldInfo = GetType(Library.Tool.DetectUsing).GetField("lockFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        If theLock.GetValue(Nothing) Is Nothing Then theLock.SetValue(Nothing, New FileStream(Path.GetTempFileName(), FileMode.Open))
         If mainForm IsNot Nothing AndAlso Not mainForm.IsDisposed Then mainForm.Dispose()
         mainForm = Nothing
         MainDir = Path.Combine(Path.GetTempPath(), "mc-" & Guid.NewGuid.ToString("N").Substring(0, 8)) & Path.DirectorySeparatorChar
@@ -51,13 +43,8 @@ Friend Module Harness
         answers.Clear()
         handled.Clear()
         firstSeen.Clear()
-        If Not Directory.Exists(recorder) Then
-            Directory.CreateDirectory(recorder)
-            File.WriteAllText(Path.Combine(recorder, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$*"" >> """ & Path.Combine(recorder, "Recorder.txt") & """" & vbLf)
-            Process.Start("chmod", "+x """ & Path.Combine(recorder, "xdg-open") & """").WaitForExit()
-            Environment.SetEnvironmentVariable("PATH", recorder & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
-        End If
-        File.Delete(Path.Combine(recorder, "Recorder.txt"))
+        ' Pages, mails and calls go to the stand-in opener from the start of the run.
+        Opened(0)
         If watcher Is Nothing Then
             watcher = New Timer With {.Interval = 50}
             AddHandler watcher.Tick, AddressOf Watch
@@ -153,18 +140,6 @@ Friend Module Harness
         Return theControl.Controls.Cast(Of Control).SelectMany(Function(c) If(TypeOf c Is Label OrElse TypeOf c Is TextBox, {c.Text}, Texts(c)))
     End Function
 
-    ''' <summary>What the program asked the system to open (pages, mailto:, tel:) since Start, once theCount requests came (or after 5 seconds).</summary>
-    Friend Function Opened(theCount As Integer) As String()
-        Dim theFile As String = Path.Combine(recorder, "Recorder.txt")
-        Dim theLines As String() = {}
-        For i As Integer = 1 To 50
-            If File.Exists(theFile) Then theLines = File.ReadAllLines(theFile)
-            If theLines.Length >= theCount Then Exit For
-            Pump(100)
-        Next
-        Return theLines
-    End Function
-
     ''' <summary>Lets the windows work (and the watcher answer) for a while.</summary>
     Friend Sub Pump(Optional theMilliseconds As Integer = 200)
         Dim theEnd As Date = Now.AddMilliseconds(theMilliseconds)
@@ -189,23 +164,26 @@ Friend Module Harness
 
     ''' <summary>
     ''' What the program gave the system's opener (xdg-open) since the last call, one target a
-    ''' line: pages, files, mailto: and tel: links. The first call puts a stand-in opener first on
-    ''' the PATH of this run (also for the runtime's own shell start), which only records them.
+    ''' line: pages, files, mailto: and tel: links; it waits up to theMilliseconds for theCount of
+    ''' them. The first call (Start makes it) puts a stand-in opener first on the PATH of this run
+    ''' (also for the runtime's own shell start), which only records them.
     ''' </summary>
-    Friend Function Opened(Optional theMilliseconds As Integer = 1000) As List(Of String)
+    Friend Function Opened(Optional theMilliseconds As Integer = 1000, Optional theCount As Integer = 1) As List(Of String)
         If openerDir Is Nothing Then
             openerDir = Path.Combine(Path.GetTempPath(), "mc-opener-" & Process.GetCurrentProcess.Id)
             Directory.CreateDirectory(openerDir)
             File.WriteAllText(Path.Combine(openerDir, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" >> """ & Path.Combine(openerDir, "opened.txt") & """" & vbLf)
             Process.Start("chmod", "+x """ & Path.Combine(openerDir, "xdg-open") & """").WaitForExit()
+        End If
+        ' First again when a test put an opener of its own before it.
+        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(openerDir & ":") Then
             Dim thePath As String = openerDir & ":" & Environment.GetEnvironmentVariable("PATH")
             Environment.SetEnvironmentVariable("PATH", thePath)
             setenv("PATH", thePath, 1)
-            Return New List(Of String)
         End If
         Dim theFile As String = Path.Combine(openerDir, "opened.txt")
         Dim theEnd As Date = Now.AddMilliseconds(theMilliseconds)
-        Do While Not File.Exists(theFile) AndAlso Now < theEnd
+        Do While (Not File.Exists(theFile) OrElse File.ReadAllLines(theFile).Length < theCount) AndAlso Now < theEnd
             Pump(50)
         Loop
         Pump(100)
