@@ -76,17 +76,19 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B01_ContactsAreListedWithTheColourOfTheReminder()
+    Public Sub B01_ContactsAreListedWithTheColoursOfPrivateAndReminder()
         AddContact("Martin", "Anne")
+        AddContact("Durand", "Paul", Sub(d) d.CheckPersonal.Checked = True)
         AddContact("Petit", "Lea", Sub(d) d.CheckReminder.Checked = True)
 
         ' Opened again from its folder, as the start does with a book.
         Harness.ShowMain(theBook)
-        Assert.Equal({"MARTIN", "PETIT"}, theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).OrderBy(Function(n) n))
+        Assert.Equal({"DURAND", "MARTIN", "PETIT"}, theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).OrderBy(Function(n) n))
+        Assert.Equal(AddressBookGeneric.GetTablePrivateColor().ToArgb, Row("DURAND").DefaultCellStyle.BackColor.ToArgb)
         Assert.Equal(AddressBookGeneric.GetTableRemindColor().ToArgb, Row("PETIT").DefaultCellStyle.BackColor.ToArgb)
         Assert.NotEqual(AddressBookGeneric.GetTableRemindColor().ToArgb, Row("MARTIN").DefaultCellStyle.BackColor.ToArgb)
-        Assert.Equal(2, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
-        Assert.Equal("2", theMain.ListContactMetric.Items(0).SubItems(1).Text)
+        Assert.Equal(3, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
+        Assert.Equal("3", theMain.ListContactMetric.Items(0).SubItems(1).Text)
     End Sub
 
     <Fact>
@@ -216,15 +218,11 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B16_B17_B18_PrivateContactsAreShownOnDemandAndSelectionsMarked()
+    Public Sub B16_B17_B18_PrivateContactsAreHiddenOnDemandAndSelectionsMarked()
         AddContact("Martin", "Anne")
         AddContact("Durand", "Paul", Sub(d) d.CheckPersonal.Checked = True)
-        ' Private contacts are not listed until asked for; the choice is kept in the preferences.
-        Assert.Equal(1, theMain.DataGridContact.Rows.Count)
-        theMain.ToolContactOptionHidePrivate.PerformClick()
         Assert.Equal(2, theMain.DataGridContact.Rows.Count)
         Assert.Equal(AddressBookGeneric.GetTablePrivateColor().ToArgb, Row("DURAND").DefaultCellStyle.BackColor.ToArgb)
-        Assert.True(CBool(LibraryGlobal.PreferencesMgnt.GetPreferences("ToolContactOptionHidePrivate", False, "Global")))
 
         SelectRows("MARTIN")
         theMain.ToolContactOptionSetReminder.PerformClick()
@@ -235,8 +233,14 @@ Public Class ContactsTests
         Assert.Equal("True", Stored("MARTIN").SelectSingleNode("Contact/@Personal").Value)
         Assert.Equal(AddressBookGeneric.GetTableRemindPrivateColor().ToArgb, Row("MARTIN").DefaultCellStyle.BackColor.ToArgb)
 
+        ' Private contacts hidden on demand; the choice is kept in the preferences and at the next opening.
         theMain.ToolContactOptionHidePrivate.PerformClick()
         Assert.Equal(0, theMain.DataGridContact.Rows.Count)
+        Assert.False(CBool(LibraryGlobal.PreferencesMgnt.GetPreferences("ToolContactOptionHidePrivate", True, "Global")))
+        Harness.ShowMain(theBook)
+        Assert.Equal(0, theMain.DataGridContact.Rows.Count)
+        theMain.ToolContactOptionHidePrivate.PerformClick()
+        Assert.Equal(2, theMain.DataGridContact.Rows.Count)
     End Sub
 
     ' The names of the selected rows.
