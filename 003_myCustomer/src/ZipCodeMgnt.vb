@@ -15,7 +15,7 @@ Public Module ZipCodeMgnt
     ' Zip Code data management
     Sub LaunchMapRequest(ByVal theCity As String, Optional ByVal theZipCod As String = Nothing, Optional ByVal theCountry As String = "FR", Optional ByVal theStreet As String = Nothing)
 
-        ' Opens the address in the default browser through Process.Start. theCountry defaults to
+        ' Opens the address in the default browser (xdg-open on Linux). theCountry defaults to
         ' "FR", so a request is sent even without a city unless an empty country is passed.
         ' Failures, including no program to open the link, are logged, not thrown.
         Try
@@ -47,7 +47,7 @@ Public Module ZipCodeMgnt
 
             ' Launch command if any element to search for..
             If Len(myString) > 0 Then
-                Process.Start("https://www.mapquest.fr/mq/maps/mapAddress.do?" & myString)
+                AppMgnt.OpenWithDefaultHandler("https://www.mapquest.fr/mq/maps/mapAddress.do?" & myString)
             End If
 
         Catch ex As Exception
@@ -98,7 +98,7 @@ Public Module ZipCodeMgnt
             End If
 
             ' Launch command
-            Process.Start(myMapString.ToString)
+            AppMgnt.OpenWithDefaultHandler(myMapString.ToString)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("Zipcode- displaying Google maps operation failed: " & _
