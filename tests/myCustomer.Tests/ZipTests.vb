@@ -5,6 +5,10 @@
 Public Class ZipTests
     Implements IDisposable
 
+    Public Sub New()
+        ZipOptsDialogs.Messages.Clear()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Harness.Finish()
     End Sub
@@ -30,6 +34,162 @@ Public Class ZipTests
         Dim theFile As String = theBook & "Zipcode.xml"
         Assert.True(File.Exists(theFile), File.ReadAllText(theBook & "AddressBook.xml"))
         Assert.Equal({"07200;AUBENAS;ARDECHE;FRANCE"}, Entries(theFile))
+    End Sub
+
+    ''' <summary>Puts contacts with an address (zip, city, state, country) in the book's file.</summary>
+    Private Shared Sub AddContacts(theBook As String, ParamArray theAddresses As String())
+        Dim theContacts As New myCustomer.ClassContactMgnt.ClassContactDB(theBook & "Contact.xml")
+        Dim theId As Long = 100
+        For Each theAddress As String In theAddresses
+            theId += 1
+            Dim theParts() As String = theAddress.Split(";"c)
+            Dim theContact As New ClassContactView() With {.Id = theId}
+            theContact.Contact = New myCustomer.ClassPersonMgnt.ClassPersonView(theId) With {.firstName = "Ann", .lastName = "Lee" & theId}
+            theContact.SetAddress("Home", "1 rue Haute", theParts(0), theParts(1), theParts(2), theParts(3))
+            Assert.True(theContacts.Import(theContact))
+        Next
+        Assert.True(theContacts.SaveIt(True))
+    End Sub
+
+    <Fact>
+    Public Sub G02_ZipCodesAreBuiltFromTheAddressesOfTheBook()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "07200;Saint Privat;Ardeche;France", "26000;Valence;Drome;France")
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        theMain.TabDatabase.SelectedTab = theMain.TabPageContact
+        ZipOptsDialogs.AnswerButton("Yes_Button")
+        ZipOptsDialogs.AnswerOk()
+        theMain.BaseMenuItemZipCodUpdate.PerformClick()
+        Assert.EndsWith(": 3", ZipOptsDialogs.Messages.Single())
+        Assert.Equal({"07200;AUBENAS;ARDECHE;FRANCE", "26000;VALENCE;DROME;FRANCE", "07200;SAINT PRIVAT;ARDECHE;FRANCE"}, Entries(theBook & "Zipcode.xml"))
+        ' Asked again, nothing new is found and no count is shown; "No" changes nothing.
+        ZipOptsDialogs.AnswerButton("Yes_Button")
+        theMain.BaseMenuItemZipCodUpdate.PerformClick()
+        ZipOptsDialogs.AnswerButton("No_Button")
+        theMain.BaseMenuItemZipCodUpdate.PerformClick()
+        Assert.Single(ZipOptsDialogs.Messages)
+        Assert.Equal(3, Entries(theBook & "Zipcode.xml").Count)
+    End Sub
+
+    <Fact>
+    Public Sub G03_TheCompanyCardPicksAZipAndFillsTheCity()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        theMain.TabDatabase.SelectedTab = theMain.TabPageContact
+        ZipOptsDialogs.AnswerButton("Yes_Button")
+        ZipOptsDialogs.AnswerOk()
+        theMain.BaseMenuItemZipCodUpdate.PerformClick()
+        Dim theFields As New List(Of String)
+        Dim lostFocus = Sub(theText As TextBox) GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(theText, {EventArgs.Empty})
+        Harness.Answer(Of CompanyDialog)(Sub(d)
+                                             ' The picker: the second row chosen.
+                                             Harness.Answer(Of ZipCodeDialog)(Sub(z)
+                                                                                  z.DataGridZipCod.Rows(1).Selected = True
+                                                                                  z.OK_Button.PerformClick()
+                                                                              End Sub)
+                                             d.ButtonDisplayZipcod.PerformClick()
+                                             theFields.Add(String.Join(";", d.TextZipCode.Text, d.TextCity.Text, d.ComboState.Text, d.ComboCountry.Text))
+                                             ' A zip code typed in an empty address gives its city.
+                                             d.TextCity.Text = ""
+                                             d.TextZipCode.Text = "07200"
+                                             lostFocus(d.TextZipCode)
+                                             theFields.Add(String.Join(";", d.TextZipCode.Text, d.TextCity.Text, d.ComboState.Text, d.ComboCountry.Text))
+                                             ' A city typed in an empty address gives its zip code.
+                                             d.TextZipCode.Text = ""
+                                             d.TextCity.Text = "valence"
+                                             lostFocus(d.TextCity)
+                                             theFields.Add(String.Join(";", d.TextZipCode.Text, d.TextCity.Text, d.ComboState.Text, d.ComboCountry.Text))
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.TabDatabase.SelectedTab = theMain.TabPageCompany
+        theMain.ToolCompanyAdd.PerformClick()
+        Assert.Equal({"26000;VALENCE;DROME;FRANCE", "07200;AUBENAS;ARDECHE;FRANCE", "26000;VALENCE;DROME;FRANCE"}, theFields)
+    End Sub
+
+    <Fact>
+    Public Sub G05_ZipCodesAreImportedFromTsvAndCsvAndExportedToCsv()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        Dim theTsv As String = Harness.MainDir & "zips.tsv"
+        File.WriteAllText(theTsv, "38000" & vbTab & "Grenoble" & vbTab & "Isere" & vbTab & "France" & vbLf & vbLf & "05000" & vbTab & "Gap" & vbLf)
+        Dim theCsv As String = Harness.MainDir & "zips.csv"
+        File.WriteAllText(theCsv, "69001;""Lyon; Presqu'ile"";Rhone;France" & vbCrLf)
+        Dim theExport As String = Harness.MainDir & "export.csv"
+        Dim theHeaders As String = Nothing
+        Harness.Answer(Of ZipCodeDialog)(Sub(d)
+                                             d.DataGridZipCod.Rows.Add("07200", "AUBENAS", "ARDECHE", "FRANCE")
+                                             ZipOptsDialogs.AnswerButton("Yes_Button")
+                                             ZipOptsDialogs.AnswerFile(theTsv)
+                                             d.TSVToolStripMenuItem.PerformClick()
+                                             ZipOptsDialogs.AnswerButton("No_Button")
+                                             ZipOptsDialogs.AnswerFile(theCsv)
+                                             d.CSVFormatToolStripMenuItem.PerformClick()
+                                             theHeaders = String.Join(";", d.DataGridZipCod.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
+                                             ZipOptsDialogs.AnswerButton("No_Button")
+                                             ZipOptsDialogs.AnswerFile(theExport)
+                                             d.ToolZipCodExport.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.BaseMenuItemZipCod.PerformClick()
+        Assert.Equal({"07200;AUBENAS;ARDECHE;FRANCE", "38000;GRENOBLE;ISERE;FRANCE", "05000;GAP;;", "69001;LYON; PRESQU'ILE;RHONE;FRANCE"}, Entries(theBook & "Zipcode.xml"))
+        Assert.Equal({theHeaders, "07200;AUBENAS;ARDECHE;FRANCE", "38000;Grenoble;Isere;France", "05000;Gap;;", "69001;""Lyon; Presqu'ile"";Rhone;France"},
+                     File.ReadAllLines(theExport))
+        ' The export read back in another book gives the same zip codes (its header line skipped).
+        Dim theOther As String = Harness.NewBook("Other")
+        theMain = Harness.ShowMain(theOther)
+        Harness.Answer(Of ZipCodeDialog)(Sub(d)
+                                             ZipOptsDialogs.AnswerButton("No_Button")
+                                             ZipOptsDialogs.AnswerFile(theExport)
+                                             d.CSVFormatToolStripMenuItem.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.BaseMenuItemZipCod.PerformClick()
+        Assert.Equal(Entries(theBook & "Zipcode.xml"), Entries(theOther & "Zipcode.xml"))
+    End Sub
+
+    <Fact>
+    Public Sub G06_TheBookTakesAZipFileChosenInItsProperties()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        Directory.CreateDirectory(Harness.MainDir & "Shared")
+        Dim theChosen As String = Harness.MainDir & "Shared" & Path.DirectorySeparatorChar & "Alps.xml"
+        Dim theZips As New ZipCodeMgnt.ClassZipCodeDB(theChosen)
+        Assert.True(theZips.SetIt("38000", "Grenoble", "Isere", "France", True))
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        Dim theShown As New List(Of String)
+        Harness.Answer(Of AddressBookProperties)(Sub(p)
+                                                     p.TabProperty.SelectedTab = p.TabPageDatabase
+                                                     ZipOptsDialogs.AnswerFile(theChosen)
+                                                     p.ButtonSelectZipcod.PerformClick()
+                                                     theShown.Add(p.TextZipcodFile.Text)
+                                                     ' Its list is shown from the properties too.
+                                                     Harness.Answer(Of ZipCodeDialog)(Sub(z)
+                                                                                          theShown.Add(CStr(z.DataGridZipCod.Rows(0).Cells(1).Value))
+                                                                                          z.Cancel_Button.PerformClick()
+                                                                                      End Sub)
+                                                     p.ButtonDisplayZipcod.PerformClick()
+                                                     ' The file, outside the book's folder, is copied into it.
+                                                     ZipOptsDialogs.AnswerButton("Yes_Button")
+                                                     p.ButtonOK.PerformClick()
+                                                 End Sub)
+        theMain.BaseMenuItemProperties.PerformClick()
+        Assert.Equal({"Alps.xml", "GRENOBLE"}, theShown)
+        Dim theProperties As New Xml.XmlDocument
+        theProperties.Load(theBook & "AddressBook.xml")
+        Assert.Equal(theBook & "Alps.xml", theProperties.SelectSingleNode("/Root/AddressBook/Zipcode").InnerText)
+        Assert.Equal({"38000;GRENOBLE;ISERE;FRANCE"}, Entries(theBook & "Alps.xml"))
+        ' The book opened again uses that file: the zip database shows its entry.
+        theMain = Harness.ShowMain(theBook)
+        Harness.Answer(Of ZipCodeDialog)(Sub(z)
+                                             theShown.Add(z.LinkZipCodFile.Text)
+                                             z.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.BaseMenuItemZipCod.PerformClick()
+        Assert.Equal(theBook & "Alps.xml", theShown.Last())
     End Sub
 
     <Fact>
@@ -121,7 +281,7 @@ Friend Module ZipOptsDialogs
     ''' <summary>Answers the next file window (open or save) with thePath.</summary>
     Friend Sub AnswerFile(thePath As String)
         Harness.Answer(Of Form)(Sub(f)
-                                    f.Controls.OfType(Of ComboBox)().First().Text = thePath
+                                    f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = thePath
                                     f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
                                 End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
     End Sub
@@ -131,7 +291,6 @@ Friend Module ZipOptsDialogs
     ''' opens nothing.
     ''' </summary>
     Friend Sub RecordOpened()
-        Messages.Clear()
         Dim theDir As String = Harness.MainDir & "bin"
         Directory.CreateDirectory(theDir)
         openedLog = Harness.MainDir & "opened.txt"
