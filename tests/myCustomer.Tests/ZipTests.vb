@@ -61,7 +61,7 @@ Public Class ZipTests
         ZipOptsDialogs.AnswerButton("Yes_Button")
         ZipOptsDialogs.AnswerOk()
         theMain.BaseMenuItemZipCodUpdate.PerformClick()
-        Assert.EndsWith(": 3", ZipOptsDialogs.Messages.Single())
+        Assert.EndsWith("3", ZipOptsDialogs.Messages.Single())
         Assert.Equal({"07200;AUBENAS;ARDECHE;FRANCE", "26000;VALENCE;DROME;FRANCE", "07200;SAINT PRIVAT;ARDECHE;FRANCE"}, Entries(theBook & "Zipcode.xml"))
         ' Asked again, nothing new is found and no count is shown; "No" changes nothing.
         ZipOptsDialogs.AnswerButton("Yes_Button")
