@@ -36,26 +36,11 @@ Public Class ZipTests
         Assert.Equal({"07200;AUBENAS;ARDECHE;FRANCE"}, Entries(theFile))
     End Sub
 
-    ''' <summary>Puts contacts with an address (zip, city, state, country) in the book's file.</summary>
-    Private Shared Sub AddContacts(theBook As String, ParamArray theAddresses As String())
-        Dim theContacts As New myCustomer.ClassContactMgnt.ClassContactDB(theBook & "Contact.xml")
-        Dim theId As Long = 100
-        For Each theAddress As String In theAddresses
-            theId += 1
-            Dim theParts() As String = theAddress.Split(";"c)
-            Dim theContact As New ClassContactView() With {.Id = theId}
-            theContact.Contact = New myCustomer.ClassPersonMgnt.ClassPersonView(theId) With {.firstName = "Ann", .lastName = "Lee" & theId}
-            theContact.SetAddress("Home", "1 rue Haute", theParts(0), theParts(1), theParts(2), theParts(3))
-            Assert.True(theContacts.Import(theContact))
-        Next
-        Assert.True(theContacts.SaveIt(True))
-    End Sub
-
     <Fact>
     Public Sub G02_ZipCodesAreBuiltFromTheAddressesOfTheBook()
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
-        AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "07200;Saint Privat;Ardeche;France", "26000;Valence;Drome;France")
+        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "07200;Saint Privat;Ardeche;France", "26000;Valence;Drome;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         theMain.TabDatabase.SelectedTab = theMain.TabPageContact
         ZipOptsDialogs.AnswerButton("Yes_Button")
@@ -76,7 +61,7 @@ Public Class ZipTests
     Public Sub G03_TheCompanyCardPicksAZipAndFillsTheCity()
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
-        AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
+        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         theMain.TabDatabase.SelectedTab = theMain.TabPageContact
         ZipOptsDialogs.AnswerButton("Yes_Button")
@@ -278,6 +263,15 @@ Friend Module ZipOptsDialogs
                                 End Sub, AddressOf IsStock)
     End Sub
 
+    ''' <summary>Answers the next colour window with a colour of its palette (dark cyan).</summary>
+    Friend Sub AnswerColor()
+        Harness.Answer(Of Form)(Sub(f)
+                                    Dim theColors As Control = f.Controls.Cast(Of Control).First(Function(c) c.GetType().Name = "BaseColorControl")
+                                    OptionsTests.Raise(theColors.Controls(30), "OnClick", EventArgs.Empty)
+                                    f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                                End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" AndAlso f.Text = "Color")
+    End Sub
+
     ''' <summary>Answers the next file window (open or save) with thePath.</summary>
     Friend Sub AnswerFile(thePath As String)
         Harness.Answer(Of Form)(Sub(f)
@@ -297,6 +291,22 @@ Friend Module ZipOptsDialogs
         File.WriteAllText(theDir & "/xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & openedLog & "'" & vbLf)
         Process.Start("chmod", "+x """ & theDir & "/xdg-open""").WaitForExit()
         Environment.SetEnvironmentVariable("PATH", theDir & ":" & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    ''' <summary>Puts contacts with an address (zip, city, state, country) and a phone in the book's file.</summary>
+    Friend Sub AddContacts(theBook As String, ParamArray theAddresses As String())
+        Dim theContacts As New myCustomer.ClassContactMgnt.ClassContactDB(theBook & "Contact.xml")
+        Dim theId As Long = 100
+        For Each theAddress As String In theAddresses
+            theId += 1
+            Dim theParts() As String = theAddress.Split(";"c)
+            Dim theContact As New ClassContactView() With {.Id = theId}
+            theContact.Contact = New myCustomer.ClassPersonMgnt.ClassPersonView(theId) With {.firstName = "Ann", .lastName = "Lee" & theId}
+            theContact.SetAddress("Home", "1 rue Haute", theParts(0), theParts(1), theParts(2), theParts(3))
+            theContact.AddPhone("04 75 12 34 " & (theId - 100), "Home")
+            Assert.True(theContacts.Import(theContact))
+        Next
+        Assert.True(theContacts.SaveIt(True))
     End Sub
 
     ''' <summary>What the stand-in xdg-open was given since RecordOpened.</summary>
