@@ -30,7 +30,10 @@ Module ProgramStart
                 LibraryGlobal.ErrorListMgnt.AddError("Program- loading language database operation failed.|" & ProgramMainDir)
             End If
 
-            ShowAddressBook(Nothing, LibraryGlobal.PreferencesMgnt.GetPreferences("Log", False, "Global"))
+            ' The last book opens again when the option says so (the default of the options).
+            Dim lastBook As String = Nothing
+            If CBool(LibraryGlobal.PreferencesMgnt.GetPreferences("AutomaticOpenLastDatabase", True, "Global")) Then lastBook = CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("LastDatabase", Nothing, "Global"))
+            ShowAddressBook(lastBook, LibraryGlobal.PreferencesMgnt.GetPreferences("Log", False, "Global"))
             Application.Run()
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("Program- starting operation failed.|" & ex.Message)

@@ -79,6 +79,45 @@ Public Class OptionsTests
         Assert.Equal(CInt(theDefaults(0)), theMain.ChartContact.BackColor.ToArgb)
     End Sub
 
+    ''' <summary>
+    ''' Runs the program's start (ProgramStart.Main) with its documents folder in the test's own
+    ''' home for a while, and returns what its main window shows then: shown|book folder.
+    ''' </summary>
+    Private Shared Function StartProgram(openLast As Boolean, theBook As String) As String
+        Dim theHome As String = Environment.GetEnvironmentVariable("HOME")
+        Dim theShown As String = Nothing
+        Try
+            Environment.SetEnvironmentVariable("HOME", Harness.MainDir)
+            LibraryGlobal.PreferencesMgnt.ChangePrefsDirectory(LibraryGlobal.AppMgnt.GetDocumentsPath(True))
+            LibraryGlobal.PreferencesMgnt.SetPreferences("DefaultMainDirectory", Harness.MainDir, "Global")
+            LibraryGlobal.PreferencesMgnt.SetPreferences("AutomaticOpenLastDatabase", openLast, "Global")
+            LibraryGlobal.PreferencesMgnt.SetPreferences("LastDatabase", theBook, "Global")
+            If openLast Then Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
+            ' The program runs until its message loop is ended.
+            Dim theEnd As New Timer With {.Interval = 1500}
+            AddHandler theEnd.Tick, Sub()
+                                        theEnd.Stop()
+                                        theShown = mainForm.Visible & "|" & mainForm.LabelStatusDir.Text
+                                        Application.ExitThread()
+                                    End Sub
+            theEnd.Start()
+            ProgramStart.Main()
+        Finally
+            Environment.SetEnvironmentVariable("HOME", theHome)
+        End Try
+        Return theShown
+    End Function
+
+    <Fact>
+    Public Sub H01_TheProgramStartOpensTheLastBookWhenAsked()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        Assert.Equal("True|" & theBook, StartProgram(True, theBook))
+        Harness.Start()
+        theBook = Harness.NewBook()
+        Assert.Equal("True|", StartProgram(False, theBook))
+    End Sub
+
     ''' <summary>Clicks a link label as the user does.</summary>
     Private Shared Sub ClickLink(theLink As LinkLabel)
         Raise(theLink, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(theLink.Links(0)))
