@@ -207,4 +207,151 @@ Public Class OptionsTests
         Assert.Equal(0, theMain.DataGridContact.Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub H03_APasswordEncryptsEveryFileOfTheBookThatThenOpensWithIt()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        Dim theStates As New List(Of Boolean)
+        Harness.Answer(Of AddressBookProperties)(Sub(p)
+                                                     p.PropertyTitle.Text = "North"
+                                                     p.PropertyPasswordOn.Checked = True
+                                                     p.PropertyPasswordValue.Text = "s3cret"
+                                                     theStates.Add(p.ButtonOK.Enabled)
+                                                     p.PropertyPasswordValueVerif.Text = "s3cre"
+                                                     theStates.Add(p.ButtonOK.Enabled)
+                                                     p.PropertyPasswordValueVerif.Text = "s3cret"
+                                                     theStates.Add(p.ButtonOK.Enabled)
+                                                     p.ButtonOK.PerformClick()
+                                                 End Sub)
+        theMain.BaseMenuItemProperties.PerformClick()
+        ' OK waits for the same password twice.
+        Assert.Equal({False, False, True}, theStates)
+        For Each theFile As String In {"AddressBook.xml", "Contact.xml", "Company.xml", "Invoice.xml", "Product.xml"}
+            Assert.True(File.Exists(theBook & theFile), theFile)
+            Assert.False(LibraryGlobal.XmlDataMgnt.IsXmlFile(theBook & theFile), theFile)
+        Next
+        Assert.DoesNotContain("North", File.ReadAllText(theBook & "AddressBook.xml"))
+
+        ' Opened again, the book asks its password and shows its contact.
+        ZipOptsDialogs.AnswerText("s3cret")
+        theMain = Harness.ShowMain(theBook)
+        Assert.Equal(1, theMain.DataGridContact.Rows.Count)
+        Harness.Answer(Of AddressBookProperties)(Sub(p)
+                                                     theStates.Clear()
+                                                     theStates.AddRange({p.PropertyTitle.Text = "North", p.PropertyPasswordOn.Checked, p.PropertyPasswordValue.Text = "s3cret"})
+                                                     ' The password taken off, every file is plain again.
+                                                     p.PropertyPasswordOn.Checked = False
+                                                     p.ButtonOK.PerformClick()
+                                                 End Sub)
+        theMain.BaseMenuItemProperties.PerformClick()
+        Assert.Equal({True, True, True}, theStates)
+        For Each theFile As String In {"AddressBook.xml", "Contact.xml", "Company.xml", "Invoice.xml", "Product.xml"}
+            Assert.True(LibraryGlobal.XmlDataMgnt.IsXmlFile(theBook & theFile), theFile)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub H03_AWrongPasswordOrNoneOpensNothing()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        Harness.Answer(Of AddressBookProperties)(Sub(p)
+                                                     p.PropertyPasswordOn.Checked = True
+                                                     p.PropertyPasswordValue.Text = "s3cret"
+                                                     p.PropertyPasswordValueVerif.Text = "s3cret"
+                                                     p.ButtonOK.PerformClick()
+                                                 End Sub)
+        theMain.BaseMenuItemProperties.PerformClick()
+        Dim theErrors As New List(Of String)
+        For Each thePassword As String In {"wrong", ""}
+            ZipOptsDialogs.AnswerText(thePassword)
+            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
+            ShowAddressBook(theBook)
+            Harness.Pump()
+            Assert.Equal(0, theMain.DataGridContact.Rows.Count)
+            Assert.True(theMain.BaseMenuItemOpen.Enabled)
+            theErrors.Add(String.Join("|", LibraryGlobal.ErrorListMgnt.theErrorList.Items().Select(Function(i) i.Detail)))
+            LibraryGlobal.ErrorListMgnt.theErrorList.Clear()
+        Next
+        Assert.Equal({"Wrong password", ""}, theErrors.Select(Function(t) If(t.Contains("Wrong password"), "Wrong password", t)))
+    End Sub
+
+    <Fact>
+    Public Sub H04_TheCategoriesOfABookAreChosenAndShown()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        Dim theTexts As New List(Of String)
+        Harness.Answer(Of AddressBookProperties)(Sub(p)
+                                                     p.TabProperty.SelectedTab = p.TabPageCategory
+                                                     ' Update: the defaults offered while the list is empty; one kept, one added.
+                                                     Harness.Answer(Of Form)(Sub(f)
+                                                                                 Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "ListCategory")
+                                                                                 theTexts.Add(CStr(theList.Items(0)))
+                                                                                 theList.SetItemChecked(0, True)
+                                                                                 Harness.Find(Of TextBox)(f, "TextNewCategory").Text = "Suppliers"
+                                                                                 Harness.Click(f, "ButtonAddCategory")
+                                                                                 Harness.Click(f, "OK_Button")
+                                                                             End Sub, Function(f) f.GetType().Name = "RecordForm")
+                                                     p.ButtonUpdateContactCategory.PerformClick()
+                                                     theTexts.Add(p.TextContactCategory.Text)
+                                                     ' Link: the defaults and the chosen ones together; cancelled, nothing changes.
+                                                     Harness.Answer(Of Form)(Sub(f)
+                                                                                 theTexts.Add(CStr(Harness.Find(Of CheckedListBox)(f, "ListCategory").Items.Count))
+                                                                                 Harness.Click(f, "Cancel_Button")
+                                                                             End Sub, Function(f) f.GetType().Name = "RecordForm")
+                                                     p.ButtonLinkContactCategory.PerformClick()
+                                                     theTexts.Add(p.TextContactCategory.Text)
+                                                     p.CheckAddCategory.Checked = False
+                                                     p.ButtonOK.PerformClick()
+                                                 End Sub)
+        theMain.BaseMenuItemProperties.PerformClick()
+        Dim theChosen As String = theTexts(0) & ";Suppliers"
+        Assert.Equal({theTexts(0), theChosen, CStr(AddressBookMgnt.GetDefaultContactCategories().Count + 1), theChosen}, theTexts)
+        Dim theProperties As New Xml.XmlDocument
+        theProperties.Load(theBook & "AddressBook.xml")
+        Assert.Equal(theChosen, theProperties.SelectSingleNode("/Root/AddressBook/ContactCategory").InnerText)
+        Assert.Equal("False", theProperties.SelectSingleNode("/Root/AddressBook/Categories").InnerText)
+        ' The contacts page lists them.
+        Assert.Equal({theTexts(0), "Suppliers"}, theMain.ListCategoryContact.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+    End Sub
+
+    <Fact>
+    Public Sub H05_TheHistoryStatusLabelsAreRenamedAndReset()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        Dim theLabels As New List(Of String)
+        Harness.Answer(Of AddressBookProperties)(Sub(p)
+                                                     p.TabProperty.SelectedTab = p.TabPageCategory
+                                                     p.ListViewHistoryStatus.Items(1).Selected = True
+                                                     ZipOptsDialogs.AnswerText("Called back")
+                                                     Raise(p.ListViewHistoryStatus, "OnDoubleClick", EventArgs.Empty)
+                                                     p.ButtonOK.PerformClick()
+                                                 End Sub)
+        theMain.BaseMenuItemProperties.PerformClick()
+        Dim theDefaults As List(Of String) = LibraryGlobal.HistoryView.GetDefaultHistoryStatus().Cast(Of Object).Select(Function(s) s.ToString).ToList()
+        Dim theRenamed As New List(Of String)(theDefaults)
+        theRenamed(1) = "Called back"
+        ' Shown again as renamed; reset to the defaults.
+        Harness.Answer(Of AddressBookProperties)(Sub(p)
+                                                     theLabels.AddRange(p.ListViewHistoryStatus.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                                                     p.TabProperty.SelectedTab = p.TabPageCategory
+                                                     p.ButtonHistoryStatusInit.PerformClick()
+                                                     p.ButtonOK.PerformClick()
+                                                 End Sub)
+        theMain.BaseMenuItemProperties.PerformClick()
+        Assert.Equal(theRenamed, theLabels)
+        Harness.Answer(Of AddressBookProperties)(Sub(p)
+                                                     theLabels.Clear()
+                                                     theLabels.AddRange(p.ListViewHistoryStatus.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                                                     p.ButtonCancel.PerformClick()
+                                                 End Sub)
+        theMain.BaseMenuItemProperties.PerformClick()
+        Assert.Equal(theDefaults, theLabels)
+    End Sub
+
 End Class
