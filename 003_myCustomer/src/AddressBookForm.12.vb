@@ -399,6 +399,9 @@ Partial Public Class AddressBookForm
 
             ReadSortConfDGV(DataGridProduct)
 
+            ' Each table reload sets the menus of its own page: the shown page's are set again.
+            TabDatabaseSelected(TabDatabase.SelectedTab)
+
         Catch ex As Exception
 
             AddError("AddressBookDlg- setting properties window operation failed." & "|" & ex.Message)

@@ -1916,12 +1916,12 @@ Public Class AddressBookManager
 
     ''' <summary>
     ''' The element name is the given root plus "Category"; for example, "Invoice" writes
-    ''' InvoiceCategory.
+    ''' InvoiceCategory, and saves the properties file.
     ''' </summary>
     Public Function SaveCategories(ByVal theSubRootCategory As String, ByVal theCategories As String) As Boolean
         Dim retBool As Boolean = False
         Try
-            retBool = Me.SetElementValue(CheckXmlPath("/Root/AddressBook") & theSubRootCategory & "Category", theCategories, True)
+            retBool = Me.SetElementValue(CheckXmlPath("/Root/AddressBook") & theSubRootCategory & "Category", theCategories, True) AndAlso Me.SaveDB()
         Catch ex As Exception
             AddError(Me.InfoLabel & "- saving categories list operation failed: " & theSubRootCategory & "|" & ex.Message)
         End Try

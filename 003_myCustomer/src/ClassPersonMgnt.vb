@@ -924,7 +924,7 @@ Public Module ClassPersonMgnt
                         ErrorListMgnt.AddError(infoLabel & "- unable to push values to Xml database.|Existing path or  deleting operation failed.", False, False, True, True, TypeOfLog.[Error])
                         Return retn
                     End If
-                Else
+                ElseIf mainNode Is Nothing Then
                     theXml.isPathExist(thePath & "/Professional", True, thePath, -1)
                 End If
 
@@ -2143,7 +2143,7 @@ Public Module ClassPersonMgnt
                         ErrorListMgnt.AddError(infoLabel & "- unable to push values to Xml database.|Path already exist or delete operation failed.", False, False, True, True, TypeOfLog.[Error])
                         Return retn
                     End If
-                Else
+                ElseIf mainNode Is Nothing Then
                     theXml.isPathExist(thePath & "/Contact", True, thePath, -1)
                 End If
 

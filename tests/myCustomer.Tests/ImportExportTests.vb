@@ -72,4 +72,202 @@ Public Class ImportExportTests
         Assert.Equal("Chair", theXml.SelectSingleNode("//Product/Name").InnerText)
     End Sub
 
+    ''' <summary>Puts companies (their names) in the book's file.</summary>
+    Private Shared Sub AddCompanies(theBook As String, ParamArray theNames As String())
+        Dim theCompanies As New myCustomer.CompanyMgnt.ClassCompanyDB(theBook & "Company.xml")
+        For Each theName As String In theNames
+            Assert.True(theCompanies.Import(New ClassCompanyView() With {.companyName = theName}))
+        Next
+        Assert.True(theCompanies.SaveIt(True))
+    End Sub
+
+    ''' <summary>The names of the records of a file of the program (contacts or companies).</summary>
+    Private Shared Function XmlNames(theFile As String) As List(Of String)
+        Dim theXml As New Xml.XmlDocument
+        theXml.Load(theFile)
+        Return theXml.SelectNodes("/Root/Contacts/Contact/Contact/Lastname | /Root/Companies/Company/CompanyName").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(n) n).ToList()
+    End Function
+
+    <Fact>
+    Public Sub I02_AnXmlFileOfTheProgramIsImportedIntoTheShownPage()
+        Harness.Start()
+        Dim theSource As String = Harness.NewBook("Source")
+        ZipOptsDialogs.AddContacts(theSource, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
+        AddCompanies(theSource, "Acme")
+        Dim theBook As String = Harness.NewBook()
+        ZipOptsDialogs.AddContacts(theBook, "38000;Grenoble;Isere;France")
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        theMain.TabDatabase.SelectedTab = theMain.TabPageContact
+        ZipOptsDialogs.AnswerFile(theSource & "Contact.xml")
+        ZipOptsDialogs.AnswerButton("Yes_Button")
+        ZipOptsDialogs.AnswerOk()
+        theMain.BaseMenuItemImportXml.PerformClick()
+        Assert.Equal({"Lee101", "Lee101", "Lee102"}, Names(theMain.DataGridContact))
+        Assert.Equal({"Lee101", "Lee101", "Lee102"}, XmlNames(theBook & "Contact.xml"))
+        ' The same ids again get new ones: three more; declined, nothing changes.
+        ZipOptsDialogs.AnswerFile(theSource & "Contact.xml")
+        ZipOptsDialogs.AnswerButton("Yes_Button")
+        ZipOptsDialogs.AnswerOk()
+        theMain.BaseMenuItemImportXml.PerformClick()
+        ZipOptsDialogs.AnswerFile(theSource & "Contact.xml")
+        ZipOptsDialogs.AnswerButton("No_Button")
+        theMain.BaseMenuItemImportXml.PerformClick()
+        Assert.Equal(5, XmlNames(theBook & "Contact.xml").Count)
+        Assert.Equal(2, ZipOptsDialogs.Messages.Count)
+        Assert.EndsWith("2", ZipOptsDialogs.Messages(0))
+        Dim theIds As List(Of String) = theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("id").Value)).ToList()
+        Assert.Equal(5, theIds.Distinct().Count())
+
+        theMain.TabDatabase.SelectedTab = theMain.TabPageCompany
+        ZipOptsDialogs.AnswerFile(theSource & "Company.xml")
+        ZipOptsDialogs.AnswerButton("Yes_Button")
+        ZipOptsDialogs.AnswerOk()
+        theMain.BaseMenuItemImportXml.PerformClick()
+        Assert.Equal({"Acme"}, XmlNames(theBook & "Company.xml"))
+        Assert.Equal({"Acme"}, Names(theMain.DataGridCompany, 1))
+    End Sub
+
+    <Fact>
+    Public Sub I03_AnOlderReleaseFileGivesContactsCompaniesAndCategories()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        Dim theFile As String = Harness.MainDir & "old.xml"
+        File.WriteAllText(theFile, "<?xml version=""1.0"" encoding=""utf-8""?>" &
+                          "<address_book><address_book_properties><release>2.0.80</release></address_book_properties>" &
+                          "<address_record id=""11"" category=""Friends"" private=""1""><main_info><firstname>Anne</firstname><lastname>Martin</lastname>" &
+                          "<street>3 rue Basse</street><zipcode>07200</zipcode><city>Aubenas</city></main_info></address_record>" &
+                          "<address_record id=""12"" category=""Family""><main_info><firstname>Paul</firstname><lastname>Martin</lastname></main_info></address_record>" &
+                          "<address_record id=""13"" category=""Suppliers""><main_info><company>Acme</company></main_info></address_record>" &
+                          "</address_book>")
+        theMain.TabDatabase.SelectedTab = theMain.TabPageContact
+        ZipOptsDialogs.AnswerFile(theFile)
+        ZipOptsDialogs.AnswerOk()
+        theMain.BaseMenuItemImportCAM.PerformClick()
+        Assert.Single(ZipOptsDialogs.Messages)
+        Dim theXml As New Xml.XmlDocument
+        theXml.Load(theBook & "Contact.xml")
+        Assert.Equal({"Anne", "Paul"}, theXml.SelectNodes("/Root/Contacts/Contact/Contact[Lastname='Martin']/Firstname").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(n) n))
+        Assert.Equal("Aubenas", theXml.SelectSingleNode("//Contact[Contact/Firstname='Anne']//City").InnerText)
+        Assert.Equal({"Acme"}, XmlNames(theBook & "Company.xml"))
+        ' Anne, private in the file, is private here too (the page hides the private contacts).
+        Assert.Equal("True", theXml.SelectSingleNode("//Contact/Contact[Firstname='Anne']/@Personal").Value)
+        Assert.Equal({"Martin"}, Names(theMain.DataGridContact))
+        ' The categories of the file join the book's.
+        theXml.Load(theBook & "AddressBook.xml")
+        Assert.Contains("Friends", theXml.SelectSingleNode("/Root/AddressBook/ContactCategory").InnerText.Split(";"c))
+        Assert.Contains("Family", theXml.SelectSingleNode("/Root/AddressBook/ContactCategory").InnerText.Split(";"c))
+        Assert.Contains("Suppliers", theXml.SelectSingleNode("/Root/AddressBook/CompanyCategory").InnerText.Split(";"c))
+        Assert.Contains("Friends", theMain.ListCategoryContact.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+    End Sub
+
+    <Fact>
+    Public Sub I03_AFileOfAnotherReleaseIsRefused()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        Dim theFile As String = Harness.MainDir & "old.xml"
+        File.WriteAllText(theFile, "<address_book><address_book_properties><release>2.0.73</release></address_book_properties>" &
+                          "<address_record id=""11"" category=""Friends""><main_info><lastname>Martin</lastname></main_info></address_record></address_book>")
+        ZipOptsDialogs.AnswerFile(theFile)
+        theMain.BaseMenuItemImportCAM.PerformClick()
+        Assert.Empty(Names(theMain.DataGridContact))
+        Assert.Equal({"Unable to import old release data to current database."}, LibraryGlobal.ErrorListMgnt.theErrorList.Items().Select(Function(i) i.Message))
+        LibraryGlobal.ErrorListMgnt.theErrorList.Clear()
+    End Sub
+
+    <Fact>
+    Public Sub I05_ContactsOfTheCategoriesChosenAreExportedToCsvOrTsv()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        Dim theCategories As New List(Of String) From {"Friends", "Family"}
+        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France;Friends", "26000;Valence;Drome;France;Family")
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        Harness.Answer(Of AddressBookProperties)(Sub(p)
+                                                     p.TextContactCategory.Text = "Friends;Family"
+                                                     p.ButtonOK.PerformClick()
+                                                 End Sub)
+        theMain.BaseMenuItemProperties.PerformClick()
+        theMain.TabDatabase.SelectedTab = theMain.TabPageContact
+        Dim theFile As String = Harness.MainDir & "out.tsv"
+        Dim theOffered As New List(Of String)
+        Harness.Answer(Of LibraryGlobal.ExportMgnt.ExportDailogChoice)(Sub(w)
+                                                                           Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(w, "ListCategories")
+                                                                           theOffered.AddRange(theList.Items.Cast(Of Object).Select(Function(i) i.ToString))
+                                                                           theList.SetItemChecked(1, False)
+                                                                           Harness.Find(Of RadioButton)(w, "RadioTSV").Checked = True
+                                                                           Harness.Find(Of TextBox)(w, "TextFile").Text = theFile
+                                                                           Harness.Click(w, "OK_Button")
+                                                                       End Sub)
+        Assert.True(theMain.BaseMenuItemExportCSVorTSV.Enabled, "export menu disabled")
+        theMain.BaseMenuItemExportCSVorTSV.PerformClick()
+        Assert.Equal(theCategories, theOffered)
+        Dim theLines() As String = File.ReadAllLines(theFile)
+        Assert.Equal(2, theLines.Length)
+        Assert.Contains("Lastname", theLines(0).Split(vbTab(0)).Select(Function(t) t.Trim(""""c)))
+        Assert.Contains("Lee101", theLines(1).Split(vbTab(0)).Select(Function(t) t.Trim(""""c)))
+        ' CSV with its own separator and no header: both contacts.
+        theFile = Harness.MainDir & "out.csv"
+        Harness.Answer(Of LibraryGlobal.ExportMgnt.ExportDailogChoice)(Sub(w)
+                                                                           Harness.Find(Of TextBox)(w, "TextSeparator").Text = ","
+                                                                           Harness.Find(Of CheckBox)(w, "CheckHeader").Checked = False
+                                                                           Harness.Find(Of TextBox)(w, "TextFile").Text = theFile
+                                                                           Harness.Click(w, "OK_Button")
+                                                                       End Sub)
+        theMain.BaseMenuItemExportCSVorTSV.PerformClick()
+        theLines = File.ReadAllLines(theFile)
+        Assert.Equal({"Lee101", "Lee102"}, theLines.Select(Function(l) l.Split(","c).Select(Function(t) t.Trim(""""c)).First(Function(t) t.StartsWith("Lee"))).OrderBy(Function(n) n))
+    End Sub
+
+    <Fact>
+    Public Sub I07_TheShownGridIsExportedToCsv()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
+        AddCompanies(theBook, "Acme; and Co")
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        theMain.TabDatabase.SelectedTab = theMain.TabPageContact
+        Dim theFile As String = Harness.MainDir & "grid.csv"
+        ZipOptsDialogs.AnswerButton("No_Button")
+        ZipOptsDialogs.AnswerFile(theFile)
+        theMain.ToolContactExport.PerformButtonClick()
+        Dim theShown As List(Of DataGridViewColumn) = theMain.DataGridContact.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
+        Dim theLines() As String = File.ReadAllLines(theFile)
+        Assert.Equal(String.Join(";", theShown.Select(Function(c) c.HeaderText)), theLines(0))
+        Assert.Equal(theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(";", theShown.Select(Function(c) CStr(r.Cells(c.Index).Value)))), theLines.Skip(1))
+        ' A value holding the separator is quoted, or split into cells when asked.
+        theMain.TabDatabase.SelectedTab = theMain.TabPageCompany
+        ZipOptsDialogs.AnswerButton("No_Button")
+        ZipOptsDialogs.AnswerFile(Harness.MainDir & "firms.csv")
+        theMain.ToolCompanyExport.PerformButtonClick()
+        Assert.Contains(";""Acme; and Co"";", File.ReadAllLines(Harness.MainDir & "firms.csv")(1))
+        ZipOptsDialogs.AnswerButton("Yes_Button")
+        ZipOptsDialogs.AnswerFile(Harness.MainDir & "split.csv")
+        theMain.ToolCompanyExport.PerformButtonClick()
+        Assert.Contains(";Acme; and Co;", File.ReadAllLines(Harness.MainDir & "split.csv")(1))
+    End Sub
+
+    <Fact>
+    Public Sub I08_TheSelectedRecordsAreExportedToXml()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "38000;Grenoble;Isere;France")
+        AddCompanies(theBook, "Acme", "Bolt")
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        theMain.TabDatabase.SelectedTab = theMain.TabPageContact
+        theMain.DataGridContact.ClearSelection()
+        For Each theRow As DataGridViewRow In theMain.DataGridContact.Rows
+            theRow.Selected = CStr(theRow.Cells(0).Value) <> "Lee102"
+        Next
+        ZipOptsDialogs.AnswerFile(Harness.MainDir & "some.xml")
+        theMain.ToolContactExportXml.PerformClick()
+        Assert.Equal({"Lee101", "Lee103"}, XmlNames(Harness.MainDir & "some.xml"))
+        theMain.TabDatabase.SelectedTab = theMain.TabPageCompany
+        theMain.DataGridCompany.ClearSelection()
+        theMain.DataGridCompany.Rows(0).Selected = True
+        ZipOptsDialogs.AnswerFile(Harness.MainDir & "firm.xml")
+        theMain.ToolCompanyExportXml.PerformClick()
+        Assert.Equal({CStr(theMain.DataGridCompany.Rows(0).Cells(1).Value)}, XmlNames(Harness.MainDir & "firm.xml"))
+    End Sub
+
 End Class

@@ -293,7 +293,7 @@ Friend Module ZipOptsDialogs
         Environment.SetEnvironmentVariable("PATH", theDir & ":" & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
-    ''' <summary>Puts contacts with an address (zip, city, state, country) and a phone in the book's file.</summary>
+    ''' <summary>Puts contacts with an address (zip;city;state;country, then a category if given) and a phone in the book's file.</summary>
     Friend Sub AddContacts(theBook As String, ParamArray theAddresses As String())
         Dim theContacts As New myCustomer.ClassContactMgnt.ClassContactDB(theBook & "Contact.xml")
         Dim theId As Long = 100
@@ -304,6 +304,7 @@ Friend Module ZipOptsDialogs
             theContact.Contact = New myCustomer.ClassPersonMgnt.ClassPersonView(theId) With {.firstName = "Ann", .lastName = "Lee" & theId}
             theContact.SetAddress("Home", "1 rue Haute", theParts(0), theParts(1), theParts(2), theParts(3))
             theContact.AddPhone("04 75 12 34 " & (theId - 100), "Home")
+            If theParts.Length > 4 Then theContact.theCategory = New LibraryGlobal.ClassCategoryMgnt.ClassCategory(False, theParts(4)) With {.CategorySelected = New List(Of String) From {theParts(4)}}
             Assert.True(theContacts.Import(theContact))
         Next
         Assert.True(theContacts.SaveIt(True))
