@@ -1,0 +1,317 @@
+Imports System.Reflection
+Imports myCustomer
+Imports myCustomer.ContactServerMgnt
+
+''' <summary>
+''' The contact server (service mode) on a free loopback port over an address book made by the
+''' test, asked as the client asks it: the book commands of each domain, a missing book, the
+''' admin commands, and the client window itself.
+''' </summary>
+Public Class ServerTests
+    Implements IDisposable
+
+    Private ReadOnly testFolder As String = Path.Combine(Path.GetTempPath(), "server-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+    Private ReadOnly rootFolder As String = testFolder & "data" & Path.DirectorySeparatorChar
+    Private ReadOnly bookFolder As String = rootFolder & "book" & Path.DirectorySeparatorChar
+    Private port As Integer
+    Private ReadOnly theServer As ContactServer
+    Private ReadOnly theHeaders As New Dictionary(Of String, String) From {{"Licence-ID", "ServerTests"}}
+    ' Per domain: the record's id and a word of it.
+    Private ReadOnly theRecords As New Dictionary(Of String, String())
+
+    Public Sub New()
+        Harness.Start()
+        Directory.CreateDirectory(bookFolder)
+        ' The service's data folder has its web folder (HttpRoot) for the admin pages.
+        Directory.CreateDirectory(rootFolder & "www")
+        Environment.SetEnvironmentVariable("HTTP_SERVER_ADDRESS", "127.0.0.1")
+        theServer = New ContactServer(False, rootFolder, "ServerTests", True)
+        port = FreePort()
+        LibraryGlobal.PreferencesMgnt.SetPreferences("Port", port, "HttpNetwork")
+        MakeBook()
+        Assert.True(theServer.StartServer())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        theServer.StopServer()
+        Directory.Delete(testFolder, True)
+        Harness.Finish()
+    End Sub
+
+    Private Shared Function FreePort() As Integer
+        Dim theListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        theListener.Start()
+        FreePort = CType(theListener.LocalEndpoint, Net.IPEndPoint).Port
+        theListener.Stop()
+    End Function
+
+    ' A book with one contact, one company, one product and one invoice, each in category
+    ' "Friends", made through the program's own classes.
+    Private Sub MakeBook()
+        Dim theBook As New AddressBookManager(Nothing, 0, False, False, False)
+        Assert.True(theBook.SetDatabaseDirectory(bookFolder, Nothing, Nothing, Nothing, True, False, False, False))
+        theBook.SetElementValue(LibraryGlobal.XmlDataMgnt.CheckXmlPath("/Root/AddressBook") & "Title", "North customers", True)
+        ' The record cards' style sheets, copied into the book as a new book gets them.
+        For Each theFile As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "xsl"))
+            File.Copy(theFile, bookFolder & Path.GetFileName(theFile))
+        Next
+        Dim theContact As New ClassContactView()
+        theContact.Contact = New ClassPersonMgnt.ClassPersonView() With {.firstName = "Ada", .lastName = "Lovelace"}
+        theContact.theCategory.SetSelectedFromListString(New List(Of String) From {"Friends"})
+        Assert.True(theBook.theContacts.Import(theContact))
+        Assert.True(theBook.theContacts.Save())
+        theRecords("CONTACT") = {theContact.Id.ToString, "Lovelace"}
+        Dim theCompany As New ClassCompanyView() With {.companyName = "Analytical Engines"}
+        theCompany.theCategory.SetSelectedFromListString(New List(Of String) From {"Friends"})
+        Assert.True(theBook.theCompanies.Import(theCompany))
+        Assert.True(theBook.theCompanies.Save())
+        theRecords("COMPANY") = {theCompany.Id.ToString, "Analytical"}
+        Assert.True(theBook.SetCategories("Contact", "Friends"))
+        ' The counts kept in the book's properties, as its properties dialog saves them.
+        theBook.CheckRecordCount()
+        Assert.True(theBook.SaveDB())
+        ' Invoices and products open as the server opens them, in its own edition.
+        Assert.Null(theServer.OpenNetRequestDB(Nothing, bookFolder, Nothing))
+        theBook = New AddressBookManager(Nothing, 0, False, False, False)
+        Assert.True(theBook.SetDatabaseDirectory(bookFolder, Nothing, Nothing, Nothing, False, False, False, False))
+        Dim theProduct As New ClassProductMgnt.ClassProductView(False, 12D) With {.Name = "Difference engine", .Reference = "DE-1"}
+        theProduct.theCategory.SetSelectedFromListString(New List(Of String) From {"Friends"})
+        Assert.True(theBook.theProducts.Import(theProduct))
+        Assert.True(theBook.theProducts.Save())
+        theRecords("PRODUCT") = {theProduct.Id.ToString, "Difference"}
+        Dim theInvoice As New InvoiceMgnt.ClassInvoiceView() With {.Title = "Spring order", .DocumentId = "F-7"}
+        theInvoice.theCategory = New LibraryGlobal.ClassCategoryMgnt.ClassCategory(False, "Service")
+        theInvoice.theCategory.SetSelectedFromListString(New List(Of String) From {"Friends"})
+        Assert.True(theBook.theBills.Import(theInvoice))
+        Assert.True(theBook.theBills.Save())
+        theRecords("INVOICE") = {theInvoice.Id.ToString, "Spring"}
+    End Sub
+
+    ' A POST as the client sends it (AddressBookClient.ServerPOSTrequest).
+    Private Function Post(ByVal theBody As String, Optional ByVal theRole As String = "LOGIN", Optional ByVal thePassword As String = Nothing) As String
+        theHeaders("CAM-ROLE") = localCode(theRole)
+        theHeaders("CAM-ACCESS") = localCode(thePassword)
+        Return LibraryHTTP.HttpClientMod.POSTrequest("https://127.0.0.1:" & port, theBody, Nothing, Nothing, 0, 30000, "application/x-www-form-urlencoded", Nothing, Nothing, theHeaders, "", "")
+    End Function
+
+    Private Function [Get](ByVal theFile As String) As String
+        Return LibraryHTTP.HttpClientMod.GETrequest("https://127.0.0.1:" & port & "/" & theFile, Nothing, Nothing, 0, 30000, theHeaders, "", "")
+    End Function
+
+    ' The error the program recorded for a refused request; the list is emptied for the harness's check.
+    Private Shared Sub Recorded(ByVal theText As String)
+        Assert.Contains(LibraryGlobal.ErrorListMgnt.theErrorList.Items(), Function(i) (i.Message & i.Detail).Contains(theText))
+        LibraryGlobal.ErrorListMgnt.theErrorList.Clear()
+    End Sub
+
+    <Fact>
+    Public Sub DbListAndDbAnswerFromTheBookAndAMissingBookIsNotFound()
+        Assert.Equal("]|[SERVICE]|[True]|[False]|[" & vbCrLf & "]|[" & bookFolder & "]|[True]|[", Post("DBLIST").Trim())
+        ' A book with a password is listed as encrypted and opens only with its password.
+        Dim lockedFolder As String = rootFolder & "locked" & Path.DirectorySeparatorChar
+        Dim lockedBook As New AddressBookManager(Nothing, 0, False, False, False)
+        Assert.True(lockedBook.SetDatabaseDirectory(lockedFolder, Nothing, Nothing, "s3cret", True, False, False, False))
+        Assert.True(lockedBook.SaveDB())
+        Assert.Contains("]|[" & lockedFolder & "]|[False]|[", Post("DBLIST"))
+        Assert.Equal("ERROR 401 UNAUTHORIZED", Post("DB]|[" & lockedFolder & "]|[wrong]|[").Trim())
+        Recorded("Wrong password")
+        Assert.Contains("<AddressBook ", Post("DB]|[" & lockedFolder & "]|[s3cret]|["))
+        Dim theProperties As New Xml.XmlDocument
+        theProperties.LoadXml(Post("DB]|[" & bookFolder & "]|[]|["))
+        Assert.Equal("North customers", theProperties.SelectSingleNode("/AddressBook/Title").InnerText)
+        Assert.Equal("Friends", theProperties.SelectSingleNode("/AddressBook/ContactCategory").InnerText.Trim(";"c))
+        For Each theDomain In {"Contact", "Company", "Product", "Invoice"}
+            Assert.Equal("1", theProperties.SelectSingleNode("/AddressBook/" & theDomain & "/@count").Value)
+        Next
+
+        Dim missingBook As String = rootFolder & "missing" & Path.DirectorySeparatorChar
+        Assert.Equal("ERROR 404 NOT FOUND", Post("DB]|[" & missingBook & "]|[]|[").Trim())
+        Assert.Equal("ERROR 404 NOT FOUND", Post("DBCATEGORYCONTACT]|[" & missingBook & "]|[]|[]|[").Trim())
+        Dim theRequest As Net.HttpWebRequest = CType(Net.WebRequest.Create("http://127.0.0.1:" & port), Net.HttpWebRequest)
+        theRequest.Method = "POST"
+        theRequest.Headers("Licence-ID") = "ServerTests"
+        Using theStream As Stream = theRequest.GetRequestStream()
+            Dim theBody As Byte() = Text.Encoding.UTF8.GetBytes("DBIDCONTACT]|[" & missingBook & "]|[]|[1]|[")
+            theStream.Write(theBody, 0, theBody.Length)
+        End Using
+        Dim theError As Net.WebException = Assert.Throws(Of Net.WebException)(Function() theRequest.GetResponse())
+        Assert.Equal(Net.HttpStatusCode.NotFound, CType(theError.Response, Net.HttpWebResponse).StatusCode)
+    End Sub
+
+    <Fact>
+    Public Sub CategorySearchRecordAndIdAnswerEachDomain()
+        For Each theDomain In theRecords
+            Dim theId As String = theDomain.Value(0)
+            Dim theTable As New DataSet
+            theTable.ReadXml(New StringReader(Post("DBCATEGORY" & theDomain.Key & "]|[" & bookFolder & "]|[]|[Friends;]|[")))
+            Assert.Equal(theId, theTable.Tables(0).Rows(0)("id").ToString)
+            Assert.Equal("ERROR 404 NOT FOUND - CATEGORY", Post("DBCATEGORY" & theDomain.Key & "]|[" & bookFolder & "]|[]|[Enemies;]|[").Trim())
+
+            Dim theFound As New DataSet
+            theFound.ReadXml(New StringReader(Post("DBSEARCH" & theDomain.Key & "]|[" & theDomain.Value(1) & ";False;False;True]|[" & bookFolder & "]|[]|[]|[")))
+            Assert.Equal(theId, theFound.Tables(0).Rows(0)("id").ToString)
+
+            Assert.Contains(theDomain.Value(1), Post("DBRECORD" & theDomain.Key & "]|[" & bookFolder & "]|[]|[" & theId & "]|["))
+
+            Dim theNode As New Xml.XmlDocument
+            theNode.LoadXml(Post("DBID" & theDomain.Key & "]|[" & bookFolder & "]|[]|[" & theId & "]|["))
+            Assert.Equal(theId, theNode.DocumentElement.GetAttribute("id"))
+            Assert.Equal("ERROR 404 NOT FOUND - ID", Post("DBID" & theDomain.Key & "]|[" & bookFolder & "]|[]|[42]|[").Trim())
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AdminNeedsItsPasswordAndManagesSettingsUsersLogsAndFiles()
+        Assert.Equal("ACCESS=True]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN").Trim())
+        Assert.Equal("ERROR 404 NOT FOUND", Post("ADMIN]|[ACCESS_CHECK=]|[").Trim())
+        Recorded("Uncompatible role mode")
+
+        ' A password is set through the headers of a request; the server restarts on its port.
+        theHeaders("CAM-ACCESS1") = localCode("secret")
+        theHeaders("CAM-ACCESS2") = localCode("other")
+        Assert.Equal("ACCESS=False]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN", "").Trim())
+        theHeaders("CAM-ACCESS2") = localCode("secret")
+        Assert.Equal("REBOOT=True]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN", "").Trim())
+        theHeaders.Remove("CAM-ACCESS1")
+        theHeaders.Remove("CAM-ACCESS2")
+        Assert.StartsWith("]|[SERVICE]|[True]|[True]|[", Post("DBLIST"))
+        Assert.Equal("ACCESS=False]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN").Trim())
+        Assert.Equal("ACCESS=False]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN", "wrong").Trim())
+        Assert.Equal("ACCESS=True]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN", "secret").Trim())
+
+        Assert.Equal("200 OK", Post("ADMIN]|[BACKUP=True]|[BACKUPVALUE=4]|[TRACE=True]|[", "ADMIN", "secret").Trim())
+        Dim theSettings As String = Post("ADMIN]|[ACCESS=" & localCode("secret") & "]|[", "ADMIN", "secret")
+        Assert.StartsWith("ACCESS=True]|[FOLDER=", theSettings)
+        For Each theSetting In {"PORT=" & port, "TRACE=True", "BACKUP=True", "BACKUPVALUE=4"}
+            Assert.Contains("]|[" & theSetting & "]|[", theSettings)
+        Next
+
+        Dim theUsersPage As String = Post("ADMIN]|[LISTLOGIN]|[", "ADMIN", "secret")
+        Assert.Equal("UsersList.html", theUsersPage.Trim())
+        Assert.Contains("ADMIN", [Get](theUsersPage))
+        Dim theLogsPage As String = Post("ADMIN]|[LISTTRACE]|[", "ADMIN", "secret")
+        Assert.Equal("LogsList.html", theLogsPage.Trim())
+        Assert.Contains("</table>", [Get](theLogsPage))
+
+        File.WriteAllText(rootFolder & "www" & Path.DirectorySeparatorChar & "hello.txt", "Hello from the server")
+        Assert.Equal("Hello from the server", [Get]("hello.txt"))
+        Assert.Equal("ERROR 404 NOT FOUND", [Get]("nothing.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub FolderAndPortChangesRestartTheServerWhereTheySay()
+        Dim otherFolder As String = rootFolder & "other" & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(otherFolder)
+        Assert.Equal("REBOOT=True]|[", Post("ADMIN]|[FOLDER=" & otherFolder & "]|[", "ADMIN").Trim())
+        Assert.Equal("]|[SERVICE]|[True]|[False]|[", Post("DBLIST").Trim())
+
+        Dim oldPort As Integer = port
+        Dim newPort As Integer = FreePort()
+        Assert.Equal("REBOOT=True]|[", Post("ADMIN]|[PORT=" & newPort & "]|[", "ADMIN").Trim())
+        Assert.Null(Post("DBLIST"))
+        Recorded("Connection refused")
+        port = newPort
+        Assert.StartsWith("]|[SERVICE]|[True]|[", Post("DBLIST"))
+        port = oldPort
+    End Sub
+
+    ' Runs a private member of a window, as its buttons do.
+    Private Shared Function RunOn(ByVal theForm As Form, ByVal theMember As String, ParamArray theArguments As Object()) As Object
+        Return theForm.GetType().GetMethod(theMember, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(theForm, theArguments)
+    End Function
+
+    <Fact>
+    Public Sub ClientWindowListsOpensViewsImportsAndAdministers()
+        Dim localFolder As String = testFolder & "local" & Path.DirectorySeparatorChar
+        Dim localBook As New AddressBookManager(Nothing, 0, False, False, False)
+        Assert.True(localBook.SetDatabaseDirectory(localFolder, Nothing, Nothing, Nothing, True, False, False, False))
+        Using theClient As New AddressBookClient(rootFolder)
+            theClient.CurrentAddressBook = localBook
+            theClient.Show()
+            theClient.TextServer.Text = "127.0.0.1"
+            theClient.TextPort.Text = port.ToString
+            RunOn(theClient, "ButtonCheckServer_Click", Nothing, EventArgs.Empty)
+            Assert.Equal({"book"}, theClient.ListViewRemoteDB.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            RunOn(theClient, "ToolMainCommandAccess_Click", Nothing, EventArgs.Empty)
+            Assert.True(theClient.ButtonAdminServer.Visible)
+
+            theClient.ListViewRemoteDB.Items(0).Selected = True
+            RunOn(theClient, "ListViewRemoteDB_MouseDoubleClick", Nothing, Nothing)
+            Harness.Pump()
+            Assert.True(theClient.ToolMainCommandData.Enabled)
+            Assert.Equal("North customers", theClient.ListViewInfoDB.Items(0).SubItems(1).Text)
+            Assert.Equal({"Friends"}, theClient.ListViewRemoteCategories.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+
+            theClient.ListViewRemoteCategories.Items(0).Checked = True
+            RunOn(theClient, "ButtonRemoteRecordList_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("1", theClient.LabelRecordCount.Text)
+            theClient.DataGridRemoteData.Rows.Clear()
+            Harness.Answer(Of Form)(Sub(f)
+                                        Harness.Find(Of TextBox)(f, "TextValue").Text = "Lovelace"
+                                        Harness.Click(f, "OK_Button")
+                                    End Sub)
+            RunOn(theClient, "ButtonRemoteRecordSearch_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(theRecords("CONTACT")(0), theClient.DataGridRemoteData.Rows(0).Cells("id").Value.ToString)
+            theClient.DataGridRemoteData.Rows(0).Selected = True
+            Assert.True(CBool(RunOn(theClient, "ViewSelectedRecord", New Object() {Nothing})))
+
+            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "Yes_Button"))
+            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"))
+            RunOn(theClient, "ImportSelectedRecord", New Object() {Nothing})
+            Assert.NotNull(localBook.theContacts.FindElement("/Root/Contacts", "Contact", "id", theRecords("CONTACT")(0)))
+
+            RunOn(theClient, "ButtonAdminServer_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(port.ToString, theClient.TextNetworkConfPort.Text)
+            RunOn(theClient, "ButtonNetworkUserList_Click", Nothing, EventArgs.Empty)
+            Assert.True(theClient.ToolMainCommandAdmin.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ServerAdminWindowOpensFromTheOptionsListsDeletesAndSavesTheFolder()
+        ' The Options' server configuration button opens the server's administration window:
+        ' it lists the book with its counts, and OK saves the data folder it shows.
+        Dim otherFolder As String = testFolder & "other" & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(otherFolder)
+        Dim theListed As String = Nothing
+        Harness.Answer(Of talvaVo.ContactServerAdmin)(Sub(a)
+                                                          theListed = a.DataGridDbList.Rows(0).Cells(0).Value & "|" & a.DataGridDbList.Rows(0).Cells(1).Value & "|" & a.DataGridDbList.Rows(0).Cells(2).Value
+                                                          a.LabelDirectoryData.Text = otherFolder
+                                                          a.ButtonOK.PerformClick()
+                                                      End Sub)
+        ' Cancel closes it without saving the folder.
+        Harness.Answer(Of talvaVo.ContactServerAdmin)(Sub(a)
+                                                          a.LabelDirectoryData.Text = rootFolder
+                                                          a.ButtonCancel.PerformClick()
+                                                      End Sub)
+        Using theOptions As New AddressBookOptions(testFolder)
+            RunOn(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("book|True|1", theListed)
+            Assert.Equal(otherFolder, LibraryGlobal.PreferencesMgnt.GetPreferences("Directory", Nothing, "Global"))
+            RunOn(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(otherFolder, LibraryGlobal.PreferencesMgnt.GetPreferences("Directory", Nothing, "Global"))
+        End Using
+
+        ' Its tool bar shows the selected book's properties dialog, which saves it, and deletes
+        ' the book once confirmed.
+        Using theAdmin As New talvaVo.ContactServerAdmin()
+            theAdmin.Show()
+            theAdmin.LabelDirectoryData.Text = rootFolder
+            RunOn(theAdmin, "ToolDbRefreshList_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("False", theAdmin.DataGridDbList.Rows(0).Cells(1).Value.ToString)
+            theAdmin.DataGridDbList.CurrentCell = theAdmin.DataGridDbList.Rows(0).Cells(0)
+            Harness.Answer(Of AddressBookProperties)(Sub(d)
+                                                         d.PropertyTitle.Text = "South customers"
+                                                         d.ButtonOK.PerformClick()
+                                                     End Sub)
+            RunOn(theAdmin, "ButtonDbProperties_Click", Nothing, EventArgs.Empty)
+            Assert.Contains("<Title>South customers</Title>", File.ReadAllText(bookFolder & "AddressBook.xml"))
+            theAdmin.DataGridDbList.CurrentCell = theAdmin.DataGridDbList.Rows(0).Cells(0)
+            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "Yes_Button"))
+            RunOn(theAdmin, "ButtonDbDelete_Click", Nothing, EventArgs.Empty)
+            Assert.False(Directory.Exists(bookFolder))
+            Assert.Equal(0, theAdmin.DataGridDbList.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+        End Using
+    End Sub
+
+End Class
