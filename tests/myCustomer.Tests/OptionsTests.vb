@@ -115,7 +115,7 @@ Public Class OptionsTests
         Assert.Equal("True|" & theBook, StartProgram(True, theBook))
         Harness.Start()
         theBook = Harness.NewBook()
-        Assert.Equal("True|", StartProgram(False, theBook))
+        Assert.Equal("True|" & Harness.MainDir, StartProgram(False, theBook))
     End Sub
 
     ''' <summary>Clicks a link label as the user does.</summary>
@@ -146,23 +146,29 @@ Public Class OptionsTests
         Harness.Pump()
         Assert.True(theLauncher.ButtonLaunchCAM.Visible)
         Assert.Equal({theSecond, theFirst, ""}, {theLauncher.FileMenuRecentFile1.Text, theLauncher.FileMenuRecentFile2.Text, theLauncher.FileMenuRecentFile3.Text})
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
+        ' A new main window opens the last book (the option's default), then the one clicked.
+        For i As Integer = 1 To 2
+            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
+        Next
         ClickLink(theLauncher.FileMenuRecentFile2)
         Harness.Pump()
         Assert.True(theLauncher.IsDisposed)
         Assert.True(mainForm.Visible)
         Assert.Equal(theFirst, mainForm.LabelStatusDir.Text)
 
-        ' Launch opens the main window.
+        ' Launch opens the main window, on the last book.
         mainForm.Dispose()
         theLauncher = New AddressBookOptions(Harness.MainDir, True)
         theLauncher.Show()
         Harness.Pump()
+        Assert.Equal(theFirst, theLauncher.FileMenuRecentFile1.Text)
+        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
         theLauncher.ButtonLaunchCAM.PerformClick()
         Harness.Pump()
         Assert.True(theLauncher.IsDisposed)
         Assert.False(mainForm.IsDisposed)
         Assert.True(mainForm.Visible)
+        Assert.Equal(theFirst, mainForm.LabelStatusDir.Text)
     End Sub
 
     <Fact>
