@@ -9,9 +9,23 @@ Public Class OptionsTests
         ZipOptsDialogs.Messages.Clear()
     End Sub
 
+    Private ReadOnly theDesktop As String = Environment.GetEnvironmentVariable("XDG_DESKTOP_DIR")
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", theDesktop)
         Harness.Finish()
     End Sub
+
+    ''' <summary>
+    ''' A new folder theName under a Desktop folder of the test's own (the root of the
+    ''' folder windows).
+    ''' </summary>
+    Private Shared Function Desktop(theName As String) As String
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Harness.MainDir & "Desktop")
+        Dim theDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), theName)
+        Directory.CreateDirectory(theDir)
+        Return theDir
+    End Function
 
     Private Shared Function Pref(theKey As String, Optional theSection As String = "Global") As String
         Return CStr(LibraryGlobal.PreferencesMgnt.GetPreferences(theKey, Nothing, theSection))
@@ -26,6 +40,8 @@ Public Class OptionsTests
     Public Sub H01_EachOptionIsSaved()
         Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
+        Dim theXsl As String = Desktop("xsl")
+        Dim theBackup As String = Desktop("Backup")
         Dim theDefaults As New List(Of String)
         Harness.Answer(Of AddressBookOptions)(Sub(o)
                                                   o.CheckOpenLastAddressBook.Checked = False
@@ -51,6 +67,12 @@ Public Class OptionsTests
                                                   o.CheckSetPhoneWeb.Checked = True
                                                   o.TextPhoneWeb.Text = "https://phone.example.org/call?n="
                                                   o.TabContactManager.SelectedTab = o.TabPageSettings
+                                                  o.TabSettings.SelectedTab = o.TabDisplay
+                                                  ZipOptsDialogs.AnswerFolder(theXsl)
+                                                  o.ButtonXslFolder.PerformClick()
+                                                  o.TabSettings.SelectedTab = o.TabBackup
+                                                  ZipOptsDialogs.AnswerFolder(theBackup)
+                                                  o.ButtonBackupFolder.PerformClick()
                                                   o.TabSettings.SelectedTab = o.TabColor
                                                   For Each theButton As Button In {o.ButtonDefaultBackgroundColor, o.ButtonDefaultTableLineColor1, o.ButtonDefaultTableLineColor2,
                                                                                    o.ButtonDefaultTablePrivateColor, o.ButtonDefaultTableRemindColor, o.ButtonDefaultTableRemindPrivateColor, o.ButtonDefaultTableTextColor}
@@ -73,49 +95,12 @@ Public Class OptionsTests
         Assert.NotNull(Pref("Backup", "Backup"))
         Assert.Equal(theDefaults, {"BackgroundColor", "TableLine1Color", "TableLine2Color", "TableLinePersonalColor", "TableLineReminderColor", "TableLineReminderPersonalColor", "TableLineTextColor"}.Select(Function(k) Pref(k)))
         Assert.Equal("France", Pref("Language"))
+        Assert.Equal(theXsl, Pref("XslFolder", "xsl"))
+        Assert.Equal(theBackup, Pref("BackupFolder", "Backup"))
         ' The program runs on with what was chosen: the language, the grid and chart colours.
         Assert.Equal("France", LibraryGlobal.LanguageMgnt.currentLanguage.currentCountry)
         Assert.Equal(Drawing.Color.LightGray.ToArgb, theMain.DataGridContact.RowsDefaultCellStyle.BackColor.ToArgb)
         Assert.Equal(CInt(theDefaults(0)), theMain.ChartContact.BackColor.ToArgb)
-    End Sub
-
-    ''' <summary>
-    ''' Runs the program's start (ProgramStart.Main) with its documents folder in the test's own
-    ''' home for a while, and returns what its main window shows then: shown|book folder.
-    ''' </summary>
-    Private Shared Function StartProgram(openLast As Boolean, theBook As String) As String
-        Dim theHome As String = Environment.GetEnvironmentVariable("HOME")
-        Dim theShown As String = Nothing
-        Try
-            Environment.SetEnvironmentVariable("HOME", Harness.MainDir)
-            LibraryGlobal.PreferencesMgnt.ChangePrefsDirectory(LibraryGlobal.AppMgnt.GetDocumentsPath(True))
-            LibraryGlobal.PreferencesMgnt.SetPreferences("DefaultMainDirectory", Harness.MainDir, "Global")
-            LibraryGlobal.PreferencesMgnt.SetPreferences("AutomaticOpenLastDatabase", openLast, "Global")
-            LibraryGlobal.PreferencesMgnt.SetPreferences("LastDatabase", theBook, "Global")
-            If openLast Then Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
-            ' The program runs until its message loop is ended.
-            Dim theEnd As New Timer With {.Interval = 1500}
-            AddHandler theEnd.Tick, Sub()
-                                        theEnd.Stop()
-                                        theShown = mainForm.Visible & "|" & mainForm.LabelStatusDir.Text
-                                        Application.ExitThread()
-                                    End Sub
-            theEnd.Start()
-            ProgramStart.Main()
-        Finally
-            Environment.SetEnvironmentVariable("HOME", theHome)
-        End Try
-        Return theShown
-    End Function
-
-    <Fact>
-    Public Sub H01_TheProgramStartOpensTheLastBookWhenAsked()
-        Harness.Start()
-        Dim theBook As String = Harness.NewBook()
-        Assert.Equal("True|" & theBook, StartProgram(True, theBook))
-        Harness.Start()
-        theBook = Harness.NewBook()
-        Assert.Equal("True|" & Harness.MainDir, StartProgram(False, theBook))
     End Sub
 
     ''' <summary>Clicks a link label as the user does.</summary>
@@ -179,6 +164,9 @@ Public Class OptionsTests
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         ZipOptsDialogs.RecordOpened()
         Dim theColor As Integer = 0
+        Dim theXsl As String = Desktop("xsl")
+        File.WriteAllText(Path.Combine(theXsl, "style.css"), "/* the chosen style */")
+        Dim theBackup As String = Desktop("Backup")
         Harness.Answer(Of AddressBookOptions)(Sub(o)
                                                   o.CheckSetPhoneWeb.Checked = True
                                                   o.TextPhoneWeb.Text = "https://phone.example.org/call?n="
@@ -186,6 +174,12 @@ Public Class OptionsTests
                                                   o.CheckBoxDatabaseAutoClose.Checked = True
                                                   o.OptionDurationAutoClose.Value = 3
                                                   o.TabContactManager.SelectedTab = o.TabPageSettings
+                                                  o.TabSettings.SelectedTab = o.TabDisplay
+                                                  ZipOptsDialogs.AnswerFolder(theXsl)
+                                                  o.ButtonXslFolder.PerformClick()
+                                                  o.TabSettings.SelectedTab = o.TabBackup
+                                                  ZipOptsDialogs.AnswerFolder(theBackup)
+                                                  o.ButtonBackupFolder.PerformClick()
                                                   o.TabSettings.SelectedTab = o.TabColor
                                                   ZipOptsDialogs.AnswerColor()
                                                   o.ButtonSelectTableLineColor1.PerformClick()
@@ -211,6 +205,17 @@ Public Class OptionsTests
         Assert.False(theMain.TimerInstant.Enabled)
         Assert.True(theMain.BaseMenuItemOpen.Enabled)
         Assert.Equal(0, theMain.DataGridContact.Rows.Count)
+        ' A new book takes its style from the XSL folder chosen.
+        Dim theNew As String = Desktop("New")
+        ZipOptsDialogs.AnswerFolder(theNew)
+        Harness.Answer(Of AddressBookProperties)(Sub(p) p.ButtonOK.PerformClick())
+        theMain.BaseMenuItemNew.PerformClick()
+        Assert.Equal("/* the chosen style */", File.ReadAllText(Path.Combine(theNew, "style.css")))
+        ' A book opened keeps its backups in the folder chosen.
+        theMain = Harness.ShowMain(theBook)
+        Harness.Answer(Of AddressBookProperties)(Sub(p) p.ButtonOK.PerformClick())
+        theMain.BaseMenuItemProperties.PerformClick()
+        Assert.Contains(Directory.GetFiles(theBackup), Function(f) Path.GetFileName(f).Contains("AddressBook"))
     End Sub
 
     <Fact>

@@ -272,6 +272,18 @@ Friend Module ZipOptsDialogs
                                 End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" AndAlso f.Text = "Color")
     End Sub
 
+    ''' <summary>
+    ''' Answers the next folder window with thePath, a folder under the Desktop folder of the
+    ''' user's home (the window's root).
+    ''' </summary>
+    Friend Sub AnswerFolder(thePath As String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Dim theTree As TreeView = f.Controls.OfType(Of TreeView)().First()
+                                    theTree.GetType().GetProperty("SelectedPath").SetValue(theTree, thePath)
+                                    f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                                End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" AndAlso f.Controls.OfType(Of TreeView)().Any())
+    End Sub
+
     ''' <summary>Answers the next file window (open or save) with thePath.</summary>
     Friend Sub AnswerFile(thePath As String)
         Harness.Answer(Of Form)(Sub(f)
