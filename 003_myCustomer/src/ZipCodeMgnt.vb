@@ -15,7 +15,7 @@ Public Module ZipCodeMgnt
     ' Zip Code data management
     Sub LaunchMapRequest(ByVal theCity As String, Optional ByVal theZipCod As String = Nothing, Optional ByVal theCountry As String = "FR", Optional ByVal theStreet As String = Nothing)
 
-        ' Opens the address in the default browser (xdg-open on Linux). theCountry defaults to
+        ' Opens the address in the default browser. theCountry defaults to
         ' "FR", so a request is sent even without a city unless an empty country is passed.
         ' Failures, including no program to open the link, are logged, not thrown.
         Try
