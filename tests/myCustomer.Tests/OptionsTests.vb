@@ -162,7 +162,7 @@ Public Class OptionsTests
         Dim theBook As String = Harness.NewBook()
         ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
-        ZipOptsDialogs.RecordOpened()
+        Harness.Opened()
         Dim theColor As Integer = 0
         Dim theXsl As String = Desktop("xsl")
         File.WriteAllText(Path.Combine(theXsl, "style.css"), "/* the chosen style */")
@@ -193,7 +193,7 @@ Public Class OptionsTests
         ' A call goes to the web phone.
         theMain.DataGridContact.Rows(0).Selected = True
         theMain.ToolContactPhone.PerformButtonClick()
-        Assert.Equal({"https://phone.example.org/call?n=047512341"}, ZipOptsDialogs.Opened())
+        Assert.Equal({"https://phone.example.org/call?n=047512341"}, Harness.Opened())
         ' Left alone for the duration chosen (in ticks of the timer), the book is closed.
         Raise(theMain, "OnActivated", EventArgs.Empty)
         Assert.False(theMain.TimerInstant.Enabled)

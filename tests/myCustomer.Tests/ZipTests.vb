@@ -181,7 +181,7 @@ Public Class ZipTests
     Public Sub G04_TheZipDialogSearchesMapsChangesInBulkAndKeepsItsOptions()
         Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
-        ZipOptsDialogs.RecordOpened()
+        Harness.Opened()
         Dim theFound As New List(Of Integer)
         Dim theLegend As String = Nothing
         Harness.Answer(Of ZipCodeDialog)(Sub(d)
@@ -208,7 +208,7 @@ Public Class ZipTests
         Assert.Equal({1}, theFound)
         Assert.Equal("Number of selected rows according to the search process: 1", ZipOptsDialogs.Messages.Single())
         Assert.Equal({"https://www.google.com/maps?q=VALENCE,+26000,+France,+",
-                      "https://www.mapquest.fr/mq/maps/mapAddress.do?cboCountry=FR&txtCity=VALENCE&txtPostcode=26000"}, ZipOptsDialogs.Opened().OrderBy(Function(u) u.Length))
+                      "https://www.mapquest.fr/mq/maps/mapAddress.do?cboCountry=FR&txtCity=VALENCE&txtPostcode=26000"}, Harness.Opened().OrderBy(Function(u) u.Length))
         Assert.Equal("Region = 2", theLegend)
         ' The city keeps its case from now on; the bulk change is in upper case, as the region option is.
         Assert.Equal({"07200;Aubenas;RHONE-ALPES;FRANCE", "26000;Valence;RHONE-ALPES;FRANCE", "1000;Bruxelles;BRABANT;BELGIQUE"},
@@ -229,14 +229,12 @@ End Class
 
 ''' <summary>
 ''' Answers of the zip, options and import/export tests to the library's stock windows (question,
-''' text, message), to the file windows of Mono, and a stand-in xdg-open that records what the
-''' program opens.
+''' text, message), to the file, folder and colour windows of Mono, and the test's own records.
 ''' </summary>
 Friend Module ZipOptsDialogs
 
     ''' <summary>Texts of the stock messages answered with AnswerOk, in order.</summary>
     Friend ReadOnly Messages As New List(Of String)
-    Private openedLog As String
 
     Private Function IsStock(f As Form) As Boolean
         Return f.GetType().Name = "DialogWindow"
@@ -292,19 +290,6 @@ Friend Module ZipOptsDialogs
                                 End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
     End Sub
 
-    ''' <summary>
-    ''' Puts a stand-in xdg-open first on the PATH: it records its arguments, one call a line, and
-    ''' opens nothing.
-    ''' </summary>
-    Friend Sub RecordOpened()
-        Dim theDir As String = Harness.MainDir & "bin"
-        Directory.CreateDirectory(theDir)
-        openedLog = Harness.MainDir & "opened.txt"
-        File.WriteAllText(theDir & "/xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & openedLog & "'" & vbLf)
-        Process.Start("chmod", "+x """ & theDir & "/xdg-open""").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", theDir & ":" & Environment.GetEnvironmentVariable("PATH"))
-    End Sub
-
     ''' <summary>Puts contacts with an address (zip;city;state;country, then a category if given) and a phone in the book's file.</summary>
     Friend Sub AddContacts(theBook As String, ParamArray theAddresses As String())
         Dim theContacts As New myCustomer.ClassContactMgnt.ClassContactDB(theBook & "Contact.xml")
@@ -321,14 +306,5 @@ Friend Module ZipOptsDialogs
         Next
         Assert.True(theContacts.SaveIt(True))
     End Sub
-
-    ''' <summary>What the stand-in xdg-open was given since RecordOpened.</summary>
-    Friend Function Opened() As List(Of String)
-        For i As Integer = 1 To 30
-            If File.Exists(openedLog) Then Exit For
-            Harness.Pump(100)
-        Next
-        Return If(File.Exists(openedLog), File.ReadAllLines(openedLog).ToList(), New List(Of String))
-    End Function
 
 End Module
