@@ -70,6 +70,14 @@ Public Class ImportExportTests
         Assert.Equal(1, theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         theXml.Load(theBook & "Product.xml")
         Assert.Equal("Chair", theXml.SelectSingleNode("//Product/Name").InnerText)
+        ' Cancelled, the window imports nothing.
+        Harness.Answer(Of LibraryGlobal.ImportMgnt.ImportCSVMgnt)(Sub(w)
+                                                                      ZipOptsDialogs.AnswerFile(theFile)
+                                                                      Harness.Click(w, "ButtonFile")
+                                                                      Harness.Click(w, "Cancel_Button")
+                                                                  End Sub)
+        theMain.BaseMenuItemImportCSVorTSV.PerformClick()
+        Assert.Equal(1, theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
     End Sub
 
     ''' <summary>Puts companies (their names) in the book's file.</summary>

@@ -178,6 +178,37 @@ Public Class ZipTests
     End Sub
 
     <Fact>
+    Public Sub G01_ANewBookWithoutASeedFileStartsAnEmptyListOfItsOwn()
+        ' No Zipcode-backup.xml ships beside the program: a new book's zip list starts empty and
+        ' is saved, once filled, in the book's folder (no shared file in the documents main folder).
+        Harness.Start()
+        Assert.False(File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Zipcode-backup.xml")))
+        ShowAddressBook(Nothing)
+        Harness.Pump()
+        Dim theMain As AddressBookForm = mainForm
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Harness.MainDir & "Desktop")
+        Dim theNew As String = Harness.MainDir & "Desktop" & Path.DirectorySeparatorChar & "New"
+        Directory.CreateDirectory(theNew)
+        Try
+            ZipOptsDialogs.AnswerFolder(theNew)
+            Harness.Answer(Of AddressBookProperties)(Sub(p) p.ButtonOK.PerformClick())
+            theMain.BaseMenuItemNew.PerformClick()
+        Finally
+            Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Nothing)
+        End Try
+        Dim theRows As Integer = -1
+        Harness.Answer(Of ZipCodeDialog)(Sub(d)
+                                             theRows = d.DataGridZipCod.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow)
+                                             d.DataGridZipCod.Rows.Add("38000", "Grenoble", "Isere", "France")
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.BaseMenuItemZipCod.PerformClick()
+        Assert.Equal(0, theRows)
+        Assert.Equal({"38000;GRENOBLE;ISERE;FRANCE"}, Entries(theNew & Path.DirectorySeparatorChar & "Zipcode.xml"))
+        Assert.False(File.Exists(Harness.MainDir & "Zipcode.xml"))
+    End Sub
+
+    <Fact>
     Public Sub G04_TheZipDialogSearchesMapsChangesInBulkAndKeepsItsOptions()
         Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
