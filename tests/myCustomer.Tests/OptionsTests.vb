@@ -365,4 +365,33 @@ Public Class OptionsTests
         Assert.Equal(theDefaults, theLabels)
     End Sub
 
+    <Fact>
+    Public Sub H06_TheDefaultsSavedInTheInvoiceCardFillTheNextNewInvoice()
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        theMain.TabDatabase.SelectedTab = theMain.TabPageInvoice
+        Dim theShown As New List(Of String)
+        Harness.Answer(Of InvoiceDialog)(Sub(d)
+                                             d.TextInformation.Text = "Paid within 30 days"
+                                             d.ToolNotesSetDefault.PerformClick()
+                                             d.DataGridCustom.Rows.Add("Order", "A-12")
+                                             d.ToolCustomSetDefault.PerformClick()
+                                             d.TabInvoiceDetails.SelectedTab = d.TabPageTax
+                                             d.TextSpecialTaxLabel1.Text = "Eco"
+                                             d.TextSpecialTax1.Text = "2.5"
+                                             d.CheckSpecialTax1.Checked = True
+                                             d.ButtonTaxSetDefault.PerformClick()
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolInvoiceAdd.PerformClick()
+        Harness.Answer(Of InvoiceDialog)(Sub(d)
+                                             theShown.AddRange({d.TextInformation.Text, d.TextSpecialTaxLabel1.Text, CDec(d.TextSpecialTax1.Text).ToString(Globalization.CultureInfo.InvariantCulture), d.CheckSpecialTax1.Checked.ToString})
+                                             theShown.AddRange(d.DataGridCustom.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)))
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolInvoiceAdd.PerformClick()
+        Assert.Equal({"Paid within 30 days", "Eco", "2.5", "True", "Order=A-12"}, theShown)
+    End Sub
+
 End Class
