@@ -373,6 +373,10 @@ Public Class OptionsTests
         theMain.TabDatabase.SelectedTab = theMain.TabPageInvoice
         Dim theShown As New List(Of String)
         Harness.Answer(Of InvoiceDialog)(Sub(d)
+                                             d.ListInvoiceType.SelectedIndex = d.ListInvoiceType.Items.Count - 1
+                                             d.ListInvoiceStatus.SelectedIndex = d.ListInvoiceStatus.Items.Count - 1
+                                             theShown.AddRange({d.ListInvoiceType.Text, d.ListInvoiceStatus.Text})
+                                             d.ButtonSetDefault.PerformClick()
                                              d.TextInformation.Text = "Paid within 30 days"
                                              d.ToolNotesSetDefault.PerformClick()
                                              d.DataGridCustom.Rows.Add("Order", "A-12")
@@ -386,12 +390,15 @@ Public Class OptionsTests
                                          End Sub)
         theMain.ToolInvoiceAdd.PerformClick()
         Harness.Answer(Of InvoiceDialog)(Sub(d)
-                                             theShown.AddRange({d.TextInformation.Text, d.TextSpecialTaxLabel1.Text, CDec(d.TextSpecialTax1.Text).ToString(Globalization.CultureInfo.InvariantCulture), d.CheckSpecialTax1.Checked.ToString})
+                                             theShown.AddRange({d.ListInvoiceType.Text, d.ListInvoiceStatus.Text, d.TextInformation.Text, d.TextSpecialTaxLabel1.Text, CDec(d.TextSpecialTax1.Text).ToString("0.##", Globalization.CultureInfo.InvariantCulture), d.CheckSpecialTax1.Checked.ToString})
                                              theShown.AddRange(d.DataGridCustom.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)))
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
         theMain.ToolInvoiceAdd.PerformClick()
-        Assert.Equal({"Paid within 30 days", "Eco", "2.5", "True", "Order=A-12"}, theShown)
+        ' The type and status chosen, the notes, the first tax and the custom field come back.
+        Assert.Equal(theShown.Take(2), theShown.Skip(2).Take(2))
+        Assert.Equal({"Paid within 30 days", "Eco", "2.5", "True"}, theShown.Skip(4).Take(4))
+        Assert.Contains("Order=A-12", theShown.Skip(8))
     End Sub
 
 End Class

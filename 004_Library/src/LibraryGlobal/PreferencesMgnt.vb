@@ -254,7 +254,7 @@ Namespace LibraryGlobal
 
         ''' <summary>
         ''' Stores theValue as the preference theKey of theSection (a Collection or another list
-        ''' is stored as a list); saved at once. The image of a PictureBox is stored as the
+        ''' is stored as a list, an Enum as its number); saved at once. The image of a PictureBox is stored as the
         ''' preference named theSection in the section theKey (a window's name), where
         ''' GetPreferences(name, picture, window) reads it.
         ''' </summary>
@@ -264,7 +264,7 @@ Namespace LibraryGlobal
                 If TypeOf theValue Is Collections.IEnumerable AndAlso Not TypeOf theValue Is String Then
                     theAppPrefs.SetList(theKey, DirectCast(theValue, Collections.IEnumerable), theSection)
                 Else
-                    theAppPrefs.SetValue(theKey, If(theValue Is Nothing, Nothing, Convert.ToString(theValue, Globalization.CultureInfo.InvariantCulture)), theSection)
+                    theAppPrefs.SetValue(theKey, If(theValue Is Nothing, Nothing, Convert.ToString(If(TypeOf theValue Is [Enum], Convert.ToInt64(theValue), theValue), Globalization.CultureInfo.InvariantCulture)), theSection)
                 End If
                 Return True
             Catch ex As Exception
