@@ -321,13 +321,14 @@ Partial Public Class AddressBookForm
                     ' theDataDir is joined without a separator, so it must already end with one.
                     ' Product.html is overwritten on every call.
                     Dim TheHTMLfile As String = TheAddressBook.theDataDir & "Product.html"
-                    Dim TheHTML As String = BrowserProduct.DocumentText
+                    ' The card as DisplayHtmlProduct built it (the browser of Mono keeps no text).
+                    Dim TheHTML As String = TheAddressBook.GetHtmlFromXmlProduct(CurrentProduct, Nothing, True)
                     If (Len(TheHTML) > 0) Then
 
                         If PutTextToFile(TheHTML, TheHTMLfile) Then
                             ' The file opens in whatever program is registered for .html, and only
                             ' after it has been written.
-                            Diagnostics.Process.Start(TheHTMLfile)
+                            LibraryGlobal.AppMgnt.OpenWithDefaultHandler(TheHTMLfile)
                         End If
                     End If
                 End If

@@ -121,7 +121,7 @@ Partial Public Class AddressBookForm
 
                 ' The grid background goes in as the signed ARGB integer in text, so Color.White
                 ' becomes "-1".
-                ValueId = TheAddressBook.theProducts.Display(CurrentProduct, TheAddressBook, , True, Me.DataGridProduct.BackgroundColor.ToArgb.ToString, TheAddressBook.AcceptToAddDirectory)
+                ValueId = TheAddressBook.theProducts.Display(CurrentProduct, TheAddressBook, VbGUImgnt.displayDialogType.changeDialog, True, Me.DataGridProduct.BackgroundColor.ToArgb.ToString, TheAddressBook.AcceptToAddDirectory)
 
                 ' An empty returned id skips the refresh and the category check.
                 If Len(ValueId) > 0 Then

@@ -808,9 +808,10 @@ Partial Class ProductDialog
         'DataGridCustom
         '
         Me.DataGridCustom.AllowUserToOrderColumns = True
-        Me.DataGridCustom.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.DisplayedCells
         Me.DataGridCustom.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.DataGridCustom.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.ColCustomLabel, Me.ColCustomInfo})
+        ' Set after the columns: Mono sizes the new row's cells while a column is being added.
+        Me.DataGridCustom.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.DisplayedCells
         Me.DataGridCustom.Dock = System.Windows.Forms.DockStyle.Fill
         Me.DataGridCustom.Location = New System.Drawing.Point(3, 28)
         Me.DataGridCustom.Name = "DataGridCustom"

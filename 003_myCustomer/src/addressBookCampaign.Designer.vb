@@ -282,10 +282,11 @@ Partial Class AddressBookCampaign
         'DataGridCustom
         '
         Me.DataGridCustom.AllowUserToOrderColumns = True
-        Me.DataGridCustom.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DataGridCustom.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.DataGridCustom.ColumnHeadersHeight = 25
         Me.DataGridCustom.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.ColCustomLabel, Me.ColCustomInfo})
+        ' Set after the columns: Mono sizes the new row's cells while a column is being added.
+        Me.DataGridCustom.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DataGridCustom.Dock = System.Windows.Forms.DockStyle.Fill
         Me.DataGridCustom.Enabled = False
         Me.DataGridCustom.Location = New System.Drawing.Point(0, 0)

@@ -13,7 +13,7 @@ Namespace LibraryGlobal
         ''' xdg-open on Linux, the shell elsewhere.
         ''' </summary>
         ''' <returns>True when the handler was started.</returns>
-        Friend Function OpenWithDefaultHandler(theTarget As String) As Boolean
+        Public Function OpenWithDefaultHandler(theTarget As String) As Boolean
             If Len(theTarget) <= 0 Then Return False
             If Environment.OSVersion.Platform = PlatformID.Unix OrElse Environment.OSVersion.Platform = PlatformID.MacOSX Then
                 Process.Start(New ProcessStartInfo("xdg-open", """" & theTarget.Replace("""", "\""") & """") With {.UseShellExecute = False})

@@ -1,0 +1,244 @@
+Imports System.Xml
+
+''' <summary>
+''' The jobs of the Products page and of the product card (jobs.md D01-D20), run from the program's
+''' start on a book that each test makes, through the main window's and the card's own handlers.
+''' </summary>
+Public Class ProductsTests
+    Implements IDisposable
+
+    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Harness.Finish()
+    End Sub
+
+    ' Opens the main window on a new book holding Product.xml made of theProducts (Product nodes)
+    ' and shows the Products page.
+    Private Function OpenWith(theProducts As String) As AddressBookForm
+        Harness.Start()
+        Dim theBook As String = Harness.NewBook()
+        If theProducts IsNot Nothing Then
+            File.WriteAllText(theBook & "Product.xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Products>" & theProducts & "</Products></Root>")
+        End If
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        theMain.TabDatabase.SelectedTab = theMain.TabPageProduct
+        Harness.Pump(100)
+        Return theMain
+    End Function
+
+    ' A product node as the program writes it.
+    Private Shared Function ProductNode(theId As Integer, theName As String, thePrice As String, Optional theTax As String = "0",
+                                        Optional isPrivate As Boolean = False, Optional isReminder As Boolean = False,
+                                        Optional theMore As String = "") As String
+        Return "<Product id=""" & theId & """ created=""01/02/2026 10:00:00"" changed=""01/02/2026 10:00:00"" Personal=""" & isPrivate &
+               """ Reminder=""" & isReminder & """><Name>" & theName & "</Name><Price value=""1"">" & thePrice & "</Price><Discount>0</Discount><Tax>" &
+               theTax & "</Tax><Rank>0</Rank>" & theMore & "</Product>"
+    End Function
+
+    Private Shared Function Names(theMain As AddressBookForm) As List(Of String)
+        Return theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Label").Value)).ToList
+    End Function
+
+    Private Shared Sub SelectRow(theMain As AddressBookForm, theName As String)
+        theMain.DataGridProduct.ClearSelection()
+        theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Label").Value) = theName).Selected = True
+        Harness.Pump(50)
+    End Sub
+
+    <Fact>
+    Public Sub D01_ListProductsOfTheBook()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", "20", theMore:="<Reference>R-1</Reference>") &
+                                                  ProductNode(101, "Desk", "99", isReminder:=True))
+        Assert.Equal({"Chair", "Desk"}, Names(theMain).OrderBy(Function(n) n))
+        Dim theChair As DataGridViewRow = theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Label").Value) = "Chair")
+        Assert.Equal("R-1", theChair.Cells("Reference").Value)
+        Assert.Equal(12.5D, CDec(theChair.Cells("Price").Value))
+        Assert.Equal("100", theChair.Cells("id").Value)
+        ' A reminder's row takes the reminder colour.
+        Dim theDesk As DataGridViewRow = theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Label").Value) = "Desk")
+        Assert.Equal(AddressBookGeneric.GetTableRemindColor.ToArgb, theDesk.DefaultCellStyle.BackColor.ToArgb)
+        Assert.Equal("2", theMain.ToolProductCount.Text)
+    End Sub
+
+    <Fact>
+    Public Sub D02_CardOfTheSelectedProduct()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "99"))
+        SelectRow(theMain, "Desk")
+        ' The card is made from the product's node (ProductNode.xml) through the book's XSL; the row
+        ' stays selected only when the card was shown.
+        Dim theNode As New XmlDocument
+        theNode.Load(BookFile("ProductNode.xml"))
+        Assert.Equal("Desk", theNode.SelectSingleNode("//Name").InnerText)
+        Assert.Equal("Desk", CStr(theMain.DataGridProduct.SelectedRows(0).Cells("Label").Value))
+    End Sub
+
+    <Fact>
+    Public Sub D03_WebPageOfTheSelectedProduct()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "99"))
+        CardsHelp.WatchOpened()
+        SelectRow(theMain, "Chair")
+        theMain.ToolProductDisplayWeb.PerformClick()
+        Assert.Contains("Chair", File.ReadAllText(BookFile("Product.html")))
+        Assert.Equal({BookFile("Product.html")}, CardsHelp.OpenedTargets())
+    End Sub
+
+    <Fact>
+    Public Sub D04_AddProduct()
+        Dim theMain As AddressBookForm = OpenWith(Nothing)
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Lamp"
+                                             d.TextReference.Text = "L-7"
+                                             d.TextPrice.Text = "30"
+                                             d.TextTax.Text = "20"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Assert.Equal({"Lamp"}, Names(theMain))
+        Dim theNode As XmlNode = Stored("Lamp")
+        Assert.Equal("L-7", theNode.SelectSingleNode("Reference").InnerText)
+        Assert.Equal(30D, CDec(theNode.SelectSingleNode("Price").InnerText))
+        Assert.Equal(20D, CDec(theNode.SelectSingleNode("Tax").InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub D05_ChangeProduct()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", "20"))
+        SelectRow(theMain, "Chair")
+        Dim theShown As String = Nothing
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theShown = d.TextProduct.Text & "/" & CInt(d.TextTax.Text)
+                                             d.TextProduct.Text = "Armchair"
+                                             d.TextPrice.Text = "15"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal("Chair/20", theShown)
+        Assert.Equal({"Armchair"}, Names(theMain))
+        Dim theNode As XmlNode = Stored("Armchair")
+        Assert.Equal("100", theNode.Attributes("id").Value)
+        Assert.Equal(15D, CDec(theNode.SelectSingleNode("Price").InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub D06_DuplicateProduct()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", "20"))
+        SelectRow(theMain, "Chair")
+        ' The copy is made once the question is confirmed, without its card.
+        CardsHelp.ReplyButton("Yes_Button")
+        theMain.ToolProductDuplicate.PerformClick()
+        Assert.Equal({"Chair", "Chair*"}, Names(theMain).OrderBy(Function(n) n))
+        Dim theCopy As XmlNode = Stored("Chair*")
+        Assert.NotEqual("100", theCopy.Attributes("id").Value)
+        Assert.Equal(12.5D, CDec(theCopy.SelectSingleNode("Price").InnerText))
+        Assert.Equal(20D, CDec(theCopy.SelectSingleNode("Tax").InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub D07_DeleteSelectedProducts()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2") & ProductNode(102, "Lamp", "3"))
+        SelectRow(theMain, "Chair")
+        theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Label").Value) = "Lamp").Selected = True
+        CardsHelp.ReplyButton("Yes_Button")
+        theMain.ToolProductDelete.PerformClick()
+        Assert.Equal({"Desk"}, Names(theMain))
+        Assert.Equal({"Desk"}, StoredNames())
+    End Sub
+
+    <Fact>
+    Public Sub D08_ClearProducts()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2"))
+        CardsHelp.ReplyButton("Yes_Button")
+        theMain.ToolProductClear.PerformClick()
+        Assert.Empty(Names(theMain))
+        Assert.Empty(StoredNames())
+    End Sub
+
+    ' A file of the test's book.
+    Private Shared Function BookFile(theName As String) As String
+        Return Harness.MainDir & "Book" & Path.DirectorySeparatorChar & theName
+    End Function
+
+    ' The names of the products kept in the book's Product.xml.
+    Private Shared Function StoredNames() As List(Of String)
+        Dim theFile As New XmlDocument
+        theFile.Load(BookFile("Product.xml"))
+        Return theFile.SelectNodes("/Root/Products/Product/Name").Cast(Of XmlNode).Select(Function(n) n.InnerText).ToList
+    End Function
+
+    ' The stored node of the product named theName.
+    Private Shared Function Stored(theName As String) As XmlNode
+        Dim theFile As New XmlDocument
+        theFile.Load(BookFile("Product.xml"))
+        Return theFile.SelectSingleNode("/Root/Products/Product[Name='" & theName & "']")
+    End Function
+
+End Class
+
+''' <summary>
+''' Answers of the product, invoice card, statistics and campaign tests to the library's stock
+''' windows (question, message, text), to the file windows of Mono, and a stand-in xdg-open that
+''' records what the program opens.
+''' </summary>
+Friend Module CardsHelp
+
+    ''' <summary>Texts of the stock messages answered with ReplyOk, in order.</summary>
+    Friend ReadOnly Messages As New List(Of String)
+    Private openedLog As String
+
+    Private Function IsStock(f As Form) As Boolean
+        Return f.GetType().Name = "DialogWindow"
+    End Function
+
+    ''' <summary>Answers the next stock question with the button theButton (Yes_Button, No_Button, OK_Button...).</summary>
+    Friend Sub ReplyButton(theButton As String)
+        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, theButton), AddressOf IsStock)
+    End Sub
+
+    ''' <summary>Answers the next stock message with OK, its text kept in Messages.</summary>
+    Friend Sub ReplyOk()
+        Harness.Answer(Of Form)(Sub(f)
+                                    Messages.Add(String.Join(" ", f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text)))
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, AddressOf IsStock)
+    End Sub
+
+    ''' <summary>Answers the next stock text window with theText and OK.</summary>
+    Friend Sub ReplyText(theText As String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextValue").Text = theText
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, AddressOf IsStock)
+    End Sub
+
+    ''' <summary>Answers the next file window (open or save) with thePath.</summary>
+    Friend Sub ReplyFile(thePath As String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    f.Controls.OfType(Of ComboBox)().First().Text = thePath
+                                    f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                                End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
+    End Sub
+
+    ''' <summary>
+    ''' Puts a stand-in xdg-open first on the PATH: it records its arguments, one call a line, and
+    ''' opens nothing.
+    ''' </summary>
+    Friend Sub WatchOpened()
+        Messages.Clear()
+        Dim theDir As String = Harness.MainDir & "bin"
+        Directory.CreateDirectory(theDir)
+        openedLog = Harness.MainDir & "opened.txt"
+        File.WriteAllText(theDir & "/xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & openedLog & "'" & vbLf)
+        Process.Start("chmod", "+x """ & theDir & "/xdg-open""").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", theDir & ":" & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    ''' <summary>What the stand-in xdg-open was given since WatchOpened.</summary>
+    Friend Function OpenedTargets() As List(Of String)
+        For i As Integer = 1 To 30
+            If File.Exists(openedLog) Then Exit For
+            Harness.Pump(100)
+        Next
+        Return If(File.Exists(openedLog), File.ReadAllLines(openedLog).ToList(), New List(Of String))
+    End Function
+
+End Module
