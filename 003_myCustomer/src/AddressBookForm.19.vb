@@ -130,9 +130,7 @@ Partial Public Class AddressBookForm
             ' for every row.
             Dim TheRowContent(searchDialog.DataGVlist.Columns.Count - 1) As String
             Dim TheRowColor As String = Nothing
-            ' The result must hold a table named "Contacts". Otherwise the lookup returns Nothing
-            ' and reading Rows throws.
-            For Each TheRow As DataRow In TheResult.Tables("Contacts").Rows
+            For Each TheRow As DataRow In TheResult.Tables(ClassProductMgnt.XmlProducts).Rows
                 ' Personal only gives LightGreen, Reminder only gives Yellow, and both give
                 ' LightBlue. Neither leaves Nothing, the default color. CBool throws on a DBNull
                 ' flag, which ends the search in the Catch.

@@ -53,6 +53,8 @@ Partial Public Class AddressBookForm
                             ErrorListMgnt.AddError("AddressBookDlg- setting private Product value operation failed.|" & CLng(oneRow.Cells.Item("id").Value), False, False, True, True, LogEventManagement.TypeOfLog.Error)
                         Else
                             onePrivate = True
+                            ' The list is refilled from the table of products: it takes the new flag.
+                            TheAddressBook.theProducts.UpdateTable(theId.ToString)
                             ' The row colour depends on both flags: the combined colour when the
                             ' product is also a reminder, otherwise the private colour.
                             oneRow.DefaultCellStyle.BackColor = Color.FromArgb(CInt(If(oneProduct.Reminder, AddressBookGeneric.GetTableRemindPrivateColor.ToArgb.ToString, AddressBookGeneric.GetTablePrivateColor.ToArgb.ToString)))
@@ -129,6 +131,8 @@ Partial Public Class AddressBookForm
                             ErrorListMgnt.AddError("AddressBookDlg- setting reminder Product value operation failed.|" & CLng(oneRow.Cells.Item("id").Value), False, False, True, True, LogEventManagement.TypeOfLog.Error)
                         Else
                             oneReminder = True
+                            ' The list is refilled from the table of products: it takes the new flag.
+                            TheAddressBook.theProducts.UpdateTable(theId.ToString)
                             ' The row colour depends on both flags: the combined colour when the
                             ' product is also private, otherwise the reminder colour.
                             oneRow.DefaultCellStyle.BackColor = Color.FromArgb(CInt(If(oneProduct.Personal, AddressBookGeneric.GetTableRemindPrivateColor.ToArgb.ToString, AddressBookGeneric.GetTableRemindColor.ToArgb.ToString)))

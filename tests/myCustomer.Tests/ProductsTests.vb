@@ -1,4 +1,5 @@
 Imports System.Xml
+Imports LibraryGlobal
 
 ''' <summary>
 ''' The jobs of the Products page and of the product card (jobs.md D01-D20), run from the program's
@@ -13,10 +14,16 @@ Public Class ProductsTests
     End Sub
 
     ' Opens the main window on a new book holding Product.xml made of theProducts (Product nodes)
-    ' and shows the Products page.
-    Private Function OpenWith(theProducts As String) As AddressBookForm
+    ' and the product categories theCategories, and shows the Products page.
+    Private Function OpenWith(theProducts As String, Optional theCategories As String = Nothing) As AddressBookForm
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
+        If theCategories IsNot Nothing Then
+            Dim theProperties As New XmlDocument
+            theProperties.Load(theBook & "AddressBook.xml")
+            theProperties.SelectSingleNode("/Root/AddressBook").AppendChild(theProperties.CreateElement("ProductCategory")).InnerText = theCategories
+            theProperties.Save(theBook & "AddressBook.xml")
+        End If
         If theProducts IsNot Nothing Then
             File.WriteAllText(theBook & "Product.xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Products>" & theProducts & "</Products></Root>")
         End If
@@ -153,6 +160,165 @@ Public Class ProductsTests
         Assert.Empty(StoredNames())
     End Sub
 
+    <Fact>
+    Public Sub D09_SearchQuickAndByTag()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Tags>wood;red</Tags>") &
+                                                  ProductNode(101, "Desk", "2", theMore:="<Tags>wood</Tags>") & ProductNode(102, "Lamp", "3"))
+        ' Quick search: the rows holding the text are selected and counted.
+        CardsHelp.ReplyText("desk")
+        CardsHelp.ReplyOk()
+        theMain.ToolProductSearch.PerformButtonClick()
+        Assert.Equal({"Desk"}, SelectedNames(theMain))
+        ' Tag search: a tag matches as a whole, whatever its case.
+        CardsHelp.ReplyText("WOOD")
+        CardsHelp.ReplyOk()
+        theMain.ToolProductSearchTags.PerformClick()
+        Assert.Equal({"Chair", "Desk"}, SelectedNames(theMain))
+        Assert.EndsWith("2", CardsHelp.Messages(1))
+    End Sub
+
+    <Fact>
+    Public Sub D09_SearchAdvancedInOneColumn()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Reference>DESK-1</Reference>") &
+                                                  ProductNode(101, "Desk", "2") & ProductNode(102, "Lamp", "3"))
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextValue").Text = "desk"
+                                    Dim theColumns As ComboBox = Harness.Find(Of ComboBox)(f, "ComboColumn")
+                                    theColumns.SelectedItem = theMain.DataGridProduct.Columns("Reference").HeaderText
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.GetType().Name = "DialogWindow")
+        theMain.ToolProductSearchAdvanced.PerformClick()
+        Assert.Equal({"Chair"}, SelectedNames(theMain))
+    End Sub
+
+    <Fact>
+    Public Sub D09_SearchExtendedOpensTheFoundCard()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Description>oak wood</Description>") &
+                                                  ProductNode(101, "Desk", "2"))
+        Dim theFound As New List(Of String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    f.Controls.OfType(Of TextBox)().First().Text = "oak wood"
+                                    f.AcceptButton.PerformClick()
+                                End Sub, Function(f) f.GetType().Name <> "DialogWindow" AndAlso f.GetType().Name <> "GridViewDialog")
+        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(d)
+                                                           theFound.AddRange(d.DataGVlist.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                                                           d.DataGVlist.Rows(0).Selected = True
+                                                           d.OK_Button.PerformClick()
+                                                       End Sub)
+        Dim theCard As String = Nothing
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theCard = d.TextProduct.Text
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductSearchExtended.PerformClick()
+        Assert.Equal({"Chair"}, theFound)
+        Assert.Equal("Chair", theCard)
+    End Sub
+
+    <Fact>
+    Public Sub D10_PrintTheList()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2"))
+        ' The preview of the list's pages, or the library's message on a machine without printer.
+        Dim theShown As String = Nothing
+        Harness.Answer(Of Form)(Sub(f)
+                                    If TypeOf f Is PrintPreviewDialog Then
+                                        theShown = DirectCast(f, PrintPreviewDialog).Document.DocumentName
+                                    Else
+                                        theShown = String.Join(" ", f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text))
+                                    End If
+                                    f.Close()
+                                End Sub)
+        theMain.ToolProductPrint.PerformClick()
+        If Drawing.Printing.PrinterSettings.InstalledPrinters.Count > 0 Then
+            Assert.Equal(theMain.TabPageProduct.Text, theShown)
+        Else
+            Assert.Equal("No printer is installed.", theShown)
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub D11_ExportTheListToCsv()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", theMore:="<Reference>R;1</Reference>") & ProductNode(101, "Desk", "2"))
+        Dim theFile As String = Harness.MainDir & "products.csv"
+        CardsHelp.ReplyButton("No_Button")
+        CardsHelp.ReplyFile(theFile)
+        theMain.ToolProductExport.PerformButtonClick()
+        Dim theLines As String() = File.ReadAllLines(theFile)
+        Assert.Equal(3, theLines.Length)
+        Assert.Equal("Label;Reference;Code;Price;Tax;Description", theLines(0))
+        ' A value holding the separator is quoted (the question to split it was answered No).
+        Assert.Contains("Chair;""R;1"";;12.50;0;", theLines)
+    End Sub
+
+    <Fact>
+    Public Sub D12_ExportSelectedProductsToXml()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "2"))
+        SelectRow(theMain, "Desk")
+        Dim theFile As String = Harness.MainDir & "products.xml"
+        CardsHelp.ReplyFile(theFile)
+        theMain.ToolProductExportXml.PerformClick()
+        Dim theExport As New XmlDocument
+        theExport.Load(theFile)
+        Assert.Equal({"Desk"}, theExport.SelectNodes("//Product/Name").Cast(Of XmlNode).Select(Function(n) n.InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub D13_ChooseTheColumns()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", theMore:="<Code>C-9</Code>"))
+        Dim theCategory As String = LanguageMgnt.GetClassLabel("Contact", 30)
+        CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Code", False}, {theCategory, True}})
+        theMain.ToolProductOption.PerformButtonClick()
+        Dim theShown As List(Of String) = theMain.DataGridProduct.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList
+        Assert.DoesNotContain("Code", theShown)
+        Assert.Contains(theCategory, theShown)
+        Assert.Contains("Price", theShown)
+        ' The choice is kept in the products' file and read again at the next opening.
+        Dim theFile As New XmlDocument
+        theFile.Load(BookFile("Product.xml"))
+        Assert.Contains(theCategory, theFile.SelectNodes("/Root/Preferences/Product/*/Columns/*").Cast(Of XmlNode).Select(Function(n) n.InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub D14_FilterByCategory()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Categories><Category>Furniture</Category></Categories>") &
+                                                  ProductNode(101, "Bulb", "2", theMore:="<Categories><Category>Light</Category></Categories>") &
+                                                  ProductNode(102, "Lamp", "3", theMore:="<Categories><Category>Light</Category><Category>Furniture</Category></Categories>"),
+                                                  "Furniture;Light")
+        Assert.Equal({"Furniture", "Light"}, theMain.ListCategoryProduct.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        theMain.ListCategoryProduct.Items(1).Checked = True
+        Harness.Pump(50)
+        Assert.Equal({"Bulb", "Lamp"}, Names(theMain).OrderBy(Function(n) n))
+        ' The category window checks the chosen ones only.
+        CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Furniture", True}, {"Light", False}})
+        theMain.ToolProductOptionChooseCategory.PerformClick()
+        Assert.Equal({"Chair", "Lamp"}, Names(theMain).OrderBy(Function(n) n))
+        theMain.ToolProductOptionUnselectCategory.PerformClick()
+        Assert.Equal(3, Names(theMain).Count)
+    End Sub
+
+    <Fact>
+    Public Sub D15_PrivateAndReminderFlags()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2") & ProductNode(102, "Safe", "3", isPrivate:=True))
+        ' The private products are left out of the list until the option shows them.
+        Assert.Equal({"Chair", "Desk"}, Names(theMain).OrderBy(Function(n) n))
+        theMain.ToolProductOptionHidePrivate.PerformClick()
+        Assert.Equal({"Chair", "Desk", "Safe"}, Names(theMain).OrderBy(Function(n) n))
+        SelectRow(theMain, "Chair")
+        theMain.ToolProductOptionSetPrivate.PerformClick()
+        SelectRow(theMain, "Desk")
+        theMain.ToolProductOptionSetReminder.PerformClick()
+        Assert.Equal("True", Stored("Chair").Attributes("Personal").Value)
+        Assert.Equal("True", Stored("Desk").Attributes("Reminder").Value)
+        Assert.Equal("False", Stored("Desk").Attributes("Personal").Value)
+        theMain.ToolProductOptionHidePrivate.PerformClick()
+        Assert.Equal({"Desk"}, Names(theMain))
+        Assert.Equal(AddressBookGeneric.GetTableRemindColor.ToArgb, theMain.DataGridProduct.Rows(0).DefaultCellStyle.BackColor.ToArgb)
+    End Sub
+
+    Private Shared Function SelectedNames(theMain As AddressBookForm) As List(Of String)
+        Return theMain.DataGridProduct.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Label").Value)).OrderBy(Function(n) n).ToList
+    End Function
+
     ' A file of the test's book.
     Private Shared Function BookFile(theName As String) As String
         Return Harness.MainDir & "Book" & Path.DirectorySeparatorChar & theName
@@ -210,10 +376,28 @@ Friend Module CardsHelp
                                 End Sub, AddressOf IsStock)
     End Sub
 
+    ''' <summary>
+    ''' Answers the next stock check list: the items of theChecks get their check state (the others
+    ''' keep theirs), theNew is added as a new item, then OK.
+    ''' </summary>
+    Friend Sub ReplyChecks(theChecks As Dictionary(Of String, Boolean), Optional theNew As String = Nothing)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Dim theBox As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
+                                    For Each theCheck In theChecks
+                                        theBox.SetItemChecked(theBox.Items.IndexOf(theCheck.Key), theCheck.Value)
+                                    Next
+                                    If theNew IsNot Nothing Then
+                                        Harness.Find(Of TextBox)(f, "TextNewValue").Text = theNew
+                                        Harness.Click(f, "Add_Button")
+                                    End If
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, AddressOf IsStock)
+    End Sub
+
     ''' <summary>Answers the next file window (open or save) with thePath.</summary>
     Friend Sub ReplyFile(thePath As String)
         Harness.Answer(Of Form)(Sub(f)
-                                    f.Controls.OfType(Of ComboBox)().First().Text = thePath
+                                    f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = thePath
                                     f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
                                 End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
     End Sub
