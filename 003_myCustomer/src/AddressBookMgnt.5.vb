@@ -149,7 +149,10 @@ Partial Public Module AddressBookMgnt
                         'search in customs columns if existing in dataset
                         If srcData.Tables.Contains("Customs") Then
                             If srcData.Tables("Customs").Columns.Contains(UCase(tmpColumn.HeaderText)) Then
-                                theRow(fieldIndex) = srcData.Tables("Customs").Columns(tmpColumn.HeaderText.ToUpper).ToString
+                                ' The product's custom rows (relation customID) hold one field each.
+                                For Each customRow As DataRow In theDataRow.GetChildRows("customID")
+                                    If Not IsDBNull(customRow(tmpColumn.HeaderText.ToUpper)) Then theRow(fieldIndex) = customRow(tmpColumn.HeaderText.ToUpper).ToString
+                                Next
                             End If
                         End If
                 End Select

@@ -233,10 +233,10 @@ Partial Public Class ProductDialog
     Private Sub TextWebSite_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles TextWebSite.LinkClicked
         Try
             logIt("Launching of web site display with external default browser.")
-            ' The link is marked visited before the launch, so it stays marked even when
-            ' Process.Start fails. An empty or unlaunchable text ends in the catch below.
+            ' The link is marked visited before the launch (xdg-open on Linux), so it stays marked
+            ' even when the launch fails. An empty text opens nothing.
             TextWebSite.LinkVisited = True
-            Process.Start(TextWebSite.Text)
+            AppMgnt.OpenWithDefaultHandler(TextWebSite.Text)
         Catch ex As Exception
             Call ErrorListMgnt.AddError(InfoLabel & "- clicking url operation failed.|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
         End Try

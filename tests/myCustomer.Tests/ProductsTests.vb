@@ -315,6 +315,187 @@ Public Class ProductsTests
         Assert.Equal(AddressBookGeneric.GetTableRemindColor.ToArgb, theMain.DataGridProduct.Rows(0).DefaultCellStyle.BackColor.ToArgb)
     End Sub
 
+    <Fact>
+    Public Sub D16_CardFieldsCategoryCustomNotesAndLink()
+        Dim theMain As AddressBookForm = OpenWith(Nothing, "Furniture;Light")
+        CardsHelp.WatchOpened()
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Chair"
+                                             d.TextPrice.Text = "abc"
+                                             d.TextTax.Text = "5.5"
+                                             d.TextCode.Text = "C-9"
+                                             d.TextDescription.Text = "Oak chair"
+                                             d.TextTags.Text = "wood"
+                                             ' Categories: the book's ones offered, a new one added.
+                                             CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Furniture", True}}, "Garden")
+                                             d.ButtonCategorySelect.PerformClick()
+                                             Dim theRow As Integer = d.DataGridCustom.Rows.Add("Color", "Red")
+                                             d.TextNotes.Text = "Solid. "
+                                             d.ToolNotesDate.PerformClick()
+                                             CardsHelp.ReplyText("example.org/chair")
+                                             d.ButtonWebEditLink.PerformClick()
+                                             GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.TextWebSite, {New LinkLabelLinkClickedEventArgs(Nothing)})
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Dim theNode As XmlNode = Stored("Chair")
+        ' A price that is not a number is taken as 0.
+        Assert.Equal(0D, CDec(theNode.SelectSingleNode("Price").InnerText))
+        Assert.Equal(5.5D, CDec(theNode.SelectSingleNode("Tax").InnerText))
+        Assert.Equal("C-9", theNode.SelectSingleNode("Code").InnerText)
+        Assert.Equal("Oak chair", theNode.SelectSingleNode("Description").InnerText)
+        Assert.Equal({"Furniture", "Garden"}, theNode.SelectNodes("Categories/Category").Cast(Of XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(n) n))
+        Assert.Equal("Red", theNode.SelectSingleNode("Customs/Custom[Label='Color']/Data").InnerText)
+        ' The date comes in at the caret, here before the text.
+        Assert.StartsWith(Now.ToString("d"), theNode.SelectSingleNode("Notes").InnerText)
+        Assert.EndsWith(" : Solid. ", theNode.SelectSingleNode("Notes").InnerText)
+        Assert.Equal("https://example.org/chair", theNode.SelectSingleNode("Web").InnerText)
+        Assert.Equal({"example.org/chair"}, CardsHelp.OpenedTargets())
+        ' The new category joins the page's list.
+        Assert.Contains("Garden", theMain.ListCategoryProduct.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+    End Sub
+
+    <Fact>
+    Public Sub D16_CustomFieldsDefaultsColumnsAndCsv()
+        Dim theMain As AddressBookForm = OpenWith(Nothing)
+        Dim theCsv As String = Harness.MainDir & "custom.csv"
+        ' First card: its labels become the default ones, its fields go to a CSV file, and the
+        ' field Color becomes a column of the list.
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Chair"
+                                             d.DataGridCustom.Rows.Add("Color", "Red")
+                                             d.DataGridCustom.Rows.Add("Size", "L")
+                                             d.ToolCustomDefaultLabel.PerformClick()
+                                             CardsHelp.ReplyButton("No_Button")
+                                             CardsHelp.ReplyFile(theCsv)
+                                             d.ButtonCustomExport.PerformClick()
+                                             CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Color", True}})
+                                             d.ButtonCustomDefaultValue.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Assert.Equal("Red", CStr(theMain.DataGridProduct.Rows(0).Cells("Color").Value))
+        ' Second card: the default labels are there, the CSV file brings its fields back.
+        Dim theLabels As List(Of String) = Nothing
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theLabels = d.DataGridCustom.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToList
+                                             d.DataGridCustom.Rows.Clear()
+                                             d.TextProduct.Text = "Desk"
+                                             CardsHelp.ReplyButton("No_Button")
+                                             CardsHelp.ReplyFile(theCsv)
+                                             d.ButtonCustomImport.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Assert.Equal({"Color", "Size"}, theLabels)
+        Assert.Equal("L", Stored("Desk").SelectSingleNode("Customs/Custom[Label='Size']/Data").InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub D17_ProductImage()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1"))
+        Dim thePicture As String = Harness.MainDir & "chair.png"
+        Using theImage As New Drawing.Bitmap(20, 10)
+            theImage.Save(thePicture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        SelectRow(theMain, "Chair")
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             CardsHelp.ReplyFile(thePicture)
+                                             d.ButtonAddImage.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal(Convert.ToBase64String(File.ReadAllBytes(thePicture)), Stored("Chair").SelectSingleNode("Logo").InnerText)
+        ' The card shows the image again; clearing it drops it from the product.
+        Dim theShown As Drawing.Size
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theShown = d.PicturePhoto.Image.Size
+                                             CardsHelp.ReplyButton("Yes_Button")
+                                             d.ButtonClearImage.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal(New Drawing.Size(20, 10), theShown)
+        Assert.Null(Stored("Chair").SelectSingleNode("Logo"))
+    End Sub
+
+    <Fact>
+    Public Sub D17_LargeImageIsKeptWithAWarning()
+        Dim theMain As AddressBookForm = OpenWith(Nothing)
+        Dim thePicture As String = Harness.MainDir & "big.png"
+        Using theImage As New Drawing.Bitmap(1200, 800)
+            theImage.Save(thePicture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Poster"
+                                             CardsHelp.ReplyFile(thePicture)
+                                             CardsHelp.ReplyOk()
+                                             d.MenuImageLoad.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Assert.EndsWith(" 1200x800", CardsHelp.Messages.Single())
+        Assert.NotNull(Stored("Poster").SelectSingleNode("Logo"))
+    End Sub
+
+    <Fact>
+    Public Sub D18_HistoryAndLinks()
+        Dim theMain As AddressBookForm = OpenWith(Nothing)
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Chair"
+                                             d.ButtonHistory.PerformClick()
+                                             Harness.Answer(Of Form)(Sub(f)
+                                                                         Harness.Find(Of TextBox)(f, "TextInformation").Text = "Price checked"
+                                                                         Harness.Find(Of ComboBox)(f, "ComboStatus").SelectedIndex = 1
+                                                                         Harness.Click(f, "OK_Button")
+                                                                     End Sub, Function(f) f.GetType().Name = "RecordForm")
+                                             d.ToolActionAdd.PerformClick()
+                                             d.ButtonLink.PerformClick()
+                                             Harness.Answer(Of Form)(Sub(f)
+                                                                         Harness.Find(Of TextBox)(f, "TextLabel").Text = "Maker"
+                                                                         Harness.Find(Of TextBox)(f, "TextData").Text = "https://maker.example/chair"
+                                                                         Harness.Click(f, "OK_Button")
+                                                                     End Sub, Function(f) f.GetType().Name = "RecordForm")
+                                             d.ToolLinkAdd.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Dim theNode As XmlNode = Stored("Chair")
+        Assert.Contains("Price checked", theNode.SelectSingleNode("Historical").InnerXml)
+        Assert.Contains("https://maker.example/chair", theNode.SelectSingleNode("ExternalLinks").InnerXml)
+        ' The card shows them back.
+        SelectRow(theMain, "Chair")
+        Dim theRows As String = Nothing
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theRows = CStr(d.DataGridHistory.Rows(0).Cells(3).Value) & "|" & CStr(d.DataGridLink.Rows(0).Cells(4).Value)
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal("Price checked|https://maker.example/chair", theRows)
+    End Sub
+
+    <Fact>
+    Public Sub D19_RankStars()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1"))
+        SelectRow(theMain, "Chair")
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.ButtonStar3.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal("3", Stored("Chair").SelectSingleNode("Rank").InnerText)
+        ' Stars light up to the rank; clicking the lit top star lowers the rank by one.
+        Dim theStars As String = Nothing
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theStars = String.Join("", {d.ButtonStar1, d.ButtonStar2, d.ButtonStar3, d.ButtonStar4}.Select(Function(b) b.ImageIndex))
+                                             d.ButtonStar3.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal("1110", theStars)
+        Assert.Equal("2", Stored("Chair").SelectSingleNode("Rank").InnerText)
+    End Sub
+
     Private Shared Function SelectedNames(theMain As AddressBookForm) As List(Of String)
         Return theMain.DataGridProduct.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Label").Value)).OrderBy(Function(n) n).ToList
     End Function

@@ -55,8 +55,9 @@ Namespace LibraryGlobal
                                                                        DialogMgnt.GuiLabel(3, "All files") & " (*.*)|*.*", "png", Nothing, theTitle)
                     If Len(theFile) <= 0 Then Return False
                     Dim theData As Byte() = File.ReadAllBytes(theFile)
-                    thePicture.Image = ImageFromBytes(theData)
+                    ' The location first: Mono starts loading it at once and shows a placeholder meanwhile.
                     thePicture.ImageLocation = theFile
+                    thePicture.Image = ImageFromBytes(theData)
                     thePicture.Tag = Convert.ToBase64String(theData)
                     Return True
                 Catch ex As Exception
