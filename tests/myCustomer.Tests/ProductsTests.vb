@@ -17,6 +17,7 @@ Public Class ProductsTests
     ' and the product categories theCategories, and shows the Products page.
     Private Function OpenWith(theProducts As String, Optional theCategories As String = Nothing) As AddressBookForm
         Harness.Start()
+        CardsHelp.Messages.Clear()
         Dim theBook As String = Harness.NewBook()
         If theCategories IsNot Nothing Then
             Dim theProperties As New XmlDocument
@@ -68,6 +69,23 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
+    Public Sub D01_ProductsOpenOnTheFreeEditionAndItsTrials()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1"))
+        ' The Help menu's edition test tries an edition in memory: the licence stays the free one.
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of ListBox)(f, "ListChoice").SelectedIndex = 1
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.GetType().Name = "DialogWindow")
+        theMain.HelpMenuLicenseTest.PerformClick()
+        Assert.EndsWith("Shareware. Trying the Contact and logo edition", theMain.Text)
+        Assert.True(LicenceKeyManagement.currentLicence.IsNone)
+        ' The book opened again under the trial still holds its products.
+        theMain = Harness.ShowMain(Harness.MainDir & "Book" & Path.DirectorySeparatorChar)
+        Assert.Equal({"Chair"}, Names(theMain))
+        Assert.True(theMain.ToolButtonProduct.Visible)
+    End Sub
+
+    <Fact>
     Public Sub D02_CardOfTheSelectedProduct()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "99"))
         SelectRow(theMain, "Desk")
@@ -105,6 +123,27 @@ Public Class ProductsTests
         Assert.Equal("L-7", theNode.SelectSingleNode("Reference").InnerText)
         Assert.Equal(30D, CDec(theNode.SelectSingleNode("Price").InnerText))
         Assert.Equal(20D, CDec(theNode.SelectSingleNode("Tax").InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub D04_FreeEditionAddsNoProductPast25()
+        ' 25 products: the free edition still lets one more in.
+        Dim theMain As AddressBookForm = OpenWith(String.Concat(Enumerable.Range(1, 25).Select(Function(i) ProductNode(100 + i, "P" & i, "1"))))
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "P26"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Assert.Equal(26, StoredNames().Count)
+        ' 26 products: adding and duplicating are refused with the free edition's message.
+        CardsHelp.ReplyOk()
+        theMain.ToolProductAdd.PerformClick()
+        SelectRow(theMain, "P1")
+        CardsHelp.ReplyOk()
+        theMain.ToolProductDuplicate.PerformClick()
+        Assert.Equal(26, StoredNames().Count)
+        Assert.All(CardsHelp.Messages, Sub(m) Assert.StartsWith("The free edition's maximum number of records is reached: 26", m))
+        Assert.Equal(2, CardsHelp.Messages.Count)
     End Sub
 
     <Fact>
@@ -588,7 +627,6 @@ Friend Module CardsHelp
     ''' opens nothing.
     ''' </summary>
     Friend Sub WatchOpened()
-        Messages.Clear()
         Dim theDir As String = Harness.MainDir & "bin"
         Directory.CreateDirectory(theDir)
         openedLog = Harness.MainDir & "opened.txt"
