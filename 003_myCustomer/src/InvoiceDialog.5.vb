@@ -259,7 +259,7 @@ Partial Public Class InvoiceDialog
             If Len(theEmail) > 0 Then
                 ' The mailto: URI is opened through the shell, which hands it to the default mail
                 ' program. An empty address disables the button instead.
-                System.Diagnostics.Process.Start("mailto:" & theEmail)
+                AppMgnt.OpenWithDefaultHandler("mailto:" & theEmail)
             Else
                 ButtonShipperEmail.Enabled = False
             End If
@@ -511,7 +511,7 @@ Partial Public Class InvoiceDialog
             If Len(theEmail) > 0 Then
                 ' The mailto: URI opens the default mail program. An empty address disables the
                 ' button instead.
-                System.Diagnostics.Process.Start("mailto:" & theEmail)
+                AppMgnt.OpenWithDefaultHandler("mailto:" & theEmail)
             Else
                 ButtonRecipientEmail.Enabled = False
             End If

@@ -200,7 +200,7 @@ Partial Public Class InvoiceDialog
             If Len(EmailAddress) > 0 Then
                 ' Hands a mailto: URI to the shell, which opens the default mail client for the
                 ' address.
-                Process.Start("mailto:" + EmailAddress)
+                AppMgnt.OpenWithDefaultHandler("mailto:" + EmailAddress)
             Else
                 ButtonDelivryEmail.Enabled = False
             End If

@@ -50,10 +50,10 @@ Namespace LibraryGlobal
         ''' </summary>
         ''' <param name="theNumber">Phone number; spaces, dots, dashes and brackets are dropped.</param>
         ''' <param name="theOwner">Not used.</param>
-        ''' <param name="callIt">True to dial.</param>
+        ''' <param name="callIt">True (the default) to dial, False only to check the number.</param>
         ''' <param name="theLabel">Not used.</param>
         ''' <returns>True when the number has digits (and, with callIt, when the call was started).</returns>
-        Public Function CallThisNumber(theNumber As String, Optional theOwner As Object = Nothing, Optional callIt As Boolean = False, Optional theLabel As Object = Nothing) As Boolean
+        Public Function CallThisNumber(theNumber As String, Optional theOwner As Object = Nothing, Optional callIt As Boolean = True, Optional theLabel As Object = Nothing) As Boolean
             Try
                 Dim theDigits As String = Text.RegularExpressions.Regex.Replace(If(theNumber, ""), "[\s\.\-\(\)/]", "")
                 If Not Text.RegularExpressions.Regex.IsMatch(theDigits, "^\+?[0-9]+$") Then Return False
