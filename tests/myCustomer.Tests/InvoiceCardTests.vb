@@ -130,4 +130,91 @@ Public Class InvoiceCardTests
         Assert.Contains("Acme", theNode.SelectSingleNode("Addresses/Shipper").InnerText)
     End Sub
 
+    ' Sets the line theIndex of a product line window to theValue through its own editor
+    ' (double-click: a text, a number or a percent window).
+    Private Shared Sub EditLine(theWindow As ProductViewDialog, theIndex As Integer, theValue As String)
+        theWindow.SetProduct.SelectedItems.Clear()
+        theWindow.SetProduct.Items(theIndex).Selected = True
+        Harness.Answer(Of Form)(Sub(f)
+                                    Dim theNumber As Control() = f.Controls.Find("NumericValue", True)
+                                    If theNumber.Length > 0 Then
+                                        DirectCast(theNumber(0), NumericUpDown).Value = CDec(theValue)
+                                    Else
+                                        Harness.Find(Of TextBox)(f, "TextValue").Text = theValue
+                                    End If
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.GetType().Name = "DialogWindow")
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(theWindow.SetProduct, {EventArgs.Empty})
+        Harness.Pump(50)
+    End Sub
+
+    Private Shared Function Cell(theCard As InvoiceDialog, theRow As Integer, theColumn As String) As String
+        Return CStr(theCard.DataGridProductService.Rows(theRow).Cells(theColumn).Value)
+    End Function
+
+    <Fact>
+    Public Sub E13_D20_ProductAndServiceLinesWithTotals()
+        Dim theMain As AddressBookForm = OpenBook()
+        Dim theTotals As New Dictionary(Of String, String)
+        Dim theLine As String = Nothing
+        AddInvoice(theMain, Sub(d)
+                                d.TextTitle.Text = "Chairs"
+                                ' A service typed in the product line window.
+                                Harness.Answer(Of ProductViewDialog)(Sub(v)
+                                                                         EditLine(v, 3, "Delivery")
+                                                                         EditLine(v, 5, "2")
+                                                                         EditLine(v, 6, "100")
+                                                                         EditLine(v, 7, "10")
+                                                                         EditLine(v, 8, "20")
+                                                                         theLine = v.SetProduct.Items(9).SubItems(0).Text
+                                                                         v.OK_Button.PerformClick()
+                                                                     End Sub)
+                                d.ToolProductServiceAdd.PerformClick()
+                                ' A product of the book, taken as it is.
+                                Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(g)
+                                                                                                 g.DataGVlist.Rows(0).Selected = True
+                                                                                                 g.OK_Button.PerformClick()
+                                                                                             End Sub)
+                                Harness.Answer(Of ProductViewDialog)(Sub(v) v.OK_Button.PerformClick())
+                                d.ToolProductServiceSelect.PerformClick()
+                                theTotals("line1") = Cell(d, 0, "LabelProduct") & "/" & Cell(d, 0, "Quantity") & "/" & CDec(Cell(d, 0, "Total"))
+                                theTotals("line2") = Cell(d, 1, "LabelProduct") & "/" & Cell(d, 1, "Price") & "/" & CDec(Cell(d, 1, "Total"))
+                                theTotals("lines") = CDec(d.TextQuantityList.Text) & "/" & CDec(d.TextTotalList.Text) & "/" & CDec(d.TextDiscountList.Text) & "/" & CDec(d.TextTaxList.Text)
+                                ' 10% off the lines, a special tax of 5% on the rest, 10% off the total with
+                                ' taxes, insurance 10, delivery 20, deposit 50.
+                                d.CheckDiscountNoTax.Checked = True
+                                d.TextDiscountNoTaxPercent.Text = "10"
+                                d.CheckSpecialTax1.Checked = True
+                                d.TextSpecialTaxLabel1.Text = "Eco"
+                                d.TextSpecialTax1.Text = "5"
+                                d.CheckDiscountTotal.Checked = True
+                                d.TextDiscountTotalPercent.Text = "10"
+                                d.TextInsuranceAmount.Text = "10"
+                                d.TextDelivryCostAmount.Text = "20"
+                                d.TextDepositAmount.Text = "50"
+                                theTotals("total") = CDec(d.TextTotal.Text) & "/" & CDec(d.TextTotalTotal.Text)
+                                d.OK_Button.PerformClick()
+                            End Sub)
+        Assert.Equal("216.00", theLine.TrimStart("¤$€ ".ToCharArray))
+        Assert.Equal("Delivery/2/216.00", theTotals("line1"))
+        Assert.Equal("Chair/50.00/60.00", theTotals("line2"))
+        Assert.Equal("3.0/276.00/20.00/46.00", theTotals("lines"))
+        ' 276 - 27.60 + 12.42 = 260.82; 260.82 - 26.08 + 10 + 20 - 50 = 214.74
+        Assert.Equal("260.82/214.74", theTotals("total"))
+        Dim theNode As XmlNode = Stored("Chairs")
+        Assert.Equal({"Delivery", "Chair"}, theNode.SelectNodes("Grid/Row/LabelProduct").Cast(Of XmlNode).Select(Function(n) n.InnerText))
+        Assert.Equal(214.74D, CDec(theNode.SelectSingleNode("TotalAmount/Amount").InnerText))
+        Assert.Equal("Eco", theNode.SelectSingleNode("SpecificTax1/Label").InnerText)
+        Assert.Equal(50D, CDec(theNode.SelectSingleNode("Deposit/Amount").InnerText))
+        ' The lines come back in the card.
+        Dim theLines As Integer
+        theMain.DataGridInvoice.Rows(0).Selected = True
+        Harness.Answer(Of InvoiceDialog)(Sub(d)
+                                             theLines = d.DataGridProductService.Rows.Count
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolInvoiceChange.PerformClick()
+        Assert.Equal(2, theLines)
+    End Sub
+
 End Class
