@@ -492,7 +492,7 @@ Partial Public Class AddressBookForm
 
                 Dim ValueId As String = Me.CurrentInvoice
 
-                ValueId = TheAddressBook.theBills.Display(CurrentInvoice, , TheAddressBook, True, Me.DataGridCompany.BackgroundColor.ToArgb.ToString)
+                ValueId = TheAddressBook.theBills.Display(CurrentInvoice, VbGUImgnt.displayDialogType.displayChange, TheAddressBook, True, Me.DataGridCompany.BackgroundColor.ToArgb.ToString)
 
                 ' An empty returned id skips the refresh and the category check.
                 If Len(ValueId) > 0 Then

@@ -204,7 +204,8 @@ Partial Module ClassProductMgnt
                     theCategory.SetSelectedFromListString(ListMgnt.StringToList(theValues(12), ";", True), theValues(11))
 
                     Description = theValues(13)
-                    Tags = theValues(14)
+                    ' The lines of an invoice have no Tags column.
+                    If theValues.Length > 14 Then Tags = theValues(14)
 
                     FunctionResult = True
                 End If

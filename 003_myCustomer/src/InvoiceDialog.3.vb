@@ -149,11 +149,12 @@ Partial Public Class InvoiceDialog
                     Case LibraryGlobal.VbGUImgnt.displayDialogType.Modifying
                         ' Modifying writes the edited values back over the first selected row
                         ' instead of adding a row.
-                        Me.DataGridProductService.SelectedRows(tmpIndex).SetValues(tmpContact.GetRow(tmpContact.Id <> 0))
+                        GridViewMgnt.ChangeRowDGV(Me.DataGridProductService.SelectedRows(tmpIndex), tmpContact.GetRow(tmpContact.Id <> 0))
                     Case LibraryGlobal.VbGUImgnt.displayDialogType.Adding
-                        ' Rows.Add returns the index of the new row, which is used below to scroll
-                        ' it into view.
-                        tmpIndex = Me.DataGridProductService.Rows.Add(tmpContact.GetRow(False))
+                        ' AddRow returns the index of the new row, which is used below to scroll
+                        ' it into view. Like ChangeRowDGV, it keeps the values the grid has columns
+                        ' for (Mono would add cells for the others).
+                        tmpIndex = GridViewMgnt.AddRow(Me.DataGridProductService, tmpContact.GetRow(False))
                 End Select
                 If Not Me.DataGridProductService.Rows(tmpIndex).Displayed Then
                     Me.DataGridProductService.FirstDisplayedScrollingRowIndex = tmpIndex
@@ -241,7 +242,7 @@ Partial Public Class InvoiceDialog
                     If tmpProduct.DisplayBill(LibraryGlobal.VbGUImgnt.displayDialogType.Adding) Then
                         ' The product is added as a new line only when its DisplayBill returns
                         ' True.
-                        Dim tmpIndex = Me.DataGridProductService.Rows.Add(tmpProduct.GetRow(True))
+                        Dim tmpIndex = GridViewMgnt.AddRow(Me.DataGridProductService, tmpProduct.GetRow(True))
                         If Not Me.DataGridProductService.Rows(tmpIndex).Displayed Then
                             Me.DataGridProductService.FirstDisplayedScrollingRowIndex = tmpIndex
                         End If

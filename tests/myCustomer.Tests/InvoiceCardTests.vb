@@ -124,8 +124,8 @@ Public Class InvoiceCardTests
         Assert.Equal(theShown("Recipient"), theShown("Delivry"))
         Assert.Equal({"tel:0102030405", "mailto:info@acme.example"}, CardsHelp.OpenedTargets())
         Dim theNode As XmlNode = Stored("Chairs")
-        Assert.StartsWith("200]|[", theNode.SelectSingleNode("Addresses/Shipper").Attributes("tag").Value)
-        Assert.StartsWith("300]|[", theNode.SelectSingleNode("Addresses/Recipient").Attributes("tag").Value)
+        Assert.StartsWith("200]|[", theNode.SelectSingleNode("Addresses/Shipper").Attributes("Tag").Value)
+        Assert.StartsWith("300]|[", theNode.SelectSingleNode("Addresses/Recipient").Attributes("Tag").Value)
         Assert.Equal("Recipient", theNode.SelectSingleNode("Addresses/Delivry").Attributes("equalContentThan").Value)
         Assert.Contains("Acme", theNode.SelectSingleNode("Addresses/Shipper").InnerText)
     End Sub
@@ -215,6 +215,151 @@ Public Class InvoiceCardTests
                                          End Sub)
         theMain.ToolInvoiceChange.PerformClick()
         Assert.Equal(2, theLines)
+    End Sub
+
+    <Fact>
+    Public Sub E13_LinesChangedDuplicatedDeletedClearedAndCsv()
+        Dim theMain As AddressBookForm = OpenBook()
+        Dim theCsv As String = Harness.MainDir & "lines.csv"
+        Dim theSteps As New List(Of String)
+        Dim lineNames = Function(d As InvoiceDialog) String.Join(",", d.DataGridProductService.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("LabelProduct").Value)))
+        AddInvoice(theMain, Sub(d)
+                                d.TextTitle.Text = "Chairs"
+                                Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(g)
+                                                                                                 g.DataGVlist.Rows(0).Selected = True
+                                                                                                 g.OK_Button.PerformClick()
+                                                                                             End Sub)
+                                Harness.Answer(Of ProductViewDialog)(Sub(v) v.OK_Button.PerformClick())
+                                d.ToolProductServiceSelect.PerformClick()
+                                ' Change: the line's window shows the line; 3 chairs.
+                                d.DataGridProductService.Rows(0).Selected = True
+                                Harness.Answer(Of ProductViewDialog)(Sub(v)
+                                                                         theSteps.Add(v.SetProduct.Items(3).SubItems(0).Text)
+                                                                         EditLine(v, 5, "3")
+                                                                         v.OK_Button.PerformClick()
+                                                                     End Sub)
+                                d.ToolProductServiceChange.PerformClick()
+                                theSteps.Add(Cell(d, 0, "Quantity") & "/" & CDec(Cell(d, 0, "Total")) & "/" & CDec(d.TextTotalList.Text))
+                                ' Duplicate: a copy of the line, marked, changed in its window.
+                                Harness.Answer(Of ProductViewDialog)(Sub(v)
+                                                                         EditLine(v, 3, "Stool")
+                                                                         v.OK_Button.PerformClick()
+                                                                     End Sub)
+                                d.ToolProductServiceDuplicate.PerformClick()
+                                theSteps.Add(lineNames(d))
+                                ' Export, delete the copy, clear, then import the exported lines.
+                                CardsHelp.ReplyFile(theCsv)
+                                d.ToolProductServiceExport.PerformClick()
+                                d.DataGridProductService.ClearSelection()
+                                d.DataGridProductService.Rows(1).Selected = True
+                                CardsHelp.ReplyButton("Yes_Button")
+                                d.ToolProductServiceDelete.PerformClick()
+                                theSteps.Add(lineNames(d))
+                                CardsHelp.ReplyButton("Yes_Button")
+                                d.ToolProductServiceClear.PerformClick()
+                                theSteps.Add(lineNames(d) & "/" & CDec(d.TextTotalList.Text))
+                                CardsHelp.ReplyFile(theCsv)
+                                d.ToolProductServiceImport.PerformClick()
+                                d.EnableToolBarProductService()
+                                theSteps.Add(lineNames(d) & "/" & CDec(d.TextTotalList.Text))
+                                d.OK_Button.PerformClick()
+                            End Sub)
+        Assert.Equal({"Chair", "3/180.00/180.00", "Chair,Stool", "Chair", "/0.00", "Chair,Stool/360.00"}, theSteps)
+        Assert.Equal({"Chair", "Stool"}, Stored("Chairs").SelectNodes("Grid/Row/LabelProduct").Cast(Of XmlNode).Select(Function(n) n.InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub E14_NotesPrivateNotesCustomFieldsAndLogo()
+        Dim theMain As AddressBookForm = OpenBook()
+        Dim theLogo As String = Harness.MainDir & "logo.png"
+        Using theImage As New Drawing.Bitmap(30, 20)
+            theImage.Save(theLogo, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim theText As String = Harness.MainDir & "terms.txt"
+        File.WriteAllText(theText, "Paid in 30 days.")
+        Dim theCustomLabels As List(Of String) = Nothing
+        AddInvoice(theMain, Sub(d)
+                                d.TextTitle.Text = "Chairs"
+                                d.TextInformation.Text = "Thanks. "
+                                d.TextInformation.SelectionStart = d.TextInformation.Text.Length
+                                CardsHelp.ReplyFile(theText)
+                                d.ToolNotesFile.PerformClick()
+                                d.TextPrivateNotes.Text = "Good payer"
+                                ' The card offers the book's custom labels; one is filled.
+                                theCustomLabels = d.DataGridCustom.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToList
+                                d.DataGridCustom.Rows(0).Cells(1).Value = "Yes"
+                                CardsHelp.ReplyFile(theLogo)
+                                d.MenuLogoLoad.PerformClick()
+                                d.OK_Button.PerformClick()
+                            End Sub)
+        Assert.NotEmpty(theCustomLabels)
+        Dim theNode As XmlNode = Stored("Chairs")
+        Assert.Equal("Thanks. Paid in 30 days.", theNode.SelectSingleNode("Notes").InnerText)
+        Assert.Equal("Good payer", theNode.SelectSingleNode("PrivateNotes").InnerText)
+        Assert.Equal("Yes", theNode.SelectSingleNode("Customs/Custom[Label='" & theCustomLabels(0) & "']/Data").InnerText)
+        Assert.Equal(Convert.ToBase64String(File.ReadAllBytes(theLogo)), theNode.SelectSingleNode("Logo").InnerText)
+        ' Back in the card: the logo is shown and can be cleared.
+        theMain.DataGridInvoice.Rows(0).Selected = True
+        Dim theShown As Drawing.Size
+        Harness.Answer(Of InvoiceDialog)(Sub(d)
+                                             theShown = d.PictureLogo.Image.Size
+                                             CardsHelp.ReplyButton("Yes_Button")
+                                             d.MenuLogoClear.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolInvoiceChange.PerformClick()
+        Assert.Equal(New Drawing.Size(30, 20), theShown)
+        Assert.Null(Stored("Chairs").SelectSingleNode("Logo"))
+        Assert.Equal("Good payer", Stored("Chairs").SelectSingleNode("PrivateNotes").InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub H06_CardDefaultsKeptForTheNextInvoice()
+        Dim theMain As AddressBookForm = OpenBook()
+        AddInvoice(theMain, Sub(d)
+                                d.TextTitle.Text = "First"
+                                d.ListInvoiceType.SelectedIndex = InvoiceMgnt.InvoiceType.Order
+                                d.ListInvoiceStatus.SelectedIndex = InvoiceMgnt.InvoiceStatus.Differed
+                                d.ButtonSetDefault.PerformClick()
+                                ReplyPick()
+                                d.ButtonShipperCompany.PerformClick()
+                                d.ButtonShipperSetDefault.PerformClick()
+                                d.CheckSpecialTax1.Checked = True
+                                d.TextSpecialTaxLabel1.Text = "Eco"
+                                d.TextSpecialTax1.Text = "5"
+                                d.TextDepositAmount.Text = "50"
+                                d.TabInvoiceDetails.SelectedTab = d.TabPageTax
+                                d.ButtonTaxSetDefault.PerformClick()
+                                d.TextInformation.Text = "Thanks."
+                                d.ToolNotesSetDefault.PerformClick()
+                                d.DataGridCustom.Rows.Clear()
+                                d.DataGridCustom.Rows.Add("Order form", "")
+                                d.ToolCustomSetDefault.PerformClick()
+                                Harness.Answer(Of ProductViewDialog)(Sub(v)
+                                                                         EditLine(v, 3, "Delivery")
+                                                                         EditLine(v, 6, "15")
+                                                                         v.OK_Button.PerformClick()
+                                                                     End Sub)
+                                d.ToolProductServiceAdd.PerformClick()
+                                d.ToolProductServiceSetDefault.PerformClick()
+                                d.OK_Button.PerformClick()
+                            End Sub)
+        Dim theNext As New List(Of String)
+        AddInvoice(theMain, Sub(d)
+                                theNext.Add(d.ListInvoiceType.SelectedIndex & "/" & d.ListInvoiceStatus.SelectedIndex)
+                                theNext.Add(String.Join(",", Lines(d.SetShipper)))
+                                theNext.Add(d.CheckSpecialTax1.Checked & "/" & d.TextSpecialTaxLabel1.Text & "/" & CDec(d.TextSpecialTax1.Text) & "/" & CDec(d.TextDepositAmount.Text))
+                                theNext.Add(d.TextInformation.Text)
+                                theNext.Add(String.Join(",", d.DataGridCustom.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value))))
+                                theNext.Add(String.Join(",", d.DataGridProductService.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("LabelProduct").Value) & " " & CDec(r.Cells("Price").Value))))
+                                d.Cancel_Button.PerformClick()
+                            End Sub)
+        Assert.Equal(CInt(InvoiceMgnt.InvoiceType.Order) & "/" & CInt(InvoiceMgnt.InvoiceStatus.Differed), theNext(0))
+        Assert.Contains("Acme", theNext(1))
+        Assert.Equal("True/Eco/5.00/50.00", theNext(2))
+        Assert.Equal("Thanks.", theNext(3))
+        Assert.Equal("Order form", theNext(4))
+        Assert.Equal("Delivery 15.00", theNext(5))
     End Sub
 
 End Class

@@ -254,13 +254,15 @@ Namespace LibraryGlobal
 
         ''' <summary>
         ''' Stores theValue as the preference theKey of theSection (a Collection or another list
-        ''' is stored as a list); saved at once. The image of a PictureBox is stored as the
-        ''' preference named theSection in the section theKey (a window's name), where
-        ''' GetPreferences(name, picture, window) reads it.
+        ''' is stored as a list, an enumeration as its number); saved at once. The image of a
+        ''' PictureBox is stored as the preference named theSection in the section theKey (a
+        ''' window's name), where GetPreferences(name, picture, window) reads it.
         ''' </summary>
         Public Function SetPreferences(ByVal theKey As String, ByVal theValue As Object, Optional ByVal theSection As String = DefaultSection) As Boolean
             Try
                 If TypeOf theValue Is PictureBox Then Return SetPicture(theSection, DirectCast(theValue, PictureBox), theKey)
+                ' An enumeration is kept as its number, which GetPreferences gives back to a number.
+                If TypeOf theValue Is [Enum] Then theValue = Convert.ToInt64(theValue)
                 If TypeOf theValue Is Collections.IEnumerable AndAlso Not TypeOf theValue Is String Then
                     theAppPrefs.SetList(theKey, DirectCast(theValue, Collections.IEnumerable), theSection)
                 Else
@@ -318,7 +320,8 @@ Namespace LibraryGlobal
                         theValue = Convert.ToBase64String(theStream.ToArray)
                     End Using
                 End If
-                Return SetPreferences(theKey, theValue, theSection)
+                ' Named apart from a list kept under the same name (an invoice's shipper and its logo).
+                Return SetPreferences(theKey & ".Image", theValue, theSection)
             Catch ex As Exception
                 AddError("PreferencesMgnt- setting image preference operation failed: " & theSection & "/" & theKey & "|" & ex.Message, False, False, True, True, TypeOfLog.File)
             End Try
@@ -327,7 +330,7 @@ Namespace LibraryGlobal
 
         Private Function GetPicture(ByVal theKey As String, ByVal thePicture As PictureBox, ByVal theSection As String) As Boolean
             Try
-                Dim theValue As String = theAppPrefs.GetValue(theKey, theSection)
+                Dim theValue As String = theAppPrefs.GetValue(theKey & ".Image", theSection)
                 If Len(theValue) <= 0 OrElse thePicture Is Nothing Then Return False
                 Using theStream As New MemoryStream(Convert.FromBase64String(theValue))
                     thePicture.Image = New Bitmap(Image.FromStream(theStream))
