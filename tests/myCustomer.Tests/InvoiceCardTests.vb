@@ -82,6 +82,22 @@ Public Class InvoiceCardTests
         Assert.Equal(1, theMain.DataGridInvoice.Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub E11_TitleRequiredAndCancelStoresNothing()
+        Dim theMain As AddressBookForm = OpenBook()
+        Dim theStates As New List(Of Boolean)
+        AddInvoice(theMain, Sub(d)
+                                d.TextTitle.Text = "Chairs"
+                                theStates.Add(d.OK_Button.Enabled)
+                                d.TextTitle.Text = ""
+                                theStates.Add(d.OK_Button.Enabled)
+                                d.Cancel_Button.PerformClick()
+                            End Sub)
+        Assert.Equal({True, False}, theStates)
+        Assert.Equal(0, theMain.DataGridInvoice.Rows.Count)
+        Assert.Null(Stored("Chairs"))
+    End Sub
+
     ' Answers the picking of a company or contact: its row theRow in the list, its first
     ' address, then the message that the address is in.
     Private Shared Sub ReplyPick(Optional theRow As Integer = 0)
@@ -151,6 +167,43 @@ Public Class InvoiceCardTests
     Private Shared Function Cell(theCard As InvoiceDialog, theRow As Integer, theColumn As String) As String
         Return CStr(theCard.DataGridProductService.Rows(theRow).Cells(theColumn).Value)
     End Function
+
+    <Fact>
+    Public Sub E12_AddressLinesEditedDeletedAndCleared()
+        Dim theMain As AddressBookForm = OpenBook()
+        Dim theSteps As New List(Of String)
+        AddInvoice(theMain, Sub(d)
+                                d.TextTitle.Text = "Chairs"
+                                ReplyPick()
+                                d.ButtonRecipientCompany.PerformClick()
+                                ' Refreshing an address whose record did not change keeps it as it is.
+                                d.ButtonRecipientRefresh.PerformClick()
+                                theSteps.Add(String.Join(",", Lines(d.SetRecipient)))
+                                ' A line is edited, another deleted.
+                                Dim theStreet As ListViewItem = d.SetRecipient.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "2 avenue Basse")
+                                theStreet.Selected = True
+                                CardsHelp.ReplyText("3 avenue Basse")
+                                d.ButtonRecipientEdit.PerformClick()
+                                d.SetRecipient.SelectedItems.Clear()
+                                d.SetRecipient.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "info@acme.example").Selected = True
+                                CardsHelp.ReplyButton("Yes_Button")
+                                d.ButtonRecipientDelete.PerformClick()
+                                theSteps.Add(String.Join(",", Lines(d.SetRecipient)))
+                                ' The shipper is picked then cleared.
+                                ReplyPick()
+                                d.ButtonShipperCompany.PerformClick()
+                                CardsHelp.ReplyButton("Yes_Button")
+                                d.ButtonShipperClear.PerformClick()
+                                theSteps.Add(d.SetShipper.Items.Count.ToString)
+                                d.OK_Button.PerformClick()
+                            End Sub)
+        Assert.Equal("Acme,info@acme.example,0908070605,2 avenue Basse,75001 Paris", theSteps(0))
+        Assert.Equal("Acme,0908070605,3 avenue Basse,75001 Paris", theSteps(1))
+        Assert.Equal("0", theSteps(2))
+        Dim theNode As XmlNode = Stored("Chairs")
+        Assert.Contains("3 avenue Basse", theNode.SelectSingleNode("Addresses/Recipient").InnerText)
+        Assert.Null(theNode.SelectSingleNode("Addresses/Shipper"))
+    End Sub
 
     <Fact>
     Public Sub E13_D20_ProductAndServiceLinesWithTotals()
