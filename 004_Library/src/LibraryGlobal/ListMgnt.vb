@@ -66,7 +66,7 @@ Namespace LibraryGlobal
                     theLines.Add(theEntry.Key & theSeparator & String.Join(theSeparator, theValues))
                 Next
                 File.WriteAllLines(theFile, theLines, New Text.UTF8Encoding(True))
-                If openIt AndAlso DialogMgnt.CanShowDialog() Then Process.Start(theFile)
+                If openIt AndAlso DialogMgnt.CanShowDialog() Then AppMgnt.OpenWithDefaultHandler(theFile)
             Catch ex As Exception
                 ErrorListMgnt.AddError("ListMgnt- exporting values to file operation failed: " & theFile & "|" & ex.Message)
             End Try

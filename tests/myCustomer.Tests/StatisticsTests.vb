@@ -1,0 +1,154 @@
+Imports System.Xml
+
+''' <summary>
+''' The statistics (jobs.md K01-K06): the metrics list and chart of each page, the statistics
+''' windows with their CSV export, the record counts kept in AddressBook.xml; run from the
+''' program's start on a book that each test makes.
+''' </summary>
+Public Class StatisticsTests
+    Implements IDisposable
+
+    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Harness.Finish()
+    End Sub
+
+    Private Const Stamp As String = " created=""01/02/2026 10:00:00"" changed=""01/02/2026 10:00:00"" "
+
+    ' A book of 3 products, 2 companies, 1 contact and 2 invoices, as the program stores them.
+    Private Shared ReadOnly Records As New Dictionary(Of String, String) From {
+        {"Product", "<Products>" &
+            "<Product id=""100""" & Stamp & "Personal=""False"" Reminder=""True""><Name>Chair</Name><Reference>R-1</Reference><Price value=""1"">12.50</Price><Tax>20</Tax><Rank>2</Rank><Categories><Category>Furniture</Category></Categories><Tags>wood</Tags></Product>" &
+            "<Product id=""101""" & Stamp & "Personal=""True"" Reminder=""False""><Name>Desk</Name><Price value=""1"">99</Price><Tax>5.5</Tax><Rank>0</Rank><Categories><Category>Furniture</Category></Categories></Product>" &
+            "<Product id=""102""" & Stamp & "Personal=""False"" Reminder=""False""><Name>Bulb</Name><Price value=""1"">0</Price><Tax>0</Tax><Rank>4</Rank><Categories><Category>Light</Category></Categories></Product></Products>"},
+        {"Company", "<Companies>" &
+            "<Company id=""200""" & Stamp & "Personal=""False"" Reminder=""False""><CompanyName>Acme</CompanyName><Rank>3</Rank><Categories><Category>Client</Category></Categories><Phones><Phone><Data>0908070605</Data><Type>Office</Type></Phone></Phones></Company>" &
+            "<Company id=""201""" & Stamp & "Personal=""True"" Reminder=""False""><CompanyName>Bolt</CompanyName><Rank>0</Rank><Categories><Category>Supplier</Category></Categories></Company></Companies>"},
+        {"Contact", "<Contacts><Contact id=""300""" & Stamp & "><Contact id=""301""" & Stamp & "Personal=""False"" Reminder=""True"" Gender=""1""><Firstname>Anne</Firstname><Lastname>MARTIN</Lastname><Rank>1</Rank>" &
+            "<Categories><Category>Friend</Category></Categories></Contact><Professional id=""302""><Company id=""0"">Acme</Company></Professional></Contact></Contacts>"},
+        {"Invoice", "<Invoices>" &
+            "<Invoice id=""400""" & Stamp & "Personal=""False"" Reminder=""False"" type=""Quote"" status=""Working""><Title>First</Title><Categories><Category>Service</Category></Categories></Invoice>" &
+            "<Invoice id=""401""" & Stamp & "Personal=""False"" Reminder=""True"" type=""Invoice"" status=""Finished""><Title>Second</Title><Categories><Category>Repair</Category></Categories></Invoice></Invoices>"}}
+
+    Private Function OpenBook() As AddressBookForm
+        Harness.Start()
+        CardsHelp.Messages.Clear()
+        Dim theBook As String = Harness.NewBook()
+        For Each theFile In Records
+            File.WriteAllText(theBook & theFile.Key & ".xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root>" & theFile.Value & "</Root>")
+        Next
+        Return Harness.ShowMain(theBook)
+    End Function
+
+    ' The rows of a metrics list: "group/label" = value.
+    Private Shared Function Metrics(theList As ListView) As Dictionary(Of String, String)
+        Return theList.Items.Cast(Of ListViewItem).ToDictionary(Function(i) i.Group.Header & "/" & i.Text, Function(i) i.SubItems(1).Text)
+    End Function
+
+    <Fact>
+    Public Sub K01_MetricsListAndChartOfEachPage()
+        Dim theMain As AddressBookForm = OpenBook()
+        Dim theProducts As Dictionary(Of String, String) = Metrics(theMain.ListProductMetric)
+        Assert.Equal("3", theProducts("Global metrics/# Record"))
+        Assert.Equal("1", theProducts("Global metrics/# Private"))
+        Assert.Equal("1", theProducts("Global metrics/# Reference"))
+        Assert.Equal("2", theProducts("Global metrics/# Price"))
+        Assert.Equal("1", theProducts("Ranks/# Rank 4"))
+        Assert.Equal("1", theProducts("Ranks/# no Rank"))
+        Assert.Equal("3", theProducts("Created/12 last months"))
+        Assert.Equal("2", Metrics(theMain.ListCompanyMetric)("Global metrics/# Record"))
+        Assert.Equal("1", Metrics(theMain.ListCompanyMetric)("Global metrics/# Private"))
+        Assert.Equal("1", Metrics(theMain.ListContactMetric)("Global metrics/# Record"))
+        Dim theInvoices As Dictionary(Of String, String) = Metrics(theMain.ListInvoiceMetric)
+        Assert.Equal("2", theInvoices("Global metrics/# Record"))
+        Assert.Equal({"1", "1", "0"}, {"Quote", "Invoice", "Receipt"}.Select(Function(t) theInvoices.First(Function(m) m.Key.EndsWith("/" & t)).Value))
+        Assert.Equal("0", Metrics(theMain.ListProspectMetric)("Global metrics/# Record"))
+        ' A row of the list charts its group: one point a row, named when its value is 1 or more.
+        theMain.TabDatabase.SelectedTab = theMain.TabPageProduct
+        theMain.ListProductMetric.SelectedItems.Clear()
+        theMain.ListProductMetric.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "# Rank 2").Selected = True
+        Harness.Pump(50)
+        Assert.Equal("Ranks", theMain.ChartProduct.Titles(0).Text)
+        Assert.Equal({"1:# Rank 4", "0: ", "1:# Rank 2", "0: ", "1:# no Rank"}, theMain.ChartProduct.Series(0).Points.Select(Function(p) p.YValues(0) & ":" & p.Label))
+    End Sub
+
+    ' Opens the statistics window of theButton, checks theChoice (a radio button of it), exports
+    ' the values shown to a CSV file; returns the label of the choice, the chart's points and
+    ' the file's lines.
+    Private Shared Function Statistics(theButton As ToolStripItem, theChoice As String) As Tuple(Of String, String, String())
+        Dim theFile As String = Harness.MainDir & theChoice & ".csv"
+        Dim theLabel As String = Nothing
+        Dim thePoints As String = Nothing
+        Harness.Answer(Of Form)(Sub(d)
+                                    Dim theRadio As RadioButton = Harness.Find(Of RadioButton)(d, theChoice)
+                                    theRadio.Checked = True
+                                    theLabel = theRadio.Text
+                                    thePoints = String.Join(",", AllControls(d).OfType(Of DataVisualization.Charting.Chart).First.Series(0).Points.Select(Function(p) p.YValues(0).ToString))
+                                    CardsHelp.ReplyFile(theFile)
+                                    Harness.Click(d, "ButtonExport")
+                                    Harness.Click(d, "Cancel_Button")
+                                End Sub, Function(f) f.GetType().Name.EndsWith("MetricDialog"))
+        CardsHelp.WatchOpened()
+        theButton.PerformClick()
+        Return Tuple.Create(theLabel, thePoints, File.ReadAllLines(theFile))
+    End Function
+
+    <Fact>
+    Public Sub K02_ContactStatisticsAndExport()
+        Dim theMain As AddressBookForm = OpenBook()
+        Dim theResult = Statistics(theMain.ToolContactStatistic, "RadioButtonReminder")
+        Assert.Equal("100,0", theResult.Item2)
+        Assert.Equal({"Label;Value;%", theResult.Item1 & ";1;100%", "without;0;0%"}, theResult.Item3)
+        ' The exported file is opened (xdg-open).
+        Assert.Equal({Harness.MainDir & "RadioButtonReminder.csv"}, CardsHelp.OpenedTargets())
+    End Sub
+
+    <Fact>
+    Public Sub K03_CompanyStatisticsAndExport()
+        Dim theMain As AddressBookForm = OpenBook()
+        Dim theResult = Statistics(theMain.ToolCompanyStatistic, "RadioButtonCategory")
+        Assert.Equal("50,50", theResult.Item2)
+        Assert.Equal({"Label;Value;%", "Client;1;50%", "Supplier;1;50%"}, theResult.Item3)
+    End Sub
+
+    <Fact>
+    Public Sub K04_ProductStatisticsAndExport()
+        Dim theMain As AddressBookForm = OpenBook()
+        Dim theResult = Statistics(theMain.ToolProductStatistic, "RadioButtonCategory")
+        Assert.Equal("66.7,33.3", theResult.Item2)
+        Assert.Equal({"Furniture;2;66.7", "Light;1;33.3"}, theResult.Item3)
+        theResult = Statistics(theMain.ToolProductStatistic, "RadioButtonPrice")
+        Assert.Equal({theResult.Item1 & ";2;66.7", "without;1;33.3"}, theResult.Item3)
+    End Sub
+
+    <Fact>
+    Public Sub K05_InvoiceStatisticsAndExport()
+        Dim theMain As AddressBookForm = OpenBook()
+        Dim theResult = Statistics(theMain.ToolInvoiceStatistic, "RadioButtonStatus")
+        Assert.Equal("0,50,0,50,0,0", theResult.Item2)
+        Assert.Contains("Working;1;50%", theResult.Item3)
+        Assert.Contains("Finished;1;50%", theResult.Item3)
+        theResult = Statistics(theMain.ToolInvoiceStatistic, "RadioButtonType")
+        Assert.Equal({"Label;Value;%", "Quote;1;50%", "Invoice;1;50%", "Receipt;0;0%", "Order;0;0%", "Delivry;0;0%"}, theResult.Item3)
+    End Sub
+
+    <Fact>
+    Public Sub K06_RecordCountsKeptInTheBook()
+        Dim theMain As AddressBookForm = OpenBook()
+        ' A product more, then the book is closed: its properties keep the counts.
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Lamp"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        theMain.BaseMenuItemClose.PerformClick()
+        Dim theProperties As New XmlDocument
+        theProperties.Load(Harness.MainDir & "Book" & Path.DirectorySeparatorChar & "AddressBook.xml")
+        Assert.Equal({"4", "2", "1", "2"}, {"Product", "Company", "Contact", "Invoice"}.Select(Function(n) theProperties.SelectSingleNode("/Root/AddressBook/" & n).Attributes("count").Value))
+    End Sub
+
+    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+End Class
