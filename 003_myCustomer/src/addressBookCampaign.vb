@@ -195,6 +195,8 @@ Public Class AddressBookCampaign
             ' Case of running call !
             If ButtonCallStart.Enabled = False Then
                 If DialogMgnt.DialogYesNo("Un appel est, a priori, en cours. Confirmez-vous la fermeture de l'écran ?", Nothing, MsgBoxStyle.YesNoCancel) <> MsgBoxResult.Yes Then
+                    ' The button closes the window by itself (its DialogResult): it stays open.
+                    DialogResult = DialogResult.None
                     Exit Sub
                 End If
             End If
