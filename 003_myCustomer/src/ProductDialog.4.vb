@@ -245,7 +245,7 @@ Partial Public Class ProductDialog
         Try
             Dim content As String = TypeName(DataGridLink.Rows(e.RowIndex).Cells(e.ColumnIndex))
             If content = "DataGridViewLinkCell" Then
-                If DataGridLink.Rows(e.RowIndex).Cells(e.ColumnIndex).Value IsNot Nothing Then System.Diagnostics.Process.Start(DataGridLink.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString)
+                If DataGridLink.Rows(e.RowIndex).Cells(e.ColumnIndex).Value IsNot Nothing Then LibraryGlobal.AppMgnt.OpenWithDefaultHandler(DataGridLink.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString)
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- clicking Link cell content operation failed|" & ex.Message, True)

@@ -502,15 +502,18 @@ Public Class ProductsTests
         Dim theNode As XmlNode = Stored("Chair")
         Assert.Contains("Price checked", theNode.SelectSingleNode("Historical").InnerXml)
         Assert.Contains("https://maker.example/chair", theNode.SelectSingleNode("ExternalLinks").InnerXml)
-        ' The card shows them back.
+        ' The card shows them back; a click on the link opens it.
         SelectRow(theMain, "Chair")
+        CardsHelp.WatchOpened()
         Dim theRows As String = Nothing
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              theRows = CStr(d.DataGridHistory.Rows(0).Cells(3).Value) & "|" & CStr(d.DataGridLink.Rows(0).Cells(4).Value)
+                                             GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.DataGridLink, {New DataGridViewCellEventArgs(4, 0)})
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
         theMain.ToolProductChange.PerformClick()
         Assert.Equal("Price checked|https://maker.example/chair", theRows)
+        Assert.Equal({"https://maker.example/chair"}, CardsHelp.OpenedTargets())
     End Sub
 
     <Fact>
