@@ -350,8 +350,8 @@ Partial Public Class AddressBookForm
 
             ' With no database open this step is skipped, but the views below are still cleared.
             If TheAddressBook IsNot Nothing Then
-                'close properly the database: its record counts are kept in its properties
-                TheAddressBook.CheckRecordCount(True)
+                'close properly the database
+                TheAddressBook.CheckRecordCount()
 
                 'first dereference then close files
                 TheAddressBook.TheProducts = Nothing

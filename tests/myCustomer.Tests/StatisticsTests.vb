@@ -135,13 +135,14 @@ Public Class StatisticsTests
     <Fact>
     Public Sub K06_RecordCountsKeptInTheBook()
         Dim theMain As AddressBookForm = OpenBook()
-        ' A product more, then the book is closed: its properties keep the counts.
+        ' A product more, then the book's properties are confirmed: they keep the counts.
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              d.TextProduct.Text = "Lamp"
                                              d.OK_Button.PerformClick()
                                          End Sub)
         theMain.ToolProductAdd.PerformClick()
-        theMain.BaseMenuItemClose.PerformClick()
+        Harness.Answer(Of AddressBookProperties)(Sub(d) d.ButtonOK.PerformClick())
+        theMain.BaseMenuItemProperties.PerformClick()
         Dim theProperties As New XmlDocument
         theProperties.Load(Harness.MainDir & "Book" & Path.DirectorySeparatorChar & "AddressBook.xml")
         Assert.Equal({"4", "2", "1", "2"}, {"Product", "Company", "Contact", "Invoice"}.Select(Function(n) theProperties.SelectSingleNode("/Root/AddressBook/" & n).Attributes("count").Value))
