@@ -18,7 +18,7 @@ Public Class CampaignTests
     ' stores them.
     Private Function OpenBook() As AddressBookForm
         Harness.Start()
-        CardsHelp.Messages.Clear()
+        CardsHelp.Shown.Clear()
         Dim theBook As String = Harness.NewBook()
         File.WriteAllText(theBook & "Contact.xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Contacts>" &
                           ContactNode(301, "Anne", "MARTIN", "0102030405") & ContactNode(302, "Paul", "DURAND", "0607080910") &

@@ -29,7 +29,7 @@ Public Class InvoiceCardTests
     ' the product Chair, and shows the Invoices page.
     Private Function OpenBook() As AddressBookForm
         Harness.Start()
-        CardsHelp.Messages.Clear()
+        CardsHelp.Shown.Clear()
         Dim theBook As String = Harness.NewBook()
         For Each theFile In {"Company", "Contact", "Product"}
             File.WriteAllText(theBook & theFile & ".xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root>" &

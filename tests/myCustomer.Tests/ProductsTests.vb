@@ -17,7 +17,7 @@ Public Class ProductsTests
     ' and the product categories theCategories, and shows the Products page.
     Private Function OpenWith(theProducts As String, Optional theCategories As String = Nothing) As AddressBookForm
         Harness.Start()
-        CardsHelp.Messages.Clear()
+        CardsHelp.Shown.Clear()
         Dim theBook As String = Harness.NewBook()
         If theCategories IsNot Nothing Then
             Dim theProperties As New XmlDocument
@@ -142,8 +142,8 @@ Public Class ProductsTests
         CardsHelp.ReplyOk()
         theMain.ToolProductDuplicate.PerformClick()
         Assert.Equal(26, StoredNames().Count)
-        Assert.All(CardsHelp.Messages, Sub(m) Assert.StartsWith("The free edition's maximum number of records is reached: 26", m))
-        Assert.Equal(2, CardsHelp.Messages.Count)
+        Assert.All(CardsHelp.Shown, Sub(m) Assert.StartsWith("The free edition's maximum number of records is reached: 26", m))
+        Assert.Equal(2, CardsHelp.Shown.Count)
     End Sub
 
     <Fact>
@@ -213,7 +213,7 @@ Public Class ProductsTests
         CardsHelp.ReplyOk()
         theMain.ToolProductSearchTags.PerformClick()
         Assert.Equal({"Chair", "Desk"}, SelectedNames(theMain))
-        Assert.EndsWith("2", CardsHelp.Messages(1))
+        Assert.EndsWith("2", CardsHelp.Shown(1))
     End Sub
 
     <Fact>
@@ -473,7 +473,7 @@ Public Class ProductsTests
                                              d.OK_Button.PerformClick()
                                          End Sub)
         theMain.ToolProductAdd.PerformClick()
-        Assert.EndsWith(" 1200x800", CardsHelp.Messages.Single())
+        Assert.EndsWith(" 1200x800", CardsHelp.Shown.Single())
         Assert.NotNull(Stored("Poster").SelectSingleNode("Logo"))
     End Sub
 
@@ -571,7 +571,7 @@ End Class
 Friend Module CardsHelp
 
     ''' <summary>Texts of the stock messages answered with ReplyOk, in order.</summary>
-    Friend ReadOnly Messages As New List(Of String)
+    Friend ReadOnly Shown As New List(Of String)
     Private openedLog As String
 
     Private Function IsStock(f As Form) As Boolean
@@ -583,10 +583,10 @@ Friend Module CardsHelp
         Harness.Answer(Of Form)(Sub(f) Harness.Click(f, theButton), AddressOf IsStock)
     End Sub
 
-    ''' <summary>Answers the next stock message with OK, its text kept in Messages.</summary>
+    ''' <summary>Answers the next stock message with OK, its text kept in Shown.</summary>
     Friend Sub ReplyOk()
         Harness.Answer(Of Form)(Sub(f)
-                                    Messages.Add(String.Join(" ", f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text)))
+                                    Shown.Add(String.Join(" ", f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text)))
                                     Harness.Click(f, "OK_Button")
                                 End Sub, AddressOf IsStock)
     End Sub

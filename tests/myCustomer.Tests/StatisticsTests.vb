@@ -32,7 +32,7 @@ Public Class StatisticsTests
 
     Private Function OpenBook() As AddressBookForm
         Harness.Start()
-        CardsHelp.Messages.Clear()
+        CardsHelp.Shown.Clear()
         Dim theBook As String = Harness.NewBook()
         For Each theFile In Records
             File.WriteAllText(theBook & theFile.Key & ".xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root>" & theFile.Value & "</Root>")
