@@ -144,6 +144,17 @@ Public Class InvoiceCardTests
         Assert.StartsWith("300]|[", theNode.SelectSingleNode("Addresses/Recipient").Attributes("Tag").Value)
         Assert.Equal("Recipient", theNode.SelectSingleNode("Addresses/Delivry").Attributes("equalContentThan").Value)
         Assert.Contains("Acme", theNode.SelectSingleNode("Addresses/Shipper").InnerText)
+        ' The card shows them back, the delivery still following the recipient.
+        theMain.DataGridInvoice.Rows(0).Selected = True
+        Dim theBack As New List(Of String)
+        Harness.Answer(Of InvoiceDialog)(Sub(d)
+                                             theBack.Add(String.Join(",", Lines(d.SetShipper)))
+                                             theBack.Add(String.Join(",", Lines(d.SetRecipient)))
+                                             theBack.Add(d.CheckDelivry.Checked.ToString)
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolInvoiceChange.PerformClick()
+        Assert.Equal({String.Join(",", theShown("Shipper")), String.Join(",", theShown("Recipient")), "True"}, theBack)
     End Sub
 
     ' Sets the line theIndex of a product line window to theValue through its own editor
