@@ -1,0 +1,650 @@
+Imports System.Xml
+Imports LibraryGlobal
+
+''' <summary>
+''' The jobs of the Products page and of the product card (jobs.md D01-D20), run from the program's
+''' start on a book that each test makes, through the main window's and the card's own handlers.
+''' </summary>
+Public Class ProductsTests
+    Implements IDisposable
+
+    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Harness.Finish()
+    End Sub
+
+    ' Opens the main window on a new book holding Product.xml made of theProducts (Product nodes)
+    ' and the product categories theCategories, and shows the Products page.
+    Private Function OpenWith(theProducts As String, Optional theCategories As String = Nothing) As AddressBookForm
+        Harness.Start()
+        CardsHelp.Shown.Clear()
+        Dim theBook As String = Harness.NewBook()
+        If theCategories IsNot Nothing Then
+            Dim theProperties As New XmlDocument
+            theProperties.Load(theBook & "AddressBook.xml")
+            theProperties.SelectSingleNode("/Root/AddressBook").AppendChild(theProperties.CreateElement("ProductCategory")).InnerText = theCategories
+            theProperties.Save(theBook & "AddressBook.xml")
+        End If
+        If theProducts IsNot Nothing Then
+            File.WriteAllText(theBook & "Product.xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Products>" & theProducts & "</Products></Root>")
+        End If
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        theMain.TabDatabase.SelectedTab = theMain.TabPageProduct
+        Harness.Pump(100)
+        Return theMain
+    End Function
+
+    ' A product node as the program writes it.
+    Private Shared Function ProductNode(theId As Integer, theName As String, thePrice As String, Optional theTax As String = "0",
+                                        Optional isPrivate As Boolean = False, Optional isReminder As Boolean = False,
+                                        Optional theMore As String = "") As String
+        Return "<Product id=""" & theId & """ created=""01/02/2026 10:00:00"" changed=""01/02/2026 10:00:00"" Personal=""" & isPrivate &
+               """ Reminder=""" & isReminder & """><Name>" & theName & "</Name><Price value=""1"">" & thePrice & "</Price><Discount>0</Discount><Tax>" &
+               theTax & "</Tax><Rank>0</Rank>" & theMore & "</Product>"
+    End Function
+
+    Private Shared Function Names(theMain As AddressBookForm) As List(Of String)
+        Return theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Label").Value)).ToList
+    End Function
+
+    Private Shared Sub SelectRow(theMain As AddressBookForm, theName As String)
+        theMain.DataGridProduct.ClearSelection()
+        theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Label").Value) = theName).Selected = True
+        Harness.Pump(50)
+    End Sub
+
+    <Fact>
+    Public Sub D01_ListProductsOfTheBook()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", "20", theMore:="<Reference>R-1</Reference>") &
+                                                  ProductNode(101, "Desk", "99", isReminder:=True))
+        Assert.Equal({"Chair", "Desk"}, Names(theMain).OrderBy(Function(n) n))
+        Dim theChair As DataGridViewRow = theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Label").Value) = "Chair")
+        Assert.Equal("R-1", theChair.Cells("Reference").Value)
+        Assert.Equal(12.5D, CDec(theChair.Cells("Price").Value))
+        Assert.Equal("100", theChair.Cells("id").Value)
+        ' A reminder's row takes the reminder colour.
+        Dim theDesk As DataGridViewRow = theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Label").Value) = "Desk")
+        Assert.Equal(AddressBookGeneric.GetTableRemindColor.ToArgb, theDesk.DefaultCellStyle.BackColor.ToArgb)
+        Assert.Equal("2", theMain.ToolProductCount.Text)
+    End Sub
+
+    <Fact>
+    Public Sub D01_ProductsOpenOnTheFreeEditionAndItsTrials()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1"))
+        ' The Help menu's edition test tries an edition in memory: the licence stays the free one.
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of ListBox)(f, "ListChoice").SelectedIndex = 1
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.GetType().Name = "DialogWindow")
+        theMain.HelpMenuLicenseTest.PerformClick()
+        Assert.EndsWith("Shareware. Trying the Contact and logo edition", theMain.Text)
+        Assert.True(LicenceKeyManagement.currentLicence.IsNone)
+        ' The book opened again under the trial still holds its products.
+        theMain = Harness.ShowMain(Harness.MainDir & "Book" & Path.DirectorySeparatorChar)
+        Assert.Equal({"Chair"}, Names(theMain))
+        Assert.True(theMain.ToolButtonProduct.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub D02_CardOfTheSelectedProduct()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "99"))
+        SelectRow(theMain, "Desk")
+        ' The card is made from the product's node (ProductNode.xml) through the book's XSL; the row
+        ' stays selected only when the card was shown.
+        Dim theNode As New XmlDocument
+        theNode.Load(BookFile("ProductNode.xml"))
+        Assert.Equal("Desk", theNode.SelectSingleNode("//Name").InnerText)
+        Assert.Equal("Desk", CStr(theMain.DataGridProduct.SelectedRows(0).Cells("Label").Value))
+    End Sub
+
+    <Fact>
+    Public Sub D03_WebPageOfTheSelectedProduct()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "99"))
+        CardsHelp.WatchOpened()
+        SelectRow(theMain, "Chair")
+        theMain.ToolProductDisplayWeb.PerformClick()
+        Assert.Contains("Chair", File.ReadAllText(BookFile("Product.html")))
+        Assert.Equal({BookFile("Product.html")}, CardsHelp.OpenedTargets())
+    End Sub
+
+    <Fact>
+    Public Sub D04_AddProduct()
+        Dim theMain As AddressBookForm = OpenWith(Nothing)
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Lamp"
+                                             d.TextReference.Text = "L-7"
+                                             d.TextPrice.Text = "30"
+                                             d.TextTax.Text = "20"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Assert.Equal({"Lamp"}, Names(theMain))
+        Dim theNode As XmlNode = Stored("Lamp")
+        Assert.Equal("L-7", theNode.SelectSingleNode("Reference").InnerText)
+        Assert.Equal(30D, CDec(theNode.SelectSingleNode("Price").InnerText))
+        Assert.Equal(20D, CDec(theNode.SelectSingleNode("Tax").InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub D04_FreeEditionAddsNoProductPast25()
+        ' 25 products: the free edition still lets one more in.
+        Dim theMain As AddressBookForm = OpenWith(String.Concat(Enumerable.Range(1, 25).Select(Function(i) ProductNode(100 + i, "P" & i, "1"))))
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "P26"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Assert.Equal(26, StoredNames().Count)
+        ' 26 products: adding and duplicating are refused with the free edition's message.
+        CardsHelp.ReplyOk()
+        theMain.ToolProductAdd.PerformClick()
+        SelectRow(theMain, "P1")
+        CardsHelp.ReplyOk()
+        theMain.ToolProductDuplicate.PerformClick()
+        Assert.Equal(26, StoredNames().Count)
+        Assert.All(CardsHelp.Shown, Sub(m) Assert.StartsWith("The free edition's maximum number of records is reached: 26", m))
+        Assert.Equal(2, CardsHelp.Shown.Count)
+    End Sub
+
+    <Fact>
+    Public Sub D05_ChangeProduct()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", "20"))
+        SelectRow(theMain, "Chair")
+        Dim theShown As String = Nothing
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theShown = d.TextProduct.Text & "/" & CInt(d.TextTax.Text)
+                                             d.TextProduct.Text = "Armchair"
+                                             d.TextPrice.Text = "15"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal("Chair/20", theShown)
+        Assert.Equal({"Armchair"}, Names(theMain))
+        Dim theNode As XmlNode = Stored("Armchair")
+        Assert.Equal("100", theNode.Attributes("id").Value)
+        Assert.Equal(15D, CDec(theNode.SelectSingleNode("Price").InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub D06_DuplicateProduct()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", "20"))
+        SelectRow(theMain, "Chair")
+        ' The copy is made once the question is confirmed, without its card.
+        CardsHelp.ReplyButton("Yes_Button")
+        theMain.ToolProductDuplicate.PerformClick()
+        Assert.Equal({"Chair", "Chair*"}, Names(theMain).OrderBy(Function(n) n))
+        Dim theCopy As XmlNode = Stored("Chair*")
+        Assert.NotEqual("100", theCopy.Attributes("id").Value)
+        Assert.Equal(12.5D, CDec(theCopy.SelectSingleNode("Price").InnerText))
+        Assert.Equal(20D, CDec(theCopy.SelectSingleNode("Tax").InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub D07_DeleteSelectedProducts()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2") & ProductNode(102, "Lamp", "3"))
+        SelectRow(theMain, "Chair")
+        theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Label").Value) = "Lamp").Selected = True
+        CardsHelp.ReplyButton("Yes_Button")
+        theMain.ToolProductDelete.PerformClick()
+        Assert.Equal({"Desk"}, Names(theMain))
+        Assert.Equal({"Desk"}, StoredNames())
+    End Sub
+
+    <Fact>
+    Public Sub D08_ClearProducts()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2"))
+        CardsHelp.ReplyButton("Yes_Button")
+        theMain.ToolProductClear.PerformClick()
+        Assert.Empty(Names(theMain))
+        Assert.Empty(StoredNames())
+    End Sub
+
+    <Fact>
+    Public Sub D09_SearchQuickAndByTag()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Tags>wood;red</Tags>") &
+                                                  ProductNode(101, "Desk", "2", theMore:="<Tags>wood</Tags>") & ProductNode(102, "Lamp", "3"))
+        ' Quick search: the rows holding the text are selected and counted.
+        CardsHelp.ReplyText("desk")
+        CardsHelp.ReplyOk()
+        theMain.ToolProductSearch.PerformButtonClick()
+        Assert.Equal({"Desk"}, SelectedNames(theMain))
+        ' Tag search: a tag matches as a whole, whatever its case.
+        CardsHelp.ReplyText("WOOD")
+        CardsHelp.ReplyOk()
+        theMain.ToolProductSearchTags.PerformClick()
+        Assert.Equal({"Chair", "Desk"}, SelectedNames(theMain))
+        Assert.EndsWith("2", CardsHelp.Shown(1))
+    End Sub
+
+    <Fact>
+    Public Sub D09_SearchAdvancedInOneColumn()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Reference>DESK-1</Reference>") &
+                                                  ProductNode(101, "Desk", "2") & ProductNode(102, "Lamp", "3"))
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextValue").Text = "desk"
+                                    Dim theColumns As ComboBox = Harness.Find(Of ComboBox)(f, "ComboColumn")
+                                    theColumns.SelectedItem = theMain.DataGridProduct.Columns("Reference").HeaderText
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.GetType().Name = "DialogWindow")
+        theMain.ToolProductSearchAdvanced.PerformClick()
+        Assert.Equal({"Chair"}, SelectedNames(theMain))
+    End Sub
+
+    <Fact>
+    Public Sub D09_SearchExtendedOpensTheFoundCard()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Description>oak wood</Description>") &
+                                                  ProductNode(101, "Desk", "2"))
+        Dim theFound As New List(Of String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    f.Controls.OfType(Of TextBox)().First().Text = "oak wood"
+                                    f.AcceptButton.PerformClick()
+                                End Sub, Function(f) f.GetType().Name <> "DialogWindow" AndAlso f.GetType().Name <> "GridViewDialog")
+        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(d)
+                                                           theFound.AddRange(d.DataGVlist.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                                                           d.DataGVlist.Rows(0).Selected = True
+                                                           d.OK_Button.PerformClick()
+                                                       End Sub)
+        Dim theCard As String = Nothing
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theCard = d.TextProduct.Text
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductSearchExtended.PerformClick()
+        Assert.Equal({"Chair"}, theFound)
+        Assert.Equal("Chair", theCard)
+    End Sub
+
+    <Fact>
+    Public Sub D10_PrintTheList()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2"))
+        ' The preview of the list's pages, or the library's message on a machine without printer.
+        Dim theShown As String = Nothing
+        Harness.Answer(Of Form)(Sub(f)
+                                    If TypeOf f Is PrintPreviewDialog Then
+                                        theShown = DirectCast(f, PrintPreviewDialog).Document.DocumentName
+                                    Else
+                                        theShown = String.Join(" ", f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text))
+                                    End If
+                                    f.Close()
+                                End Sub)
+        theMain.ToolProductPrint.PerformClick()
+        If Drawing.Printing.PrinterSettings.InstalledPrinters.Count > 0 Then
+            Assert.Equal(theMain.TabPageProduct.Text, theShown)
+        Else
+            Assert.Equal("No printer is installed.", theShown)
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub D11_ExportTheListToCsv()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", theMore:="<Reference>R;1</Reference>") & ProductNode(101, "Desk", "2"))
+        Dim theFile As String = Harness.MainDir & "products.csv"
+        CardsHelp.ReplyButton("No_Button")
+        CardsHelp.ReplyFile(theFile)
+        theMain.ToolProductExport.PerformButtonClick()
+        Dim theLines As String() = File.ReadAllLines(theFile)
+        Assert.Equal(3, theLines.Length)
+        Assert.Equal("Label;Reference;Code;Price;Tax;Description", theLines(0))
+        ' A value holding the separator is quoted (the question to split it was answered No).
+        Assert.Contains("Chair;""R;1"";;12.50;0;", theLines)
+    End Sub
+
+    <Fact>
+    Public Sub D12_ExportSelectedProductsToXml()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "2"))
+        SelectRow(theMain, "Desk")
+        Dim theFile As String = Harness.MainDir & "products.xml"
+        CardsHelp.ReplyFile(theFile)
+        theMain.ToolProductExportXml.PerformClick()
+        Dim theExport As New XmlDocument
+        theExport.Load(theFile)
+        Assert.Equal({"Desk"}, theExport.SelectNodes("//Product/Name").Cast(Of XmlNode).Select(Function(n) n.InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub D13_ChooseTheColumns()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", theMore:="<Code>C-9</Code>"))
+        Dim theCategory As String = LanguageMgnt.GetClassLabel("Contact", 30)
+        CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Code", False}, {theCategory, True}})
+        theMain.ToolProductOption.PerformButtonClick()
+        Dim theShown As List(Of String) = theMain.DataGridProduct.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList
+        Assert.DoesNotContain("Code", theShown)
+        Assert.Contains(theCategory, theShown)
+        Assert.Contains("Price", theShown)
+        ' The choice is kept in the products' file and read again at the next opening.
+        Dim theFile As New XmlDocument
+        theFile.Load(BookFile("Product.xml"))
+        Assert.Contains(theCategory, theFile.SelectNodes("/Root/Preferences/Product/*/Columns/*").Cast(Of XmlNode).Select(Function(n) n.InnerText))
+    End Sub
+
+    <Fact>
+    Public Sub D14_FilterByCategory()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Categories><Category>Furniture</Category></Categories>") &
+                                                  ProductNode(101, "Bulb", "2", theMore:="<Categories><Category>Light</Category></Categories>") &
+                                                  ProductNode(102, "Lamp", "3", theMore:="<Categories><Category>Light</Category><Category>Furniture</Category></Categories>"),
+                                                  "Furniture;Light")
+        Assert.Equal({"Furniture", "Light"}, theMain.ListCategoryProduct.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        theMain.ListCategoryProduct.Items(1).Checked = True
+        Harness.Pump(50)
+        Assert.Equal({"Bulb", "Lamp"}, Names(theMain).OrderBy(Function(n) n))
+        ' The category window checks the chosen ones only.
+        CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Furniture", True}, {"Light", False}})
+        theMain.ToolProductOptionChooseCategory.PerformClick()
+        Assert.Equal({"Chair", "Lamp"}, Names(theMain).OrderBy(Function(n) n))
+        theMain.ToolProductOptionUnselectCategory.PerformClick()
+        Assert.Equal(3, Names(theMain).Count)
+    End Sub
+
+    <Fact>
+    Public Sub D15_PrivateAndReminderFlags()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2") & ProductNode(102, "Safe", "3", isPrivate:=True))
+        ' The private products are left out of the list until the option shows them.
+        Assert.Equal({"Chair", "Desk"}, Names(theMain).OrderBy(Function(n) n))
+        theMain.ToolProductOptionHidePrivate.PerformClick()
+        Assert.Equal({"Chair", "Desk", "Safe"}, Names(theMain).OrderBy(Function(n) n))
+        SelectRow(theMain, "Chair")
+        theMain.ToolProductOptionSetPrivate.PerformClick()
+        SelectRow(theMain, "Desk")
+        theMain.ToolProductOptionSetReminder.PerformClick()
+        Assert.Equal("True", Stored("Chair").Attributes("Personal").Value)
+        Assert.Equal("True", Stored("Desk").Attributes("Reminder").Value)
+        Assert.Equal("False", Stored("Desk").Attributes("Personal").Value)
+        theMain.ToolProductOptionHidePrivate.PerformClick()
+        Assert.Equal({"Desk"}, Names(theMain))
+        Assert.Equal(AddressBookGeneric.GetTableRemindColor.ToArgb, theMain.DataGridProduct.Rows(0).DefaultCellStyle.BackColor.ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub D16_CardFieldsCategoryCustomNotesAndLink()
+        Dim theMain As AddressBookForm = OpenWith(Nothing, "Furniture;Light")
+        CardsHelp.WatchOpened()
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Chair"
+                                             d.TextPrice.Text = "abc"
+                                             d.TextTax.Text = "5.5"
+                                             d.TextCode.Text = "C-9"
+                                             d.TextDescription.Text = "Oak chair"
+                                             d.TextTags.Text = "wood"
+                                             ' Categories: the book's ones offered, a new one added.
+                                             CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Furniture", True}}, "Garden")
+                                             d.ButtonCategorySelect.PerformClick()
+                                             Dim theRow As Integer = d.DataGridCustom.Rows.Add("Color", "Red")
+                                             d.TextNotes.Text = "Solid. "
+                                             d.ToolNotesDate.PerformClick()
+                                             CardsHelp.ReplyText("example.org/chair")
+                                             d.ButtonWebEditLink.PerformClick()
+                                             GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.TextWebSite, {New LinkLabelLinkClickedEventArgs(Nothing)})
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Dim theNode As XmlNode = Stored("Chair")
+        ' A price that is not a number is taken as 0.
+        Assert.Equal(0D, CDec(theNode.SelectSingleNode("Price").InnerText))
+        Assert.Equal(5.5D, CDec(theNode.SelectSingleNode("Tax").InnerText))
+        Assert.Equal("C-9", theNode.SelectSingleNode("Code").InnerText)
+        Assert.Equal("Oak chair", theNode.SelectSingleNode("Description").InnerText)
+        Assert.Equal({"Furniture", "Garden"}, theNode.SelectNodes("Categories/Category").Cast(Of XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(n) n))
+        Assert.Equal("Red", theNode.SelectSingleNode("Customs/Custom[Label='Color']/Data").InnerText)
+        ' The date comes in at the caret, here before the text.
+        Assert.StartsWith(Now.ToString("d"), theNode.SelectSingleNode("Notes").InnerText)
+        Assert.EndsWith(" : Solid. ", theNode.SelectSingleNode("Notes").InnerText)
+        Assert.Equal("https://example.org/chair", theNode.SelectSingleNode("Web").InnerText)
+        Assert.Equal({"example.org/chair"}, CardsHelp.OpenedTargets())
+        ' The new category joins the page's list.
+        Assert.Contains("Garden", theMain.ListCategoryProduct.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+    End Sub
+
+    <Fact>
+    Public Sub D16_CustomFieldsDefaultsColumnsAndCsv()
+        Dim theMain As AddressBookForm = OpenWith(Nothing)
+        Dim theCsv As String = Harness.MainDir & "custom.csv"
+        ' First card: its labels become the default ones, its fields go to a CSV file, and the
+        ' field Color becomes a column of the list.
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Chair"
+                                             d.DataGridCustom.Rows.Add("Color", "Red")
+                                             d.DataGridCustom.Rows.Add("Size", "L")
+                                             d.ToolCustomDefaultLabel.PerformClick()
+                                             CardsHelp.ReplyButton("No_Button")
+                                             CardsHelp.ReplyFile(theCsv)
+                                             d.ButtonCustomExport.PerformClick()
+                                             CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Color", True}})
+                                             d.ButtonCustomDefaultValue.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Assert.Equal("Red", CStr(theMain.DataGridProduct.Rows(0).Cells("Color").Value))
+        ' Second card: the default labels are there, the CSV file brings its fields back.
+        Dim theLabels As List(Of String) = Nothing
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theLabels = d.DataGridCustom.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToList
+                                             d.DataGridCustom.Rows.Clear()
+                                             d.TextProduct.Text = "Desk"
+                                             CardsHelp.ReplyButton("No_Button")
+                                             CardsHelp.ReplyFile(theCsv)
+                                             d.ButtonCustomImport.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Assert.Equal({"Color", "Size"}, theLabels)
+        Assert.Equal("L", Stored("Desk").SelectSingleNode("Customs/Custom[Label='Size']/Data").InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub D17_ProductImage()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1"))
+        Dim thePicture As String = Harness.MainDir & "chair.png"
+        Using theImage As New Drawing.Bitmap(20, 10)
+            theImage.Save(thePicture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        SelectRow(theMain, "Chair")
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             CardsHelp.ReplyFile(thePicture)
+                                             d.ButtonAddImage.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal(Convert.ToBase64String(File.ReadAllBytes(thePicture)), Stored("Chair").SelectSingleNode("Logo").InnerText)
+        ' The card shows the image again; clearing it drops it from the product.
+        Dim theShown As Drawing.Size
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theShown = d.PicturePhoto.Image.Size
+                                             CardsHelp.ReplyButton("Yes_Button")
+                                             d.ButtonClearImage.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal(New Drawing.Size(20, 10), theShown)
+        Assert.Null(Stored("Chair").SelectSingleNode("Logo"))
+    End Sub
+
+    <Fact>
+    Public Sub D17_LargeImageIsKeptWithAWarning()
+        Dim theMain As AddressBookForm = OpenWith(Nothing)
+        Dim thePicture As String = Harness.MainDir & "big.png"
+        Using theImage As New Drawing.Bitmap(1200, 800)
+            theImage.Save(thePicture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Poster"
+                                             CardsHelp.ReplyFile(thePicture)
+                                             CardsHelp.ReplyOk()
+                                             d.MenuImageLoad.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Assert.EndsWith(" 1200x800", CardsHelp.Shown.Single())
+        Assert.NotNull(Stored("Poster").SelectSingleNode("Logo"))
+    End Sub
+
+    <Fact>
+    Public Sub D18_HistoryAndLinks()
+        Dim theMain As AddressBookForm = OpenWith(Nothing)
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Chair"
+                                             d.ButtonHistory.PerformClick()
+                                             Harness.Answer(Of Form)(Sub(f)
+                                                                         Harness.Find(Of TextBox)(f, "TextInformation").Text = "Price checked"
+                                                                         Harness.Find(Of ComboBox)(f, "ComboStatus").SelectedIndex = 1
+                                                                         Harness.Click(f, "OK_Button")
+                                                                     End Sub, Function(f) f.GetType().Name = "RecordForm")
+                                             d.ToolActionAdd.PerformClick()
+                                             d.ButtonLink.PerformClick()
+                                             Harness.Answer(Of Form)(Sub(f)
+                                                                         Harness.Find(Of TextBox)(f, "TextLabel").Text = "Maker"
+                                                                         Harness.Find(Of TextBox)(f, "TextData").Text = "https://maker.example/chair"
+                                                                         Harness.Click(f, "OK_Button")
+                                                                     End Sub, Function(f) f.GetType().Name = "RecordForm")
+                                             d.ToolLinkAdd.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Dim theNode As XmlNode = Stored("Chair")
+        Assert.Contains("Price checked", theNode.SelectSingleNode("Historical").InnerXml)
+        Assert.Contains("https://maker.example/chair", theNode.SelectSingleNode("ExternalLinks").InnerXml)
+        ' The card shows them back; a click on the link opens it.
+        SelectRow(theMain, "Chair")
+        CardsHelp.WatchOpened()
+        Dim theRows As String = Nothing
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theRows = CStr(d.DataGridHistory.Rows(0).Cells(3).Value) & "|" & CStr(d.DataGridLink.Rows(0).Cells(4).Value)
+                                             GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.DataGridLink, {New DataGridViewCellEventArgs(4, 0)})
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal("Price checked|https://maker.example/chair", theRows)
+        Assert.Equal({"https://maker.example/chair"}, CardsHelp.OpenedTargets())
+    End Sub
+
+    <Fact>
+    Public Sub D19_RankStars()
+        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1"))
+        SelectRow(theMain, "Chair")
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.ButtonStar3.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal("3", Stored("Chair").SelectSingleNode("Rank").InnerText)
+        ' Stars light up to the rank; clicking the lit top star lowers the rank by one.
+        Dim theStars As String = Nothing
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             theStars = String.Join("", {d.ButtonStar1, d.ButtonStar2, d.ButtonStar3, d.ButtonStar4}.Select(Function(b) b.ImageIndex))
+                                             d.ButtonStar3.PerformClick()
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductChange.PerformClick()
+        Assert.Equal("1110", theStars)
+        Assert.Equal("2", Stored("Chair").SelectSingleNode("Rank").InnerText)
+    End Sub
+
+    Private Shared Function SelectedNames(theMain As AddressBookForm) As List(Of String)
+        Return theMain.DataGridProduct.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Label").Value)).OrderBy(Function(n) n).ToList
+    End Function
+
+    ' A file of the test's book.
+    Private Shared Function BookFile(theName As String) As String
+        Return Harness.MainDir & "Book" & Path.DirectorySeparatorChar & theName
+    End Function
+
+    ' The names of the products kept in the book's Product.xml.
+    Private Shared Function StoredNames() As List(Of String)
+        Dim theFile As New XmlDocument
+        theFile.Load(BookFile("Product.xml"))
+        Return theFile.SelectNodes("/Root/Products/Product/Name").Cast(Of XmlNode).Select(Function(n) n.InnerText).ToList
+    End Function
+
+    ' The stored node of the product named theName.
+    Private Shared Function Stored(theName As String) As XmlNode
+        Dim theFile As New XmlDocument
+        theFile.Load(BookFile("Product.xml"))
+        Return theFile.SelectSingleNode("/Root/Products/Product[Name='" & theName & "']")
+    End Function
+
+End Class
+
+''' <summary>
+''' Answers of the product, invoice card, statistics and campaign tests to the library's stock
+''' windows (question, message, text), to the file windows of Mono, and a stand-in xdg-open that
+''' records what the program opens.
+''' </summary>
+Friend Module CardsHelp
+
+    ''' <summary>Texts of the stock messages answered with ReplyOk, in order.</summary>
+    Friend ReadOnly Shown As New List(Of String)
+    Private openedLog As String
+
+    Private Function IsStock(f As Form) As Boolean
+        Return f.GetType().Name = "DialogWindow"
+    End Function
+
+    ''' <summary>Answers the next stock question with the button theButton (Yes_Button, No_Button, OK_Button...).</summary>
+    Friend Sub ReplyButton(theButton As String)
+        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, theButton), AddressOf IsStock)
+    End Sub
+
+    ''' <summary>Answers the next stock message with OK, its text kept in Shown.</summary>
+    Friend Sub ReplyOk()
+        Harness.Answer(Of Form)(Sub(f)
+                                    Shown.Add(String.Join(" ", f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text)))
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, AddressOf IsStock)
+    End Sub
+
+    ''' <summary>Answers the next stock text window with theText and OK.</summary>
+    Friend Sub ReplyText(theText As String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextValue").Text = theText
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, AddressOf IsStock)
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next stock check list: the items of theChecks get their check state (the others
+    ''' keep theirs), theNew is added as a new item, then OK.
+    ''' </summary>
+    Friend Sub ReplyChecks(theChecks As Dictionary(Of String, Boolean), Optional theNew As String = Nothing)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Dim theBox As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
+                                    For Each theCheck In theChecks
+                                        theBox.SetItemChecked(theBox.Items.IndexOf(theCheck.Key), theCheck.Value)
+                                    Next
+                                    If theNew IsNot Nothing Then
+                                        Harness.Find(Of TextBox)(f, "TextNewValue").Text = theNew
+                                        Harness.Click(f, "Add_Button")
+                                    End If
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, AddressOf IsStock)
+    End Sub
+
+    ''' <summary>Answers the next file window (open or save) with thePath.</summary>
+    Friend Sub ReplyFile(thePath As String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = thePath
+                                    f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                                End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
+    End Sub
+
+    ''' <summary>
+    ''' Puts a stand-in xdg-open first on the PATH: it records its arguments, one call a line, and
+    ''' opens nothing.
+    ''' </summary>
+    Friend Sub WatchOpened()
+        Dim theDir As String = Harness.MainDir & "bin"
+        Directory.CreateDirectory(theDir)
+        openedLog = Harness.MainDir & "opened.txt"
+        File.WriteAllText(theDir & "/xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & openedLog & "'" & vbLf)
+        Process.Start("chmod", "+x """ & theDir & "/xdg-open""").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", theDir & ":" & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    ''' <summary>What the stand-in xdg-open was given since WatchOpened.</summary>
+    Friend Function OpenedTargets() As List(Of String)
+        For i As Integer = 1 To 30
+            If File.Exists(openedLog) Then Exit For
+            Harness.Pump(100)
+        Next
+        Return If(File.Exists(openedLog), File.ReadAllLines(openedLog).ToList(), New List(Of String))
+    End Function
+
+End Module
