@@ -130,9 +130,7 @@ Partial Public Class AddressBookForm
             ' for every row.
             Dim TheRowContent(searchDialog.DataGVlist.Columns.Count - 1) As String
             Dim TheRowColor As String = Nothing
-            ' The result must hold a table named "Contacts". Otherwise the lookup returns Nothing
-            ' and reading Rows throws.
-            For Each TheRow As DataRow In TheResult.Tables("Contacts").Rows
+            For Each TheRow As DataRow In TheResult.Tables(ClassProductMgnt.XmlProducts).Rows
                 ' Personal only gives LightGreen, Reminder only gives Yellow, and both give
                 ' LightBlue. Neither leaves Nothing, the default color. CBool throws on a DBNull
                 ' flag, which ends the search in the Catch.
@@ -321,13 +319,14 @@ Partial Public Class AddressBookForm
                     ' theDataDir is joined without a separator, so it must already end with one.
                     ' Product.html is overwritten on every call.
                     Dim TheHTMLfile As String = TheAddressBook.theDataDir & "Product.html"
-                    Dim TheHTML As String = BrowserProduct.DocumentText
+                    ' The card as DisplayHtmlProduct built it (the browser of Mono keeps no text).
+                    Dim TheHTML As String = TheAddressBook.GetHtmlFromXmlProduct(CurrentProduct, Nothing, True)
                     If (Len(TheHTML) > 0) Then
 
                         If PutTextToFile(TheHTML, TheHTMLfile) Then
                             ' The file opens in whatever program is registered for .html, and only
                             ' after it has been written.
-                            Diagnostics.Process.Start(TheHTMLfile)
+                            LibraryGlobal.AppMgnt.OpenWithDefaultHandler(TheHTMLfile)
                         End If
                     End If
                 End If
