@@ -1416,7 +1416,6 @@ Partial Class AddressBookForm
         'ToolContactOptionHidePrivate
         '
         Me.ToolContactOptionHidePrivate.Image = Global.myCustomer.My.Resources.Resources.Shieldx16
-        Me.ToolContactOptionHidePrivate.Checked = True
         Me.ToolContactOptionHidePrivate.Name = "ToolContactOptionHidePrivate"
         Me.ToolContactOptionHidePrivate.Text = "Show the private records"
         '

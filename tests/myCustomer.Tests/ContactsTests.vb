@@ -81,8 +81,9 @@ Public Class ContactsTests
         AddContact("Durand", "Paul", Sub(d) d.CheckPersonal.Checked = True)
         AddContact("Petit", "Lea", Sub(d) d.CheckReminder.Checked = True)
 
-        ' Opened again from its folder, as the start does with a book.
+        ' Opened again from its folder, as the start does with a book, private contacts shown.
         Harness.ShowMain(theBook)
+        theMain.ToolContactOptionHidePrivate.PerformClick()
         Assert.Equal({"DURAND", "MARTIN", "PETIT"}, theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).OrderBy(Function(n) n))
         Assert.Equal(AddressBookGeneric.GetTablePrivateColor().ToArgb, Row("DURAND").DefaultCellStyle.BackColor.ToArgb)
         Assert.Equal(AddressBookGeneric.GetTableRemindColor().ToArgb, Row("PETIT").DefaultCellStyle.BackColor.ToArgb)
@@ -218,11 +219,15 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B16_B17_B18_PrivateContactsAreHiddenOnDemandAndSelectionsMarked()
+    Public Sub B16_B17_B18_PrivateContactsAreShownOnDemandAndSelectionsMarked()
         AddContact("Martin", "Anne")
         AddContact("Durand", "Paul", Sub(d) d.CheckPersonal.Checked = True)
+        ' Private contacts are not listed until asked for; the choice is kept in the preferences.
+        Assert.Equal(1, theMain.DataGridContact.Rows.Count)
+        theMain.ToolContactOptionHidePrivate.PerformClick()
         Assert.Equal(2, theMain.DataGridContact.Rows.Count)
         Assert.Equal(AddressBookGeneric.GetTablePrivateColor().ToArgb, Row("DURAND").DefaultCellStyle.BackColor.ToArgb)
+        Assert.True(CBool(LibraryGlobal.PreferencesMgnt.GetPreferences("ToolContactOptionHidePrivate", False, "Global")))
 
         SelectRows("MARTIN")
         theMain.ToolContactOptionSetReminder.PerformClick()
@@ -233,14 +238,11 @@ Public Class ContactsTests
         Assert.Equal("True", Stored("MARTIN").SelectSingleNode("Contact/@Personal").Value)
         Assert.Equal(AddressBookGeneric.GetTableRemindPrivateColor().ToArgb, Row("MARTIN").DefaultCellStyle.BackColor.ToArgb)
 
-        ' Private contacts hidden on demand; the choice is kept in the preferences and at the next opening.
+        ' Hidden again, at the next opening too.
         theMain.ToolContactOptionHidePrivate.PerformClick()
         Assert.Equal(0, theMain.DataGridContact.Rows.Count)
-        Assert.False(CBool(LibraryGlobal.PreferencesMgnt.GetPreferences("ToolContactOptionHidePrivate", True, "Global")))
         Harness.ShowMain(theBook)
         Assert.Equal(0, theMain.DataGridContact.Rows.Count)
-        theMain.ToolContactOptionHidePrivate.PerformClick()
-        Assert.Equal(2, theMain.DataGridContact.Rows.Count)
     End Sub
 
     ' The names of the selected rows.
