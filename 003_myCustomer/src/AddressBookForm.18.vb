@@ -133,7 +133,9 @@ Partial Public Class AddressBookForm
                     ElseIf File.Exists(TheAddressBook.theDataDir & Path.GetFileName(XslFile)) = True Then
                         XslFileAccess = TheAddressBook.theDataDir & Path.GetFileName(XslFile)
                     Else
-                        XslFileAccess = FileSystemLib.CheckPath(Application.StartupPath) & "Prospect" & LanguageMgnt.GetClassLabel("AddressBook", 1) & ".xsl"
+                        ' The address book's own copy first, as for the other cards, then the program's.
+                        XslFileAccess = TheAddressBook.theDataDir & "Prospect" & LanguageMgnt.GetClassLabel("AddressBook", 1) & ".xsl"
+                        If Not File.Exists(XslFileAccess) Then XslFileAccess = FileSystemLib.CheckPath(Application.StartupPath) & "Prospect" & LanguageMgnt.GetClassLabel("AddressBook", 1) & ".xsl"
                     End If
                     ' If even the default file is missing, the view is not built.
                     If File.Exists(XslFileAccess) = False Then

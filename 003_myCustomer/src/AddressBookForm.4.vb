@@ -326,9 +326,11 @@ Partial Public Class AddressBookForm
                 BusyMgnt.Busy()
 
                 ' The prospect is changed in its dialog, then its row is shown again.
-                If Len(TheAddressBook.theProspects.Display(CLng(Me.CurrentProspect), VbGUImgnt.displayDialogType.displayChange, TheAddressBook)) > 0 Then
+                ' The id is kept aside: reloading the table resets CurrentProspect.
+                Dim ValueId As String = TheAddressBook.theProspects.Display(CLng(Me.CurrentProspect), VbGUImgnt.displayDialogType.displayChange, TheAddressBook)
+                If Len(ValueId) > 0 Then
                     SetProspectTable(True)
-                    SelectProspectRow(Me.CurrentProspect)
+                    SelectProspectRow(ValueId)
                 End If
 
             Else
@@ -492,7 +494,7 @@ Partial Public Class AddressBookForm
 
                 Dim ValueId As String = Me.CurrentInvoice
 
-                ValueId = TheAddressBook.theBills.Display(CurrentInvoice, , TheAddressBook, True, Me.DataGridCompany.BackgroundColor.ToArgb.ToString)
+                ValueId = TheAddressBook.theBills.Display(CurrentInvoice, VbGUImgnt.displayDialogType.displayChange, TheAddressBook, True, Me.DataGridCompany.BackgroundColor.ToArgb.ToString)
 
                 ' An empty returned id skips the refresh and the category check.
                 If Len(ValueId) > 0 Then

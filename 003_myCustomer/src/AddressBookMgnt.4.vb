@@ -149,7 +149,7 @@ Partial Public Module AddressBookMgnt
 
             ' The record columns are headed with the labels of the prospecting dialog.
             For Each aColumn As String() In {({"Campaign", "LabelCampaign"}), ({"Status", "LabelStatus"}), ({"Quality", "LabelQuality"}), ({"Category", "LabelCategory"}), ({"Recall", "CheckRecall"})}
-                AddColumn(theGrid, GetControlLabel("ProspectingDialog", aColumn(1)), aColumn(0), True)
+                AddColumn(theGrid, aColumn(0), GetControlLabel("ProspectingDialog", aColumn(1), Nothing, False))
             Next
             ' GetGridRowProspect and SetProspectGridView find rows through this "id" column.
             AddColumn(theGrid, "id", Nothing, True)

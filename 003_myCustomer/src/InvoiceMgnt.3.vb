@@ -244,7 +244,7 @@ Partial Public Module InvoiceMgnt
                                     If theCustomers.PushToListView(theWindow.SetRecipient, CLng(directoryID), theCustomers.GetDefaultAddress(CLng(directoryID))) Then
 
                                         ' setting recipient and delivry addresses equal
-                                        theWindow.SetRecipient.Tag = directoryID & "]|[]|[Company"
+                                        theWindow.SetRecipient.Tag = directoryID & "]|[]|[Contact"
                                         ' Checking CheckDelivry together with equalContentThan
                                         ' below makes the delivery address follow the recipient
                                         ' address.

@@ -207,6 +207,11 @@ Public Class ProspectingDialog
         End Try
     End Sub
 
+    Private Sub TextProspectCampaign_TextChanged(sender As Object, e As EventArgs) Handles TextProspectCampaign.TextChanged
+        ' OK (disabled in the designer) is available only while the campaign is named.
+        OK_Button.Enabled = Len(TextProspectCampaign.Text) > 0
+    End Sub
+
     Private Sub ButtonCategory_Click(sender As Object, e As EventArgs) Handles ButtonCategory.Click
         EditList(ListProspectCategory, ClassProspectingMgnt.XmlProspect)
     End Sub

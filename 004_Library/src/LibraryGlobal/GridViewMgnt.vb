@@ -241,7 +241,7 @@ Namespace LibraryGlobal
                 Dim theColumns As List(Of DataGridViewColumn) = theGrid.Columns.Cast(Of DataGridViewColumn).Where(Function(c) withHidden OrElse c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList
                 Dim theLines As New List(Of String)
                 If withHeader Then theLines.Add(String.Join(theSeparator, theColumns.Select(Function(c) c.HeaderText)))
-                Dim theRows = theGrid.SelectedRows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).OrderBy(Function(r) r.Index)
+                Dim theRows As IEnumerable(Of DataGridViewRow) = theGrid.SelectedRows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).OrderBy(Function(r) r.Index)
                 If maxRows >= 0 Then theRows = theRows.Take(maxRows)
                 For Each theRow As DataGridViewRow In theRows
                     theLines.Add(String.Join(theSeparator, theColumns.Select(Function(c) CellText(theRow.Cells(c.Index).Value)).Where(Function(t) Len(t) > 0)))
