@@ -317,7 +317,7 @@ Partial Public Class AddressBookForm
     ''' </summary>
     Private Sub OpenBrowserPage(ByVal theBrowser As WebBrowser, ByVal theFile As String)
         Dim theContent As String = theBrowser.DocumentText
-        If Len(theContent) > 0 AndAlso LibraryGlobal.FileMgnt.PutTextToFile(theContent, TheAddressBook.theDataDir & theFile) Then Process.Start(TheAddressBook.theDataDir & theFile)
+        If Len(theContent) > 0 AndAlso LibraryGlobal.FileMgnt.PutTextToFile(theContent, TheAddressBook.theDataDir & theFile) Then LibraryGlobal.AppMgnt.OpenWithDefaultHandler(TheAddressBook.theDataDir & theFile)
     End Sub
 
     Private Sub ToolInvoiceExport_ButtonClick(sender As Object, e As EventArgs) Handles ToolInvoiceExport.ButtonClick, ToolProspectExport.Click
