@@ -538,7 +538,8 @@ Partial Public Class AddressBookForm
             ToolInvoiceOptionHidePrivate.Checked = Not ToolInvoiceOptionHidePrivate.Checked
             LibraryGlobal.PreferencesMgnt.SetPreferences(ToolInvoiceOptionHidePrivate.Name.ToString, ToolInvoiceOptionHidePrivate.Checked)
             Dim theId As String = If(DataGridInvoice.SelectedRows.Count > 0, DataGridInvoice.SelectedRows(0).Cells("id").Value.ToString, Nothing)
-            SetInvoiceTableContent(Nothing, Nothing, True)
+            ' Read again: the private marks set since the table was read count.
+            SetInvoiceTable(False)
             LibraryGlobal.GridViewMgnt.ReadSortConfDGV(DataGridInvoice)
             If Len(theId) > 0 Then DisplayHtmlInvoiceFromSearch(theId, ToolInvoiceOptionHidePrivate.Checked)
         Catch ex As Exception
@@ -572,6 +573,8 @@ Partial Public Class AddressBookForm
             If toSave AndAlso Not TheAddressBook.theBills.Save() Then
                 LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- saving Invoice database operation failed.", False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.ApplicationError)
             End If
+            ' While private invoices are not shown, the ones made private leave the list.
+            If toSave AndAlso setPrivate AndAlso Not ToolInvoiceOptionHidePrivate.Checked Then SetInvoiceTable(False)
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- setting Invoice to private or reminder operation failed.|" & ex.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.ApplicationError)
         Finally
@@ -940,6 +943,8 @@ Partial Public Class AddressBookForm
             If toSave AndAlso Not TheAddressBook.theProspects.Save() Then
                 LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- saving Prospect database operation failed.", False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.ApplicationError)
             End If
+            ' While private prospects are not shown, the ones made private leave the list.
+            If toSave AndAlso setPrivate AndAlso Not ToolProspectOptionHidePrivate.Checked Then SetProspectTable(False)
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- setting Prospect to private or reminder operation failed.|" & ex.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.ApplicationError)
         Finally

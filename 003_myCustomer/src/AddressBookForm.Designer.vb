@@ -2164,7 +2164,7 @@ Partial Class AddressBookForm
         '
         Me.ToolInvoiceOptionHidePrivate.Image = Global.myCustomer.My.Resources.Resources.Shieldx16
         Me.ToolInvoiceOptionHidePrivate.Name = "ToolInvoiceOptionHidePrivate"
-        Me.ToolInvoiceOptionHidePrivate.Text = "Hide the private records"
+        Me.ToolInvoiceOptionHidePrivate.Text = "Show the private records"
         '
         'ToolInvoiceOptionSeparator2
         '
@@ -2472,7 +2472,7 @@ Partial Class AddressBookForm
         '
         Me.ToolProspectOptionHidePrivate.Image = Global.myCustomer.My.Resources.Resources.Shieldx16
         Me.ToolProspectOptionHidePrivate.Name = "ToolProspectOptionHidePrivate"
-        Me.ToolProspectOptionHidePrivate.Text = "Hide the private records"
+        Me.ToolProspectOptionHidePrivate.Text = "Show the private records"
         '
         'ToolProspectOptionSeparator2
         '

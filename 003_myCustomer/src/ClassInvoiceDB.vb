@@ -212,7 +212,7 @@ Partial Public Module InvoiceMgnt
                                 theProcessConverter = Nothing
                             End If
                         End If
-                        If openTheResult Then System.Diagnostics.Process.Start(theResult)
+                        If openTheResult Then AppMgnt.OpenWithDefaultHandler(theResult)
                     End If
                 Else
                     ExportToExcel = True

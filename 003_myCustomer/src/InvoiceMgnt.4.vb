@@ -409,9 +409,9 @@ Partial Public Module InvoiceMgnt
                     '------------------------------------------------------------------------------------
                     mErrNo = 96
                     ' The file is opened whenever it exists, even after a failed export.
-                    ' Process.Start opens it with the application associated with its extension.
+                    ' The system's opener opens it with the application associated with its extension.
                     If IO.File.Exists(theExcelFile) And openTheResult Then
-                        Dim objStart As Process = Process.Start(theExcelFile)
+                        AppMgnt.OpenWithDefaultHandler(theExcelFile)
                     End If
                     '------------------------------------------------------------------------------------
                     '------------------------------------------------------------------------------------

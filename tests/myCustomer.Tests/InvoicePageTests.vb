@@ -75,6 +75,32 @@ Public Class InvoicePageTests
         theGrid.Rows(theIndex).Selected = True
     End Sub
 
+    ''' <summary>
+    ''' Pages and files go to xdg-open: a stand-in first on the PATH writes what it gets to the returned file.
+    ''' </summary>
+    Private Declare Function setenv Lib "libc" (theName As String, theValue As String, overwrite As Integer) As Integer
+
+    Private Shared Function FakeOpener() As String
+        Dim theDir As String = Harness.MainDir & "bin" & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(theDir)
+        File.WriteAllText(theDir & "xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> """ & theDir & "opened.txt""" & vbLf)
+        Process.Start("chmod", "+x " & theDir & "xdg-open").WaitForExit()
+        Dim thePath As String = theDir & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH")
+        ' Also for the runtime's own start of a document.
+        Environment.SetEnvironmentVariable("PATH", thePath)
+        setenv("PATH", thePath, 1)
+        Return theDir & "opened.txt"
+    End Function
+
+    ''' <summary>The lines the opener got, once it has written one.</summary>
+    Private Shared Function Opened(theFile As String) As String()
+        Dim theEnd As Date = Now.AddSeconds(10)
+        Do While Now < theEnd AndAlso Not File.Exists(theFile)
+            Harness.Pump(50)
+        Loop
+        Return If(File.Exists(theFile), File.ReadAllLines(theFile), {})
+    End Function
+
     <Fact>
     Public Sub B24_AnInvoiceForAContactIsAddressedToIt()
         Dim theBook As String = Nothing
@@ -230,6 +256,178 @@ Public Class InvoicePageTests
             SelectOnly(theMain.DataGridInvoice, theIndex)
             Assert.Equal(CStr(theMain.DataGridInvoice.Rows(theIndex).Cells("id").Value), CardId(theBook, "Invoice"))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub E06_E07_AnInvoiceIsExportedIntoItsExcelTemplate()
+        Dim theBook As String = Nothing
+        Dim theMain As AddressBookForm = Open(theBook)
+        Dim theOpened As String = FakeOpener()
+        AddInvoice(theMain, "Repair")
+        Dim theTemplate As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "InvoiceTemplate.xlsx")
+        ' The cell map alone: the title goes to A3.
+        Harness.Answer(Of InvoiceTemplate)(Sub(f)
+                                               f.TextColTitle.Text = "A"
+                                               f.TextRowTitle.Text = "3"
+                                               f.TextTemplateFile.Text = theTemplate
+                                               f.TextDestinationFile.Text = theBook
+                                               f.ButtonOK.PerformClick()
+                                           End Sub)
+        theMain.ToolInvoiceExcelConfiguration.PerformClick()
+        ' The destination is a file chosen in the window, so one that exists.
+        Dim theResult As String = theBook & "Repair.xlsx"
+        File.WriteAllText(theResult, "")
+        Harness.Answer(Of InvoiceTemplate)(Sub(f)
+                                               f.TextTemplateFile.Text = theTemplate
+                                               f.TextDestinationFile.Text = theResult
+                                               f.ButtonOK.PerformClick()
+                                           End Sub)
+        theMain.ToolInvoiceExcel.PerformButtonClick()
+        Using theXls As New ClosedXML.Excel.XLWorkbook(theResult)
+            Assert.Equal("Repair", theXls.Worksheet(1).Cell("A3").GetString)
+        End Using
+        Assert.Equal({theResult}, Opened(theOpened).Distinct)
+    End Sub
+
+    <Fact>
+    Public Sub E08_InvoicesAreSearchedQuicklyInAColumnAndInTheFile()
+        Dim theBook As String = Nothing
+        Dim theMain As AddressBookForm = Open(theBook)
+        AddInvoice(theMain, "Repair")
+        AddInvoice(theMain, "Audit")
+        Dim theGrid As DataGridView = theMain.DataGridInvoice
+        Dim theSelected = Function() theGrid.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Title").Value)).ToArray
+
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextValue").Text = "aud"
+                                    Harness.Click(f, "OK_Button")
+                                End Sub)
+        Reply("OK_Button")
+        theMain.ToolInvoiceSearch.PerformButtonClick()
+        Assert.Equal({"Audit"}, theSelected())
+
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextValue").Text = "Repair"
+                                    Harness.Find(Of CheckBox)(f, "CheckWholeText").Checked = True
+                                    Harness.Click(f, "OK_Button")
+                                End Sub)
+        theMain.ToolInvoiceSearchAdvanced.PerformClick()
+        Assert.Equal({"Repair"}, theSelected())
+
+        ' In the file: the invoices found are offered, the one chosen opens on its card.
+        Dim theFound As Integer = 0
+        Dim theShown As String = Nothing
+        Harness.Answer(Of Form)(Sub(f)
+                                    f.Controls.OfType(Of TextBox).Single.Text = "Audit"
+                                    f.Controls.OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick()
+                                End Sub, Function(f) f.Text.Contains(theMain.ToolInvoiceLabel.Text))
+        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(f)
+                                                                        theFound = f.DataGVlist.RowCount
+                                                                        f.DataGVlist.Rows(0).Selected = True
+                                                                        f.OK_Button.PerformClick()
+                                                                    End Sub)
+        Harness.Answer(Of InvoiceDialog)(Sub(d)
+                                             theShown = d.TextTitle.Text
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolInvoiceSearchExtended.PerformClick()
+        Assert.Equal(1, theFound)
+        Assert.Equal("Audit", theShown)
+    End Sub
+
+    <Fact>
+    Public Sub E09_InvoicesArePrintedAndExportedToCsvAndXml()
+        Dim theBook As String = Nothing
+        Dim theMain As AddressBookForm = Open(theBook)
+        AddInvoice(theMain, "Repair")
+        AddInvoice(theMain, "Audit")
+        ' No printer here: the grid's print says so, under the page's title.
+        Reply("OK_Button", theMain.TabPageInvoice.Text)
+        theMain.ToolInvoicePrint.PerformClick()
+
+        Reply("No_Button")
+        SaveAs(theBook & "list.csv")
+        theMain.ToolInvoiceExport.PerformButtonClick()
+        Dim theLines As String() = File.ReadAllLines(theBook & "list.csv")
+        Assert.StartsWith(theMain.DataGridInvoice.Columns("Title").HeaderText, theLines(0).Split(";"c)(1))
+        Assert.Equal({"Audit", "Repair"}, theLines.Skip(1).Select(Function(l) l.Split(";"c)(1)).OrderBy(Function(t) t).ToArray)
+
+        ' Only the selected invoice goes to the XML file.
+        SelectOnly(theMain.DataGridInvoice, Array.IndexOf(Titles(theMain), "Audit"))
+        SaveAs(theBook & "list.xml")
+        theMain.ToolInvoiceExportXml.PerformClick()
+        Dim theFile As New Xml.XmlDocument
+        theFile.Load(theBook & "list.xml")
+        Assert.Equal({"Audit"}, theFile.SelectNodes("//Invoice/Title").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub E10_PrivateReminderColumnsAndCategories()
+        Dim theBook As String = Nothing
+        Dim theMain As AddressBookForm = Open(theBook)
+        AddInvoice(theMain, "Repair")
+        AddInvoice(theMain, "Audit")
+        Dim theGrid As DataGridView = theMain.DataGridInvoice
+        SelectOnly(theGrid, Array.IndexOf(Titles(theMain), "Audit"))
+        theMain.ToolInvoiceOptionSetReminder.PerformClick()
+        Assert.Equal(AddressBookGeneric.GetTableRemindColor, theGrid.SelectedRows(0).DefaultCellStyle.BackColor)
+        ' Private invoices are not shown unless asked: the one made private leaves the list.
+        theMain.ToolInvoiceOptionSetPrivate.PerformClick()
+        Assert.Equal({"Repair"}, Titles(theMain))
+        Dim theAudit As Xml.XmlNode = Stored(theBook).SelectSingleNode("/Root/Invoices/Invoice[Title='Audit']")
+        Assert.Equal({"True", "True"}, {theAudit.Attributes("Personal").Value, theAudit.Attributes("Reminder").Value})
+        theMain.ToolInvoiceOptionHidePrivate.PerformClick()
+        Assert.Equal(2, theGrid.RowCount)
+        Assert.Equal(AddressBookGeneric.GetTableRemindPrivateColor, theGrid.Rows(Array.IndexOf(Titles(theMain), "Audit")).DefaultCellStyle.BackColor)
+
+        ' The columns chosen are the grid's.
+        Harness.Answer(Of Form)(Sub(f)
+                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
+                                    theList.SetItemChecked(theList.Items.IndexOf(theGrid.Columns("Reference").HeaderText), False)
+                                    Harness.Click(f, "OK_Button")
+                                End Sub)
+        theMain.ToolInvoiceConfiguration.PerformButtonClick()
+        Assert.False(theGrid.Columns.Cast(Of DataGridViewColumn).Any(Function(c) c.Visible AndAlso c.HeaderText = "Reference"))
+        Assert.True(theGrid.Columns("Title").Visible)
+        Assert.Equal(2, theGrid.RowCount)
+
+        ' The categories chosen are checked in the list, then unselected.
+        Dim theCategories As ListView = theMain.ListCategoryInvoice
+        Harness.Answer(Of Form)(Sub(f)
+                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
+                                    theList.SetItemChecked(0, True)
+                                    Harness.Click(f, "OK_Button")
+                                End Sub)
+        theMain.ToolInvoiceOptionChooseCategory.PerformClick()
+        Assert.Equal(1, theCategories.CheckedItems.Count)
+        Assert.EndsWith(" : 1", theCategories.Columns(0).Text)
+        Assert.Equal(2, theGrid.RowCount)
+        theMain.ToolInvoiceOptionUnselectCategory.PerformClick()
+        Assert.Equal(0, theCategories.CheckedItems.Count)
+    End Sub
+
+    <Fact>
+    Public Sub TheMetricsPanelCategoryListAndStatisticsOfTheInvoices()
+        Dim theBook As String = Nothing
+        Dim theMain As AddressBookForm = Open(theBook)
+        ' Without invoices there are no statistics to show.
+        theMain.ToolInvoiceStatistic.PerformClick()
+        AddInvoice(theMain, "Repair")
+        Dim theShown As Boolean = False
+        Harness.Answer(Of InvoiceMetricDialog)(Sub(d)
+                                                   theShown = True
+                                                   d.Close()
+                                               End Sub)
+        theMain.ToolInvoiceStatistic.PerformClick()
+        Assert.True(theShown)
+
+        Dim theMetrics As Boolean = theMain.SplitContainerInvoice.Panel1Collapsed
+        theMain.ToolInvoiceSplit.PerformClick()
+        Assert.Equal(Not theMetrics, theMain.SplitContainerInvoice.Panel1Collapsed)
+        Assert.Equal(theMetrics, theMain.DisplayMenuMetricsList.Checked)
+        Dim theList As Boolean = theMain.SplitContainerInvoiceTable.Panel1Collapsed
+        theMain.ToolInvoiceSplitCategory.PerformClick()
+        Assert.Equal(Not theList, theMain.SplitContainerInvoiceTable.Panel1Collapsed)
     End Sub
 
 End Class
