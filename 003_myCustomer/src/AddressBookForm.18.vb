@@ -117,7 +117,7 @@ Partial Public Class AddressBookForm
     End Sub
     Private Sub ListCategoryProspect_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListCategoryProspect.SelectedIndexChanged
     End Sub
-    Private Function DisplaySelectedProspect(Optional XslFile As String = Nothing) As Boolean
+    Private Function DisplaySelectedProspect(Optional XslFile As String = Nothing, Optional ByRef theHtml As String = Nothing) As Boolean
         DisplaySelectedProspect = False
         Try
             ' While this flag is set, selection changes do not refresh the prospect view.
@@ -145,7 +145,8 @@ Partial Public Class AddressBookForm
                     ' The prospect's node is written to a file and shown through the XSL file.
                     Dim theNode As Xml.XmlNode = TheAddressBook.theProspects.FindElement("/Root/" & ClassProspectingMgnt.XmlProspects, ClassProspectingMgnt.XmlProspect, "id", CurrentProspect)
                     If theNode IsNot Nothing AndAlso XmlDataMgnt.WriteNodeToFile(theNode, TheAddressBook.theDataDir & "ProspectNode.xml") Then
-                        BrowserProspect.DocumentText = XsltDataMgnt.GetFromXSLTfile(TheAddressBook.theDataDir & "ProspectNode.xml", XslFileAccess)
+                        theHtml = XsltDataMgnt.GetFromXSLTfile(TheAddressBook.theDataDir & "ProspectNode.xml", XslFileAccess)
+                        BrowserProspect.DocumentText = theHtml
                         DisplaySelectedProspect = True
                     End If
                 Else

@@ -305,18 +305,18 @@ Partial Public Class AddressBookForm
             LogIt("Ask to display Invoice web Page.", False)
             If TheAddressBook.theBills Is Nothing Or DataGridInvoice.Rows.Count <= 0 Then Exit Sub
             If DataGridInvoice.SelectedRows.Count > 0 Then CurrentInvoice = DataGridInvoice.SelectedRows(0).Cells("id").Value.ToString
-            If DisplayHtmlInvoice(CurrentInvoice, Nothing, ToolInvoiceOptionHidePrivate.Checked) Then OpenBrowserPage(BrowserInvoice, "Invoice.html")
+            If DisplayHtmlInvoice(CurrentInvoice, Nothing, ToolInvoiceOptionHidePrivate.Checked) Then OpenBrowserPage(TheAddressBook.GetHtmlFromXmlInvoice(CurrentInvoice, Nothing, ToolInvoiceOptionHidePrivate.Checked), "Invoice.html")
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- displaying Invoice web Page operation failed.|" & ex.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.Error)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Writes the page shown by theBrowser to theFile in the address book folder and opens it with
-    ''' the program that handles .html files. An empty page writes nothing.
+    ''' Writes the page (built from its XSL, as a browser without engine keeps none) to theFile in
+    ''' the address book folder and opens it with the program that handles .html files. An empty
+    ''' page writes nothing.
     ''' </summary>
-    Private Sub OpenBrowserPage(ByVal theBrowser As WebBrowser, ByVal theFile As String)
-        Dim theContent As String = theBrowser.DocumentText
+    Private Sub OpenBrowserPage(ByVal theContent As String, ByVal theFile As String)
         If Len(theContent) > 0 AndAlso LibraryGlobal.FileMgnt.PutTextToFile(theContent, TheAddressBook.theDataDir & theFile) Then LibraryGlobal.AppMgnt.OpenWithDefaultHandler(TheAddressBook.theDataDir & theFile)
     End Sub
 
@@ -890,7 +890,8 @@ Partial Public Class AddressBookForm
         Try
             LogIt("Ask to display Prospect web Page.", False)
             If TheAddressBook.theProspects Is Nothing Or DataGridProspect.Rows.Count <= 0 Then Exit Sub
-            If DisplaySelectedProspect() Then OpenBrowserPage(BrowserProspect, "Prospect.html")
+            Dim theHtml As String = Nothing
+            If DisplaySelectedProspect(Nothing, theHtml) Then OpenBrowserPage(theHtml, "Prospect.html")
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- displaying Prospect web Page operation failed.|" & ex.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.Error)
         End Try

@@ -80,7 +80,7 @@ Public Class InvoicePageTests
     ''' </summary>
     Private Declare Function setenv Lib "libc" (theName As String, theValue As String, overwrite As Integer) As Integer
 
-    Private Shared Function FakeOpener() As String
+    Friend Shared Function FakeOpener() As String
         Dim theDir As String = Harness.MainDir & "bin" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(theDir)
         File.WriteAllText(theDir & "xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> """ & theDir & "opened.txt""" & vbLf)
@@ -93,7 +93,7 @@ Public Class InvoicePageTests
     End Function
 
     ''' <summary>The lines the opener got, once it has written one.</summary>
-    Private Shared Function Opened(theFile As String) As String()
+    Friend Shared Function Opened(theFile As String) As String()
         Dim theEnd As Date = Now.AddSeconds(10)
         Do While Now < theEnd AndAlso Not File.Exists(theFile)
             Harness.Pump(50)
@@ -247,15 +247,21 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub E05_TheInvoiceCardFollowsTheSelection()
+    Public Sub E05_TheInvoiceCardFollowsTheSelectionAndOpensAsAPage()
         Dim theBook As String = Nothing
         Dim theMain As AddressBookForm = Open(theBook)
+        Dim theOpened As String = FakeOpener()
         AddInvoice(theMain, "Repair")
         AddInvoice(theMain, "Audit")
         For Each theIndex As Integer In {0, 1, 0}
             SelectOnly(theMain.DataGridInvoice, theIndex)
             Assert.Equal(CStr(theMain.DataGridInvoice.Rows(theIndex).Cells("id").Value), CardId(theBook, "Invoice"))
         Next
+        SelectOnly(theMain.DataGridInvoice, Array.IndexOf(Titles(theMain), "Audit"))
+        theMain.ToolInvoiceDisplayWeb.PerformClick()
+        Assert.Equal({theBook & "Invoice.html"}, Opened(theOpened))
+        Assert.Contains("Audit", File.ReadAllText(theBook & "Invoice.html"))
+        Assert.DoesNotContain("Repair", File.ReadAllText(theBook & "Invoice.html"))
     End Sub
 
     <Fact>
