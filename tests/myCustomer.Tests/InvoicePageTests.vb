@@ -217,6 +217,17 @@ Public Class InvoicePageTests
         Assert.Equal("Repair", theShown)
         Assert.Equal({"Audit", "Repair of the roof"}, Titles(theMain).OrderBy(Function(t) t).ToArray)
         Assert.Equal({"Audit", "Repair of the roof"}, StoredTitles(theBook))
+
+        ' A double click on a row opens its card too.
+        Harness.Answer(Of InvoiceDialog)(Sub(d)
+                                             theShown = d.TextTitle.Text
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        Dim theRow As Integer = Array.IndexOf(Titles(theMain), "Audit")
+        GetType(DataGridView).GetMethod("OnCellMouseDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(
+            theMain.DataGridInvoice, {New DataGridViewCellMouseEventArgs(1, theRow, 1, 1, New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0))})
+        Assert.Equal("Audit", theShown)
+        Assert.Equal({"Audit", "Repair of the roof"}, StoredTitles(theBook))
     End Sub
 
     <Fact>
@@ -372,7 +383,13 @@ Public Class InvoicePageTests
         Dim theBook As String = Nothing
         Dim theMain As AddressBookForm = Open(theBook)
         AddInvoice(theMain, "Repair")
-        AddInvoice(theMain, "Audit")
+        Harness.Answer(Of InvoiceDialog)(Sub(d)
+                                             d.TextTitle.Text = "Audit"
+                                             ' A category of its own, as the card's category button adds one.
+                                             d.ListInvoiceCategory.SelectedIndex = d.ListInvoiceCategory.Items.Add("Works")
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolInvoiceAdd.PerformClick()
         Dim theGrid As DataGridView = theMain.DataGridInvoice
         SelectOnly(theGrid, Array.IndexOf(Titles(theMain), "Audit"))
         theMain.ToolInvoiceOptionSetReminder.PerformClick()
@@ -397,19 +414,20 @@ Public Class InvoicePageTests
         Assert.True(theGrid.Columns("Title").Visible)
         Assert.Equal(2, theGrid.RowCount)
 
-        ' The categories chosen are checked in the list, then unselected.
+        ' Only the invoices of the categories chosen are listed, all of them once unselected.
         Dim theCategories As ListView = theMain.ListCategoryInvoice
         Harness.Answer(Of Form)(Sub(f)
                                     Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
-                                    theList.SetItemChecked(0, True)
+                                    theList.SetItemChecked(theList.Items.IndexOf("Works"), True)
                                     Harness.Click(f, "OK_Button")
                                 End Sub)
         theMain.ToolInvoiceOptionChooseCategory.PerformClick()
-        Assert.Equal(1, theCategories.CheckedItems.Count)
+        Assert.Equal({"Works"}, theCategories.CheckedItems.Cast(Of ListViewItem).Select(Function(i) i.Text))
         Assert.EndsWith(" : 1", theCategories.Columns(0).Text)
-        Assert.Equal(2, theGrid.RowCount)
+        Assert.Equal({"Audit"}, Titles(theMain))
         theMain.ToolInvoiceOptionUnselectCategory.PerformClick()
         Assert.Equal(0, theCategories.CheckedItems.Count)
+        Assert.Equal(2, theGrid.RowCount)
     End Sub
 
     <Fact>
@@ -426,6 +444,12 @@ Public Class InvoicePageTests
                                                End Sub)
         theMain.ToolInvoiceStatistic.PerformClick()
         Assert.True(theShown)
+        ' A metric chosen is charted with its group.
+        Dim theItem As ListViewItem = theMain.ListInvoiceMetric.Items.Cast(Of ListViewItem).Last(Function(i) i.Group IsNot Nothing AndAlso Val(i.SubItems(1).Text) >= 1)
+        theMain.ListInvoiceMetric.SelectedItems.Clear()
+        theItem.Selected = True
+        Assert.Equal(theItem.Group.Header, theMain.ChartInvoice.Titles(0).Text)
+        Assert.Contains(theMain.ChartInvoice.Series(0).Points, Function(p) p.Label = theItem.Text)
 
         Dim theMetrics As Boolean = theMain.SplitContainerInvoice.Panel1Collapsed
         theMain.ToolInvoiceSplit.PerformClick()
