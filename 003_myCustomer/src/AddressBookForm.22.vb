@@ -464,11 +464,11 @@ Partial Public Class AddressBookForm
         End Try
     End Sub
 
-    ''' <summary>Headers of the visible columns of a grid, marked chosen.</summary>
-    Private Function GetVisibleColumns(ByVal theGrid As DataGridView) As Dictionary(Of String, Boolean)
+    ''' <summary>Headers (or names) of the visible columns of a grid, its id apart, marked chosen.</summary>
+    Private Function GetVisibleColumns(ByVal theGrid As DataGridView, Optional ByVal byName As Boolean = False) As Dictionary(Of String, Boolean)
         Dim theColumns As New Dictionary(Of String, Boolean)
         For Each theColumn As DataGridViewColumn In theGrid.Columns
-            If theColumn.Visible Then theColumns(theColumn.HeaderText) = True
+            If theColumn.Visible AndAlso theColumn.Name <> "id" Then theColumns(If(byName, theColumn.Name, theColumn.HeaderText)) = True
         Next
         Return theColumns
     End Function
@@ -898,13 +898,22 @@ Partial Public Class AddressBookForm
     End Sub
 
     ''' <summary>
-    ''' Column choice of the prospect grid, from its visible columns.
+    ''' Column choice of the prospect grid: its visible columns and the default ones, by name (the
+    ''' rows are filled by the column names).
     ''' </summary>
     Private Sub ToolProspectOption_ButtonClick(sender As Object, e As EventArgs) Handles ToolProspectOption.ButtonClick, ToolProspectOptionConfiguration.Click
         StopTimer = True
         Try
             LogIt("Ask to configure Prospect table view.", False)
-            If TheAddressBook.theProspects IsNot Nothing AndAlso TheAddressBook.theProspects.DisplayColumns(GetVisibleColumns(DataGridProspect)) Then SetProspectTableContent(Nothing, Nothing, True)
+            If TheAddressBook.theProspects Is Nothing Then Exit Try
+            Dim theColumns As Dictionary(Of String, Boolean) = GetVisibleColumns(DataGridProspect, True)
+            Using theDefault As New DataGridView
+                SetDefaultProspectTable(theDefault)
+                For Each theColumn As DataGridViewColumn In theDefault.Columns
+                    If theColumn.Visible AndAlso Not theColumns.ContainsKey(theColumn.Name) Then theColumns.Add(theColumn.Name, False)
+                Next
+            End Using
+            If TheAddressBook.theProspects.DisplayColumns(theColumns) Then SetProspectTableContent(Nothing, Nothing, True)
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- loading Prospect table configuration operation failed.|" & ex.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.Error)
         Finally

@@ -183,6 +183,32 @@ Public Class ProspectTests
     End Sub
 
     <Fact>
+    Public Sub F04_TheProspectColumnsChosenAreTheGrids()
+        Dim theBook As String = Nothing
+        Dim theMain As AddressBookForm = Open(theBook)
+        AddProspect(theMain, "Spring")
+        Dim theGrid As DataGridView = theMain.DataGridProspect
+        Dim theOffered As String() = Nothing
+        Dim theChoice = Sub(theColumn As String, theState As Boolean)
+                            Harness.Answer(Of Form)(Sub(f)
+                                                        Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
+                                                        theOffered = theList.Items.Cast(Of String).ToArray
+                                                        theList.SetItemChecked(theList.Items.IndexOf(theColumn), theState)
+                                                        Harness.Click(f, "OK_Button")
+                                                    End Sub)
+                            theMain.ToolProspectOption.PerformButtonClick()
+                        End Sub
+        theChoice("Quality", False)
+        Assert.Equal({"Campaign", "Category", "Quality", "Recall", "Status"}, theOffered.OrderBy(Function(c) c).ToArray)
+        Assert.False(theGrid.Columns.Cast(Of DataGridViewColumn).Any(Function(c) c.Visible AndAlso c.Name = "Quality"))
+        Assert.Equal({"Spring"}, Campaigns(theMain))
+        ' A column left out is offered again.
+        theChoice("Quality", True)
+        Assert.Contains("Quality", theOffered)
+        Assert.True(theGrid.Columns("Quality").Visible)
+    End Sub
+
+    <Fact>
     Public Sub F05_TheProspectDialogKeepsTheProspectedContactAndItsDetails()
         Dim theBook As String = Nothing
         Dim theMain As AddressBookForm = Open(theBook)
