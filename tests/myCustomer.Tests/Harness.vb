@@ -160,6 +160,12 @@ Friend Module Harness
             setenv("PATH", thePath, 1)
             Return New List(Of String)
         End If
+        ' Another stand-in put first on the PATH since (a test of its own) gives way again.
+        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(openerDir & ":") Then
+            Dim thePath As String = openerDir & ":" & Environment.GetEnvironmentVariable("PATH")
+            Environment.SetEnvironmentVariable("PATH", thePath)
+            setenv("PATH", thePath, 1)
+        End If
         Dim theFile As String = Path.Combine(openerDir, "opened.txt")
         Dim theEnd As Date = Now.AddMilliseconds(theMilliseconds)
         Do While Not File.Exists(theFile) AndAlso Now < theEnd

@@ -75,32 +75,6 @@ Public Class InvoicePageTests
         theGrid.Rows(theIndex).Selected = True
     End Sub
 
-    ''' <summary>
-    ''' Pages and files go to xdg-open: a stand-in first on the PATH writes what it gets to the returned file.
-    ''' </summary>
-    Private Declare Function setenv Lib "libc" (theName As String, theValue As String, overwrite As Integer) As Integer
-
-    Friend Shared Function FakeOpener() As String
-        Dim theDir As String = Harness.MainDir & "bin" & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(theDir)
-        File.WriteAllText(theDir & "xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> """ & theDir & "opened.txt""" & vbLf)
-        Process.Start("chmod", "+x " & theDir & "xdg-open").WaitForExit()
-        Dim thePath As String = theDir & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH")
-        ' Also for the runtime's own start of a document.
-        Environment.SetEnvironmentVariable("PATH", thePath)
-        setenv("PATH", thePath, 1)
-        Return theDir & "opened.txt"
-    End Function
-
-    ''' <summary>The lines the opener got, once it has written one.</summary>
-    Friend Shared Function Opened(theFile As String) As String()
-        Dim theEnd As Date = Now.AddSeconds(10)
-        Do While Now < theEnd AndAlso Not File.Exists(theFile)
-            Harness.Pump(50)
-        Loop
-        Return If(File.Exists(theFile), File.ReadAllLines(theFile), {})
-    End Function
-
     <Fact>
     Public Sub B24_AnInvoiceForAContactIsAddressedToIt()
         Dim theBook As String = Nothing
@@ -261,7 +235,7 @@ Public Class InvoicePageTests
     Public Sub E05_TheInvoiceCardFollowsTheSelectionAndOpensAsAPage()
         Dim theBook As String = Nothing
         Dim theMain As AddressBookForm = Open(theBook)
-        Dim theOpened As String = FakeOpener()
+        Harness.Opened()
         AddInvoice(theMain, "Repair")
         AddInvoice(theMain, "Audit")
         For Each theIndex As Integer In {0, 1, 0}
@@ -270,7 +244,7 @@ Public Class InvoicePageTests
         Next
         SelectOnly(theMain.DataGridInvoice, Array.IndexOf(Titles(theMain), "Audit"))
         theMain.ToolInvoiceDisplayWeb.PerformClick()
-        Assert.Equal({theBook & "Invoice.html"}, Opened(theOpened))
+        Assert.Equal({theBook & "Invoice.html"}, Harness.Opened())
         Assert.Contains("Audit", File.ReadAllText(theBook & "Invoice.html"))
         Assert.DoesNotContain("Repair", File.ReadAllText(theBook & "Invoice.html"))
     End Sub
@@ -279,7 +253,7 @@ Public Class InvoicePageTests
     Public Sub E06_E07_AnInvoiceIsExportedIntoItsExcelTemplate()
         Dim theBook As String = Nothing
         Dim theMain As AddressBookForm = Open(theBook)
-        Dim theOpened As String = FakeOpener()
+        Harness.Opened()
         AddInvoice(theMain, "Repair")
         Dim theTemplate As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "InvoiceTemplate.xlsx")
         ' The cell map alone: the title goes to A3.
@@ -303,7 +277,7 @@ Public Class InvoicePageTests
         Using theXls As New ClosedXML.Excel.XLWorkbook(theResult)
             Assert.Equal("Repair", theXls.Worksheet(1).Cell("A3").GetString)
         End Using
-        Assert.Equal({theResult}, Opened(theOpened).Distinct)
+        Assert.Equal({theResult}, Harness.Opened().Distinct)
     End Sub
 
     <Fact>

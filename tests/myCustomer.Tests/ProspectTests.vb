@@ -130,7 +130,7 @@ Public Class ProspectTests
     Public Sub F04_ProspectsAreSearchedPrintedExportedAndOpenedAsAPage()
         Dim theBook As String = Nothing
         Dim theMain As AddressBookForm = Open(theBook)
-        Dim theOpened As String = InvoicePageTests.FakeOpener()
+        Harness.Opened()
         AddProspect(theMain, "Spring")
         AddProspect(theMain, "Autumn")
         Dim theGrid As DataGridView = theMain.DataGridProspect
@@ -178,7 +178,7 @@ Public Class ProspectTests
         File.Delete(theBook & "Prospect.html")
         SelectOnly(theMain, "Spring")
         theMain.ToolProspectDisplayWeb.PerformClick()
-        Assert.Equal({theBook & "Prospect.html"}, InvoicePageTests.Opened(theOpened))
+        Assert.Equal({theBook & "Prospect.html"}, Harness.Opened())
         Assert.Contains("Spring", File.ReadAllText(theBook & "Prospect.html"))
     End Sub
 
