@@ -149,9 +149,18 @@ Public Class InvoicePageTests
         Dim theMain As AddressBookForm = Open(theBook)
         AddInvoice(theMain, "Repair")
         AddInvoice(theMain, "Audit")
+        ' The free edition has the invoices, and so has an edition tried from the Help menu (in
+        ' memory: the licence stays the free one).
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of ListBox)(f, "ListChoice").SelectedIndex = 1
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.GetType().Name = "DialogWindow")
+        theMain.HelpMenuLicenseTest.PerformClick()
+        Assert.True(LibraryGlobal.LicenceKeyManagement.currentLicence.IsNone)
         theMain = Harness.ShowMain(theBook)
         Assert.Equal({"Audit", "Repair"}, Titles(theMain).OrderBy(Function(t) t).ToArray)
         Assert.Equal("2", theMain.ToolInvoiceCount.Text)
+        Assert.True(theMain.ToolButtonInvoice.Visible)
     End Sub
 
     <Fact>

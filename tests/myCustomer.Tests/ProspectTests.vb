@@ -71,6 +71,12 @@ Public Class ProspectTests
         Dim theMain As AddressBookForm = Open(theBook)
         AddProspect(theMain, "Spring")
         AddProspect(theMain, "Autumn")
+        ' The prospects open with the invoices, on the free edition and on an edition tried in memory.
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of ListBox)(f, "ListChoice").SelectedIndex = 0
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.GetType().Name = "DialogWindow")
+        theMain.HelpMenuLicenseTest.PerformClick()
         theMain = Harness.ShowMain(theBook)
         Assert.Equal({"Autumn", "Spring"}, Campaigns(theMain).OrderBy(Function(t) t).ToArray)
         Assert.Equal("2", theMain.ToolProspectCount.Text)
