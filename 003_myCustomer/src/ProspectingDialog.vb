@@ -208,8 +208,12 @@ Public Class ProspectingDialog
     End Sub
 
     Private Sub TextProspectCampaign_TextChanged(sender As Object, e As EventArgs) Handles TextProspectCampaign.TextChanged
-        ' OK (disabled in the designer) is available only while the campaign is named.
-        OK_Button.Enabled = Len(TextProspectCampaign.Text) > 0
+        Try
+            ' OK (disabled in the designer) is available only while the campaign is named.
+            OK_Button.Enabled = Len(TextProspectCampaign.Text) > 0
+        Catch ex As Exception
+            ErrorListMgnt.AddError("ProspectDlg- campaign change operation failed." & "|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
+        End Try
     End Sub
 
     Private Sub ButtonCategory_Click(sender As Object, e As EventArgs) Handles ButtonCategory.Click
