@@ -117,7 +117,7 @@ Partial Public Class AddressBookForm
     End Sub
     Private Sub ListCategoryProspect_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListCategoryProspect.SelectedIndexChanged
     End Sub
-    Private Function DisplaySelectedProspect(Optional XslFile As String = Nothing) As Boolean
+    Private Function DisplaySelectedProspect(Optional XslFile As String = Nothing, Optional ByRef theHtml As String = Nothing) As Boolean
         DisplaySelectedProspect = False
         Try
             ' While this flag is set, selection changes do not refresh the prospect view.
@@ -133,7 +133,9 @@ Partial Public Class AddressBookForm
                     ElseIf File.Exists(TheAddressBook.theDataDir & Path.GetFileName(XslFile)) = True Then
                         XslFileAccess = TheAddressBook.theDataDir & Path.GetFileName(XslFile)
                     Else
-                        XslFileAccess = FileSystemLib.CheckPath(Application.StartupPath) & "Prospect" & LanguageMgnt.GetClassLabel("AddressBook", 1) & ".xsl"
+                        ' The address book's own copy first, as for the other cards, then the program's.
+                        XslFileAccess = TheAddressBook.theDataDir & "Prospect" & LanguageMgnt.GetClassLabel("AddressBook", 1) & ".xsl"
+                        If Not File.Exists(XslFileAccess) Then XslFileAccess = FileSystemLib.CheckPath(Application.StartupPath) & "Prospect" & LanguageMgnt.GetClassLabel("AddressBook", 1) & ".xsl"
                     End If
                     ' If even the default file is missing, the view is not built.
                     If File.Exists(XslFileAccess) = False Then
@@ -143,7 +145,8 @@ Partial Public Class AddressBookForm
                     ' The prospect's node is written to a file and shown through the XSL file.
                     Dim theNode As Xml.XmlNode = TheAddressBook.theProspects.FindElement("/Root/" & ClassProspectingMgnt.XmlProspects, ClassProspectingMgnt.XmlProspect, "id", CurrentProspect)
                     If theNode IsNot Nothing AndAlso XmlDataMgnt.WriteNodeToFile(theNode, TheAddressBook.theDataDir & "ProspectNode.xml") Then
-                        BrowserProspect.DocumentText = XsltDataMgnt.GetFromXSLTfile(TheAddressBook.theDataDir & "ProspectNode.xml", XslFileAccess)
+                        theHtml = XsltDataMgnt.GetFromXSLTfile(TheAddressBook.theDataDir & "ProspectNode.xml", XslFileAccess)
+                        BrowserProspect.DocumentText = theHtml
                         DisplaySelectedProspect = True
                     End If
                 Else

@@ -305,19 +305,19 @@ Partial Public Class AddressBookForm
             LogIt("Ask to display Invoice web Page.", False)
             If TheAddressBook.theBills Is Nothing Or DataGridInvoice.Rows.Count <= 0 Then Exit Sub
             If DataGridInvoice.SelectedRows.Count > 0 Then CurrentInvoice = DataGridInvoice.SelectedRows(0).Cells("id").Value.ToString
-            If DisplayHtmlInvoice(CurrentInvoice, Nothing, ToolInvoiceOptionHidePrivate.Checked) Then OpenBrowserPage(BrowserInvoice, "Invoice.html")
+            If DisplayHtmlInvoice(CurrentInvoice, Nothing, ToolInvoiceOptionHidePrivate.Checked) Then OpenBrowserPage(TheAddressBook.GetHtmlFromXmlInvoice(CurrentInvoice, Nothing, ToolInvoiceOptionHidePrivate.Checked), "Invoice.html")
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- displaying Invoice web Page operation failed.|" & ex.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.Error)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Writes the page shown by theBrowser to theFile in the address book folder and opens it with
-    ''' the program that handles .html files. An empty page writes nothing.
+    ''' Writes the page (built from its XSL, as a browser without engine keeps none) to theFile in
+    ''' the address book folder and opens it with the program that handles .html files. An empty
+    ''' page writes nothing.
     ''' </summary>
-    Private Sub OpenBrowserPage(ByVal theBrowser As WebBrowser, ByVal theFile As String)
-        Dim theContent As String = theBrowser.DocumentText
-        If Len(theContent) > 0 AndAlso LibraryGlobal.FileMgnt.PutTextToFile(theContent, TheAddressBook.theDataDir & theFile) Then Process.Start(TheAddressBook.theDataDir & theFile)
+    Private Sub OpenBrowserPage(ByVal theContent As String, ByVal theFile As String)
+        If Len(theContent) > 0 AndAlso LibraryGlobal.FileMgnt.PutTextToFile(theContent, TheAddressBook.theDataDir & theFile) Then LibraryGlobal.AppMgnt.OpenWithDefaultHandler(TheAddressBook.theDataDir & theFile)
     End Sub
 
     Private Sub ToolInvoiceExport_ButtonClick(sender As Object, e As EventArgs) Handles ToolInvoiceExport.ButtonClick, ToolProspectExport.Click
@@ -464,11 +464,11 @@ Partial Public Class AddressBookForm
         End Try
     End Sub
 
-    ''' <summary>Headers of the visible columns of a grid, marked chosen.</summary>
-    Private Function GetVisibleColumns(ByVal theGrid As DataGridView) As Dictionary(Of String, Boolean)
+    ''' <summary>Headers (or names) of the visible columns of a grid, its id apart, marked chosen.</summary>
+    Private Function GetVisibleColumns(ByVal theGrid As DataGridView, Optional ByVal byName As Boolean = False) As Dictionary(Of String, Boolean)
         Dim theColumns As New Dictionary(Of String, Boolean)
         For Each theColumn As DataGridViewColumn In theGrid.Columns
-            If theColumn.Visible Then theColumns(theColumn.HeaderText) = True
+            If theColumn.Visible AndAlso theColumn.Name <> "id" Then theColumns(If(byName, theColumn.Name, theColumn.HeaderText)) = True
         Next
         Return theColumns
     End Function
@@ -538,7 +538,8 @@ Partial Public Class AddressBookForm
             ToolInvoiceOptionHidePrivate.Checked = Not ToolInvoiceOptionHidePrivate.Checked
             LibraryGlobal.PreferencesMgnt.SetPreferences(ToolInvoiceOptionHidePrivate.Name.ToString, ToolInvoiceOptionHidePrivate.Checked)
             Dim theId As String = If(DataGridInvoice.SelectedRows.Count > 0, DataGridInvoice.SelectedRows(0).Cells("id").Value.ToString, Nothing)
-            SetInvoiceTableContent(Nothing, Nothing, True)
+            ' Read again: the private marks set since the table was read count.
+            SetInvoiceTable(False)
             LibraryGlobal.GridViewMgnt.ReadSortConfDGV(DataGridInvoice)
             If Len(theId) > 0 Then DisplayHtmlInvoiceFromSearch(theId, ToolInvoiceOptionHidePrivate.Checked)
         Catch ex As Exception
@@ -572,6 +573,8 @@ Partial Public Class AddressBookForm
             If toSave AndAlso Not TheAddressBook.theBills.Save() Then
                 LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- saving Invoice database operation failed.", False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.ApplicationError)
             End If
+            ' While private invoices are not shown, the ones made private leave the list.
+            If toSave AndAlso setPrivate AndAlso Not ToolInvoiceOptionHidePrivate.Checked Then SetInvoiceTable(False)
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- setting Invoice to private or reminder operation failed.|" & ex.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.ApplicationError)
         Finally
@@ -887,20 +890,30 @@ Partial Public Class AddressBookForm
         Try
             LogIt("Ask to display Prospect web Page.", False)
             If TheAddressBook.theProspects Is Nothing Or DataGridProspect.Rows.Count <= 0 Then Exit Sub
-            If DisplaySelectedProspect() Then OpenBrowserPage(BrowserProspect, "Prospect.html")
+            Dim theHtml As String = Nothing
+            If DisplaySelectedProspect(Nothing, theHtml) Then OpenBrowserPage(theHtml, "Prospect.html")
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- displaying Prospect web Page operation failed.|" & ex.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.Error)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Column choice of the prospect grid, from its visible columns.
+    ''' Column choice of the prospect grid: its visible columns and the default ones, by name (the
+    ''' rows are filled by the column names).
     ''' </summary>
     Private Sub ToolProspectOption_ButtonClick(sender As Object, e As EventArgs) Handles ToolProspectOption.ButtonClick, ToolProspectOptionConfiguration.Click
         StopTimer = True
         Try
             LogIt("Ask to configure Prospect table view.", False)
-            If TheAddressBook.theProspects IsNot Nothing AndAlso TheAddressBook.theProspects.DisplayColumns(GetVisibleColumns(DataGridProspect)) Then SetProspectTableContent(Nothing, Nothing, True)
+            If TheAddressBook.theProspects Is Nothing Then Exit Try
+            Dim theColumns As Dictionary(Of String, Boolean) = GetVisibleColumns(DataGridProspect, True)
+            Using theDefault As New DataGridView
+                SetDefaultProspectTable(theDefault)
+                For Each theColumn As DataGridViewColumn In theDefault.Columns
+                    If theColumn.Visible AndAlso Not theColumns.ContainsKey(theColumn.Name) Then theColumns.Add(theColumn.Name, False)
+                Next
+            End Using
+            If TheAddressBook.theProspects.DisplayColumns(theColumns) Then SetProspectTableContent(Nothing, Nothing, True)
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- loading Prospect table configuration operation failed.|" & ex.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.Error)
         Finally
@@ -940,6 +953,8 @@ Partial Public Class AddressBookForm
             If toSave AndAlso Not TheAddressBook.theProspects.Save() Then
                 LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- saving Prospect database operation failed.", False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.ApplicationError)
             End If
+            ' While private prospects are not shown, the ones made private leave the list.
+            If toSave AndAlso setPrivate AndAlso Not ToolProspectOptionHidePrivate.Checked Then SetProspectTable(False)
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- setting Prospect to private or reminder operation failed.|" & ex.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.ApplicationError)
         Finally

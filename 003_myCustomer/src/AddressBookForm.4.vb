@@ -326,9 +326,11 @@ Partial Public Class AddressBookForm
                 BusyMgnt.Busy()
 
                 ' The prospect is changed in its dialog, then its row is shown again.
-                If Len(TheAddressBook.theProspects.Display(CLng(Me.CurrentProspect), VbGUImgnt.displayDialogType.displayChange, TheAddressBook)) > 0 Then
+                ' The id is kept aside: reloading the table resets CurrentProspect.
+                Dim ValueId As String = TheAddressBook.theProspects.Display(CLng(Me.CurrentProspect), VbGUImgnt.displayDialogType.displayChange, TheAddressBook)
+                If Len(ValueId) > 0 Then
                     SetProspectTable(True)
-                    SelectProspectRow(Me.CurrentProspect)
+                    SelectProspectRow(ValueId)
                 End If
 
             Else

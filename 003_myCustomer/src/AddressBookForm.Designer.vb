@@ -2165,7 +2165,7 @@ Partial Class AddressBookForm
         '
         Me.ToolInvoiceOptionHidePrivate.Image = Global.myCustomer.My.Resources.Resources.Shieldx16
         Me.ToolInvoiceOptionHidePrivate.Name = "ToolInvoiceOptionHidePrivate"
-        Me.ToolInvoiceOptionHidePrivate.Text = "Hide the private records"
+        Me.ToolInvoiceOptionHidePrivate.Text = "Show the private records"
         '
         'ToolInvoiceOptionSeparator2
         '
@@ -2473,7 +2473,7 @@ Partial Class AddressBookForm
         '
         Me.ToolProspectOptionHidePrivate.Image = Global.myCustomer.My.Resources.Resources.Shieldx16
         Me.ToolProspectOptionHidePrivate.Name = "ToolProspectOptionHidePrivate"
-        Me.ToolProspectOptionHidePrivate.Text = "Hide the private records"
+        Me.ToolProspectOptionHidePrivate.Text = "Show the private records"
         '
         'ToolProspectOptionSeparator2
         '
