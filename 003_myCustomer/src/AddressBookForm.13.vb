@@ -350,10 +350,10 @@ Partial Public Class AddressBookForm
                         Return False
                     End If
 
-                    ' On the free edition adding is refused once the "Contacts" counter is at
-                    ' 25: the 26th contact is refused. An empty counter set (count 0) skips the
-                    ' lookup and passes.
-                    If myCount > 0 AndAlso .theCounters("Contacts") >= 25 _
+                    ' On the free edition adding is refused once the "Contacts" counter is above
+                    ' 25. At 25 the check passes and a 26th contact can be added; at 26 it is
+                    ' refused. An empty counter set (count 0) skips the lookup and passes.
+                    If myCount > 0 AndAlso .theCounters("Contacts") > 25 _
                     Then
                         DialogMgnt.DialogMessage(LanguageMgnt.GetMessage(110) &
                                                          .theCounters("Contacts") & vbCrLf &

@@ -431,7 +431,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub FreeEditionRefusesThe26thCompany()
+    Public Sub FreeEditionRefusesACompanyPast26()
         StartOnNewBook()
         For i As Integer = 1 To 26
             AddCompany("Company " & i)

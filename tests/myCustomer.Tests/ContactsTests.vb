@@ -149,22 +149,22 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub TheFreeEditionRefusesThe26thContact()
-        For i As Integer = 1 To 25
+    Public Sub TheFreeEditionRefusesAContactPast26()
+        For i As Integer = 1 To 26
             AddContact("Name" & i, "First")
         Next
-        Assert.Equal(25, theMain.DataGridContact.Rows.Count)
+        Assert.Equal(26, theMain.DataGridContact.Rows.Count)
         Dim theMessage As Func(Of String) = AnswerMessage()
         theMain.ToolContactAdd.PerformClick()
-        Assert.Contains("25", theMessage())
-        Assert.Equal(25, theMain.DataGridContact.Rows.Count)
-        Assert.Equal(25, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
+        Assert.Contains("26", theMessage())
+        Assert.Equal(26, theMain.DataGridContact.Rows.Count)
+        Assert.Equal(26, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
         ' Nor can a copy be made.
         SelectRows("NAME1")
         theMessage = AnswerMessage()
         theMain.ToolContactDuplicate.PerformClick()
-        Assert.Contains("25", theMessage())
-        Assert.Equal(25, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
+        Assert.Contains("26", theMessage())
+        Assert.Equal(26, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
         Assert.True(LibraryGlobal.LicenceKeyManagement.currentLicence.IsNone)
     End Sub
 
