@@ -5,91 +5,21 @@
 Public Class AppTests
     Implements IDisposable
 
-    ' The program keeps one copy a user (a lock file named after the program, here the test host): a test
-    ' run of another worktree would hold it and leave this run's main windows half made. This run holds
-    ' a lock of its own.
-    Public Sub New()
-        HoldTheProgramLock()
-    End Sub
-
-    Friend Shared Sub HoldTheProgramLock()
-        Dim theLock As Reflection.FieldInfo = GetType(Library.Tool.DetectUsing).GetField("lockFile", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
-        If theLock.GetValue(Nothing) Is Nothing Then theLock.SetValue(Nothing, New FileStream(Path.GetTempFileName(), FileMode.Open))
-    End Sub
-
     ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
     Public Sub Dispose() Implements IDisposable.Dispose
         Harness.Finish()
     End Sub
 
-    ' The folder window (FolderBrowserDialog) answers thePath with OK (Nothing: Cancel); its description goes to theText.
-    Private Shared Sub AnswerFolder(thePath As String, Optional theText As List(Of String) = Nothing)
-        Harness.Answer(Of Form)(Sub(f)
-                                    Dim theDialog = DirectCast(DialogOf(f), FolderBrowserDialog)
-                                    theText?.Add(theDialog.Description)
-                                    If thePath IsNot Nothing Then theDialog.SelectedPath = thePath
-                                    f.DialogResult = If(thePath Is Nothing, DialogResult.Cancel, DialogResult.OK)
-                                End Sub, Function(f) TypeOf DialogOf(f) Is FolderBrowserDialog)
-    End Sub
-
-    ' The file window (OpenFileDialog) answers theFile through its name box and Open button (Nothing: Cancel).
-    Private Shared Sub AnswerFile(theFile As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    If theFile Is Nothing Then
-                                        f.DialogResult = DialogResult.Cancel
-                                        Return
-                                    End If
-                                    Dim theDialog As CommonDialog = DialogOf(f)
-                                    Dim theField = Function(theName As String) GetType(FileDialog).GetField(theName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(theDialog)
-                                    DirectCast(theField("fileNameComboBox"), ComboBox).Text = theFile
-                                    DirectCast(theField("openSaveButton"), Button).PerformClick()
-                                End Sub, Function(f) TypeOf DialogOf(f) Is OpenFileDialog)
-    End Sub
-
-    ' The common dialog (folder, file) that shows theForm under Mono, Nothing for another window.
-    Private Shared Function DialogOf(theForm As Form) As CommonDialog
-        Dim theOwner = theForm.GetType.GetField("owner", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-        Return If(theOwner Is Nothing, Nothing, TryCast(theOwner.GetValue(theForm), CommonDialog))
-    End Function
-
-    ' A message window (DialogMgnt) is answered with the button theButton; its text goes to theText.
-    Private Shared Sub AnswerMessage(theButton As String, Optional theText As List(Of String) = Nothing)
-        Harness.Answer(Of Form)(Sub(f)
-                                    theText?.Add(String.Join(vbLf, f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text)))
-                                    Harness.Click(f, theButton)
-                                End Sub, Function(f) f.Controls.Find(theButton, True).Length > 0 AndAlso DialogOf(f) Is Nothing)
-    End Sub
-
-    ' The main window as the program's start shows it, with no book open.
-    Private Shared Function ShowEmpty() As AddressBookForm
-        ShowAddressBook(Nothing)
-        Harness.Pump()
-        Return mainForm
-    End Function
-
-    ' The free edition's message after each opening of a book.
-    Private Shared Sub AnswerShareware()
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
-    End Sub
-
-    ' The book's properties window (shown after New and Open) answered with OK.
-    Private Shared Sub AnswerProperties(Optional theTitle As String = Nothing)
-        Harness.Answer(Of AddressBookProperties)(Sub(d)
-                                                     If theTitle IsNot Nothing Then d.PropertyTitle.Text = theTitle
-                                                     d.ButtonOK.PerformClick()
-                                                 End Sub)
-    End Sub
-
     <Fact>
     Public Sub A01_CreateAnAddressBook()
         Harness.Start()
-        Dim theMain As AddressBookForm = ShowEmpty()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Dim theDir As String = Harness.MainDir & "New" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(theDir)
         ' The XSL templates and style.css come from the folder of the options (the test's copy of the install's).
         LibraryGlobal.PreferencesMgnt.SetPreferences("XslFolder", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "xsl"), "xsl")
-        AnswerFolder(theDir)
-        AnswerProperties("My customers")
+        Harness.AnswerFolder(theDir)
+        Harness.AnswerProperties("My customers")
         theMain.ToolApplicationNew.PerformClick()
         Harness.Pump()
         Assert.True(File.Exists(theDir & "AddressBook.xml"))
@@ -98,31 +28,28 @@ Public Class AppTests
         Assert.True(Directory.Exists(theDir & "Log"))
         Assert.Equal(theDir, CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("LastDatabase", Nothing, "Global")))
         Assert.Equal(theDir, theMain.LabelStatusDir.Text)
-        Dim theBook As New Xml.XmlDocument
-        theBook.Load(theDir & "AddressBook.xml")
-        Assert.Equal("My customers", theBook.SelectSingleNode("/Root/AddressBook/Title").InnerText)
+        Assert.Equal("My customers", Harness.LoadXml(theDir & "AddressBook.xml").SelectSingleNode("/Root/AddressBook/Title").InnerText)
     End Sub
 
     <Fact>
     Public Sub A02_OpenAnAddressBook()
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
-        Dim theMain As AddressBookForm = ShowEmpty()
-        AnswerFolder(theBook)
-        AnswerShareware()
-        AnswerProperties()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
+        Harness.AnswerFolder(theBook)
+        Harness.AnswerShareware()
+        Harness.AnswerProperties()
         theMain.ToolApplicationOpen.PerformClick()
         Harness.Pump()
         Assert.Equal(theBook, theMain.LabelStatusDir.Text)
         Assert.True(theMain.ToolButtonCompany.Enabled)
         Assert.Same(theMain.TabPageContact, theMain.TabDatabase.SelectedTab)
         ' A folder without a book: said so, and no book stays open.
-        Dim theText As New List(Of String)
-        AnswerFolder(Harness.MainDir)
-        AnswerMessage("OK_Button", theText)
-        AnswerShareware()
+        Harness.AnswerFolder(Harness.MainDir)
+        Dim theText As Func(Of String) = Harness.Press("OK_Button")
+        Harness.AnswerShareware()
         theMain.ToolApplicationOpen.PerformClick()
-        Assert.Equal("The selected folder does not include a Contact Manager Database.", theText.Single())
+        Assert.Equal("The selected folder does not include a Contact Manager Database.", theText())
         Assert.False(theMain.ToolButtonCompany.Enabled)
     End Sub
 
@@ -132,7 +59,7 @@ Public Class AppTests
         Dim theOld As String = Harness.NewBook("Old")
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theOld)
-        AnswerShareware()
+        Harness.AnswerShareware()
         theMain.OpenDataBase(theBook, False)
         Assert.Equal("&1 " & theBook, theMain.FileMenuRecentFile1.Text)
         Assert.Equal("&2 " & theOld, theMain.FileMenuRecentFile2.Text)
@@ -140,14 +67,14 @@ Public Class AppTests
         Assert.Equal(Harness.MainDir, theMain.LabelStatusDir.Text)
         Assert.False(theMain.ToolButtonCompany.Enabled)
         Assert.Equal(0, theMain.ListContactMetric.Items.Count)
-        AnswerShareware()
+        Harness.AnswerShareware()
         theMain.FileMenuRecentFile1.PerformClick()
         Harness.Pump()
         Assert.Equal(theBook, theMain.LabelStatusDir.Text)
         Assert.True(theMain.ToolButtonCompany.Enabled)
         ' A book gone from its folder: said so, and it leaves the recent files.
         Directory.Delete(theOld, True)
-        AnswerMessage("OK_Button")
+        Harness.Press("OK_Button")
         theMain.FileMenuRecentFile2.PerformClick()
         Assert.False(theMain.FileMenuRecentFile2.Available)
         Assert.Equal(theBook, theMain.LabelStatusDir.Text)
@@ -159,53 +86,26 @@ Public Class AppTests
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         ' Not confirmed: nothing is deleted.
-        AnswerMessage("No_Button")
+        Harness.Press("No_Button")
         theMain.BaseMenuItemDelete.PerformClick()
         Assert.True(File.Exists(theBook & "AddressBook.xml"))
         Assert.Equal(theBook, theMain.LabelStatusDir.Text)
-        AnswerMessage("Yes_Button")
-        Dim theText As New List(Of String)
-        AnswerMessage("OK_Button", theText)
+        Harness.Press("Yes_Button")
+        Dim theText As Func(Of String) = Harness.Press("OK_Button")
         theMain.BaseMenuItemDelete.PerformClick()
         Harness.Pump()
         Assert.False(Directory.Exists(theBook))
-        Assert.Equal("Successful of Database Windows folder deletion.", theText.Single())
+        Assert.Equal("Successful of Database Windows folder deletion.", theText())
         Assert.False(theMain.FileMenuRecentFile1.Available)
         Assert.Equal(Harness.MainDir, theMain.LabelStatusDir.Text)
     End Sub
 
-    ' Raises a protected event method of a control (OnDeactivate, OnDoubleClick, OnKeyUp).
-    Private Shared Sub Raise(theControl As Object, theMethod As String, theArgs As EventArgs)
-        theControl.GetType.GetMethod(theMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(theControl, {theArgs})
-    End Sub
-
-    ' Pages and folders go to xdg-open: a stand-in on the PATH writes what it gets to the returned file.
-    Private Shared Function FakeOpener() As String
-        Dim theDir As String = Harness.MainDir & "bin" & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(theDir)
-        File.WriteAllText(theDir & "xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> """ & theDir & "opened.txt""" & vbLf)
-        Process.Start("chmod", "+x " & theDir & "xdg-open").WaitForExit()
-        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(theDir) Then
-            Environment.SetEnvironmentVariable("PATH", theDir & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
-        End If
-        Return theDir & "opened.txt"
-    End Function
-
-    ' The lines the opener got, once it has written theCount of them.
-    Private Shared Function Opened(theFile As String, theCount As Integer) As String()
-        Dim theEnd As Date = Now.AddSeconds(10)
-        Do While Now < theEnd AndAlso (Not File.Exists(theFile) OrElse File.ReadAllLines(theFile).Length < theCount)
-            Harness.Pump(50)
-        Loop
-        Return If(File.Exists(theFile), File.ReadAllLines(theFile), {})
-    End Function
-
     <Fact>
     Public Sub A00_TheProgramStartsOnItsDocumentsFolder()
+        Harness.Start()
         ' The program itself, in a home of its own: it sets its documents folder with the preferences,
         ' the language and the log, opens its main window and runs until it is ended.
-        Dim theHome As String = Path.Combine(Path.GetTempPath(), "mc-home-" & Guid.NewGuid.ToString("N").Substring(0, 8))
-        Directory.CreateDirectory(theHome)
+        Dim theHome As String = Directory.CreateDirectory(Harness.MainDir & "home").FullName
         Dim theStart As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "myCustomer.exe") & """") With {.UseShellExecute = False}
         theStart.EnvironmentVariables("HOME") = theHome
         Dim theDocuments As String = Path.Combine(theHome, "myCustomer")
@@ -222,12 +122,7 @@ Public Class AppTests
             End Try
         End Using
         Assert.True(File.Exists(Path.Combine(theDocuments, "Preferences.xml")))
-        Assert.True(File.Exists(Path.Combine(theDocuments, "Log", "Logs.xml")))
-        Dim theLog As New Xml.XmlDocument
-        theLog.Load(Path.Combine(theDocuments, "Log", "Logs.xml"))
-        Assert.DoesNotContain("failed", theLog.OuterXml)
-        ' The harness's end checks (Dispose) run on a start of their own.
-        Harness.Start()
+        Assert.DoesNotContain("failed", Harness.LoadXml(Path.Combine(theDocuments, "Log", "Logs.xml")).OuterXml)
     End Sub
 
     <Fact>
@@ -241,14 +136,14 @@ Public Class AppTests
         Assert.False(CBool(LibraryGlobal.PreferencesMgnt.GetPreferences("AutomaticOpenLastDatabase", True, "Global")))
         ' Off: the next window opens on no book.
         theMain.ToolApplicationQuit.PerformClick()
-        theMain = ShowEmpty()
+        theMain = Harness.ShowMain(Nothing)
         Assert.Equal(Harness.MainDir, theMain.LabelStatusDir.Text)
         Assert.False(theMain.ButtonStatusOpenLastFile.Checked)
         ' On: the next window opens the last book by itself.
         theMain.ButtonStatusOpenLastFile.PerformClick()
         theMain.ToolApplicationQuit.PerformClick()
-        AnswerShareware()
-        theMain = ShowEmpty()
+        Harness.AnswerShareware()
+        theMain = Harness.ShowMain(Nothing)
         Assert.Equal(theBook, theMain.LabelStatusDir.Text)
         Assert.True(theMain.ToolButtonCompany.Enabled)
     End Sub
@@ -262,7 +157,7 @@ Public Class AppTests
         theMain.TimerInstant.Interval = 100
         ' Off: the window left, the book stays open.
         LibraryGlobal.PreferencesMgnt.SetPreferences("AutomaticClose", False, "Global")
-        Raise(theMain, "OnDeactivate", EventArgs.Empty)
+        Harness.Run(theMain, "OnDeactivate", EventArgs.Empty)
         Assert.True(theMain.TimerInstant.Enabled)
         Harness.Pump(600)
         Assert.Equal(theBook, theMain.LabelStatusDir.Text)
@@ -280,7 +175,7 @@ Public Class AppTests
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
-        AnswerProperties("My customers")
+        Harness.AnswerProperties("My customers")
         theMain.BaseMenuItemProperties.PerformClick()
         Dim theCurrent As String = File.ReadAllText(theBook & "AddressBook.xml")
         ' The book's first state, kept when it was made, is chosen among its backups and restored.
@@ -292,9 +187,9 @@ Public Class AppTests
                                                   theItem.Checked = True
                                                   d.ButtonOK.PerformClick()
                                               End Sub)
-        AnswerMessage("Yes_Button")
-        AnswerMessage("OK_Button")
-        AnswerShareware()
+        Harness.Press("Yes_Button")
+        Harness.Press("OK_Button")
+        Harness.AnswerShareware()
         theMain.BaseMenuItemRestaure.PerformClick()
         Harness.Pump()
         Assert.Equal(theCurrent, File.ReadAllText(theBook & "AddressBook.old"))
@@ -313,12 +208,11 @@ Public Class AppTests
         theMain.ToolApplicationQuit.PerformClick()
         Assert.True(theMain.IsDisposed)
         Assert.NotNull(LibraryGlobal.PreferencesMgnt.GetPreferences("SplitContainerContact", Nothing, "Splitter"))
-        AnswerShareware()
+        Harness.AnswerShareware()
         ShowAddressBook(Nothing)
         Assert.False(mainForm.IsDisposed)
         ' Exit, confirmed: the window closes and the program's message loop ends.
-        Dim theText As New List(Of String)
-        AnswerMessage("Yes_Button", theText)
+        Dim theText As Func(Of String) = Harness.Press("Yes_Button")
         Dim theExit As New Timer With {.Interval = 200}
         AddHandler theExit.Tick, Sub()
                                      theExit.Stop()
@@ -337,7 +231,7 @@ Public Class AppTests
         theLimit.Stop()
         Assert.False(theLimitReached, "the message loop went on after Exit")
         Assert.True(mainForm.IsDisposed)
-        Assert.Contains("exit", theText.Single())
+        Assert.Contains("exit", theText())
     End Sub
 
     <Fact>
@@ -380,9 +274,8 @@ Public Class AppTests
     <Fact>
     Public Sub A16_TheStatusBarTools()
         Harness.Start()
-        Dim theOpened As String = FakeOpener()
         Dim theBook As String = Harness.NewBook()
-        AnswerShareware()
+        Harness.AnswerShareware()
         ShowAddressBook(theBook, True)
         Harness.Pump()
         Dim theMain As AddressBookForm = mainForm
@@ -407,32 +300,31 @@ Public Class AppTests
         theMain.ButtonStatusTraceDisplay.PerformClick()
         Assert.True(theRows > 0)
         ' The alert and the status text.
-        AnswerMessage("OK_Button")
+        Harness.Press("OK_Button")
         theMain.ButtonStatusAlert.PerformClick()
-        Dim theText As New List(Of String)
-        AnswerMessage("OK_Button", theText)
+        Dim theText As Func(Of String) = Harness.Press("OK_Button")
         theMain.LabelStatusInfo.Text = "Ready to go"
-        Raise(theMain.LabelStatusInfo, "OnDoubleClick", EventArgs.Empty)
-        Assert.Equal("Ready to go", theText.Single())
+        Harness.Run(theMain.LabelStatusInfo, "OnDoubleClick", EventArgs.Empty)
+        Assert.Equal("Ready to go", theText())
         ' The book's folder, opened in the file browser.
         theMain.LabelStatusDir.PerformClick()
-        Assert.Equal(theBook, Opened(theOpened, 1).Single())
+        Assert.Equal(theBook, Harness.Opened().Single())
     End Sub
 
     <Fact>
     Public Sub A17_TheDocumentsFolderIsChosen()
         Harness.Start()
-        Dim theMain As AddressBookForm = ShowEmpty()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Assert.True(theMain.ButtonStatusMyDocuments.Checked)
         ' Cancelled: nothing changes.
-        AnswerFolder(Nothing)
+        Harness.AnswerFolder(Nothing)
         theMain.ButtonStatusMyDocuments.PerformClick()
         Assert.True(theMain.ButtonStatusMyDocuments.Checked)
         Assert.Equal(Harness.MainDir, theMain.LabelStatusDir.Text)
         ' Another folder: the window, the log and the preference read at the next start follow it.
         Dim theDocuments As String = Harness.MainDir & "Documents" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(theDocuments)
-        AnswerFolder(theDocuments)
+        Harness.AnswerFolder(theDocuments)
         theMain.ButtonStatusMyDocuments.PerformClick()
         Assert.False(theMain.ButtonStatusMyDocuments.Checked)
         Assert.Equal(theDocuments, theMain.LabelStatusDir.Text)
@@ -444,7 +336,7 @@ Public Class AppTests
     <Fact>
     Public Sub A18_A19_TheBrowserAndTheReleaseCheckOptions()
         Harness.Start()
-        Dim theMain As AddressBookForm = ShowEmpty()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         ' The system's browser, then a browser program chosen.
         Assert.False(theMain.ButtonStatusBrowser.Checked)
         theMain.ButtonStatusBrowser.PerformClick()
@@ -452,13 +344,13 @@ Public Class AppTests
         Assert.Equal("", CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("DefaultBrowser", Nothing, "Global")))
         Dim theBrowser As String = Harness.MainDir & "browser"
         File.WriteAllText(theBrowser, "")
-        AnswerFile(theBrowser)
+        Harness.AnswerFile(theBrowser)
         theMain.ButtonStatusBrowser.PerformClick()
         Assert.False(theMain.ButtonStatusBrowser.Checked)
         Assert.Equal(theBrowser, CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("DefaultBrowser", Nothing, "Global")))
         ' No program chosen: back to the system's browser.
         theMain.ButtonStatusBrowser.PerformClick()
-        AnswerFile(Nothing)
+        Harness.AnswerFile(Nothing)
         theMain.ButtonStatusBrowser.PerformClick()
         Assert.True(theMain.ButtonStatusBrowser.Checked)
         Assert.Equal("", CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("DefaultBrowser", Nothing, "Global")))
@@ -473,7 +365,7 @@ Public Class AppTests
     <Fact>
     Public Sub A20_TheLanguageIsChangedInTheOptions()
         Harness.Start()
-        Dim theMain As AddressBookForm = ShowEmpty()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Harness.Answer(Of AddressBookOptions)(Sub(d)
                                                   d.ListLanguage.SelectedItem = "France"
                                                   d.OK_Button.PerformClick()
@@ -483,7 +375,7 @@ Public Class AppTests
         Assert.Equal("France", CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("Language", Nothing, "Global")))
         ' The main window now asks in French.
         Dim theText As New List(Of String)
-        AnswerFolder(Nothing, theText)
+        Harness.AnswerFolder(Nothing, theText)
         theMain.ToolApplicationNew.PerformClick()
         Assert.StartsWith("Sélectionnez le dossier", theText.Single())
     End Sub
@@ -491,14 +383,13 @@ Public Class AppTests
     <Fact>
     Public Sub A21_A24_HelpPagesAndOpinionGoToTheSystemOpener()
         Harness.Start()
-        Dim theOpened As String = FakeOpener()
-        Dim theMain As AddressBookForm = ShowEmpty()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         theMain.HelpMenuManual.PerformClick()
         theMain.ToolApplicationHelp.PerformClick()
         theMain.HelpMenuItemInternetBlog.PerformClick()
         theMain.HelpMenuItemInternetBuy.PerformClick()
         theMain.HelpMenuOpinion.PerformClick()
-        Dim thePages As String() = Opened(theOpened, 5)
+        Dim thePages As List(Of String) = Harness.Opened(10000, 5)
         ' The openers run side by side: their lines come in any order.
         Assert.Equal({"https://localhost/ContactManager/index-EN.html", "https://localhost/ContactManager/index-EN.html",
                       "https://localhost/ContactManager/version-EN.html#price", "https://localhost/blog/"}.OrderBy(Function(p) p, StringComparer.Ordinal),
@@ -507,7 +398,7 @@ Public Class AppTests
         ' In French, the French pages.
         LibraryGlobal.LanguageMgnt.currentLanguage.SetCountryUsing("France")
         theMain.HelpMenuManual.PerformClick()
-        Assert.Equal("https://localhost/ContactManager/", Opened(theOpened, 6)(5))
+        Assert.Equal({"https://localhost/ContactManager/"}, Harness.Opened())
     End Sub
 
     <Fact>
@@ -522,20 +413,19 @@ Public Class AppTests
                           theHost & "</Label></Labels></Root>")
         LibraryGlobal.LanguageMgnt.LoadAppLanguage(theLabels)
         Dim theCall As Threading.Tasks.Task(Of Net.Sockets.TcpClient) = theListener.AcceptTcpClientAsync()
-        Dim theMain As AddressBookForm = ShowEmpty()
-        Dim theText As New List(Of String)
-        AnswerMessage("OK_Button", theText)
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
+        Dim theText As Func(Of String) = Harness.Press("OK_Button")
         theCall.ContinueWith(Sub(t) t.Result.Close())
         theMain.HelpMenuItemInternetVersion.PerformClick()
         theListener.Stop()
         Assert.True(theCall.IsCompleted)
-        Assert.Contains("Unable to reach https://" & theHost & "/ContactManager/release.html", theText.Single())
+        Assert.Contains("Unable to reach https://" & theHost & "/ContactManager/release.html", theText())
     End Sub
 
     <Fact>
     Public Sub A23_AboutTheProgramAndTheSystem()
         Harness.Start()
-        Dim theMain As AddressBookForm = ShowEmpty()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Dim theAssemblies As New List(Of String)
         Dim theSystem As String = Nothing
         Harness.Answer(Of AboutSoftwareDialog)(Sub(d)
@@ -560,7 +450,7 @@ Public Class AppTests
     <Fact>
     Public Sub A25_AKeyEnteredIsRefused()
         Harness.Start()
-        Dim theMain As AddressBookForm = ShowEmpty()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Harness.Answer(Of Form)(Sub(f)
                                     Harness.Find(Of TextBox)(f, "TextLabel1").Text = "Anne Martin"
                                     Harness.Find(Of TextBox)(f, "TextKey1").Text = "AAAA-BBBB"
@@ -581,7 +471,24 @@ Public Class AppTests
     <Fact>
     Public Sub A27_AnEditionIsTriedInMemoryOnly()
         Harness.Start()
-        Dim theMain As AddressBookForm = ShowEmpty()
+        Dim theBook As String = Harness.NewBook()
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        ' A product, an invoice and a prospect of the free edition.
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             d.TextProduct.Text = "Chair"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+        Harness.Answer(Of InvoiceDialog)(Sub(d)
+                                             d.TextTitle.Text = "Repair"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolInvoiceAdd.PerformClick()
+        Harness.Answer(Of ProspectingDialog)(Sub(d)
+                                                 d.TextProspectCampaign.Text = "Spring"
+                                                 d.OK_Button.PerformClick()
+                                             End Sub)
+        theMain.ToolProspectAdd.PerformClick()
         Assert.True(theMain.HelpMenuLicenseTest.Available)
         Harness.Answer(Of Form)(Sub(f)
                                     Harness.Find(Of ListBox)(f, "ListChoice").SelectedIndex = 1
@@ -594,6 +501,11 @@ Public Class AppTests
         End With
         Assert.EndsWith("Shareware. Trying the Contact and logo edition", theMain.Text)
         Assert.False(File.Exists(Harness.MainDir & "Licence.lic"))
+        ' The book opened again under the edition tried still has them.
+        theMain = Harness.ShowMain(theBook)
+        Assert.Equal({"Chair", "Repair", "Spring"}, {Harness.Values(theMain.DataGridProduct, "Label").Single, Harness.Values(theMain.DataGridInvoice, "Title").Single,
+                                                     Harness.Values(theMain.DataGridProspect, "Campaign").Single})
+        Assert.True(theMain.ToolButtonProduct.Visible AndAlso theMain.ToolButtonInvoice.Visible)
     End Sub
 
 End Class

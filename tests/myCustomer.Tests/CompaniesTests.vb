@@ -14,10 +14,11 @@ Public Class CompaniesTests
     Private theBook As String
     Private theMain As AddressBookForm
 
-    ' The program started on a new book of the test's own.
-    Private Sub StartOnNewBook()
+    ' The program started on a new book of the test's own (holding theCompanies).
+    Private Sub StartOnNewBook(ParamArray theCompanies As String())
         Harness.Start()
         theBook = Harness.NewBook()
+        If theCompanies.Length > 0 Then Harness.AddCompanies(theBook, theCompanies)
         theMain = Harness.ShowMain(theBook)
     End Sub
 
@@ -25,7 +26,7 @@ Public Class CompaniesTests
     ' option is on by default), so the free edition's message shows twice.
     Private Sub Reopen()
         theMain.Dispose()
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
+        Harness.AnswerShareware()
         theMain = Harness.ShowMain(theBook)
     End Sub
 
@@ -39,21 +40,6 @@ Public Class CompaniesTests
         theMain.ToolCompanyAdd.PerformClick()
     End Sub
 
-    ' Answers the next stock question with its button (Yes_Button, No_Button, OK_Button...).
-    Private Shared Sub Press(theButton As String, Optional theText As String = Nothing)
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, theButton),
-                                Function(f) f.Controls.Find(theButton, True).Length > 0 AndAlso
-                                            (theText Is Nothing OrElse f.Controls.Find("LabelMessage", True).Any(Function(l) l.Text.Contains(theText))))
-    End Sub
-
-    ' Answers the next file window of the runtime with theFile (typed as the file name, then Open/Save).
-    Private Shared Sub PickFile(theFile As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = theFile
-                                    f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-                                End Sub, Function(f) f.GetType.Name = "DialogForm")
-    End Sub
-
     ' The grid row of the company theName (column Company), Nothing when it is not listed.
     Private Function Row(theName As String) As DataGridViewRow
         Return theMain.DataGridCompany.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CStr(r.Cells("Company").Value) = theName)
@@ -61,17 +47,12 @@ Public Class CompaniesTests
 
     ' Selects only the rows of these companies.
     Private Sub SelectOnly(ParamArray theNames As String())
-        theMain.DataGridCompany.ClearSelection()
-        For Each theName As String In theNames
-            Row(theName).Selected = True
-        Next
+        Harness.SelectOnly(theMain.DataGridCompany, "Company", theNames)
     End Sub
 
     ' The company file of the book as saved.
     Private Function Saved() As Xml.XmlDocument
-        Dim theFile As New Xml.XmlDocument
-        theFile.Load(theBook & "Company.xml")
-        Return theFile
+        Return Harness.LoadXml(theBook & "Company.xml")
     End Function
 
     Private Function SavedCompany(theName As String) As Xml.XmlNode
@@ -93,7 +74,6 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C03_CompanyWebPage()
         StartOnNewBook()
-        Harness.Opened()
         AddCompany("Acme")
         SelectOnly("Acme")
         theMain.ToolCompanyDisplayWeb.PerformClick()
@@ -139,14 +119,14 @@ Public Class CompaniesTests
         AddCompany("Acme", Sub(d) d.TextGroup.Text = "G")
         AddCompany("Beta")
         SelectOnly("Acme", "Beta")
-        Press("Yes_Button")
+        Harness.Press("Yes_Button")
         theMain.ToolCompanyDuplicate.PerformClick()
         Assert.Equal(4, theMain.DataGridCompany.Rows.Count)
         Assert.Equal(2, Saved().SelectNodes("/Root/Companies/Company[CompanyName='Acme']").Count)
         Assert.NotNull(Saved().SelectSingleNode("/Root/Companies/Company[GroupName='G*']"))
         ' Declined: nothing is copied.
         SelectOnly("Beta")
-        Press("No_Button")
+        Harness.Press("No_Button")
         theMain.ToolCompanyDuplicate.PerformClick()
         Assert.Equal(4, theMain.DataGridCompany.Rows.Count)
     End Sub
@@ -158,10 +138,10 @@ Public Class CompaniesTests
         AddCompany("Beta")
         AddCompany("Gamma")
         SelectOnly("Acme", "Gamma")
-        Press("No_Button")
+        Harness.Press("No_Button")
         theMain.ToolCompanyDelete.PerformClick()
         Assert.Equal(3, theMain.DataGridCompany.Rows.Count)
-        Press("Yes_Button")
+        Harness.Press("Yes_Button")
         theMain.ToolCompanyDelete.PerformClick()
         Assert.Equal(1, theMain.DataGridCompany.Rows.Count)
         Assert.NotNull(Row("Beta"))
@@ -173,23 +153,15 @@ Public Class CompaniesTests
         StartOnNewBook()
         AddCompany("Acme")
         AddCompany("Beta")
-        Press("Yes_Button")
+        Harness.Press("Yes_Button")
         theMain.ToolCompanyClear.PerformClick()
         Assert.Equal(0, theMain.DataGridCompany.Rows.Count)
         Assert.Equal(0, Saved().SelectNodes("/Root/Companies/Company").Count)
     End Sub
 
-    ' Answers the next stock text question with theValue.
-    Private Shared Sub Type(theValue As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of TextBox)(f, "TextValue").Text = theValue
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, Function(f) f.Controls.Find("TextValue", True).Length > 0)
-    End Sub
-
     ' Selected companies, in the order of the grid.
     Private Function Selected() As String()
-        Return theMain.DataGridCompany.SelectedRows.Cast(Of DataGridViewRow).OrderBy(Function(r) r.Index).Select(Function(r) CStr(r.Cells("Company").Value)).ToArray
+        Return Harness.Values(theMain.DataGridCompany, "Company", True)
     End Function
 
     <Fact>
@@ -199,18 +171,13 @@ Public Class CompaniesTests
         AddCompany("Beta", Sub(d) d.TextGroup.Text = "South")
         AddCompany("Gamma", Sub(d) d.TextGroup.Text = "North side")
         ' Quick search: part of a value, in every shown column; the count is told.
-        Type("north")
-        Press("OK_Button", "2")
+        Harness.AnswerText("north")
+        Dim theCount As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolCompanySearch.PerformButtonClick()
         Assert.Equal({"Acme", "Gamma"}, Selected())
+        Assert.Contains("2", theCount())
         ' Advanced search: whole value in one column.
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of TextBox)(f, "TextValue").Text = "north"
-                                    Dim theColumns As ComboBox = Harness.Find(Of ComboBox)(f, "ComboColumn")
-                                    theColumns.SelectedIndex = theColumns.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.ToString = "Group")
-                                    Harness.Find(Of CheckBox)(f, "CheckWholeText").Checked = True
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, Function(f) f.Controls.Find("ComboColumn", True).Length > 0)
+        Harness.AnswerText("north", "Group", True)
         theMain.ToolCompanySearchAdvanced.PerformClick()
         Assert.Equal({"Acme"}, Selected())
     End Sub
@@ -220,29 +187,19 @@ Public Class CompaniesTests
         StartOnNewBook()
         AddCompany("Acme", Sub(d) d.TextNotes.Text = "makes anvils")
         AddCompany("Beta")
-        Harness.Answer(Of Form)(Sub(f)
-                                    f.Controls.OfType(Of TextBox).First.Text = "anvils"
-                                    f.AcceptButton.PerformClick()
-                                End Sub, Function(f) f.GetType.Name <> "DialogWindow" AndAlso f.Controls.OfType(Of TextBox).Any)
-        Dim theFound As String() = Nothing
-        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(d)
-                                                                           theFound = d.DataGVlist.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Company").Value)).ToArray
-                                                                           d.DataGVlist.Rows(0).Selected = True
-                                                                           d.OK_Button.PerformClick()
-                                                                       End Sub)
+        Harness.AnswerInput("anvils")
+        Dim theFound As New List(Of String)
+        Harness.AnswerPick(theFound:=theFound)
         Harness.Answer(Of CompanyDialog)(Sub(d)
                                              Assert.Equal("Acme", d.TextCompany.Text)
                                              d.TextTags.Text = "found"
                                              d.OK_Button.PerformClick()
                                          End Sub)
         theMain.ToolCompanySearchExtended.PerformClick()
-        Assert.Equal({"Acme"}, theFound)
+        Assert.Contains("|Acme|", theFound.Single())
         Assert.Equal("found", SavedCompany("Acme").SelectSingleNode("Tags").InnerText)
         ' Nothing found: no list, no card.
-        Harness.Answer(Of Form)(Sub(f)
-                                    f.Controls.OfType(Of TextBox).First.Text = "zeppelin"
-                                    f.AcceptButton.PerformClick()
-                                End Sub, Function(f) f.GetType.Name <> "DialogWindow" AndAlso f.Controls.OfType(Of TextBox).Any)
+        Harness.AnswerInput("zeppelin")
         theMain.ToolCompanySearchExtended.PerformClick()
     End Sub
 
@@ -253,11 +210,12 @@ Public Class CompaniesTests
         AddCompany("Beta", Sub(d) d.TextTags.Text = "VIP lyon")
         AddCompany("Gamma", Sub(d) d.TextTags.Text = "lyon")
         AddCompany("Acme")
-        Type("vip")
-        Press("OK_Button", "2")
+        Harness.AnswerText("vip")
+        Dim theCount As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolCompanySearchTags.PerformClick()
         Assert.Equal({"Acme", "Beta"}, Selected())
-        Press("OK_Button")
+        Assert.Contains("2", theCount())
+        Harness.Press("OK_Button")
         theMain.ToolCompanySearchDuplicates.PerformClick()
         Assert.Equal(2, Selected().Count(Function(n) n = "Acme"))
     End Sub
@@ -267,8 +225,9 @@ Public Class CompaniesTests
         StartOnNewBook()
         AddCompany("Acme")
         ' This machine has no printer: the program says so instead of printing.
-        Press("OK_Button", "No printer")
+        Dim theMessage As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolCompanyPrint.PerformClick()
+        Assert.StartsWith("No printer", theMessage())
     End Sub
 
     <Fact>
@@ -279,12 +238,7 @@ Public Class CompaniesTests
                                d.TextCity.Text = "Lyon"
                                d.ComboCountry.Text = "France"
                            End Sub)
-        Harness.Answer(Of Form)(Sub(f)
-                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
-                                    theList.SetItemChecked(theList.Items.IndexOf("Country"), True)
-                                    theList.SetItemChecked(theList.Items.IndexOf("Web Site"), False)
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, Function(f) f.Controls.Find("CheckListValues", True).Length > 0)
+        Harness.AnswerChecks({"Country"}, {"Web Site"})
         theMain.ToolCompanyConfiguration.PerformButtonClick()
         Dim theHeaders As String() = theMain.DataGridCompany.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray
         Assert.Contains("Country", theHeaders)
@@ -297,7 +251,7 @@ Public Class CompaniesTests
 
     ' Companies listed, in the order of the grid.
     Private Function Listed() As String()
-        Return theMain.DataGridCompany.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Company").Value)).OrderBy(Function(n) n).ToArray
+        Return Harness.Values(theMain.DataGridCompany, "Company").OrderBy(Function(n) n).ToArray
     End Function
 
     <Fact>
@@ -312,12 +266,7 @@ Public Class CompaniesTests
         theItems.First(Function(i) i.Text = "Customer").Checked = True
         Assert.Equal({"Acme", "Gamma"}, Listed())
         ' The choice window replaces the checked set.
-        Harness.Answer(Of Form)(Sub(f)
-                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
-                                    theList.SetItemChecked(theList.Items.IndexOf("Customer"), False)
-                                    theList.SetItemChecked(theList.Items.IndexOf("Supplier"), True)
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, Function(f) f.Controls.Find("CheckListValues", True).Length > 0)
+        Harness.AnswerChecks({"Supplier"}, {"Customer"})
         theMain.ToolCompanyOptionChooseCategory.PerformClick()
         Assert.Equal({"Beta"}, Listed())
         ' Unselecting every category lists them all again.
@@ -354,7 +303,6 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C16_EmailTheSelectedCompanies()
         StartOnNewBook()
-        Harness.Opened()
         AddCompany("Acme", Sub(d) d.TextEmail.Text = "info@acme.example")
         AddCompany("Beta", Sub(d) d.TextEmail.Text = "desk@beta.example")
         AddCompany("Gamma")
@@ -406,14 +354,14 @@ Public Class CompaniesTests
         End Using
         ' No selected company takes mails: told so, nothing sent.
         SelectOnly("Beta")
-        Press("OK_Button", "0")
+        Dim theMessage As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolCompanyEmailEmailing.PerformClick()
+        Assert.Contains("0", theMessage())
     End Sub
 
     <Fact>
     Public Sub C18_CallAndCopyPhones()
         StartOnNewBook()
-        Harness.Opened()
         AddCompany("Acme", Sub(d) d.DataGridPhone.Rows.Add("01 23 45 67 89", Nothing))
         AddCompany("Beta", Sub(d) d.DataGridPhone.Rows.Add("+33 4 00 00 00 00", Nothing))
         SelectOnly("Acme")
@@ -425,24 +373,25 @@ Public Class CompaniesTests
         ' A company without a phone: told so, nothing dialled.
         AddCompany("Gamma")
         SelectOnly("Gamma")
-        Press("OK_Button")
+        Harness.Press("OK_Button")
         theMain.ToolCompanyPhone.PerformButtonClick()
         Assert.Empty(Harness.Opened(300))
     End Sub
 
     <Fact>
     Public Sub FreeEditionRefusesACompanyPast26()
-        StartOnNewBook()
-        For i As Integer = 1 To 26
-            AddCompany("Company " & i)
-        Next
+        ' 25 companies: the free edition still lets one more in.
+        StartOnNewBook(Enumerable.Range(1, 25).Select(Function(i) "Company " & i).ToArray)
+        AddCompany("Company 26")
         Assert.Equal(26, theMain.DataGridCompany.Rows.Count)
         ' Over 25: adding and duplicating are refused with the edition's message, no card shown.
-        Press("OK_Button", "26")
+        Dim theAdd As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolCompanyAdd.PerformClick()
         SelectOnly("Company 1")
-        Press("OK_Button", "26")
+        Dim theCopy As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolCompanyDuplicate.PerformClick()
+        Assert.Contains("26", theAdd())
+        Assert.Contains("26", theCopy())
         Assert.Equal(26, theMain.DataGridCompany.Rows.Count)
         Assert.Equal(26, Saved().SelectNodes("/Root/Companies/Company").Count)
     End Sub
@@ -457,22 +406,6 @@ Public Class CompaniesTests
         theMain.ToolCompanyChange.PerformClick()
     End Sub
 
-    ' Answers the next window built from labelled fields (link, history entry) with these values.
-    Private Shared Sub FillRecord(ParamArray theFields As String())
-        Harness.Answer(Of Form)(Sub(f)
-                                    For i As Integer = 0 To theFields.Length - 1 Step 2
-                                        Dim theControl As Control = Harness.Find(Of Control)(f, theFields(i))
-                                        If TypeOf theControl Is ComboBox Then
-                                            Dim theCombo As ComboBox = DirectCast(theControl, ComboBox)
-                                            theCombo.SelectedIndex = theCombo.Items.IndexOf(theFields(i + 1))
-                                        Else
-                                            theControl.Text = theFields(i + 1)
-                                        End If
-                                    Next
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, Function(f) f.Controls.Find(theFields(0), True).Length > 0)
-    End Sub
-
     <Fact>
     Public Sub C20_CardIdentityGroupCategoryRankLogoNotes()
         StartOnNewBook()
@@ -484,29 +417,18 @@ Public Class CompaniesTests
         File.WriteAllText(Harness.MainDir & "note.txt", "from a file")
         AddCompany("Beta", Sub(d)
                                ' The group is picked among the companies of the book.
-                               Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(g)
-                                                                                                  g.DataGVlist.Rows(0).Selected = True
-                                                                                                  g.OK_Button.PerformClick()
-                                                                                              End Sub)
+                               Harness.AnswerPick()
                                d.ButtonListCompany.PerformClick()
                                Assert.Equal("Acme Holding", d.TextGroup.Text)
                                ' Categories: the book's one unchecked, two new ones.
-                               Harness.Answer(Of Form)(Sub(f)
-                                                           Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
-                                                           theList.SetItemChecked(theList.Items.IndexOf("Service"), False)
-                                                           For Each theNew As String In {"Customer", "Partner"}
-                                                               Harness.Find(Of TextBox)(f, "TextNewValue").Text = theNew
-                                                               Harness.Click(f, "Add_Button")
-                                                           Next
-                                                           Harness.Click(f, "OK_Button")
-                                                       End Sub, Function(f) f.Controls.Find("CheckListValues", True).Length > 0)
+                               Harness.AnswerChecks(theUnchecked:={"Service"}, theNew:={"Customer", "Partner"})
                                d.ButtonCategorySelect.PerformClick()
                                d.ButtonStar3.PerformClick()
-                               PickFile(theLogo)
+                               Harness.AnswerFile(theLogo)
                                d.MenuLogoLoad.PerformClick()
                                d.TextNotes.Text = "Met at the fair. "
                                d.TextNotes.SelectionStart = d.TextNotes.TextLength
-                               PickFile(Harness.MainDir & "note.txt")
+                               Harness.AnswerFile(Harness.MainDir & "note.txt")
                                d.ButtonNotesFile.PerformClick()
                                d.CheckPersonal.Checked = True
                            End Sub)
@@ -524,7 +446,7 @@ Public Class CompaniesTests
                                Assert.Equal(1, d.ButtonStar3.ImageIndex)
                                Assert.Equal(0, d.ButtonStar4.ImageIndex)
                                Assert.NotNull(d.PictureLogo.Image)
-                               Press("Yes_Button")
+                               Harness.Press("Yes_Button")
                                d.MenuLogoClear.PerformClick()
                                d.ButtonStar2.PerformClick()
                                d.TextNotes.SelectionStart = 0
@@ -539,9 +461,8 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C21_CardAddressesZipLookupAndMap()
         StartOnNewBook()
-        Harness.Opened()
         AddCompany("Acme", Sub(d)
-                               Type("Office")
+                               Harness.AnswerText("Office")
                                d.ButtonAddressAdd.PerformClick()
                                Assert.Equal("Office", d.ComboAddressType.Text)
                                d.TextStreet.Text = "1 rue Neuve"
@@ -552,7 +473,7 @@ Public Class CompaniesTests
                                d.ButtonAddressMap.PerformButtonClick()
                                d.ButtonAddressMapRequest.PerformClick()
                                ' A new label keeps the address shown.
-                               Type("Head office")
+                               Harness.AnswerText("Head office")
                                d.ButtonAddressEdit.PerformClick()
                                Assert.Equal({"Head office"}, d.ComboAddressType.Items.Cast(Of String).ToArray)
                                Assert.Equal("LYON", d.TextCity.Text)
@@ -575,47 +496,35 @@ Public Class CompaniesTests
                                d.TextStreet.Focus()
                                Harness.Pump(100)
                                Assert.Equal("LYON", d.TextCity.Text)
-                               Harness.Answer(Of ZipCodeDialog)(Sub(z)
-                                                                    Dim theRow As DataGridViewRow = z.DataGridZipCod.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "69001")
-                                                                    z.DataGridZipCod.ClearSelection()
-                                                                    theRow.Selected = True
-                                                                    z.OK_Button.PerformClick()
-                                                                End Sub)
+                               Harness.AnswerZip("69001")
                                d.TextCity.Text = ""
                                d.TextZipCode.Text = ""
                                d.ButtonDisplayZipcod.PerformClick()
                                Assert.Equal("69001", d.TextZipCode.Text)
                                Assert.Equal("LYON", d.TextCity.Text)
                                ' Deleting the only address empties the fields.
-                               Type("Depot")
+                               Harness.AnswerText("Depot")
                                d.ButtonAddressAdd.PerformClick()
                                d.TextCity.Text = "NICE"
-                               Press("Yes_Button")
+                               Harness.Press("Yes_Button")
                                d.ButtonAddressDelete.PerformClick()
                                Assert.Empty(d.ComboAddressType.Items)
                                Assert.Equal("", d.TextCity.Text)
                                ' Clearing asks first.
                                d.TextCity.Text = "PARIS"
-                               Press("No_Button")
+                               Harness.Press("No_Button")
                                d.ButtonAddressClear.PerformClick()
                                Assert.Equal("PARIS", d.TextCity.Text)
-                               Press("Yes_Button")
+                               Harness.Press("Yes_Button")
                                d.ButtonAddressClear.PerformClick()
                                Assert.Equal("", d.TextCity.Text)
                            End Sub)
         Assert.NotNull(SavedCompany("Beta"))
     End Sub
 
-    ' Raises a link label's click on its link, as a click of the user does.
-    Private Shared Sub ClickLink(theLink As LinkLabel)
-        Dim theRaise As Reflection.MethodInfo = GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        theRaise.Invoke(theLink, {New LinkLabelLinkClickedEventArgs(theLink.Links(0))})
-    End Sub
-
     <Fact>
     Public Sub C22_CardPhones()
         StartOnNewBook()
-        Harness.Opened()
         Dim theExport As String = Harness.MainDir & "phones.csv"
         AddCompany("Acme", Sub(d)
                                d.DataGridPhone.Rows.Add("04 78 00 00 01", Nothing)
@@ -626,14 +535,14 @@ Public Class CompaniesTests
                                d.DataGridPhone.Rows(1).Selected = True
                                d.ButtonPhoneCall.PerformClick()
                                ' Export, clear (asked), import back.
-                               Press("No_Button")
-                               PickFile(theExport)
+                               Harness.Press("No_Button")
+                               Harness.AnswerFile(theExport)
                                d.ButtonPhoneExport.PerformClick()
-                               Press("Yes_Button")
+                               Harness.Press("Yes_Button")
                                d.ButtonPhoneClear.PerformClick()
                                Assert.Equal(0, d.DataGridPhone.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
-                               Press("No_Button")
-                               PickFile(theExport)
+                               Harness.Press("No_Button")
+                               Harness.AnswerFile(theExport)
                                d.ButtonPhoneImport.PerformClick()
                            End Sub)
         Assert.Equal({"tel:0478000002"}, Harness.Opened())
@@ -646,15 +555,14 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C23_CardEmailAndWebLinks()
         StartOnNewBook()
-        Harness.Opened()
         AddCompany("Acme", Sub(d)
-                               Type("info@acme.example")
+                               Harness.AnswerText("info@acme.example")
                                d.ButtonEmailEditLink.PerformClick()
                                Assert.Equal("info@acme.example", d.TextEmail.Text)
-                               ClickLink(d.TextEmail)
-                               Type("www.acme.example")
+                               Harness.ClickLink(d.TextEmail)
+                               Harness.AnswerText("www.acme.example")
                                d.ButtonWebEditLink.PerformClick()
-                               ClickLink(d.TextWebSite)
+                               Harness.ClickLink(d.TextWebSite)
                            End Sub)
         Assert.Equal({"mailto:info@acme.example", "www.acme.example"}, Harness.Opened())
         Dim theCompany As Xml.XmlNode = SavedCompany("Acme")
@@ -663,12 +571,12 @@ Public Class CompaniesTests
         Assert.Equal("https://www.acme.example", theCompany.SelectSingleNode("Web").InnerText)
         ' Clearing asks first.
         ChangeCard("Acme", Sub(d)
-                               Press("No_Button")
+                               Harness.Press("No_Button")
                                d.ButtonEmailClearLink.PerformClick()
                                Assert.Equal("info@acme.example", d.TextEmail.Text)
-                               Press("Yes_Button")
+                               Harness.Press("Yes_Button")
                                d.ButtonEmailClearLink.PerformClick()
-                               Press("Yes_Button")
+                               Harness.Press("Yes_Button")
                                d.ButtonWebClearLink.PerformClick()
                            End Sub)
         theCompany = SavedCompany("Acme")
@@ -679,23 +587,22 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C24_CardExternalLinks()
         StartOnNewBook()
-        Harness.Opened()
         Dim theDocument As String = Harness.MainDir & "offer.pdf"
         File.WriteAllText(theDocument, "offer")
         AddCompany("Acme", Sub(d)
                                d.ButtonDetails.PerformClick()
-                               Type("Offer")
-                               FillRecord("ComboType", "File", "TextData", theDocument)
+                               Harness.AnswerText("Offer")
+                               Harness.AnswerRecord("ComboType", "File", "TextData", theDocument)
                                d.ButtonLinkNew.PerformClick()
-                               Type("Site")
-                               FillRecord("ComboType", "Internet", "TextData", "https://acme.example/shop")
+                               Harness.AnswerText("Site")
+                               Harness.AnswerRecord("ComboType", "Internet", "TextData", "https://acme.example/shop")
                                d.ButtonLinkNew.PerformClick()
                                Assert.Equal({"Offer", "Site"}, d.ComboLink.Items.Cast(Of String).ToArray)
                                d.ComboLink.SelectedItem = "Offer"
                                d.ButtonLinkOpen.PerformClick()
                                ' Renamed, and its target changed.
-                               Type("Price offer")
-                               FillRecord("TextData", theDocument & ".old")
+                               Harness.AnswerText("Price offer")
+                               Harness.AnswerRecord("TextData", theDocument & ".old")
                                d.ButtonLinkEdit.PerformClick()
                                Assert.Equal({"Site", "Price offer"}, d.ComboLink.Items.Cast(Of String).ToArray)
                                ' A missing file opens nothing.
@@ -715,7 +622,7 @@ Public Class CompaniesTests
                                d.ButtonDetails.PerformClick()
                                Assert.Equal(2, d.ComboLink.Items.Count)
                                d.ComboLink.SelectedItem = "Site"
-                               Press("Yes_Button")
+                               Harness.Press("Yes_Button")
                                d.ButtonLinkDelete.PerformClick()
                                Assert.Equal({"Price offer"}, d.ComboLink.Items.Cast(Of String).ToArray)
                            End Sub)
@@ -725,7 +632,6 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C25_CardColleaguesHistoryAndCustomFields()
         StartOnNewBook()
-        Harness.Opened()
         Harness.Answer(Of ContactDialog)(Sub(d)
                                              d.TextLastname.Text = "Martin"
                                              d.TextFirstname.Text = "Anne"
@@ -737,10 +643,7 @@ Public Class CompaniesTests
         AddCompany("Acme", Sub(d)
                                d.ButtonDetails.PerformClick()
                                ' A colleague is picked among the contacts of the book.
-                               Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(g)
-                                                                                                  g.DataGVlist.Rows(0).Selected = True
-                                                                                                  g.OK_Button.PerformClick()
-                                                                                              End Sub)
+                               Harness.AnswerPick()
                                d.ToolColleagueAdd.PerformClick()
                                Dim theColleague As DataGridViewRow = d.DataGridColleague.Rows(0)
                                Assert.Equal("MARTIN Anne", theColleague.Cells("Lastname").Value)
@@ -751,8 +654,8 @@ Public Class CompaniesTests
                                                                     c.Cancel_Button.PerformClick()
                                                                 End Sub)
                                d.ToolColleagueDisplay.PerformClick()
-                               Press("No_Button")
-                               PickFile(theExport)
+                               Harness.Press("No_Button")
+                               Harness.AnswerFile(theExport)
                                d.ToolColleagueExport.PerformClick()
                                ' Custom fields: a value, the labels kept as defaults.
                                Dim theEmployees As DataGridViewRow = d.DataGridCustom.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Employees")
@@ -761,9 +664,9 @@ Public Class CompaniesTests
                                d.ToolCustomDefaultLabel.PerformClick()
                                ' History: an entry added, then changed.
                                d.ButtonHistory.PerformClick()
-                               FillRecord("ComboStatus", "Current", "TextInformation", "Called about the offer")
+                               Harness.AnswerRecord("ComboStatus", "Current", "TextInformation", "Called about the offer")
                                d.ToolActionAdd.PerformClick()
-                               FillRecord("TextInformation", "Called twice")
+                               Harness.AnswerRecord("TextInformation", "Called twice")
                                d.ToolActionChange.PerformClick()
                                Assert.Equal("Called twice", d.DataGridHistory.Rows(0).Cells("ColActionInfo").Value)
                            End Sub)
@@ -781,11 +684,11 @@ Public Class CompaniesTests
         ChangeCard("Acme", Sub(d)
                                Assert.Equal(1, d.DataGridColleague.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
                                d.ButtonDetails.PerformClick()
-                               Press("Yes_Button")
+                               Harness.Press("Yes_Button")
                                d.ToolColleagueClear.PerformClick()
                                d.ButtonHistory.PerformClick()
                                d.DataGridHistory.Rows(0).Selected = True
-                               Press("Yes_Button")
+                               Harness.Press("Yes_Button")
                                d.ToolActionDelete.PerformClick()
                            End Sub)
         theCompany = SavedCompany("Acme")
@@ -812,20 +715,19 @@ Public Class CompaniesTests
             Assert.True(theBooks.theBills.Import(theInvoice))
         Next
         Assert.True(theBooks.theBills.Save())
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
-        theMain = Harness.ShowMain(theBook)
+        Reopen()
         Dim theExport As String = Harness.MainDir & "invoices.csv"
         ChangeCard("Acme", Sub(d)
                                d.ButtonInvoice.PerformClick()
                                ' Every document addressed to the company, then those where it is the
                                ' shipper (none) or the recipient.
-                               Assert.Equal({"Audit"}, d.DataGridInvoice.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Title").Value)).ToArray)
+                               Assert.Equal({"Audit"}, Harness.Values(d.DataGridInvoice, "Title"))
                                d.ToolInvoiceTypeList.SelectedIndex = 0
                                Assert.Equal(0, d.DataGridInvoice.Rows.Count)
                                d.ToolInvoiceTypeList.SelectedIndex = 1
                                Assert.Equal(1, d.DataGridInvoice.Rows.Count)
-                               Press("No_Button")
-                               PickFile(theExport)
+                               Harness.Press("No_Button")
+                               Harness.AnswerFile(theExport)
                                d.ToolInvoiceExport.PerformClick()
                            End Sub)
         Dim theLines As String() = File.ReadAllLines(theExport)
@@ -852,10 +754,10 @@ Public Class CompaniesTests
         ' An address without a label is questioned: No keeps the card open, Yes saves without it.
         AddCompany("Acme", Sub(d)
                                d.TextCity.Text = "LYON"
-                               Press("No_Button")
+                               Harness.Press("No_Button")
                                d.OK_Button.PerformClick()
                                Assert.True(d.Visible)
-                               Press("Yes_Button")
+                               Harness.Press("Yes_Button")
                            End Sub)
         Assert.DoesNotContain("LYON", SavedCompany("Acme").OuterXml)
         ' No contact in the book: adding a colleague offers nothing and adds nothing.
@@ -865,95 +767,12 @@ Public Class CompaniesTests
                                Assert.Equal(0, d.DataGridColleague.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
                            End Sub)
         ' Mass e-mailing needs the Email column: the program offers the column set, declined here.
-        Harness.Answer(Of Form)(Sub(f)
-                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
-                                    theList.SetItemChecked(theList.Items.IndexOf("Email"), False)
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, Function(f) f.Controls.Find("CheckListValues", True).Length > 0)
+        Harness.AnswerChecks(theUnchecked:={"Email"})
         theMain.ToolCompanyConfiguration.PerformButtonClick()
         SelectOnly("Acme")
-        Press("No_Button", "Email")
+        Dim theQuestion As Func(Of String) = Harness.Press("No_Button")
         theMain.ToolCompanyEmailEmailing.PerformClick()
-    End Sub
-
-End Class
-
-' A one-shot SMTP server on 127.0.0.1 that keeps each mail's dialogue (envelope and data).
-Friend Class SmtpListener
-    Implements IDisposable
-
-    Private ReadOnly theListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-    Private ReadOnly theMails As New List(Of String)
-    Private ReadOnly theThread As Threading.Thread
-
-    Friend Sub New()
-        theListener.Start()
-        theThread = New Threading.Thread(AddressOf Serve) With {.IsBackground = True}
-        theThread.Start()
-    End Sub
-
-    Friend ReadOnly Property Port As Integer
-        Get
-            Return CType(theListener.LocalEndpoint, Net.IPEndPoint).Port
-        End Get
-    End Property
-
-    ' The mails received, once theCount have come (or after 5 seconds).
-    Friend Function Mails(theCount As Integer) As List(Of String)
-        Dim theEnd As Date = Now.AddSeconds(5)
-        Do While Now < theEnd
-            SyncLock theMails
-                If theMails.Count >= theCount Then Return theMails.ToList
-            End SyncLock
-            Harness.Pump(50)
-        Loop
-        SyncLock theMails
-            Return theMails.ToList
-        End SyncLock
-    End Function
-
-    Private Sub Serve()
-        Try
-            Do
-                Using theClient As Net.Sockets.TcpClient = theListener.AcceptTcpClient(), theStream As Net.Sockets.NetworkStream = theClient.GetStream(),
-                      theReader As New StreamReader(theStream), theWriter As New StreamWriter(theStream) With {.AutoFlush = True, .NewLine = vbCrLf}
-                    theWriter.WriteLine("220 localhost")
-                    Dim theMail As New Text.StringBuilder
-                    Dim inData As Boolean = False
-                    Do
-                        Dim theLine As String = theReader.ReadLine()
-                        If theLine Is Nothing Then Exit Do
-                        If inData Then
-                            If theLine = "." Then
-                                inData = False
-                                SyncLock theMails
-                                    theMails.Add(theMail.ToString)
-                                End SyncLock
-                                theMail.Clear()
-                                theWriter.WriteLine("250 OK")
-                            Else
-                                theMail.AppendLine(theLine)
-                            End If
-                        ElseIf theLine.StartsWith("DATA", StringComparison.OrdinalIgnoreCase) Then
-                            inData = True
-                            theWriter.WriteLine("354 go on")
-                        ElseIf theLine.StartsWith("QUIT", StringComparison.OrdinalIgnoreCase) Then
-                            theWriter.WriteLine("221 bye")
-                            Exit Do
-                        Else
-                            If theLine.StartsWith("RCPT", StringComparison.OrdinalIgnoreCase) Then theMail.AppendLine(theLine)
-                            theWriter.WriteLine("250 OK")
-                        End If
-                    Loop
-                End Using
-            Loop
-        Catch ex As Exception
-            ' The listener was stopped.
-        End Try
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        theListener.Stop()
+        Assert.Contains("Email", theQuestion())
     End Sub
 
 End Class

@@ -33,9 +33,7 @@ Public Class ContactsTests
 
     ' The contact file of the book.
     Private Function ContactFile() As Xml.XmlDocument
-        Dim theFile As New Xml.XmlDocument
-        theFile.Load(theBook & "Contact.xml")
-        Return theFile
+        Return Harness.LoadXml(theBook & "Contact.xml")
     End Function
 
     ' The stored contact of a last name (as the card writes it, in capitals).
@@ -50,24 +48,7 @@ Public Class ContactsTests
 
     ' Selects the rows of these last names only.
     Private Sub SelectRows(ParamArray theLastnames() As String)
-        theMain.DataGridContact.ClearSelection()
-        For Each theName As String In theLastnames
-            Row(theName).Selected = True
-        Next
-    End Sub
-
-    ' Answers the next message window with OK and gives back its text (empty when it has none).
-    Private Function AnswerMessage() As Func(Of String)
-        Dim theText As String = Nothing
-        Harness.Answer(Of Form)(Sub(f)
-                                    theText = String.Join("", f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text))
-                                    Harness.Click(f, "OK_Button")
-                                End Sub)
-        Return Function() theText
-    End Function
-
-    Private Sub AnswerYes()
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "Yes_Button"))
+        Harness.SelectOnly(theMain.DataGridContact, 0, theLastnames)
     End Sub
 
     Private Shared Sub AddEmailAndPhone(d As ContactDialog, theEmail As String, thePhone As String)
@@ -142,7 +123,7 @@ Public Class ContactsTests
 
         ' A contact without a phone: the program says so and calls nobody.
         SelectRows("PETIT")
-        Dim theMessage As Func(Of String) = AnswerMessage()
+        Dim theMessage As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolContactPhone.PerformButtonClick()
         Assert.NotNull(theMessage())
         Assert.Empty(Harness.Opened(300))
@@ -150,18 +131,19 @@ Public Class ContactsTests
 
     <Fact>
     Public Sub TheFreeEditionRefusesAContactPast26()
-        For i As Integer = 1 To 26
-            AddContact("Name" & i, "First")
-        Next
+        ' 25 contacts: the free edition still lets one more in.
+        Harness.AddContacts(theBook, Enumerable.Repeat("07200;Aubenas;Ardeche;France", 25).ToArray)
+        Harness.ShowMain(theBook)
+        AddContact("Martin", "Anne")
         Assert.Equal(26, theMain.DataGridContact.Rows.Count)
-        Dim theMessage As Func(Of String) = AnswerMessage()
+        Dim theMessage As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolContactAdd.PerformClick()
         Assert.Contains("26", theMessage())
         Assert.Equal(26, theMain.DataGridContact.Rows.Count)
         Assert.Equal(26, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
         ' Nor can a copy be made.
-        SelectRows("NAME1")
-        theMessage = AnswerMessage()
+        SelectRows("Lee101")
+        theMessage = Harness.Press("OK_Button")
         theMain.ToolContactDuplicate.PerformClick()
         Assert.Contains("26", theMessage())
         Assert.Equal(26, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
@@ -196,7 +178,7 @@ Public Class ContactsTests
         AddContact("Martin", "Anne")
         AddContact("Durand", "Paul")
         SelectRows("MARTIN")
-        AnswerYes()
+        Harness.Press("Yes_Button")
         theMain.ToolContactDuplicate.PerformClick()
         Assert.Equal(3, theMain.DataGridContact.Rows.Count)
         Assert.NotNull(Stored("MARTIN*"))
@@ -204,15 +186,15 @@ Public Class ContactsTests
 
         ' Deleting asks first; No keeps the contact.
         SelectRows("DURAND")
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "No_Button"))
+        Harness.Press("No_Button")
         theMain.ToolContactDelete.PerformClick()
         Assert.NotNull(Stored("DURAND"))
-        AnswerYes()
+        Harness.Press("Yes_Button")
         theMain.ToolContactDelete.PerformClick()
         Assert.Null(Stored("DURAND"))
         Assert.Equal(2, theMain.DataGridContact.Rows.Count)
 
-        AnswerYes()
+        Harness.Press("Yes_Button")
         theMain.ToolContactClear.PerformClick()
         Assert.Equal(0, theMain.DataGridContact.Rows.Count)
         Assert.Equal(0, ContactFile().SelectNodes("/Root/Contacts/Contact").Count)
@@ -247,55 +229,29 @@ Public Class ContactsTests
 
     ' The names of the selected rows.
     Private Function Selected() As String()
-        Return theMain.DataGridContact.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).OrderBy(Function(n) n).ToArray
+        Return Harness.Values(theMain.DataGridContact, 0, True).OrderBy(Function(n) n).ToArray
     End Function
-
-    ' Answers the next window that asks a text with theValue and OK.
-    Private Sub AnswerText(theValue As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of TextBox)(f, "TextValue").Text = theValue
-                                    Harness.Click(f, "OK_Button")
-                                End Sub)
-    End Sub
-
-    ' Answers the next check list window: checks the items named, unchecks the others, OK.
-    Private Sub AnswerCheckList(ParamArray theChecked() As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
-                                    For i As Integer = 0 To theList.Items.Count - 1
-                                        theList.SetItemChecked(i, theChecked.Contains(CStr(theList.Items(i))))
-                                    Next
-                                    Harness.Click(f, "OK_Button")
-                                End Sub)
-    End Sub
 
     <Fact>
     Public Sub B09_QuickAdvancedAndTypeAheadSearchSelectTheRows()
         AddContact("Martin", "Anne", Sub(d) d.TextJob.Text = "Baker")
         AddContact("Durand", "Paul", Sub(d) d.TextJob.Text = "Banker")
         AddContact("Petit", "Lea", Sub(d) d.TextJob.Text = "Florist")
-        AnswerText("ker")
-        Dim theCount As Func(Of String) = AnswerMessage()
+        Harness.AnswerText("ker")
+        Dim theCount As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolContactSearch.PerformButtonClick()
         Assert.Equal({"DURAND", "MARTIN"}, Selected())
         Assert.EndsWith("2", theCount())
 
         ' Advanced: in one column, whole value.
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of TextBox)(f, "TextValue").Text = "Florist"
-                                    Dim theColumns As ComboBox = Harness.Find(Of ComboBox)(f, "ComboColumn")
-                                    theColumns.SelectedIndex = theColumns.Items.IndexOf("Job")
-                                    Harness.Find(Of CheckBox)(f, "CheckWholeText").Checked = True
-                                    Harness.Click(f, "OK_Button")
-                                End Sub)
+        Harness.AnswerText("Florist", "Job", True)
         theMain.ToolContactSearchAdvanced.PerformClick()
         Assert.Equal({"PETIT"}, Selected())
 
         ' Typing in the grid selects the first row of the sorted column starting with the letters.
         theMain.DataGridContact.Sort(theMain.DataGridContact.Columns(0), ComponentModel.ListSortDirection.Ascending)
-        Dim onKeyUp As Reflection.MethodInfo = GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         For Each theKey As Keys In {Keys.M, Keys.A}
-            onKeyUp.Invoke(theMain.DataGridContact, {New KeyEventArgs(theKey)})
+            Harness.Run(theMain.DataGridContact, "OnKeyUp", New KeyEventArgs(theKey))
         Next
         Assert.Equal({"MARTIN"}, Selected())
     End Sub
@@ -305,23 +261,16 @@ Public Class ContactsTests
         AddContact("Martin", "Anne", Sub(d) d.TextNotes.Text = "met at the flower show")
         AddContact("Durand", "Paul")
         ' The words asked in the system's input box.
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Descendants(f).OfType(Of TextBox).Single.Text = "flower"
-                                    DirectCast(f.AcceptButton, Button).PerformClick()
-                                End Sub)
-        Dim theFound As String() = Nothing
-        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(f)
-                                                                         theFound = f.DataGVlist.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray
-                                                                         f.DataGVlist.Rows(0).Selected = True
-                                                                         f.OK_Button.PerformClick()
-                                                                     End Sub)
+        Harness.AnswerInput("flower")
+        Dim theFound As New List(Of String)
+        Harness.AnswerPick(theFound:=theFound)
         Dim theOpened As String = Nothing
         Harness.Answer(Of ContactDialog)(Sub(d)
                                              theOpened = d.TextLastname.Text
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
         theMain.ToolContactSearchExtended.PerformClick()
-        Assert.Equal({"MARTIN"}, theFound)
+        Assert.StartsWith("MARTIN|", theFound.Single())
         Assert.Equal("MARTIN", theOpened)
     End Sub
 
@@ -331,13 +280,13 @@ Public Class ContactsTests
         AddContact("Durand", "Paul", Sub(d) d.TextTags.Text = "supplier;VIP")
         AddContact("Petit", "Lea", Sub(d) d.TextTags.Text = "vips")
         AddContact("Petit", "Lea", Sub(d) d.TextTags.Text = "vips")
-        AnswerText("vip")
-        Dim theCount As Func(Of String) = AnswerMessage()
+        Harness.AnswerText("vip")
+        Dim theCount As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolContactSearchTags.PerformClick()
         Assert.Equal({"DURAND", "MARTIN"}, Selected())
         Assert.EndsWith("2", theCount())
 
-        theCount = AnswerMessage()
+        theCount = Harness.Press("OK_Button")
         theMain.ToolContactSearchDuplicate.PerformClick()
         Assert.Equal({"PETIT", "PETIT"}, Selected())
         Assert.EndsWith("2", theCount())
@@ -356,7 +305,7 @@ Public Class ContactsTests
             Assert.NotNull(theShown)
         Else
             ' No printer on the machine: the program says so.
-            Dim theMessage As Func(Of String) = AnswerMessage()
+            Dim theMessage As Func(Of String) = Harness.Press("OK_Button")
             theMain.ToolContactPrint.PerformClick()
             Assert.False(String.IsNullOrEmpty(theMessage()))
         End If
@@ -365,7 +314,7 @@ Public Class ContactsTests
     <Fact>
     Public Sub B14_TheChosenColumnsAreShownAndKeptInTheBook()
         AddContact("Martin", "Anne", Sub(d) AddEmailAndPhone(d, "anne@example.org", "0102"))
-        AnswerCheckList("Lastame", "Email")
+        Harness.AnswerChecks({"Lastame", "Email"}, uncheckOthers:=True)
         theMain.ToolContactOption.PerformButtonClick()
         Dim theShown As String() = theMain.DataGridContact.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray
         Assert.Equal({"Lastame", "Email"}, theShown.Take(2))
@@ -386,7 +335,7 @@ Public Class ContactsTests
         Assert.Contains("Supplier", theCategories)
         theMain.ListCategoryContact.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Client").Checked = True
         Assert.Equal({"MARTIN"}, theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
-        AnswerCheckList("Supplier")
+        Harness.AnswerChecks({"Supplier"}, uncheckOthers:=True)
         theMain.ToolContactOptionChooseCategory.PerformClick()
         Assert.Equal({"DURAND"}, theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
         theMain.ToolContactOptionUnselectCategory.PerformClick()
@@ -400,86 +349,24 @@ Public Class ContactsTests
                                          d.CheckEmail.Checked = True
                                      End Sub)
         AddContact("Durand", "Paul", Sub(d) AddEmailAndPhone(d, "paul@example.org", "0103"))
-        Dim theListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        theListener.Start()
-        Dim theMails As New List(Of String)
-        Dim theServer As Threading.Tasks.Task = Threading.Tasks.Task.Run(Sub() ServeSmtp(theListener, theMails))
-        Try
+        Using theServer As New SmtpListener
             SelectRows("MARTIN", "DURAND")
             Harness.Answer(Of LibraryGlobal.DialogEmailing)(Sub(f)
                                                                 Assert.Equal("anne@example.org", f.TextReceivers.Text)
                                                                 f.TextSmtpServer.Text = "127.0.0.1"
-                                                                f.NumericSmtpPort.Value = CType(theListener.LocalEndpoint, Net.IPEndPoint).Port
+                                                                f.NumericSmtpPort.Value = theServer.Port
                                                                 f.TextFrom.Text = "office@example.org"
                                                                 f.TextSubject.Text = "News"
                                                                 f.TextMessage.Text = "Hello <" & CStr(f.EmailTagList.Items(5)) & ">,"
                                                                 f.OK_Button.PerformClick()
                                                             End Sub)
             theMain.ToolContactEmailEmailing.PerformClick()
-        Finally
-            theListener.Stop()
-            theServer.Wait(5000)
-        End Try
-        Assert.Single(theMails)
-        Assert.Contains("RCPT TO:<anne@example.org>", theMails(0))
-        Assert.Contains("Hello Anne,", theMails(0))
-        Assert.Contains("send with", theMails(0))
-    End Sub
-
-    ' A minimal SMTP server on the test's own port: each mail's commands and data as one text.
-    Private Shared Sub ServeSmtp(theListener As Net.Sockets.TcpListener, theMails As List(Of String))
-        Try
-            Do
-                Using theClient As Net.Sockets.TcpClient = theListener.AcceptTcpClient(), theStream As Net.Sockets.NetworkStream = theClient.GetStream(),
-                      theReader As New StreamReader(theStream, Text.Encoding.ASCII), theWriter As New StreamWriter(theStream, Text.Encoding.ASCII) With {.AutoFlush = True, .NewLine = vbCrLf}
-                    theWriter.WriteLine("220 localhost")
-                    Dim theMail As New Text.StringBuilder
-                    Dim theLine As String = theReader.ReadLine()
-                    Do While theLine IsNot Nothing
-                        theMail.AppendLine(theLine)
-                        If theLine.StartsWith("DATA") Then
-                            theWriter.WriteLine("354 go")
-                            Do
-                                theLine = theReader.ReadLine()
-                                If theLine Is Nothing OrElse theLine = "." Then Exit Do
-                                theMail.AppendLine(theLine)
-                            Loop
-                            SyncLock theMails
-                                theMails.Add(theMail.ToString)
-                            End SyncLock
-                        End If
-                        theWriter.WriteLine(If(theLine IsNot Nothing AndAlso theLine.StartsWith("QUIT"), "221 bye", "250 ok"))
-                        If theLine Is Nothing OrElse theLine.StartsWith("QUIT") Then Exit Do
-                        theLine = theReader.ReadLine()
-                    Loop
-                End Using
-            Loop
-        Catch ex As Exception When TypeOf ex Is Net.Sockets.SocketException OrElse TypeOf ex Is ObjectDisposedException
-            ' The listener stopped.
-        End Try
-    End Sub
-
-    ' Raises an event of a control as the user would (a double-click, a lost focus).
-    Private Shared Sub Raise(theControl As Control, theMethod As String)
-        GetType(Control).GetMethod(theMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(theControl, {EventArgs.Empty})
-    End Sub
-
-    ' Answers the next picker of records: selects the row holding theValue, OK.
-    Private Sub AnswerPick(theValue As String)
-        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(f)
-                                                                         f.DataGVlist.ClearSelection()
-                                                                         f.DataGVlist.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) String.Equals(Convert.ToString(c.Value), theValue, StringComparison.OrdinalIgnoreCase))).Selected = True
-                                                                         f.OK_Button.PerformClick()
-                                                                     End Sub)
-    End Sub
-
-    ' Answers the next check list window that takes new items: adds theNew, OK.
-    Private Sub AnswerNewItem(theNew As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of TextBox)(f, "TextNewValue").Text = theNew
-                                    Harness.Click(f, "Add_Button")
-                                    Harness.Click(f, "OK_Button")
-                                End Sub)
+            Dim theMails As List(Of String) = theServer.Mails(1)
+            Assert.Single(theMails)
+            Assert.Contains("RCPT TO:<anne@example.org>", theMails(0))
+            Assert.Contains("Hello Anne,", theMails(0))
+            Assert.Contains("send with", theMails(0))
+        End Using
     End Sub
 
     <Fact>
@@ -498,10 +385,10 @@ Public Class ContactsTests
         AddContact("Martin", "Anne", Sub(d)
                                          d.ComboTitle.Text = "Mrs"
                                          d.TextSecondName.Text = "Marie"
-                                         Raise(d.LabelGenderType, "OnDoubleClick")
-                                         AnswerNewItem("Belgian")
+                                         Harness.Run(d.LabelGenderType, "OnDoubleClick", EventArgs.Empty)
+                                         Harness.AnswerChecks(theNew:={"Belgian"})
                                          d.ButtonNationalitySelect.PerformClick()
-                                         AnswerNewItem("Client")
+                                         Harness.AnswerChecks(theNew:={"Client"})
                                          d.ButtonCategorySelect.PerformClick()
                                          d.ButtonStar3.PerformClick()
                                          d.TextNotes.Text = "Likes roses"
@@ -511,9 +398,9 @@ Public Class ContactsTests
                                          d.ButtonDetails.PerformClick()
                                          d.CheckBirthday.Checked = True
                                          d.DateBirthday.Value = New Date(1980, 5, 17)
-                                         AnswerPick("DURAND")
+                                         Harness.AnswerPick("DURAND")
                                          d.ButtonSelectPartner.PerformClick()
-                                         AnswerPick("Flowers Ltd")
+                                         Harness.AnswerPick("Flowers Ltd")
                                          d.ButtonSelectCompany.PerformClick()
                                      End Sub)
         Dim theCard As Xml.XmlNode = Stored("MARTIN")
@@ -547,21 +434,17 @@ Public Class ContactsTests
         theMain.BaseMenuItemZipCod.PerformClick()
 
         AddContact("Martin", "Anne", Sub(d)
-                                         AnswerText("Home")
+                                         Harness.AnswerText("Home")
                                          d.ToolAddressAdd.PerformClick()
                                          d.TextStreet.Text = "1 rue de Rivoli"
                                          d.TextZipCode.Text = "75001"
-                                         Raise(d.TextZipCode, "OnLostFocus")
+                                         Harness.Run(d.TextZipCode, "OnLostFocus", EventArgs.Empty)
                                          Assert.Equal("PARIS", d.TextCity.Text)
                                          d.ButtonAddressMapGoogle.PerformClick()
                                          ' A second address, its city picked in the postal codes.
-                                         AnswerText("Office")
+                                         Harness.AnswerText("Office")
                                          d.ToolAddressAdd.PerformClick()
-                                         Harness.Answer(Of ZipCodeDialog)(Sub(z)
-                                                                              z.DataGridZipCod.ClearSelection()
-                                                                              z.DataGridZipCod.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = "LYON").Selected = True
-                                                                              z.OK_Button.PerformClick()
-                                                                          End Sub)
+                                         Harness.AnswerZip("LYON")
                                          d.ButtonDisplayZipcod.PerformClick()
                                          Assert.Equal("69001", d.TextZipCode.Text)
                                      End Sub)
@@ -575,21 +458,17 @@ Public Class ContactsTests
         Assert.Contains("75001", theMap)
     End Sub
 
-    Private Sub AnswerNo()
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "No_Button"))
-    End Sub
-
     ' Exports a list of the card to a CSV file, clears it and reads it back from the file (the
     ' program's own buttons); gives back the file's lines.
     Private Function ExportClearImport(theGrid As DataGridView, theExport As ToolStripButton, theClear As ToolStripButton, theImport As ToolStripButton, theFile As String,
                                        Optional askedOnImport As Boolean = True) As String()
-        AnswerNo()
+        Harness.Press("No_Button")
         Harness.AnswerFile(theFile)
         theExport.PerformClick()
-        AnswerYes()
+        Harness.Press("Yes_Button")
         theClear.PerformClick()
         Assert.Equal(0, theGrid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
-        If askedOnImport Then AnswerNo()
+        If askedOnImport Then Harness.Press("No_Button")
         Harness.AnswerFile(theFile)
         theImport.PerformClick()
         Return File.ReadAllLines(theFile)
@@ -626,24 +505,17 @@ Public Class ContactsTests
         AddContact("Martin", "Anne", Sub(d)
                                          d.ButtonHistory.PerformClick()
                                          For Each theText As String In {"Called about the order", "Sent the catalogue"}
-                                             Harness.Answer(Of Form)(Sub(f)
-                                                                         Harness.Find(Of TextBox)(f, "TextInformation").Text = theText
-                                                                         Harness.Find(Of ComboBox)(f, "ComboStatus").SelectedIndex = 1
-                                                                         Harness.Click(f, "OK_Button")
-                                                                     End Sub)
+                                             Harness.AnswerRecord("TextInformation", theText, "ComboStatus", "Current")
                                              d.ToolActionAdd.PerformClick()
                                          Next
                                          d.DataGridHistory.ClearSelection()
                                          d.DataGridHistory.Rows(0).Selected = True
-                                         Harness.Answer(Of Form)(Sub(f)
-                                                                     Harness.Find(Of TextBox)(f, "TextInformation").Text = "Called twice about the order"
-                                                                     Harness.Click(f, "OK_Button")
-                                                                 End Sub)
+                                         Harness.AnswerRecord("TextInformation", "Called twice about the order")
                                          d.ToolActionChange.PerformClick()
                                          theLines = ExportClearImport(d.DataGridHistory, d.ToolActionExport, d.ToolActionClear, d.ToolActionImport, Harness.MainDir & "history.csv", False)
                                          d.DataGridHistory.ClearSelection()
                                          d.DataGridHistory.Rows(1).Selected = True
-                                         AnswerYes()
+                                         Harness.Press("Yes_Button")
                                          d.ToolActionDelete.PerformClick()
                                      End Sub)
         Assert.Equal(3, theLines.Length)
@@ -656,16 +528,12 @@ Public Class ContactsTests
         Dim theLinks As String() = Nothing
         AddContact("Martin", "Anne", Sub(d)
                                          d.ButtonLink.PerformClick()
-                                         Harness.Answer(Of Form)(Sub(f)
-                                                                     Harness.Find(Of TextBox)(f, "TextLabel").Text = "Shop"
-                                                                     Harness.Find(Of TextBox)(f, "TextData").Text = "https://shop.example.org/"
-                                                                     Harness.Click(f, "OK_Button")
-                                                                 End Sub)
+                                         Harness.AnswerRecord("TextLabel", "Shop", "TextData", "https://shop.example.org/")
                                          d.ToolLinkAdd.PerformClick()
                                          theLinks = ExportClearImport(d.DataGridLink, d.ToolLinkExport, d.ToolLinkClear, d.ToolLinkImport, Harness.MainDir & "links.csv", False)
                                          ' The colleague picked among the contacts, and called.
                                          d.ButtonDetails.PerformClick()
-                                         AnswerPick("DURAND")
+                                         Harness.AnswerPick("DURAND")
                                          d.ToolColleagueAdd.PerformClick()
                                          d.DataGridColleague.ClearSelection()
                                          d.DataGridColleague.Rows(0).Selected = True

@@ -5,10 +5,6 @@
 Public Class LayoutTests
     Implements IDisposable
 
-    Public Sub New()
-        AppTests.HoldTheProgramLock()
-    End Sub
-
     ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
     Public Sub Dispose() Implements IDisposable.Dispose
         Harness.Finish()
