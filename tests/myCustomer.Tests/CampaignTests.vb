@@ -1,5 +1,3 @@
-Imports System.Xml
-
 ''' <summary>
 ''' The phone campaign (jobs.md F01-F02) over the selected contacts and over the selected
 ''' companies, run from the program's start on a book that each test makes.
@@ -18,13 +16,10 @@ Public Class CampaignTests
     ' stores them.
     Private Function OpenBook() As AddressBookForm
         Harness.Start()
-        CardsHelp.Shown.Clear()
         Dim theBook As String = Harness.NewBook()
-        File.WriteAllText(theBook & "Contact.xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Contacts>" &
-                          ContactNode(301, "Anne", "MARTIN", "0102030405") & ContactNode(302, "Paul", "DURAND", "0607080910") &
-                          ContactNode(303, "Lea", "NOPHONE", "") & "</Contacts></Root>")
-        File.WriteAllText(theBook & "Company.xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Companies>" &
-                          CompanyNode(201, "Acme", "0908070605") & CompanyNode(202, "Bolt", "0504030201") & "</Companies></Root>")
+        Harness.WriteRecords(theBook, "Contact", "<Contacts>" & ContactNode(301, "Anne", "MARTIN", "0102030405") & ContactNode(302, "Paul", "DURAND", "0607080910") &
+                             ContactNode(303, "Lea", "NOPHONE", "") & "</Contacts>")
+        Harness.WriteRecords(theBook, "Company", "<Companies>" & CompanyNode(201, "Acme", "0908070605") & CompanyNode(202, "Bolt", "0504030201") & "</Companies>")
         Return Harness.ShowMain(theBook)
     End Function
 
@@ -60,44 +55,39 @@ Public Class CampaignTests
         Return theList
     End Function
 
-    Private Shared Function Stored(theFile As String, thePath As String) As XmlNode
-        Dim theDocument As New XmlDocument
-        theDocument.Load(Harness.MainDir & "Book" & Path.DirectorySeparatorChar & theFile)
-        Return theDocument.SelectSingleNode(thePath)
+    Private Shared Function Stored(theFile As String, thePath As String) As Xml.XmlNode
+        Return Harness.LoadXml(Harness.MainDir & "Book" & Path.DirectorySeparatorChar & theFile).SelectSingleNode(thePath)
     End Function
 
     <Fact>
     Public Sub F01_PhoneCampaignOverSelectedContacts()
         Dim theMain As AddressBookForm = OpenBook()
-        CardsHelp.WatchOpened()
         theMain.DataGridContact.SelectAll()
         Dim theList As List(Of String) = CallTheFirst("Lastname")
         theMain.ToolContactPhoneCampaign.PerformClick()
         Dim theFirst As String = theList(0)
-        Dim theContact As XmlNode = Stored("Contact.xml", "/Root/Contacts/Contact/Contact[Lastname='" & theFirst & "']")
+        Dim theContact As Xml.XmlNode = Stored("Contact.xml", "/Root/Contacts/Contact/Contact[Lastname='" & theFirst & "']")
         Assert.Equal({"DURAND", "MARTIN"}, theList.OrderBy(Function(n) n))
         Assert.Equal("Call back in May", theContact.SelectSingleNode("Notes").InnerText)
         Assert.Equal("3", theContact.SelectSingleNode("Rank").InnerText)
         Assert.Contains("Wants a quote", theContact.ParentNode.InnerXml)
-        Assert.Equal({"tel:" & If(theFirst = "MARTIN", "0102030405", "0607080910")}, CardsHelp.OpenedTargets())
+        Assert.Equal({"tel:" & If(theFirst = "MARTIN", "0102030405", "0607080910")}, Harness.Opened())
     End Sub
 
     <Fact>
     Public Sub F01_CampaignNeedsPhonesAndAskBeforeClosingDuringACall()
         Dim theMain As AddressBookForm = OpenBook()
-        CardsHelp.WatchOpened()
         ' Only people with a phone are called: no campaign for a contact without.
-        theMain.DataGridContact.ClearSelection()
-        theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("id").Value) = "303").Selected = True
+        Harness.SelectOnly(theMain.DataGridContact, "id", "303")
         theMain.ToolContactPhoneCampaign.PerformClick()
         ' Closing during a call is asked; a cancelled call records nothing.
-        theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("id").Value) = "301").Selected = True
+        Harness.SelectOnly(theMain.DataGridContact, "id", "303", "301")
         Dim theSteps As New List(Of Boolean)
         Harness.Answer(Of AddressBookCampaign)(Sub(d)
                                                    d.DataGridCampaign.Rows(0).Selected = True
                                                    d.ButtonCallStart.PerformClick()
                                                    d.TextNotes.Text = "Not saved"
-                                                   CardsHelp.ReplyButton("No_Button")
+                                                   Harness.Press("No_Button")
                                                    d.OK_Button.PerformClick()
                                                    theSteps.Add(d.Visible AndAlso d.DialogResult = DialogResult.None)
                                                    d.ButtonCallEnd.PerformClick()
@@ -108,22 +98,21 @@ Public Class CampaignTests
         theMain.ToolContactPhoneCampaign.PerformClick()
         Assert.Equal({True, True}, theSteps)
         Assert.Null(Stored("Contact.xml", "/Root/Contacts/Contact/Contact[Lastname='MARTIN']/Notes"))
-        Assert.Equal({"tel:0102030405"}, CardsHelp.OpenedTargets())
+        Assert.Equal({"tel:0102030405"}, Harness.Opened())
     End Sub
 
     <Fact>
     Public Sub F02_PhoneCampaignOverSelectedCompanies()
         Dim theMain As AddressBookForm = OpenBook()
-        CardsHelp.WatchOpened()
         theMain.DataGridCompany.SelectAll()
         Dim theList As List(Of String) = CallTheFirst(CompanyMgnt.XmlCpyName)
         theMain.ToolCompanyPhoneCampaign.PerformClick()
-        Dim theCompany As XmlNode = Stored("Company.xml", "/Root/Companies/Company[CompanyName='" & theList(0) & "']")
+        Dim theCompany As Xml.XmlNode = Stored("Company.xml", "/Root/Companies/Company[CompanyName='" & theList(0) & "']")
         Assert.Equal({"Acme", "Bolt"}, theList.OrderBy(Function(n) n))
         Assert.Equal("Call back in May", theCompany.SelectSingleNode("Notes").InnerText)
         Assert.Equal("3", theCompany.SelectSingleNode("Rank").InnerText)
         Assert.Contains("Wants a quote", theCompany.InnerXml)
-        Assert.Single(CardsHelp.OpenedTargets())
+        Assert.Single(Harness.Opened())
     End Sub
 
 End Class

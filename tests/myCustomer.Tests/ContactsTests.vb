@@ -80,8 +80,7 @@ Public Class ContactsTests
         SelectRows("DURAND")
         Harness.Pump()
         ' The card's data (the XSL input) is the selected contact; the book's XSL makes the page of it.
-        Dim theNode As New Xml.XmlDocument
-        theNode.Load(theBook & "ContactNode.xml")
+        Dim theNode As Xml.XmlDocument = Harness.LoadXml(theBook & "ContactNode.xml")
         Assert.Contains("DURAND", theNode.OuterXml)
         Assert.DoesNotContain("MARTIN", theNode.OuterXml)
         Dim thePage As New IO.StringWriter

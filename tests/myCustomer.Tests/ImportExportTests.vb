@@ -6,10 +6,6 @@
 Public Class ImportExportTests
     Implements IDisposable
 
-    Public Sub New()
-        ZipOptsDialogs.Messages.Clear()
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
         Harness.Finish()
     End Sub
@@ -20,7 +16,7 @@ Public Class ImportExportTests
     ''' </summary>
     Private Shared Sub ImportFile(theMain As AddressBookForm, theFile As String, hasHeader As Boolean, ParamArray theFields As Integer())
         Harness.Answer(Of LibraryGlobal.ImportMgnt.ImportCSVMgnt)(Sub(w)
-                                                                      ZipOptsDialogs.AnswerFile(theFile)
+                                                                      Harness.AnswerFile(theFile)
                                                                       Harness.Click(w, "ButtonFile")
                                                                       Harness.Find(Of CheckBox)(w, "CheckHeader").Checked = hasHeader
                                                                       Dim theGrid As DataGridView = Harness.Find(Of DataGridView)(w, "GridFields")
@@ -35,7 +31,7 @@ Public Class ImportExportTests
 
     ''' <summary>The values of a column of a grid (by default the first: the name), sorted.</summary>
     Private Shared Function Names(theGrid As DataGridView, Optional theColumn As Integer = 0) As List(Of String)
-        Return theGrid.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(theColumn).Value)).OrderBy(Function(n) n).ToList()
+        Return Harness.Values(theGrid, theColumn).OrderBy(Function(n) n).ToList()
     End Function
 
     <Fact>
@@ -49,8 +45,7 @@ Public Class ImportExportTests
         ' First name (field 6), last name (8), city (24) and zip code (23).
         ImportFile(theMain, theFile, True, 6, 1, 8, 2, 24, 3, 23, 4)
         Assert.Equal({"Dupont; Jr", "Martin"}, Names(theMain.DataGridContact))
-        Dim theXml As New Xml.XmlDocument
-        theXml.Load(theBook & "Contact.xml")
+        Dim theXml As Xml.XmlDocument = Harness.LoadXml(theBook & "Contact.xml")
         Assert.Equal("Anne", theXml.SelectSingleNode("//Contact/Contact[Lastname='Martin']/Firstname").InnerText)
         Assert.Equal("69001", theXml.SelectSingleNode("//Contact[Contact/Lastname='Martin']//Zipcode").InnerText)
 
@@ -72,7 +67,7 @@ Public Class ImportExportTests
         Assert.Equal("Chair", theXml.SelectSingleNode("//Product/Name").InnerText)
         ' Cancelled, the window imports nothing.
         Harness.Answer(Of LibraryGlobal.ImportMgnt.ImportCSVMgnt)(Sub(w)
-                                                                      ZipOptsDialogs.AnswerFile(theFile)
+                                                                      Harness.AnswerFile(theFile)
                                                                       Harness.Click(w, "ButtonFile")
                                                                       Harness.Click(w, "Cancel_Button")
                                                                   End Sub)
@@ -80,56 +75,44 @@ Public Class ImportExportTests
         Assert.Equal(1, theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
     End Sub
 
-    ''' <summary>Puts companies (their names) in the book's file.</summary>
-    Private Shared Sub AddCompanies(theBook As String, ParamArray theNames As String())
-        Dim theCompanies As New myCustomer.CompanyMgnt.ClassCompanyDB(theBook & "Company.xml")
-        For Each theName As String In theNames
-            Assert.True(theCompanies.Import(New ClassCompanyView() With {.companyName = theName}))
-        Next
-        Assert.True(theCompanies.SaveIt(True))
-    End Sub
-
     ''' <summary>The names of the records of a file of the program (contacts or companies).</summary>
     Private Shared Function XmlNames(theFile As String) As List(Of String)
-        Dim theXml As New Xml.XmlDocument
-        theXml.Load(theFile)
-        Return theXml.SelectNodes("/Root/Contacts/Contact/Contact/Lastname | /Root/Companies/Company/CompanyName").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(n) n).ToList()
+        Return Harness.LoadXml(theFile).SelectNodes("/Root/Contacts/Contact/Contact/Lastname | /Root/Companies/Company/CompanyName").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(n) n).ToList()
     End Function
 
     <Fact>
     Public Sub I02_AnXmlFileOfTheProgramIsImportedIntoTheShownPage()
         Harness.Start()
         Dim theSource As String = Harness.NewBook("Source")
-        ZipOptsDialogs.AddContacts(theSource, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
-        AddCompanies(theSource, "Acme")
+        Harness.AddContacts(theSource, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
+        Harness.AddCompanies(theSource, "Acme")
         Dim theBook As String = Harness.NewBook()
-        ZipOptsDialogs.AddContacts(theBook, "38000;Grenoble;Isere;France")
+        Harness.AddContacts(theBook, "38000;Grenoble;Isere;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         theMain.TabDatabase.SelectedTab = theMain.TabPageContact
-        ZipOptsDialogs.AnswerFile(theSource & "Contact.xml")
-        ZipOptsDialogs.AnswerButton("Yes_Button")
-        ZipOptsDialogs.AnswerOk()
+        Harness.AnswerFile(theSource & "Contact.xml")
+        Harness.Press("Yes_Button")
+        Dim theCount As Func(Of String) = Harness.Press("OK_Button")
         theMain.BaseMenuItemImportXml.PerformClick()
+        Assert.EndsWith("2", theCount())
         Assert.Equal({"Lee101", "Lee101", "Lee102"}, Names(theMain.DataGridContact))
         Assert.Equal({"Lee101", "Lee101", "Lee102"}, XmlNames(theBook & "Contact.xml"))
         ' The same ids again get new ones: three more; declined, nothing changes.
-        ZipOptsDialogs.AnswerFile(theSource & "Contact.xml")
-        ZipOptsDialogs.AnswerButton("Yes_Button")
-        ZipOptsDialogs.AnswerOk()
+        Harness.AnswerFile(theSource & "Contact.xml")
+        Harness.Press("Yes_Button")
+        Harness.Press("OK_Button")
         theMain.BaseMenuItemImportXml.PerformClick()
-        ZipOptsDialogs.AnswerFile(theSource & "Contact.xml")
-        ZipOptsDialogs.AnswerButton("No_Button")
+        Harness.AnswerFile(theSource & "Contact.xml")
+        Harness.Press("No_Button")
         theMain.BaseMenuItemImportXml.PerformClick()
         Assert.Equal(5, XmlNames(theBook & "Contact.xml").Count)
-        Assert.Equal(2, ZipOptsDialogs.Messages.Count)
-        Assert.EndsWith("2", ZipOptsDialogs.Messages(0))
         Dim theIds As List(Of String) = theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("id").Value)).ToList()
         Assert.Equal(5, theIds.Distinct().Count())
 
         theMain.TabDatabase.SelectedTab = theMain.TabPageCompany
-        ZipOptsDialogs.AnswerFile(theSource & "Company.xml")
-        ZipOptsDialogs.AnswerButton("Yes_Button")
-        ZipOptsDialogs.AnswerOk()
+        Harness.AnswerFile(theSource & "Company.xml")
+        Harness.Press("Yes_Button")
+        Harness.Press("OK_Button")
         theMain.BaseMenuItemImportXml.PerformClick()
         Assert.Equal({"Acme"}, XmlNames(theBook & "Company.xml"))
         Assert.Equal({"Acme"}, Names(theMain.DataGridCompany, 1))
@@ -149,12 +132,10 @@ Public Class ImportExportTests
                           "<address_record id=""13"" category=""Suppliers""><main_info><company>Acme</company></main_info></address_record>" &
                           "</address_book>")
         theMain.TabDatabase.SelectedTab = theMain.TabPageContact
-        ZipOptsDialogs.AnswerFile(theFile)
-        ZipOptsDialogs.AnswerOk()
+        Harness.AnswerFile(theFile)
+        Harness.Press("OK_Button")
         theMain.BaseMenuItemImportCAM.PerformClick()
-        Assert.Single(ZipOptsDialogs.Messages)
-        Dim theXml As New Xml.XmlDocument
-        theXml.Load(theBook & "Contact.xml")
+        Dim theXml As Xml.XmlDocument = Harness.LoadXml(theBook & "Contact.xml")
         Assert.Equal({"Anne", "Paul"}, theXml.SelectNodes("/Root/Contacts/Contact/Contact[Lastname='Martin']/Firstname").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(n) n))
         Assert.Equal("Aubenas", theXml.SelectSingleNode("//Contact[Contact/Firstname='Anne']//City").InnerText)
         Assert.Equal({"Acme"}, XmlNames(theBook & "Company.xml"))
@@ -177,7 +158,7 @@ Public Class ImportExportTests
         Dim theFile As String = Harness.MainDir & "old.xml"
         File.WriteAllText(theFile, "<address_book><address_book_properties><release>2.0.73</release></address_book_properties>" &
                           "<address_record id=""11"" category=""Friends""><main_info><lastname>Martin</lastname></main_info></address_record></address_book>")
-        ZipOptsDialogs.AnswerFile(theFile)
+        Harness.AnswerFile(theFile)
         theMain.BaseMenuItemImportCAM.PerformClick()
         Assert.Empty(Names(theMain.DataGridContact))
         Assert.Equal({"Unable to import old release data to current database."}, LibraryGlobal.ErrorListMgnt.theErrorList.Items().Select(Function(i) i.Message))
@@ -189,7 +170,7 @@ Public Class ImportExportTests
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theCategories As New List(Of String) From {"Friends", "Family"}
-        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France;Friends", "26000;Valence;Drome;France;Family")
+        Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France;Friends", "26000;Valence;Drome;France;Family")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Harness.Answer(Of AddressBookProperties)(Sub(p)
                                                      p.TextContactCategory.Text = "Friends;Family"
@@ -231,13 +212,13 @@ Public Class ImportExportTests
     Public Sub I07_TheShownGridIsExportedToCsv()
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
-        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
-        AddCompanies(theBook, "Acme; and Co")
+        Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
+        Harness.AddCompanies(theBook, "Acme; and Co")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         theMain.TabDatabase.SelectedTab = theMain.TabPageContact
         Dim theFile As String = Harness.MainDir & "grid.csv"
-        ZipOptsDialogs.AnswerButton("No_Button")
-        ZipOptsDialogs.AnswerFile(theFile)
+        Harness.Press("No_Button")
+        Harness.AnswerFile(theFile)
         theMain.ToolContactExport.PerformButtonClick()
         Dim theShown As List(Of DataGridViewColumn) = theMain.DataGridContact.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
         Dim theLines() As String = File.ReadAllLines(theFile)
@@ -245,12 +226,12 @@ Public Class ImportExportTests
         Assert.Equal(theMain.DataGridContact.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(";", theShown.Select(Function(c) CStr(r.Cells(c.Index).Value)))), theLines.Skip(1))
         ' A value holding the separator is quoted, or split into cells when asked.
         theMain.TabDatabase.SelectedTab = theMain.TabPageCompany
-        ZipOptsDialogs.AnswerButton("No_Button")
-        ZipOptsDialogs.AnswerFile(Harness.MainDir & "firms.csv")
+        Harness.Press("No_Button")
+        Harness.AnswerFile(Harness.MainDir & "firms.csv")
         theMain.ToolCompanyExport.PerformButtonClick()
         Assert.Contains(";""Acme; and Co"";", File.ReadAllLines(Harness.MainDir & "firms.csv")(1))
-        ZipOptsDialogs.AnswerButton("Yes_Button")
-        ZipOptsDialogs.AnswerFile(Harness.MainDir & "split.csv")
+        Harness.Press("Yes_Button")
+        Harness.AnswerFile(Harness.MainDir & "split.csv")
         theMain.ToolCompanyExport.PerformButtonClick()
         Assert.Contains(";Acme; and Co;", File.ReadAllLines(Harness.MainDir & "split.csv")(1))
     End Sub
@@ -259,21 +240,21 @@ Public Class ImportExportTests
     Public Sub I08_TheSelectedRecordsAreExportedToXml()
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
-        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "38000;Grenoble;Isere;France")
-        AddCompanies(theBook, "Acme", "Bolt")
+        Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "38000;Grenoble;Isere;France")
+        Harness.AddCompanies(theBook, "Acme", "Bolt")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         theMain.TabDatabase.SelectedTab = theMain.TabPageContact
         theMain.DataGridContact.ClearSelection()
         For Each theRow As DataGridViewRow In theMain.DataGridContact.Rows
             theRow.Selected = CStr(theRow.Cells(0).Value) <> "Lee102"
         Next
-        ZipOptsDialogs.AnswerFile(Harness.MainDir & "some.xml")
+        Harness.AnswerFile(Harness.MainDir & "some.xml")
         theMain.ToolContactExportXml.PerformClick()
         Assert.Equal({"Lee101", "Lee103"}, XmlNames(Harness.MainDir & "some.xml"))
         theMain.TabDatabase.SelectedTab = theMain.TabPageCompany
         theMain.DataGridCompany.ClearSelection()
         theMain.DataGridCompany.Rows(0).Selected = True
-        ZipOptsDialogs.AnswerFile(Harness.MainDir & "firm.xml")
+        Harness.AnswerFile(Harness.MainDir & "firm.xml")
         theMain.ToolCompanyExportXml.PerformClick()
         Assert.Equal({CStr(theMain.DataGridCompany.Rows(0).Cells(1).Value)}, XmlNames(Harness.MainDir & "firm.xml"))
     End Sub

@@ -1,6 +1,3 @@
-Imports System.Xml
-Imports LibraryGlobal
-
 ''' <summary>
 ''' The jobs of the invoice card (jobs.md E11-E14, H06, and D20 its product lines), run from the
 ''' program's start on a book that each test makes, through the card's own handlers.
@@ -29,12 +26,10 @@ Public Class InvoiceCardTests
     ' the product Chair, and shows the Invoices page.
     Private Function OpenBook() As AddressBookForm
         Harness.Start()
-        CardsHelp.Shown.Clear()
         Dim theBook As String = Harness.NewBook()
-        For Each theFile In {"Company", "Contact", "Product"}
-            File.WriteAllText(theBook & theFile & ".xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root>" &
-                              If(theFile = "Company", Companies, If(theFile = "Contact", Contacts, Products)) & "</Root>")
-        Next
+        Harness.WriteRecords(theBook, "Company", Companies)
+        Harness.WriteRecords(theBook, "Contact", Contacts)
+        Harness.WriteRecords(theBook, "Product", Products)
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         theMain.TabDatabase.SelectedTab = theMain.TabPageInvoice
         Harness.Pump(100)
@@ -48,10 +43,8 @@ Public Class InvoiceCardTests
     End Sub
 
     ' The stored invoice titled theTitle.
-    Private Shared Function Stored(theTitle As String) As XmlNode
-        Dim theFile As New XmlDocument
-        theFile.Load(Harness.MainDir & "Book" & Path.DirectorySeparatorChar & "Invoice.xml")
-        Return theFile.SelectSingleNode("/Root/Invoices/Invoice[Title='" & theTitle & "']")
+    Private Shared Function Stored(theTitle As String) As Xml.XmlNode
+        Return Harness.LoadXml(Harness.MainDir & "Book" & Path.DirectorySeparatorChar & "Invoice.xml").SelectSingleNode("/Root/Invoices/Invoice[Title='" & theTitle & "']")
     End Function
 
     <Fact>
@@ -61,7 +54,7 @@ Public Class InvoiceCardTests
         AddInvoice(theMain, Sub(d)
                                 d.ListInvoiceType.SelectedIndex = InvoiceMgnt.InvoiceType.Quote
                                 d.ListInvoiceStatus.SelectedIndex = InvoiceMgnt.InvoiceStatus.Finished
-                                CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean), "Repair")
+                                Harness.AnswerChecks(theNew:={"Repair"})
                                 d.ButtonCategory.PerformClick()
                                 d.DateTimeBilling.Value = New Date(2026, 3, 5)
                                 d.ButtonCreateID.PerformClick()
@@ -70,10 +63,10 @@ Public Class InvoiceCardTests
                                 d.TextRef.Text = "REF-1"
                                 d.OK_Button.PerformClick()
                             End Sub)
-        Dim theNode As XmlNode = Stored("Chairs")
+        Dim theNode As Xml.XmlNode = Stored("Chairs")
         Assert.Equal("Quote", theNode.Attributes("type").Value)
         Assert.Equal("Finished", theNode.Attributes("status").Value)
-        Assert.Contains("Repair", theNode.SelectNodes("Categories/Category").Cast(Of XmlNode).Select(Function(n) n.InnerText))
+        Assert.Contains("Repair", theNode.SelectNodes("Categories/Category").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
         Assert.Equal(New Date(2026, 3, 5).ToShortDateString, theNode.SelectSingleNode("Date").InnerText)
         ' The id: year-month of the date, first letters of type and status, then a number of now.
         Assert.StartsWith("2026-3QF", theId)
@@ -98,16 +91,12 @@ Public Class InvoiceCardTests
         Assert.Null(Stored("Chairs"))
     End Sub
 
-    ' Answers the picking of a company or contact: its row theRow in the list, its first
-    ' address, then the message that the address is in.
-    Private Shared Sub ReplyPick(Optional theRow As Integer = 0)
-        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(d)
-                                                                         d.DataGVlist.ClearSelection()
-                                                                         d.DataGVlist.Rows(theRow).Selected = True
-                                                                         d.OK_Button.PerformClick()
-                                                                     End Sub)
-        CardsHelp.ReplyButton("OK_Button")
-        CardsHelp.ReplyOk()
+    ' Answers the picking of a company or contact: the first in the list, its first address, then
+    ' the message that the address is in.
+    Private Shared Sub ReplyPick()
+        Harness.AnswerPick()
+        Harness.Press("OK_Button")
+        Harness.Press("OK_Button")
     End Sub
 
     Private Shared Function Lines(theList As ListView) As List(Of String)
@@ -117,7 +106,6 @@ Public Class InvoiceCardTests
     <Fact>
     Public Sub E12_ShipperRecipientAndDeliveryPicked()
         Dim theMain As AddressBookForm = OpenBook()
-        CardsHelp.WatchOpened()
         Dim theShown As New Dictionary(Of String, List(Of String))
         AddInvoice(theMain, Sub(d)
                                 d.TextTitle.Text = "Chairs"
@@ -138,8 +126,8 @@ Public Class InvoiceCardTests
         Assert.Contains("2 avenue Basse", theShown("Shipper"))
         Assert.Contains("1 rue Haute", theShown("Recipient"))
         Assert.Equal(theShown("Recipient"), theShown("Delivry"))
-        Assert.Equal({"tel:0102030405", "mailto:info@acme.example"}, CardsHelp.OpenedTargets())
-        Dim theNode As XmlNode = Stored("Chairs")
+        Assert.Equal({"mailto:info@acme.example", "tel:0102030405"}, Harness.Opened(5000, 2).OrderBy(Function(o) o))
+        Dim theNode As Xml.XmlNode = Stored("Chairs")
         Assert.StartsWith("200]|[", theNode.SelectSingleNode("Addresses/Shipper").Attributes("Tag").Value)
         Assert.StartsWith("300]|[", theNode.SelectSingleNode("Addresses/Recipient").Attributes("Tag").Value)
         Assert.Equal("Recipient", theNode.SelectSingleNode("Addresses/Delivry").Attributes("equalContentThan").Value)
@@ -171,7 +159,7 @@ Public Class InvoiceCardTests
                                     End If
                                     Harness.Click(f, "OK_Button")
                                 End Sub, Function(f) f.GetType().Name = "DialogWindow")
-        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(theWindow.SetProduct, {EventArgs.Empty})
+        Harness.Run(theWindow.SetProduct, "OnDoubleClick", EventArgs.Empty)
         Harness.Pump(50)
     End Sub
 
@@ -193,17 +181,17 @@ Public Class InvoiceCardTests
                                 ' A line is edited, another deleted.
                                 Dim theStreet As ListViewItem = d.SetRecipient.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "2 avenue Basse")
                                 theStreet.Selected = True
-                                CardsHelp.ReplyText("3 avenue Basse")
+                                Harness.AnswerText("3 avenue Basse")
                                 d.ButtonRecipientEdit.PerformClick()
                                 d.SetRecipient.SelectedItems.Clear()
                                 d.SetRecipient.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "info@acme.example").Selected = True
-                                CardsHelp.ReplyButton("Yes_Button")
+                                Harness.Press("Yes_Button")
                                 d.ButtonRecipientDelete.PerformClick()
                                 theSteps.Add(String.Join(",", Lines(d.SetRecipient)))
                                 ' The shipper is picked then cleared.
                                 ReplyPick()
                                 d.ButtonShipperCompany.PerformClick()
-                                CardsHelp.ReplyButton("Yes_Button")
+                                Harness.Press("Yes_Button")
                                 d.ButtonShipperClear.PerformClick()
                                 theSteps.Add(d.SetShipper.Items.Count.ToString)
                                 d.OK_Button.PerformClick()
@@ -211,7 +199,7 @@ Public Class InvoiceCardTests
         Assert.Equal("Acme,info@acme.example,0908070605,2 avenue Basse,75001 Paris", theSteps(0))
         Assert.Equal("Acme,0908070605,3 avenue Basse,75001 Paris", theSteps(1))
         Assert.Equal("0", theSteps(2))
-        Dim theNode As XmlNode = Stored("Chairs")
+        Dim theNode As Xml.XmlNode = Stored("Chairs")
         Assert.Contains("3 avenue Basse", theNode.SelectSingleNode("Addresses/Recipient").InnerText)
         Assert.Null(theNode.SelectSingleNode("Addresses/Shipper"))
     End Sub
@@ -235,10 +223,7 @@ Public Class InvoiceCardTests
                                                                      End Sub)
                                 d.ToolProductServiceAdd.PerformClick()
                                 ' A product of the book, taken as it is.
-                                Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(g)
-                                                                                                 g.DataGVlist.Rows(0).Selected = True
-                                                                                                 g.OK_Button.PerformClick()
-                                                                                             End Sub)
+                                Harness.AnswerPick()
                                 Harness.Answer(Of ProductViewDialog)(Sub(v) v.OK_Button.PerformClick())
                                 d.ToolProductServiceSelect.PerformClick()
                                 theTotals("line1") = Cell(d, 0, "LabelProduct") & "/" & Cell(d, 0, "Quantity") & "/" & CDec(Cell(d, 0, "Total"))
@@ -265,8 +250,8 @@ Public Class InvoiceCardTests
         Assert.Equal("3.0/276.00/20.00/46.00", theTotals("lines"))
         ' 276 - 27.60 + 12.42 = 260.82; 260.82 - 26.08 + 10 + 20 - 50 = 214.74
         Assert.Equal("260.82/214.74", theTotals("total"))
-        Dim theNode As XmlNode = Stored("Chairs")
-        Assert.Equal({"Delivery", "Chair"}, theNode.SelectNodes("Grid/Row/LabelProduct").Cast(Of XmlNode).Select(Function(n) n.InnerText))
+        Dim theNode As Xml.XmlNode = Stored("Chairs")
+        Assert.Equal({"Delivery", "Chair"}, theNode.SelectNodes("Grid/Row/LabelProduct").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
         Assert.Equal(214.74D, CDec(theNode.SelectSingleNode("TotalAmount/Amount").InnerText))
         Assert.Equal("Eco", theNode.SelectSingleNode("SpecificTax1/Label").InnerText)
         Assert.Equal(50D, CDec(theNode.SelectSingleNode("Deposit/Amount").InnerText))
@@ -289,10 +274,7 @@ Public Class InvoiceCardTests
         Dim lineNames = Function(d As InvoiceDialog) String.Join(",", d.DataGridProductService.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("LabelProduct").Value)))
         AddInvoice(theMain, Sub(d)
                                 d.TextTitle.Text = "Chairs"
-                                Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(g)
-                                                                                                 g.DataGVlist.Rows(0).Selected = True
-                                                                                                 g.OK_Button.PerformClick()
-                                                                                             End Sub)
+                                Harness.AnswerPick()
                                 Harness.Answer(Of ProductViewDialog)(Sub(v) v.OK_Button.PerformClick())
                                 d.ToolProductServiceSelect.PerformClick()
                                 ' Change: the line's window shows the line; 3 chairs.
@@ -312,24 +294,24 @@ Public Class InvoiceCardTests
                                 d.ToolProductServiceDuplicate.PerformClick()
                                 theSteps.Add(lineNames(d))
                                 ' Export, delete the copy, clear, then import the exported lines.
-                                CardsHelp.ReplyFile(theCsv)
+                                Harness.AnswerFile(theCsv)
                                 d.ToolProductServiceExport.PerformClick()
                                 d.DataGridProductService.ClearSelection()
                                 d.DataGridProductService.Rows(1).Selected = True
-                                CardsHelp.ReplyButton("Yes_Button")
+                                Harness.Press("Yes_Button")
                                 d.ToolProductServiceDelete.PerformClick()
                                 theSteps.Add(lineNames(d))
-                                CardsHelp.ReplyButton("Yes_Button")
+                                Harness.Press("Yes_Button")
                                 d.ToolProductServiceClear.PerformClick()
                                 theSteps.Add(lineNames(d) & "/" & CDec(d.TextTotalList.Text))
-                                CardsHelp.ReplyFile(theCsv)
+                                Harness.AnswerFile(theCsv)
                                 d.ToolProductServiceImport.PerformClick()
                                 d.EnableToolBarProductService()
                                 theSteps.Add(lineNames(d) & "/" & CDec(d.TextTotalList.Text))
                                 d.OK_Button.PerformClick()
                             End Sub)
         Assert.Equal({"Chair", "3/180.00/180.00", "Chair,Stool", "Chair", "/0.00", "Chair,Stool/360.00"}, theSteps)
-        Assert.Equal({"Chair", "Stool"}, Stored("Chairs").SelectNodes("Grid/Row/LabelProduct").Cast(Of XmlNode).Select(Function(n) n.InnerText))
+        Assert.Equal({"Chair", "Stool"}, Stored("Chairs").SelectNodes("Grid/Row/LabelProduct").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
     End Sub
 
     <Fact>
@@ -346,18 +328,18 @@ Public Class InvoiceCardTests
                                 d.TextTitle.Text = "Chairs"
                                 d.TextInformation.Text = "Thanks. "
                                 d.TextInformation.SelectionStart = d.TextInformation.Text.Length
-                                CardsHelp.ReplyFile(theText)
+                                Harness.AnswerFile(theText)
                                 d.ToolNotesFile.PerformClick()
                                 d.TextPrivateNotes.Text = "Good payer"
                                 ' The card offers the book's custom labels; one is filled.
                                 theCustomLabels = d.DataGridCustom.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToList
                                 d.DataGridCustom.Rows(0).Cells(1).Value = "Yes"
-                                CardsHelp.ReplyFile(theLogo)
+                                Harness.AnswerFile(theLogo)
                                 d.MenuLogoLoad.PerformClick()
                                 d.OK_Button.PerformClick()
                             End Sub)
         Assert.NotEmpty(theCustomLabels)
-        Dim theNode As XmlNode = Stored("Chairs")
+        Dim theNode As Xml.XmlNode = Stored("Chairs")
         Assert.Equal("Thanks. Paid in 30 days.", theNode.SelectSingleNode("Notes").InnerText)
         Assert.Equal("Good payer", theNode.SelectSingleNode("PrivateNotes").InnerText)
         Assert.Equal("Yes", theNode.SelectSingleNode("Customs/Custom[Label='" & theCustomLabels(0) & "']/Data").InnerText)
@@ -367,7 +349,7 @@ Public Class InvoiceCardTests
         Dim theShown As Drawing.Size
         Harness.Answer(Of InvoiceDialog)(Sub(d)
                                              theShown = d.PictureLogo.Image.Size
-                                             CardsHelp.ReplyButton("Yes_Button")
+                                             Harness.Press("Yes_Button")
                                              d.MenuLogoClear.PerformClick()
                                              d.OK_Button.PerformClick()
                                          End Sub)

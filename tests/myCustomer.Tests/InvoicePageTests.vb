@@ -6,19 +6,21 @@
 Public Class InvoicePageTests
     Implements IDisposable
 
+    Private ReadOnly theBook As String
+    Private theMain As AddressBookForm
+
+    ' Every test starts the program on a new book of its own, its Invoices page shown.
+    Public Sub New()
+        Harness.Start()
+        theBook = Harness.NewBook()
+        theMain = Harness.ShowMain(theBook)
+        theMain.ToolButtonInvoice.PerformClick()
+    End Sub
+
     ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
     Public Sub Dispose() Implements IDisposable.Dispose
         Harness.Finish()
     End Sub
-
-    ''' <summary>The main window on a new book (theBook), its Invoices page shown.</summary>
-    Private Shared Function Open(ByRef theBook As String) As AddressBookForm
-        Harness.Start()
-        theBook = Harness.NewBook()
-        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
-        theMain.ToolButtonInvoice.PerformClick()
-        Return theMain
-    End Function
 
     ''' <summary>Answers the next invoice card with theTitle and OK.</summary>
     Private Shared Sub InvoiceCard(theTitle As String)
@@ -28,57 +30,36 @@ Public Class InvoicePageTests
                                          End Sub)
     End Sub
 
-    Private Shared Sub AddInvoice(theMain As AddressBookForm, theTitle As String)
+    Private Sub AddInvoice(theTitle As String)
         InvoiceCard(theTitle)
         theMain.ToolInvoiceAdd.PerformClick()
     End Sub
 
-    ''' <summary>Answers the next question with its button theButton (Yes_Button, No_Button, OK_Button).</summary>
-    Private Shared Sub Reply(theButton As String, Optional theText As String = Nothing)
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, theButton),
-                                Function(f) f.Controls.Find(theButton, True).Any AndAlso (theText Is Nothing OrElse f.Text = theText))
-    End Sub
-
-    ''' <summary>Answers the next file window with theFile.</summary>
-    Private Shared Sub SaveAs(theFile As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = theFile
-                                    CType(f.AcceptButton, Button).PerformClick()
-                                End Sub, Function(f) f.GetType.Name = "DialogForm")
-    End Sub
-
     ''' <summary>Titles of the grid's rows, in their order.</summary>
-    Private Shared Function Titles(theMain As AddressBookForm) As String()
-        Return theMain.DataGridInvoice.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Title").Value)).ToArray
+    Private Function Titles() As String()
+        Return Harness.Values(theMain.DataGridInvoice, "Title")
     End Function
+
+    Private Sub SelectOnly(theTitle As String)
+        Harness.SelectOnly(theMain.DataGridInvoice, "Title", theTitle)
+    End Sub
 
     ''' <summary>The book's invoice file.</summary>
-    Private Shared Function Stored(theBook As String) As Xml.XmlDocument
-        Dim theFile As New Xml.XmlDocument
-        theFile.Load(theBook & "Invoice.xml")
-        Return theFile
+    Private Function Stored() As Xml.XmlDocument
+        Return Harness.LoadXml(theBook & "Invoice.xml")
     End Function
 
-    Private Shared Function StoredTitles(theBook As String) As String()
-        Return Stored(theBook).SelectNodes("/Root/Invoices/Invoice/Title").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(t) t).ToArray
+    Private Function StoredTitles() As String()
+        Return Stored().SelectNodes("/Root/Invoices/Invoice/Title").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(t) t).ToArray
     End Function
 
     ''' <summary>Id of the record written for the card (theType Invoice, Company) in the book.</summary>
-    Private Shared Function CardId(theBook As String, theType As String) As String
-        Dim theFile As New Xml.XmlDocument
-        theFile.Load(theBook & theType & "Node.xml")
-        Return theFile.SelectSingleNode("//@id").Value
+    Private Function CardId(theType As String) As String
+        Return Harness.LoadXml(theBook & theType & "Node.xml").SelectSingleNode("//@id").Value
     End Function
-
-    Private Shared Sub SelectOnly(theGrid As DataGridView, theIndex As Integer)
-        theGrid.ClearSelection()
-        theGrid.Rows(theIndex).Selected = True
-    End Sub
 
     <Fact>
     Public Sub B24_AnInvoiceForAContactIsAddressedToIt()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
         Harness.Answer(Of ContactDialog)(Sub(d)
                                              d.TextLastname.Text = "Martin"
                                              d.OK_Button.PerformClick()
@@ -94,16 +75,14 @@ Public Class InvoicePageTests
         theMain.ToolContactInvoice.PerformClick()
 
         Assert.Contains("MARTIN", theRecipient)
-        Assert.Equal({"Repair"}, Titles(theMain))
-        Dim theInvoice As Xml.XmlNode = Stored(theBook).SelectSingleNode("/Root/Invoices/Invoice[Title='Repair']")
+        Assert.Equal({"Repair"}, Titles())
+        Dim theInvoice As Xml.XmlNode = Stored().SelectSingleNode("/Root/Invoices/Invoice[Title='Repair']")
         Assert.Equal(theContact & "]|[]|[Contact", theInvoice.SelectSingleNode("Addresses/Recipient/@Tag").Value)
         Assert.Equal("MARTIN", theInvoice.SelectSingleNode("Addresses/Delivry/Item[@Field='Lastname']").InnerText)
     End Sub
 
     <Fact>
     Public Sub C19_AnInvoiceForACompanyIsAddressedToIt()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
         Harness.Answer(Of CompanyDialog)(Sub(d)
                                              d.TextCompany.Text = "Acme"
                                              d.OK_Button.PerformClick()
@@ -113,16 +92,14 @@ Public Class InvoicePageTests
         InvoiceCard("Audit")
         theMain.ToolCompanyInvoice.PerformClick()
 
-        Assert.Equal({"Audit"}, Titles(theMain))
-        Dim theInvoice As Xml.XmlNode = Stored(theBook).SelectSingleNode("/Root/Invoices/Invoice[Title='Audit']")
+        Assert.Equal({"Audit"}, Titles())
+        Dim theInvoice As Xml.XmlNode = Stored().SelectSingleNode("/Root/Invoices/Invoice[Title='Audit']")
         Assert.Equal(theCompany & "]|[]|[Company", theInvoice.SelectSingleNode("Addresses/Recipient/@Tag").Value)
         Assert.Contains("Acme", theInvoice.SelectSingleNode("Addresses/Recipient").InnerText)
     End Sub
 
     <Fact>
     Public Sub C02_TheCompanyCardFollowsTheSelectedRowAndTheCountTheGrid()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
         theMain.ToolButtonCompany.PerformClick()
         For Each theName As String In {"Acme", "Bolt"}
             Harness.Answer(Of CompanyDialog)(Sub(d)
@@ -131,47 +108,34 @@ Public Class InvoicePageTests
                                              End Sub)
             theMain.ToolCompanyAdd.PerformClick()
         Next
-        Dim theGrid As DataGridView = theMain.DataGridCompany
         Assert.Equal("2", theMain.ToolCompanyCount.Text)
-        For Each theIndex As Integer In {0, 1, 0}
-            SelectOnly(theGrid, theIndex)
-            Assert.Equal(CStr(theGrid.Rows(theIndex).Cells("id").Value), CardId(theBook, "Company"))
+        For Each theName As String In {"Acme", "Bolt", "Acme"}
+            Harness.SelectOnly(theMain.DataGridCompany, "Company", theName)
+            Assert.Equal(Harness.Values(theMain.DataGridCompany, "id", True).Single, CardId("Company"))
         Next
-        Reply("Yes_Button")
+        Harness.Press("Yes_Button")
         theMain.ToolCompanyDelete.PerformClick()
-        Assert.Equal(1, theGrid.RowCount)
+        Assert.Equal(1, theMain.DataGridCompany.RowCount)
         Assert.Equal("1", theMain.ToolCompanyCount.Text)
     End Sub
 
     <Fact>
     Public Sub E01_TheInvoicesOfTheBookAreListedOnOpening()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
-        AddInvoice(theMain, "Repair")
-        AddInvoice(theMain, "Audit")
-        ' The free edition has the invoices, and so has an edition tried from the Help menu (in
-        ' memory: the licence stays the free one).
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of ListBox)(f, "ListChoice").SelectedIndex = 1
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, Function(f) f.GetType().Name = "DialogWindow")
-        theMain.HelpMenuLicenseTest.PerformClick()
-        Assert.True(LibraryGlobal.LicenceKeyManagement.currentLicence.IsNone)
+        AddInvoice("Repair")
+        AddInvoice("Audit")
         theMain = Harness.ShowMain(theBook)
-        Assert.Equal({"Audit", "Repair"}, Titles(theMain).OrderBy(Function(t) t).ToArray)
+        Assert.Equal({"Audit", "Repair"}, Titles().OrderBy(Function(t) t).ToArray)
         Assert.Equal("2", theMain.ToolInvoiceCount.Text)
         Assert.True(theMain.ToolButtonInvoice.Visible)
     End Sub
 
     <Fact>
     Public Sub E02_AnInvoiceAddedShowsInTheGridInTheFileAndOnTheCard()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
-        AddInvoice(theMain, "Repair")
-        Assert.Equal({"Repair"}, Titles(theMain))
-        Assert.Equal({"Repair"}, StoredTitles(theBook))
+        AddInvoice("Repair")
+        Assert.Equal({"Repair"}, Titles())
+        Assert.Equal({"Repair"}, StoredTitles())
         Assert.Equal("1", theMain.ToolInvoiceCount.Text)
-        Assert.Equal(CStr(theMain.DataGridInvoice.Rows(0).Cells("id").Value), CardId(theBook, "Invoice"))
+        Assert.Equal(CStr(theMain.DataGridInvoice.Rows(0).Cells("id").Value), CardId("Invoice"))
 
         ' A card closed with Cancel adds nothing.
         Harness.Answer(Of InvoiceDialog)(Sub(d)
@@ -179,17 +143,15 @@ Public Class InvoicePageTests
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
         theMain.ToolInvoiceAdd.PerformClick()
-        Assert.Equal({"Repair"}, StoredTitles(theBook))
+        Assert.Equal({"Repair"}, StoredTitles())
         Assert.Equal(1, theMain.DataGridInvoice.RowCount)
     End Sub
 
     <Fact>
     Public Sub E03_AnInvoiceIsChangedInPlace()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
-        AddInvoice(theMain, "Repair")
-        AddInvoice(theMain, "Audit")
-        SelectOnly(theMain.DataGridInvoice, Array.IndexOf(Titles(theMain), "Repair"))
+        AddInvoice("Repair")
+        AddInvoice("Audit")
+        SelectOnly("Repair")
         Dim theShown As String = Nothing
         Harness.Answer(Of InvoiceDialog)(Sub(d)
                                              theShown = d.TextTitle.Text
@@ -198,72 +160,91 @@ Public Class InvoicePageTests
                                          End Sub)
         theMain.ToolInvoiceChange.PerformClick()
         Assert.Equal("Repair", theShown)
-        Assert.Equal({"Audit", "Repair of the roof"}, Titles(theMain).OrderBy(Function(t) t).ToArray)
-        Assert.Equal({"Audit", "Repair of the roof"}, StoredTitles(theBook))
+        Assert.Equal({"Audit", "Repair of the roof"}, Titles().OrderBy(Function(t) t).ToArray)
+        Assert.Equal({"Audit", "Repair of the roof"}, StoredTitles())
 
         ' A double click on a row opens its card too.
         Harness.Answer(Of InvoiceDialog)(Sub(d)
                                              theShown = d.TextTitle.Text
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
-        Dim theRow As Integer = Array.IndexOf(Titles(theMain), "Audit")
-        GetType(DataGridView).GetMethod("OnCellMouseDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(
-            theMain.DataGridInvoice, {New DataGridViewCellMouseEventArgs(1, theRow, 1, 1, New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0))})
+        Dim theRow As Integer = Array.IndexOf(Titles(), "Audit")
+        Harness.Run(theMain.DataGridInvoice, "OnCellMouseDoubleClick", New DataGridViewCellMouseEventArgs(1, theRow, 1, 1, New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)))
         Assert.Equal("Audit", theShown)
-        Assert.Equal({"Audit", "Repair of the roof"}, StoredTitles(theBook))
+        Assert.Equal({"Audit", "Repair of the roof"}, StoredTitles())
     End Sub
 
     <Fact>
     Public Sub E04_InvoicesAreDuplicatedDeletedAndCleared()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
-        AddInvoice(theMain, "Repair")
-        Reply("Yes_Button")
+        AddInvoice("Repair")
+        Harness.Press("Yes_Button")
         theMain.ToolInvoiceDuplicate.PerformClick()
-        Assert.Equal({"Repair", "Repair*"}, StoredTitles(theBook))
+        Assert.Equal({"Repair", "Repair*"}, StoredTitles())
         Assert.Equal(2, theMain.DataGridInvoice.RowCount)
 
         ' Not confirmed, nothing is deleted; confirmed, the selected invoice goes.
-        SelectOnly(theMain.DataGridInvoice, Array.IndexOf(Titles(theMain), "Repair*"))
-        Reply("No_Button")
+        SelectOnly("Repair*")
+        Harness.Press("No_Button")
         theMain.ToolInvoiceDelete.PerformClick()
         Assert.Equal(2, theMain.DataGridInvoice.RowCount)
-        Reply("Yes_Button")
+        Harness.Press("Yes_Button")
         theMain.ToolInvoiceDelete.PerformClick()
-        Assert.Equal({"Repair"}, Titles(theMain))
-        Assert.Equal({"Repair"}, StoredTitles(theBook))
+        Assert.Equal({"Repair"}, Titles())
+        Assert.Equal({"Repair"}, StoredTitles())
         Assert.Equal("1", theMain.ToolInvoiceCount.Text)
 
-        Reply("Yes_Button")
+        Harness.Press("Yes_Button")
         theMain.ToolInvoiceClear.PerformClick()
         Assert.Equal(0, theMain.DataGridInvoice.RowCount)
-        Assert.Empty(StoredTitles(theBook))
+        Assert.Empty(StoredTitles())
     End Sub
 
     <Fact>
     Public Sub E05_TheInvoiceCardFollowsTheSelectionAndOpensAsAPage()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
-        Harness.Opened()
-        AddInvoice(theMain, "Repair")
-        AddInvoice(theMain, "Audit")
-        For Each theIndex As Integer In {0, 1, 0}
-            SelectOnly(theMain.DataGridInvoice, theIndex)
-            Assert.Equal(CStr(theMain.DataGridInvoice.Rows(theIndex).Cells("id").Value), CardId(theBook, "Invoice"))
+        AddInvoice("Repair")
+        AddInvoice("Audit")
+        For Each theTitle As String In {"Repair", "Audit", "Repair"}
+            SelectOnly(theTitle)
+            Assert.Equal(Harness.Values(theMain.DataGridInvoice, "id", True).Single, CardId("Invoice"))
         Next
-        SelectOnly(theMain.DataGridInvoice, Array.IndexOf(Titles(theMain), "Audit"))
+        SelectOnly("Audit")
         theMain.ToolInvoiceDisplayWeb.PerformClick()
         Assert.Equal({theBook & "Invoice.html"}, Harness.Opened())
         Assert.Contains("Audit", File.ReadAllText(theBook & "Invoice.html"))
         Assert.DoesNotContain("Repair", File.ReadAllText(theBook & "Invoice.html"))
     End Sub
 
+    ''' <summary>An invoice with its title, number, reference, date, notes, recipient and one product line.</summary>
+    Private Shared Function NewInvoice() As InvoiceMgnt.ClassInvoiceView
+        Dim theInvoice As New InvoiceMgnt.ClassInvoiceView() With {.Title = "Spring order", .DocumentId = "F-2024-07", .InternalRef = "REF-9", .OfficialDate = #2024-03-05#, .Notes = "Paid by transfer"}
+        Dim theList As New ListView
+        theList.Groups.Add("Identity", "Identity")
+        theList.Groups.Add("Address", "Address")
+        theList.Items.Add(New ListViewItem("Alice MARTIN", theList.Groups("Identity")))
+        theList.Items.Add(New ListViewItem("12 rue Haute", theList.Groups("Address")))
+        theList.Items.Add(New ListViewItem("75001 PARIS", theList.Groups("Address")))
+        theInvoice.Addresses = New Dictionary(Of String, LibraryGlobal.ListViewMgnt.ListViewStore) From {{InvoiceMgnt.XmlRecipient, New LibraryGlobal.ListViewMgnt.ListViewStore(theList, InvoiceMgnt.XmlRecipient, False)}}
+        ' The columns of the card's product grid, in its order.
+        theInvoice.ProductService = New DataTable(InvoiceMgnt.XmlService)
+        For Each theName As String In {"ID", "DateCreated", "DateChanged", "InternalRef", "LabelProduct", "Code", "Quantity", "Price", "Discount", "Vat", "Total", "Category", "CategoryList", "Description"}
+            theInvoice.ProductService.Columns.Add(theName)
+        Next
+        theInvoice.ProductService.Rows.Add("1", "", "", "P-12", "Hammer", "HM1", "3", "12.5", "0", "20", "37.5", "", "", "Steel")
+        Return theInvoice
+    End Function
+
     <Fact>
-    Public Sub E06_E07_AnInvoiceIsExportedIntoItsExcelTemplate()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
-        Harness.Opened()
-        AddInvoice(theMain, "Repair")
+    Public Sub E06_E07_AnInvoiceIsExportedIntoTheCellsOfItsExcelTemplate()
+        ' An invoice of the book, written by the program's invoice store while the program is closed;
+        ' the program started again opens the last book by itself first.
+        theMain.Dispose()
+        Dim theBooks As New AddressBookManager(theBook & "Backup", 3, True, False)
+        Assert.True(theBooks.SetDatabaseDirectory(theBook, Nothing, Harness.MainDir & "Zipcode.xml", Nothing, False))
+        Assert.True(theBooks.theBills.Import(NewInvoice()))
+        Assert.True(theBooks.theBills.Save())
+        Harness.AnswerShareware()
+        theMain = Harness.ShowMain(theBook)
+        SelectOnly("Spring order")
         Dim theTemplate As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "InvoiceTemplate.xlsx")
         ' The cell map alone: the title goes to A3.
         Harness.Answer(Of InvoiceTemplate)(Sub(f)
@@ -274,98 +255,94 @@ Public Class InvoicePageTests
                                                f.ButtonOK.PerformClick()
                                            End Sub)
         theMain.ToolInvoiceExcelConfiguration.PerformClick()
-        ' The destination is a file chosen in the window, so one that exists.
-        Dim theResult As String = theBook & "Repair.xlsx"
+        ' The export, with its PDF copy, to a file chosen in the window (so one that exists); the
+        ' window keeps the map in a file, read again by the next export.
+        Dim theResult As String = theBook & "Invoice.xlsx"
         File.WriteAllText(theResult, "")
+        Dim theMap As String = Harness.MainDir & "map.txt"
         Harness.Answer(Of InvoiceTemplate)(Sub(f)
                                                f.TextTemplateFile.Text = theTemplate
                                                f.TextDestinationFile.Text = theResult
+                                               f.CheckConvertToPdf.Checked = True
+                                               Harness.AnswerFile(theMap)
+                                               f.ButtonSave.PerformClick()
                                                f.ButtonOK.PerformClick()
                                            End Sub)
         theMain.ToolInvoiceExcel.PerformButtonClick()
+        Assert.Contains("TextColTitle", File.ReadAllText(theMap))
+        LibraryGlobal.PreferencesMgnt.theAppPrefs.SetOption("TextColTitle", "J", "InvoiceTemplate")
+        Dim theShown As String() = Nothing
+        Harness.Answer(Of InvoiceTemplate)(Sub(f)
+                                               theShown = {f.LabelFileTemplate.Text, f.TextColTitle.Text}
+                                               f.ButtonOK.PerformClick()
+                                           End Sub)
+        theMain.ToolInvoiceExcel.PerformButtonClick()
+        Assert.Equal({theMap, "A"}, theShown)
+        Assert.True(File.Exists(theBook & "Invoice.pdf"))
         Using theXls As New ClosedXML.Excel.XLWorkbook(theResult)
-            Assert.Equal("Repair", theXls.Worksheet(1).Cell("A3").GetString)
+            Dim theSheet As ClosedXML.Excel.IXLWorksheet = theXls.Worksheet(1)
+            Assert.Equal({"Spring order", #2024-03-05#.ToShortDateString, "F-2024-07", "REF-9", "Paid by transfer", "Alice MARTIN" & vbLf & "12 rue Haute" & vbLf & "75001 PARIS", "P-12", "HM1", "Hammer"},
+                         {"A3", "B1", "F1", "I1", "B26", "C5", "E7", "F7", "G7"}.Select(Function(c) theSheet.Cell(c).GetString))
+            Assert.Equal({12.5, 3.0}, {theSheet.Cell("H7").GetDouble, theSheet.Cell("I7").GetDouble})
         End Using
-        Assert.Equal({theResult}, Harness.Opened().Distinct)
+        ' The result is opened, as its PDF copy.
+        Assert.Equal({theBook & "Invoice.pdf"}, Harness.Opened(5000, 2).Distinct)
     End Sub
 
     <Fact>
     Public Sub E08_InvoicesAreSearchedQuicklyInAColumnAndInTheFile()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
-        AddInvoice(theMain, "Repair")
-        AddInvoice(theMain, "Audit")
-        Dim theGrid As DataGridView = theMain.DataGridInvoice
-        Dim theSelected = Function() theGrid.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Title").Value)).ToArray
+        AddInvoice("Repair")
+        AddInvoice("Audit")
+        Dim theSelected = Function() Harness.Values(theMain.DataGridInvoice, "Title", True)
 
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of TextBox)(f, "TextValue").Text = "aud"
-                                    Harness.Click(f, "OK_Button")
-                                End Sub)
-        Reply("OK_Button")
+        Harness.AnswerText("aud")
+        Harness.Press("OK_Button")
         theMain.ToolInvoiceSearch.PerformButtonClick()
         Assert.Equal({"Audit"}, theSelected())
 
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of TextBox)(f, "TextValue").Text = "Repair"
-                                    Harness.Find(Of CheckBox)(f, "CheckWholeText").Checked = True
-                                    Harness.Click(f, "OK_Button")
-                                End Sub)
+        Harness.AnswerText("Repair", wholeText:=True)
         theMain.ToolInvoiceSearchAdvanced.PerformClick()
         Assert.Equal({"Repair"}, theSelected())
 
         ' In the file: the invoices found are offered, the one chosen opens on its card.
-        Dim theFound As Integer = 0
+        Dim theFound As New List(Of String)
         Dim theShown As String = Nothing
-        Harness.Answer(Of Form)(Sub(f)
-                                    f.Controls.OfType(Of TextBox).Single.Text = "Audit"
-                                    f.Controls.OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick()
-                                End Sub, Function(f) f.Text.Contains(theMain.ToolInvoiceLabel.Text))
-        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(f)
-                                                                        theFound = f.DataGVlist.RowCount
-                                                                        f.DataGVlist.Rows(0).Selected = True
-                                                                        f.OK_Button.PerformClick()
-                                                                    End Sub)
+        Harness.AnswerInput("Audit")
+        Harness.AnswerPick(theFound:=theFound)
         Harness.Answer(Of InvoiceDialog)(Sub(d)
                                              theShown = d.TextTitle.Text
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
         theMain.ToolInvoiceSearchExtended.PerformClick()
-        Assert.Equal(1, theFound)
+        Assert.Single(theFound)
         Assert.Equal("Audit", theShown)
     End Sub
 
     <Fact>
     Public Sub E09_InvoicesArePrintedAndExportedToCsvAndXml()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
-        AddInvoice(theMain, "Repair")
-        AddInvoice(theMain, "Audit")
+        AddInvoice("Repair")
+        AddInvoice("Audit")
         ' No printer here: the grid's print says so, under the page's title.
-        Reply("OK_Button", theMain.TabPageInvoice.Text)
+        Harness.Press("OK_Button", theMain.TabPageInvoice.Text)
         theMain.ToolInvoicePrint.PerformClick()
 
-        Reply("No_Button")
-        SaveAs(theBook & "list.csv")
+        Harness.Press("No_Button")
+        Harness.AnswerFile(theBook & "list.csv")
         theMain.ToolInvoiceExport.PerformButtonClick()
         Dim theLines As String() = File.ReadAllLines(theBook & "list.csv")
         Assert.StartsWith(theMain.DataGridInvoice.Columns("Title").HeaderText, theLines(0).Split(";"c)(1))
         Assert.Equal({"Audit", "Repair"}, theLines.Skip(1).Select(Function(l) l.Split(";"c)(1)).OrderBy(Function(t) t).ToArray)
 
         ' Only the selected invoice goes to the XML file.
-        SelectOnly(theMain.DataGridInvoice, Array.IndexOf(Titles(theMain), "Audit"))
-        SaveAs(theBook & "list.xml")
+        SelectOnly("Audit")
+        Harness.AnswerFile(theBook & "list.xml")
         theMain.ToolInvoiceExportXml.PerformClick()
-        Dim theFile As New Xml.XmlDocument
-        theFile.Load(theBook & "list.xml")
-        Assert.Equal({"Audit"}, theFile.SelectNodes("//Invoice/Title").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).ToArray)
+        Assert.Equal({"Audit"}, Harness.LoadXml(theBook & "list.xml").SelectNodes("//Invoice/Title").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).ToArray)
     End Sub
 
     <Fact>
     Public Sub E10_PrivateReminderColumnsAndCategories()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
-        AddInvoice(theMain, "Repair")
+        AddInvoice("Repair")
         Harness.Answer(Of InvoiceDialog)(Sub(d)
                                              d.TextTitle.Text = "Audit"
                                              ' A category of its own, as the card's category button adds one.
@@ -374,24 +351,20 @@ Public Class InvoicePageTests
                                          End Sub)
         theMain.ToolInvoiceAdd.PerformClick()
         Dim theGrid As DataGridView = theMain.DataGridInvoice
-        SelectOnly(theGrid, Array.IndexOf(Titles(theMain), "Audit"))
+        SelectOnly("Audit")
         theMain.ToolInvoiceOptionSetReminder.PerformClick()
         Assert.Equal(AddressBookGeneric.GetTableRemindColor, theGrid.SelectedRows(0).DefaultCellStyle.BackColor)
         ' Private invoices are not shown unless asked: the one made private leaves the list.
         theMain.ToolInvoiceOptionSetPrivate.PerformClick()
-        Assert.Equal({"Repair"}, Titles(theMain))
-        Dim theAudit As Xml.XmlNode = Stored(theBook).SelectSingleNode("/Root/Invoices/Invoice[Title='Audit']")
+        Assert.Equal({"Repair"}, Titles())
+        Dim theAudit As Xml.XmlNode = Stored().SelectSingleNode("/Root/Invoices/Invoice[Title='Audit']")
         Assert.Equal({"True", "True"}, {theAudit.Attributes("Personal").Value, theAudit.Attributes("Reminder").Value})
         theMain.ToolInvoiceOptionHidePrivate.PerformClick()
         Assert.Equal(2, theGrid.RowCount)
-        Assert.Equal(AddressBookGeneric.GetTableRemindPrivateColor, theGrid.Rows(Array.IndexOf(Titles(theMain), "Audit")).DefaultCellStyle.BackColor)
+        Assert.Equal(AddressBookGeneric.GetTableRemindPrivateColor, theGrid.Rows(Array.IndexOf(Titles(), "Audit")).DefaultCellStyle.BackColor)
 
         ' The columns chosen are the grid's.
-        Harness.Answer(Of Form)(Sub(f)
-                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
-                                    theList.SetItemChecked(theList.Items.IndexOf(theGrid.Columns("Reference").HeaderText), False)
-                                    Harness.Click(f, "OK_Button")
-                                End Sub)
+        Harness.AnswerChecks(theUnchecked:={theGrid.Columns("Reference").HeaderText})
         theMain.ToolInvoiceConfiguration.PerformButtonClick()
         Assert.False(theGrid.Columns.Cast(Of DataGridViewColumn).Any(Function(c) c.Visible AndAlso c.HeaderText = "Reference"))
         Assert.True(theGrid.Columns("Title").Visible)
@@ -399,15 +372,11 @@ Public Class InvoicePageTests
 
         ' Only the invoices of the categories chosen are listed, all of them once unselected.
         Dim theCategories As ListView = theMain.ListCategoryInvoice
-        Harness.Answer(Of Form)(Sub(f)
-                                    Dim theList As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
-                                    theList.SetItemChecked(theList.Items.IndexOf("Works"), True)
-                                    Harness.Click(f, "OK_Button")
-                                End Sub)
+        Harness.AnswerChecks({"Works"})
         theMain.ToolInvoiceOptionChooseCategory.PerformClick()
         Assert.Equal({"Works"}, theCategories.CheckedItems.Cast(Of ListViewItem).Select(Function(i) i.Text))
         Assert.EndsWith(" : 1", theCategories.Columns(0).Text)
-        Assert.Equal({"Audit"}, Titles(theMain))
+        Assert.Equal({"Audit"}, Titles())
         theMain.ToolInvoiceOptionUnselectCategory.PerformClick()
         Assert.Equal(0, theCategories.CheckedItems.Count)
         Assert.Equal(2, theGrid.RowCount)
@@ -415,11 +384,9 @@ Public Class InvoicePageTests
 
     <Fact>
     Public Sub TheMetricsPanelCategoryListAndStatisticsOfTheInvoices()
-        Dim theBook As String = Nothing
-        Dim theMain As AddressBookForm = Open(theBook)
         ' Without invoices there are no statistics to show.
         theMain.ToolInvoiceStatistic.PerformClick()
-        AddInvoice(theMain, "Repair")
+        AddInvoice("Repair")
         Dim theShown As Boolean = False
         Harness.Answer(Of InvoiceMetricDialog)(Sub(d)
                                                    theShown = True

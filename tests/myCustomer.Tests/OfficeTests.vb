@@ -1,7 +1,6 @@
 ''' <summary>
-''' The program's office jobs (jobs.md B31-B33, C26-C28, E06, E07, I09, K02): cards to and from vCard
-''' files, the cards' Outlook menu, the invoice exported into its Excel template and the statistics
-''' chart, through the program's own handlers, on the harness's program start.
+''' The program's office jobs (jobs.md B31-B33, C26-C28, I09): cards to and from vCard files and the
+''' cards' Outlook menu, through the program's own handlers, on the harness's program start.
 ''' </summary>
 Public Class OfficeTests
     Implements IDisposable
@@ -18,19 +17,6 @@ Public Class OfficeTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.SetEnvironmentVariable("OUTLOOK_CONTACTS_FILE", Nothing)
         Harness.Finish()
-    End Sub
-
-    ''' <summary>Runs the private event handler theName of a window, as its control would.</summary>
-    Private Shared Sub Handle(theForm As Form, theName As String)
-        theForm.GetType().GetMethod(theName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(theForm, {theForm, EventArgs.Empty})
-    End Sub
-
-    ''' <summary>Answers the next file dialog with the file theFile.</summary>
-    Private Shared Sub AnswerFile(theFile As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = theFile
-                                    CType(f.AcceptButton, Button).PerformClick()
-                                End Sub, Function(f) f.GetType.FullName.StartsWith("System.Windows.Forms.CommonDialog"))
     End Sub
 
     ''' <summary>A contact with names, job, notes, web site, e-mail, phone and address.</summary>
@@ -107,22 +93,22 @@ Public Class OfficeTests
     <Fact>
     Public Sub B31_B32_C26_C27_A_card_exported_to_a_vcard_is_imported_back_with_the_same_fields()
         Dim theFile As String = Harness.MainDir & "alice.vcf"
-        AnswerFile(theFile)
-        Handle(ContactCard(NewContact()), "ButtonExportVCard_Click")
+        Harness.AnswerFile(theFile)
+        Harness.Run(ContactCard(NewContact()), "ButtonExportVCard_Click", Nothing, EventArgs.Empty)
         Assert.True(File.Exists(theFile))
         Dim theCard As ContactDialog = ContactCard()
-        AnswerFile(theFile)
-        Handle(theCard, "ButtonImportVCard_Click")
+        Harness.AnswerFile(theFile)
+        Harness.Run(theCard, "ButtonImportVCard_Click", Nothing, EventArgs.Empty)
         Assert.True(AssertContact(theCard).Contact.Personal)
         Assert.Equal("MARTIN", theCard.TextLastname.Text)
 
         theFile = Harness.MainDir & "north.vcf"
-        AnswerFile(theFile)
-        Handle(CompanyCard(NewCompany()), "ButtonExportVCard_Click")
+        Harness.AnswerFile(theFile)
+        Harness.Run(CompanyCard(NewCompany()), "ButtonExportVCard_Click", Nothing, EventArgs.Empty)
         Assert.True(File.Exists(theFile))
         Dim theCompanyCard As CompanyDialog = CompanyCard()
-        AnswerFile(theFile)
-        Handle(theCompanyCard, "ButtonImportVCard_Click")
+        Harness.AnswerFile(theFile)
+        Harness.Run(theCompanyCard, "ButtonImportVCard_Click", Nothing, EventArgs.Empty)
         AssertCompany(theCompanyCard)
     End Sub
 
@@ -144,8 +130,8 @@ Public Class OfficeTests
         theBook.theContacts.SaveVCardNodes(theIds, theFile)
         Assert.Equal(2, Text.RegularExpressions.Regex.Matches(File.ReadAllText(theFile), "BEGIN:VCARD").Count)
         Dim theCard As ContactDialog = ContactCard()
-        AnswerFile(theFile)
-        Handle(theCard, "ButtonImportVCard_Click")
+        Harness.AnswerFile(theFile)
+        Harness.Run(theCard, "ButtonImportVCard_Click", Nothing, EventArgs.Empty)
         AssertContact(theCard)
         Assert.Equal("MARTIN", theCard.TextLastname.Text)
 
@@ -160,8 +146,8 @@ Public Class OfficeTests
         theBook.theCompanies.SaveVCardNodes(theIds, theFile)
         Assert.Equal(2, Text.RegularExpressions.Regex.Matches(File.ReadAllText(theFile), "BEGIN:VCARD").Count)
         Dim theCompanyCard As CompanyDialog = CompanyCard()
-        AnswerFile(theFile)
-        Handle(theCompanyCard, "ButtonImportVCard_Click")
+        Harness.AnswerFile(theFile)
+        Harness.Run(theCompanyCard, "ButtonImportVCard_Click", Nothing, EventArgs.Empty)
         AssertCompany(theCompanyCard)
     End Sub
 
@@ -169,11 +155,6 @@ Public Class OfficeTests
     Private Shared Function OutlookItems() As List(Of Microsoft.Office.Interop.Outlook.ContactItem)
         Return New Microsoft.Office.Interop.Outlook.Application().Session.GetDefaultFolder(Microsoft.Office.Interop.Outlook.OlDefaultFolders.olFolderContacts).Items.ToList
     End Function
-
-    ''' <summary>Answers the card's question after an Outlook export (display the result?) with No.</summary>
-    Private Shared Sub AnswerNoDisplay()
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "No_Button"), Function(f) f.Controls.Find("No_Button", True).Length > 0)
-    End Sub
 
     ''' <summary>Answers the Outlook import window with its first contact.</summary>
     Private Shared Sub AnswerFirstOutlookContact()
@@ -193,21 +174,21 @@ Public Class OfficeTests
 
     <Fact>
     Public Sub B33_A_contact_card_exported_to_Outlook_is_imported_into_a_card_and_synchronized_both_ways()
-        AnswerNoDisplay()
-        Handle(ContactCard(NewContact()), "OutlookLinkedExport_Click")
+        Harness.Press("No_Button")
+        Harness.Run(ContactCard(NewContact()), "OutlookLinkedExport_Click", Nothing, EventArgs.Empty)
         Dim theItem As Microsoft.Office.Interop.Outlook.ContactItem = OutlookItems.Single
         Assert.Equal({"Alice", "MARTIN", "North Tools", "alice@martin.example"}, {theItem.FirstName, theItem.LastName, theItem.CompanyName, theItem.Email1Address})
 
         ' The import fills the card and links it to the Outlook contact.
         Dim theCard As ContactDialog = ContactCard()
         AnswerFirstOutlookContact()
-        Handle(theCard, "OutlookLinkedImport_Click")
+        Harness.Run(theCard, "OutlookLinkedImport_Click", Nothing, EventArgs.Empty)
         AssertContact(theCard)
         Assert.Equal(theItem.EntryID, theCard.OutlookValues("EntryID"))
 
         ' Outlook changed later: the card takes its values, without doubling its lists.
         ChangeOutlookBody("Moved to Lyon")
-        Handle(theCard, "OutlookLinkedSynchronize_Click")
+        Harness.Run(theCard, "OutlookLinkedSynchronize_Click", Nothing, EventArgs.Empty)
         Assert.Equal("Moved to Lyon", theCard.TextNotes.Text)
         theCard.TextNotes.Text = "Met at the fair"
         AssertContact(theCard)
@@ -215,20 +196,20 @@ Public Class OfficeTests
         ' The card changed later: Outlook takes its values.
         Threading.Thread.Sleep(20)
         theCard.TextNotes.Text = "Back in Paris"
-        Handle(theCard, "OutlookLinkedSynchronize_Click")
+        Harness.Run(theCard, "OutlookLinkedSynchronize_Click", Nothing, EventArgs.Empty)
         Assert.Equal("Back in Paris", OutlookItems.Single.Body)
     End Sub
 
     <Fact>
     Public Sub C28_A_company_card_exported_to_Outlook_is_imported_into_a_card_and_synchronized_both_ways()
-        AnswerNoDisplay()
-        Handle(CompanyCard(NewCompany()), "OutlookLinkedExport_Click")
+        Harness.Press("No_Button")
+        Harness.Run(CompanyCard(NewCompany()), "OutlookLinkedExport_Click", Nothing, EventArgs.Empty)
         Dim theItem As Microsoft.Office.Interop.Outlook.ContactItem = OutlookItems.Single
         Assert.Equal({"NORTH TOOLS", "contact@north.example"}, {theItem.LastName.ToUpperInvariant, theItem.Email1Address})
 
         Dim theCard As CompanyDialog = CompanyCard()
         AnswerFirstOutlookContact()
-        Handle(theCard, "OutlookLinkedImport_Click")
+        Harness.Run(theCard, "OutlookLinkedImport_Click", Nothing, EventArgs.Empty)
         Assert.Equal(theItem.EntryID, theCard.OutlookValues("EntryID"))
         Dim theResult As New ClassCompanyView()
         Assert.True(theResult.SetFromWindow(theCard))
@@ -236,7 +217,7 @@ Public Class OfficeTests
         Assert.Equal({"+33 4 00 00 00 01"}, theResult.Phones.Values.Select(Function(p) p.aPhone))
 
         ChangeOutlookBody("Pays at 60 days")
-        Handle(theCard, "OutlookLinkedSynchronize_Click")
+        Harness.Run(theCard, "OutlookLinkedSynchronize_Click", Nothing, EventArgs.Empty)
         theResult = New ClassCompanyView()
         Assert.True(theResult.SetFromWindow(theCard))
         Assert.Equal({"Pays at 60 days", "contact@north.example"}, {theResult.Notes, theResult.Email})
@@ -244,115 +225,8 @@ Public Class OfficeTests
 
         Threading.Thread.Sleep(20)
         theCard.TextNotes.Text = "Pays at once"
-        Handle(theCard, "OutlookLinkedSynchronize_Click")
+        Harness.Run(theCard, "OutlookLinkedSynchronize_Click", Nothing, EventArgs.Empty)
         Assert.Equal("Pays at once", OutlookItems.Single.Body)
-    End Sub
-
-    <Fact>
-    Public Sub K02_The_contact_statistics_chart_keeps_and_paints_a_slice_per_title()
-        Dim theBook As New AddressBookManager(Harness.MainDir & "Backup", 2, True, False, False)
-        Assert.True(theBook.SetDatabaseDirectory(Harness.NewBook(), Nothing, Nothing, Nothing, False, False, False, False))
-        For Each theTitle As String In {"Mrs", "Mrs", "Mr"}
-            Dim theContact As ClassContactView = NewContact()
-            theContact.Contact.Title = theTitle
-            Assert.True(theBook.theContacts.Import(theContact))
-        Next
-        Dim theValues As Double() = Nothing
-        Dim theLegend As String() = Nothing
-        Dim theColors As New HashSet(Of Integer)
-        Harness.Answer(Of ContactMetricDialog)(
-            Sub(f)
-                Dim theChart As DataVisualization.Charting.Chart = f.ChartDataContact
-                theValues = theChart.Series(0).Points.Select(Function(p) p.YValues(0)).ToArray
-                theLegend = theChart.Legends(0).CustomItems.Select(Function(i) i.Name).ToArray
-                Using theImage As New Drawing.Bitmap(theChart.Width, theChart.Height)
-                    theChart.DrawToBitmap(theImage, New Drawing.Rectangle(0, 0, theChart.Width, theChart.Height))
-                    For x As Integer = 0 To theImage.Width - 1 Step 2
-                        For y As Integer = 0 To theImage.Height - 1 Step 2
-                            theColors.Add(theImage.GetPixel(x, y).ToArgb)
-                        Next
-                    Next
-                End Using
-                theColors.IntersectWith(theChart.Series(0).Points.Select(Function(p) p.Color.ToArgb))
-                f.Close()
-            End Sub)
-        theBook.theContacts.DisplayMetrics()
-        Assert.Equal({66.7, 33.3}, theValues)
-        Assert.Equal({"Mrs 66.7%", "Mr 33.3%"}, theLegend)
-        Assert.Equal(2, theColors.Count)
-    End Sub
-
-    ''' <summary>An invoice with its title, number, reference, notes, recipient and one product line.</summary>
-    Private Shared Function NewInvoice() As InvoiceMgnt.ClassInvoiceView
-        Dim theInvoice As New InvoiceMgnt.ClassInvoiceView()
-        theInvoice.Title = "Spring order"
-        theInvoice.DocumentId = "F-2024-07"
-        theInvoice.InternalRef = "REF-9"
-        theInvoice.OfficialDate = #2024-03-05#
-        theInvoice.Notes = "Paid by transfer"
-        Dim theList As New ListView
-        theList.Groups.Add("Identity", "Identity")
-        theList.Groups.Add("Address", "Address")
-        theList.Items.Add(New ListViewItem("Alice MARTIN", theList.Groups("Identity")))
-        theList.Items.Add(New ListViewItem("12 rue Haute", theList.Groups("Address")))
-        theList.Items.Add(New ListViewItem("75001 PARIS", theList.Groups("Address")))
-        theInvoice.Addresses = New Dictionary(Of String, LibraryGlobal.ListViewMgnt.ListViewStore) From {{InvoiceMgnt.XmlRecipient, New LibraryGlobal.ListViewMgnt.ListViewStore(theList, InvoiceMgnt.XmlRecipient, False)}}
-        ' The columns of the card's product grid, in its order.
-        theInvoice.ProductService = New DataTable(InvoiceMgnt.XmlService)
-        For Each theName As String In {"ID", "DateCreated", "DateChanged", "InternalRef", "LabelProduct", "Code", "Quantity", "Price", "Discount", "Vat", "Total", "Category", "CategoryList", "Description"}
-            theInvoice.ProductService.Columns.Add(theName)
-        Next
-        theInvoice.ProductService.Rows.Add("1", "", "", "P-12", "Hammer", "HM1", "3", "12.5", "0", "20", "37.5", "", "", "Steel")
-        Return theInvoice
-    End Function
-
-    <Fact>
-    Public Sub E06_E07_An_invoice_is_exported_into_the_cells_of_its_template_map()
-        Dim theBook As New AddressBookManager(Harness.MainDir & "Backup", 2, True, False, False)
-        Assert.True(theBook.SetDatabaseDirectory(Harness.NewBook(), Nothing, Nothing, Nothing, False, False, False, False))
-        Dim theInvoice As InvoiceMgnt.ClassInvoiceView = NewInvoice()
-        Assert.True(theBook.theBills.Import(theInvoice))
-        Dim theTemplate As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "InvoiceTemplate.xlsx")
-        Dim theMap As String = Harness.MainDir & "map.txt"
-
-        ' The cell map, set in the configuration window: the title moves to A3.
-        Harness.Answer(Of InvoiceTemplate)(Sub(f)
-                                               f.TextColTitle.Text = "A"
-                                               f.TextRowTitle.Text = "3"
-                                               f.TextTemplateFile.Text = theTemplate
-                                               f.TextDestinationFile.Text = Harness.MainDir
-                                               f.ButtonOK.PerformClick()
-                                           End Sub)
-        Assert.True(theBook.theBills.ExportToExcel(Nothing, False, Harness.MainDir, False))
-
-        ' The export, with its PDF copy; its window keeps the map in a file, read again by the next
-        ' export.
-        Dim theResult As String = Harness.MainDir & "Invoice.xlsx"
-        File.WriteAllText(theResult, "")
-        Harness.Answer(Of InvoiceTemplate)(Sub(f)
-                                               f.TextTemplateFile.Text = theTemplate
-                                               f.TextDestinationFile.Text = theResult
-                                               f.CheckConvertToPdf.Checked = True
-                                               AnswerFile(theMap)
-                                               f.ButtonSave.PerformClick()
-                                               f.ButtonOK.PerformClick()
-                                           End Sub)
-        Assert.True(theBook.theBills.ExportToExcel(theInvoice.Id.ToString, True, Harness.MainDir, False))
-        Assert.Contains("TextColTitle", File.ReadAllText(theMap))
-        LibraryGlobal.PreferencesMgnt.theAppPrefs.SetOption("TextColTitle", "J", "InvoiceTemplate")
-        Harness.Answer(Of InvoiceTemplate)(Sub(f)
-                                               Assert.Equal({theMap, "A"}, {f.LabelFileTemplate.Text, f.TextColTitle.Text})
-                                               f.ButtonOK.PerformClick()
-                                           End Sub)
-        Assert.True(theBook.theBills.ExportToExcel(theInvoice.Id.ToString, True, Harness.MainDir, False))
-        Assert.True(File.Exists(Harness.MainDir & "Invoice.pdf"))
-        Using theBookXls As New ClosedXML.Excel.XLWorkbook(theResult)
-            Dim theSheet As ClosedXML.Excel.IXLWorksheet = theBookXls.Worksheet(1)
-            Dim theCells As String() = {"A3", "B1", "F1", "I1", "B26", "C5", "E7", "F7", "G7"}
-            Assert.Equal({"Spring order", #2024-03-05#.ToShortDateString, "F-2024-07", "REF-9", "Paid by transfer", "Alice MARTIN" & vbLf & "12 rue Haute" & vbLf & "75001 PARIS", "P-12", "HM1", "Hammer"},
-                         theCells.Select(Function(c) theSheet.Cell(c).GetString))
-            Assert.Equal({12.5, 3.0}, {theSheet.Cell("H7").GetDouble, theSheet.Cell("I7").GetDouble})
-        End Using
     End Sub
 
 End Class

@@ -5,43 +5,34 @@
 Public Class OptionsTests
     Implements IDisposable
 
-    Public Sub New()
-        ZipOptsDialogs.Messages.Clear()
-    End Sub
-
-    Private ReadOnly theDesktop As String = Environment.GetEnvironmentVariable("XDG_DESKTOP_DIR")
-
+    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
     Public Sub Dispose() Implements IDisposable.Dispose
-        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", theDesktop)
         Harness.Finish()
     End Sub
 
-    ''' <summary>
-    ''' A new folder theName under a Desktop folder of the test's own (the root of the
-    ''' folder windows).
-    ''' </summary>
-    Private Shared Function Desktop(theName As String) As String
-        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Harness.MainDir & "Desktop")
-        Dim theDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), theName)
-        Directory.CreateDirectory(theDir)
-        Return theDir
+    ' A new folder theName in the test's folder.
+    Private Shared Function NewFolder(theName As String) As String
+        Return Directory.CreateDirectory(Harness.MainDir & theName).FullName
     End Function
+
+    ' Answers the next colour window with a colour of its palette (dark cyan).
+    Private Shared Sub AnswerColor()
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Run(f.Controls.Cast(Of Control).First(Function(c) c.GetType().Name = "BaseColorControl").Controls(30), "OnClick", EventArgs.Empty)
+                                    f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                                End Sub, Function(f) TypeOf Harness.DialogOf(f) Is ColorDialog)
+    End Sub
 
     Private Shared Function Pref(theKey As String, Optional theSection As String = "Global") As String
         Return CStr(LibraryGlobal.PreferencesMgnt.GetPreferences(theKey, Nothing, theSection))
     End Function
 
-    ''' <summary>Raises an event of a control that no public member raises (lost focus, link click, timer tick).</summary>
-    Friend Shared Sub Raise(theObject As Object, theMethod As String, theArgs As EventArgs)
-        theObject.GetType().GetMethod(theMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public).Invoke(theObject, {theArgs})
-    End Sub
-
     <Fact>
     Public Sub H01_EachOptionIsSaved()
         Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
-        Dim theXsl As String = Desktop("xsl")
-        Dim theBackup As String = Desktop("Backup")
+        Dim theXsl As String = NewFolder("xsl")
+        Dim theBackup As String = NewFolder("Backup")
         Dim theDefaults As New List(Of String)
         Harness.Answer(Of AddressBookOptions)(Sub(o)
                                                   o.CheckOpenLastAddressBook.Checked = False
@@ -68,10 +59,10 @@ Public Class OptionsTests
                                                   o.TextPhoneWeb.Text = "https://phone.example.org/call?n="
                                                   o.TabContactManager.SelectedTab = o.TabPageSettings
                                                   o.TabSettings.SelectedTab = o.TabDisplay
-                                                  ZipOptsDialogs.AnswerFolder(theXsl)
+                                                  Harness.AnswerFolder(theXsl)
                                                   o.ButtonXslFolder.PerformClick()
                                                   o.TabSettings.SelectedTab = o.TabBackup
-                                                  ZipOptsDialogs.AnswerFolder(theBackup)
+                                                  Harness.AnswerFolder(theBackup)
                                                   o.ButtonBackupFolder.PerformClick()
                                                   o.TabSettings.SelectedTab = o.TabColor
                                                   For Each theButton As Button In {o.ButtonDefaultBackgroundColor, o.ButtonDefaultTableLineColor1, o.ButtonDefaultTableLineColor2,
@@ -82,7 +73,7 @@ Public Class OptionsTests
                                                   o.ListLanguage.SelectedItem = "France"
                                                   o.OK_Button.PerformClick()
                                               End Sub)
-        ZipOptsDialogs.AnswerOk()
+        Harness.Press("OK_Button")
         theMain.ButtonStatusOptionsDisplay.PerformClick()
 
         Assert.Equal({"True", "True", "True", "9", "False", "False", "False", "False", "True"},
@@ -101,11 +92,6 @@ Public Class OptionsTests
         Assert.Equal("France", LibraryGlobal.LanguageMgnt.currentLanguage.currentCountry)
         Assert.Equal(Drawing.Color.LightGray.ToArgb, theMain.DataGridContact.RowsDefaultCellStyle.BackColor.ToArgb)
         Assert.Equal(CInt(theDefaults(0)), theMain.ChartContact.BackColor.ToArgb)
-    End Sub
-
-    ''' <summary>Clicks a link label as the user does.</summary>
-    Private Shared Sub ClickLink(theLink As LinkLabel)
-        Raise(theLink, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(theLink.Links(0)))
     End Sub
 
     <Fact>
@@ -133,9 +119,9 @@ Public Class OptionsTests
         Assert.Equal({theSecond, theFirst, ""}, {theLauncher.FileMenuRecentFile1.Text, theLauncher.FileMenuRecentFile2.Text, theLauncher.FileMenuRecentFile3.Text})
         ' A new main window opens the last book (the option's default), then the one clicked.
         For i As Integer = 1 To 2
-            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
+            Harness.AnswerShareware()
         Next
-        ClickLink(theLauncher.FileMenuRecentFile2)
+        Harness.ClickLink(theLauncher.FileMenuRecentFile2)
         Harness.Pump()
         Assert.True(theLauncher.IsDisposed)
         Assert.True(mainForm.Visible)
@@ -147,7 +133,7 @@ Public Class OptionsTests
         theLauncher.Show()
         Harness.Pump()
         Assert.Equal(theFirst, theLauncher.FileMenuRecentFile1.Text)
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
+        Harness.AnswerShareware()
         theLauncher.ButtonLaunchCAM.PerformClick()
         Harness.Pump()
         Assert.True(theLauncher.IsDisposed)
@@ -160,13 +146,12 @@ Public Class OptionsTests
     Public Sub H01_TheOptionsAreUsed()
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
-        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
+        Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
-        Harness.Opened()
         Dim theColor As Integer = 0
-        Dim theXsl As String = Desktop("xsl")
+        Dim theXsl As String = NewFolder("xsl")
         File.WriteAllText(Path.Combine(theXsl, "style.css"), "/* the chosen style */")
-        Dim theBackup As String = Desktop("Backup")
+        Dim theBackup As String = NewFolder("Backup")
         Harness.Answer(Of AddressBookOptions)(Sub(o)
                                                   o.CheckSetPhoneWeb.Checked = True
                                                   o.TextPhoneWeb.Text = "https://phone.example.org/call?n="
@@ -175,13 +160,13 @@ Public Class OptionsTests
                                                   o.OptionDurationAutoClose.Value = 3
                                                   o.TabContactManager.SelectedTab = o.TabPageSettings
                                                   o.TabSettings.SelectedTab = o.TabDisplay
-                                                  ZipOptsDialogs.AnswerFolder(theXsl)
+                                                  Harness.AnswerFolder(theXsl)
                                                   o.ButtonXslFolder.PerformClick()
                                                   o.TabSettings.SelectedTab = o.TabBackup
-                                                  ZipOptsDialogs.AnswerFolder(theBackup)
+                                                  Harness.AnswerFolder(theBackup)
                                                   o.ButtonBackupFolder.PerformClick()
                                                   o.TabSettings.SelectedTab = o.TabColor
-                                                  ZipOptsDialogs.AnswerColor()
+                                                  AnswerColor()
                                                   o.ButtonSelectTableLineColor1.PerformClick()
                                                   theColor = o.ButtonSelectTableLineColor1.BackColor.ToArgb
                                                   o.OK_Button.PerformClick()
@@ -195,25 +180,25 @@ Public Class OptionsTests
         theMain.ToolContactPhone.PerformButtonClick()
         Assert.Equal({"https://phone.example.org/call?n=047512341"}, Harness.Opened())
         ' Left alone for the duration chosen (in ticks of the timer), the book is closed.
-        Raise(theMain, "OnActivated", EventArgs.Empty)
+        Harness.Run(theMain, "OnActivated", EventArgs.Empty)
         Assert.False(theMain.TimerInstant.Enabled)
-        Raise(theMain, "OnDeactivate", EventArgs.Empty)
+        Harness.Run(theMain, "OnDeactivate", EventArgs.Empty)
         Assert.True(theMain.TimerInstant.Enabled)
-        Raise(theMain.TimerInstant, "OnTick", EventArgs.Empty)
+        Harness.Run(theMain.TimerInstant, "OnTick", EventArgs.Empty)
         Assert.Equal(1, theMain.DataGridContact.Rows.Count)
-        Raise(theMain.TimerInstant, "OnTick", EventArgs.Empty)
+        Harness.Run(theMain.TimerInstant, "OnTick", EventArgs.Empty)
         Assert.False(theMain.TimerInstant.Enabled)
         Assert.True(theMain.BaseMenuItemOpen.Enabled)
         Assert.Equal(0, theMain.DataGridContact.Rows.Count)
         ' A new book takes its style from the XSL folder chosen.
-        Dim theNew As String = Desktop("New")
-        ZipOptsDialogs.AnswerFolder(theNew)
-        Harness.Answer(Of AddressBookProperties)(Sub(p) p.ButtonOK.PerformClick())
+        Dim theNew As String = NewFolder("New")
+        Harness.AnswerFolder(theNew)
+        Harness.AnswerProperties()
         theMain.BaseMenuItemNew.PerformClick()
         Assert.Equal("/* the chosen style */", File.ReadAllText(Path.Combine(theNew, "style.css")))
         ' A book opened keeps its backups in the folder chosen.
         theMain = Harness.ShowMain(theBook)
-        Harness.Answer(Of AddressBookProperties)(Sub(p) p.ButtonOK.PerformClick())
+        Harness.AnswerProperties()
         theMain.BaseMenuItemProperties.PerformClick()
         Assert.Contains(Directory.GetFiles(theBackup), Function(f) Path.GetFileName(f).Contains("AddressBook"))
     End Sub
@@ -222,7 +207,7 @@ Public Class OptionsTests
     Public Sub H03_APasswordEncryptsEveryFileOfTheBookThatThenOpensWithIt()
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
-        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
+        Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theStates As New List(Of Boolean)
         Harness.Answer(Of AddressBookProperties)(Sub(p)
@@ -246,7 +231,7 @@ Public Class OptionsTests
         Assert.DoesNotContain("North", File.ReadAllText(theBook & "AddressBook.xml"))
 
         ' Opened again, the book asks its password and shows its contact.
-        ZipOptsDialogs.AnswerText("s3cret")
+        Harness.AnswerText("s3cret")
         theMain = Harness.ShowMain(theBook)
         Assert.Equal(1, theMain.DataGridContact.Rows.Count)
         Harness.Answer(Of AddressBookProperties)(Sub(p)
@@ -267,7 +252,7 @@ Public Class OptionsTests
     Public Sub H03_AWrongPasswordOrNoneOpensNothing()
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
-        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
+        Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Harness.Answer(Of AddressBookProperties)(Sub(p)
                                                      p.PropertyPasswordOn.Checked = True
@@ -278,8 +263,8 @@ Public Class OptionsTests
         theMain.BaseMenuItemProperties.PerformClick()
         Dim theErrors As New List(Of String)
         For Each thePassword As String In {"wrong", ""}
-            ZipOptsDialogs.AnswerText(thePassword)
-            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"), Function(f) f.Text = "Shareware")
+            Harness.AnswerText(thePassword)
+            Harness.AnswerShareware()
             ShowAddressBook(theBook)
             Harness.Pump()
             Assert.Equal(0, theMain.DataGridContact.Rows.Count)
@@ -322,8 +307,7 @@ Public Class OptionsTests
         theMain.BaseMenuItemProperties.PerformClick()
         Dim theChosen As String = theTexts(0) & ";Suppliers"
         Assert.Equal({theTexts(0), theChosen, CStr(AddressBookMgnt.GetDefaultContactCategories().Count + 1), theChosen}, theTexts)
-        Dim theProperties As New Xml.XmlDocument
-        theProperties.Load(theBook & "AddressBook.xml")
+        Dim theProperties As Xml.XmlDocument = Harness.LoadXml(theBook & "AddressBook.xml")
         Assert.Equal(theChosen, theProperties.SelectSingleNode("/Root/AddressBook/ContactCategory").InnerText)
         Assert.Equal("False", theProperties.SelectSingleNode("/Root/AddressBook/Categories").InnerText)
         ' The contacts page lists them.
@@ -339,8 +323,8 @@ Public Class OptionsTests
         Harness.Answer(Of AddressBookProperties)(Sub(p)
                                                      p.TabProperty.SelectedTab = p.TabPageCategory
                                                      p.ListViewHistoryStatus.Items(1).Selected = True
-                                                     ZipOptsDialogs.AnswerText("Called back")
-                                                     Raise(p.ListViewHistoryStatus, "OnDoubleClick", EventArgs.Empty)
+                                                     Harness.AnswerText("Called back")
+                                                     Harness.Run(p.ListViewHistoryStatus, "OnDoubleClick", EventArgs.Empty)
                                                      p.ButtonOK.PerformClick()
                                                  End Sub)
         theMain.BaseMenuItemProperties.PerformClick()
@@ -363,42 +347,6 @@ Public Class OptionsTests
                                                  End Sub)
         theMain.BaseMenuItemProperties.PerformClick()
         Assert.Equal(theDefaults, theLabels)
-    End Sub
-
-    <Fact>
-    Public Sub H06_TheDefaultsSavedInTheInvoiceCardFillTheNextNewInvoice()
-        Harness.Start()
-        Dim theBook As String = Harness.NewBook()
-        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
-        theMain.TabDatabase.SelectedTab = theMain.TabPageInvoice
-        Dim theShown As New List(Of String)
-        Harness.Answer(Of InvoiceDialog)(Sub(d)
-                                             d.ListInvoiceType.SelectedIndex = d.ListInvoiceType.Items.Count - 1
-                                             d.ListInvoiceStatus.SelectedIndex = d.ListInvoiceStatus.Items.Count - 1
-                                             theShown.AddRange({d.ListInvoiceType.Text, d.ListInvoiceStatus.Text})
-                                             d.ButtonSetDefault.PerformClick()
-                                             d.TextInformation.Text = "Paid within 30 days"
-                                             d.ToolNotesSetDefault.PerformClick()
-                                             d.DataGridCustom.Rows.Add("Order", "A-12")
-                                             d.ToolCustomSetDefault.PerformClick()
-                                             d.TabInvoiceDetails.SelectedTab = d.TabPageTax
-                                             d.TextSpecialTaxLabel1.Text = "Eco"
-                                             d.TextSpecialTax1.Text = "2.5"
-                                             d.CheckSpecialTax1.Checked = True
-                                             d.ButtonTaxSetDefault.PerformClick()
-                                             d.Cancel_Button.PerformClick()
-                                         End Sub)
-        theMain.ToolInvoiceAdd.PerformClick()
-        Harness.Answer(Of InvoiceDialog)(Sub(d)
-                                             theShown.AddRange({d.ListInvoiceType.Text, d.ListInvoiceStatus.Text, d.TextInformation.Text, d.TextSpecialTaxLabel1.Text, CDec(d.TextSpecialTax1.Text).ToString("0.##", Globalization.CultureInfo.InvariantCulture), d.CheckSpecialTax1.Checked.ToString})
-                                             theShown.AddRange(d.DataGridCustom.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)))
-                                             d.Cancel_Button.PerformClick()
-                                         End Sub)
-        theMain.ToolInvoiceAdd.PerformClick()
-        ' The type and status chosen, the notes, the first tax and the custom field come back.
-        Assert.Equal(theShown.Take(2), theShown.Skip(2).Take(2))
-        Assert.Equal({"Paid within 30 days", "Eco", "2.5", "True"}, theShown.Skip(4).Take(4))
-        Assert.Contains("Order=A-12", theShown.Skip(8))
     End Sub
 
 End Class

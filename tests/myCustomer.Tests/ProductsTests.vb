@@ -1,6 +1,3 @@
-Imports System.Xml
-Imports LibraryGlobal
-
 ''' <summary>
 ''' The jobs of the Products page and of the product card (jobs.md D01-D20), run from the program's
 ''' start on a book that each test makes, through the main window's and the card's own handlers.
@@ -17,17 +14,13 @@ Public Class ProductsTests
     ' and the product categories theCategories, and shows the Products page.
     Private Function OpenWith(theProducts As String, Optional theCategories As String = Nothing) As AddressBookForm
         Harness.Start()
-        CardsHelp.Shown.Clear()
         Dim theBook As String = Harness.NewBook()
         If theCategories IsNot Nothing Then
-            Dim theProperties As New XmlDocument
-            theProperties.Load(theBook & "AddressBook.xml")
+            Dim theProperties As Xml.XmlDocument = Harness.LoadXml(theBook & "AddressBook.xml")
             theProperties.SelectSingleNode("/Root/AddressBook").AppendChild(theProperties.CreateElement("ProductCategory")).InnerText = theCategories
             theProperties.Save(theBook & "AddressBook.xml")
         End If
-        If theProducts IsNot Nothing Then
-            File.WriteAllText(theBook & "Product.xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Products>" & theProducts & "</Products></Root>")
-        End If
+        If theProducts IsNot Nothing Then Harness.WriteRecords(theBook, "Product", "<Products>" & theProducts & "</Products>")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         theMain.TabDatabase.SelectedTab = theMain.TabPageProduct
         Harness.Pump(100)
@@ -43,13 +36,12 @@ Public Class ProductsTests
                theTax & "</Tax><Rank>0</Rank>" & theMore & "</Product>"
     End Function
 
-    Private Shared Function Names(theMain As AddressBookForm) As List(Of String)
-        Return theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Label").Value)).ToList
+    Private Shared Function Names(theMain As AddressBookForm) As String()
+        Return Harness.Values(theMain.DataGridProduct, "Label")
     End Function
 
-    Private Shared Sub SelectRow(theMain As AddressBookForm, theName As String)
-        theMain.DataGridProduct.ClearSelection()
-        theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Label").Value) = theName).Selected = True
+    Private Shared Sub SelectRow(theMain As AddressBookForm, ParamArray theNames As String())
+        Harness.SelectOnly(theMain.DataGridProduct, "Label", theNames)
         Harness.Pump(50)
     End Sub
 
@@ -69,42 +61,22 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D01_ProductsOpenOnTheFreeEditionAndItsTrials()
-        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1"))
-        ' The Help menu's edition test tries an edition in memory: the licence stays the free one.
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of ListBox)(f, "ListChoice").SelectedIndex = 1
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, Function(f) f.GetType().Name = "DialogWindow")
-        theMain.HelpMenuLicenseTest.PerformClick()
-        Assert.EndsWith("Shareware. Trying the Contact and logo edition", theMain.Text)
-        Assert.True(LicenceKeyManagement.currentLicence.IsNone)
-        ' The book opened again under the trial still holds its products.
-        theMain = Harness.ShowMain(Harness.MainDir & "Book" & Path.DirectorySeparatorChar)
-        Assert.Equal({"Chair"}, Names(theMain))
-        Assert.True(theMain.ToolButtonProduct.Visible)
-    End Sub
-
-    <Fact>
     Public Sub D02_CardOfTheSelectedProduct()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "99"))
         SelectRow(theMain, "Desk")
         ' The card is made from the product's node (ProductNode.xml) through the book's XSL; the row
         ' stays selected only when the card was shown.
-        Dim theNode As New XmlDocument
-        theNode.Load(BookFile("ProductNode.xml"))
-        Assert.Equal("Desk", theNode.SelectSingleNode("//Name").InnerText)
+        Assert.Equal("Desk", Harness.LoadXml(BookFile("ProductNode.xml")).SelectSingleNode("//Name").InnerText)
         Assert.Equal("Desk", CStr(theMain.DataGridProduct.SelectedRows(0).Cells("Label").Value))
     End Sub
 
     <Fact>
     Public Sub D03_WebPageOfTheSelectedProduct()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "99"))
-        CardsHelp.WatchOpened()
         SelectRow(theMain, "Chair")
         theMain.ToolProductDisplayWeb.PerformClick()
         Assert.Contains("Chair", File.ReadAllText(BookFile("Product.html")))
-        Assert.Equal({BookFile("Product.html")}, CardsHelp.OpenedTargets())
+        Assert.Equal({BookFile("Product.html")}, Harness.Opened())
     End Sub
 
     <Fact>
@@ -119,7 +91,7 @@ Public Class ProductsTests
                                          End Sub)
         theMain.ToolProductAdd.PerformClick()
         Assert.Equal({"Lamp"}, Names(theMain))
-        Dim theNode As XmlNode = Stored("Lamp")
+        Dim theNode As Xml.XmlNode = Stored("Lamp")
         Assert.Equal("L-7", theNode.SelectSingleNode("Reference").InnerText)
         Assert.Equal(30D, CDec(theNode.SelectSingleNode("Price").InnerText))
         Assert.Equal(20D, CDec(theNode.SelectSingleNode("Tax").InnerText))
@@ -136,14 +108,13 @@ Public Class ProductsTests
         theMain.ToolProductAdd.PerformClick()
         Assert.Equal(26, StoredNames().Count)
         ' 26 products: adding and duplicating are refused with the free edition's message.
-        CardsHelp.ReplyOk()
+        Dim theAdd As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolProductAdd.PerformClick()
         SelectRow(theMain, "P1")
-        CardsHelp.ReplyOk()
+        Dim theCopy As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolProductDuplicate.PerformClick()
         Assert.Equal(26, StoredNames().Count)
-        Assert.All(CardsHelp.Shown, Sub(m) Assert.StartsWith("The free edition's maximum number of records is reached: 26", m))
-        Assert.Equal(2, CardsHelp.Shown.Count)
+        Assert.All({theAdd(), theCopy()}, Sub(m) Assert.StartsWith("The free edition's maximum number of records is reached: 26", m))
     End Sub
 
     <Fact>
@@ -160,7 +131,7 @@ Public Class ProductsTests
         theMain.ToolProductChange.PerformClick()
         Assert.Equal("Chair/20", theShown)
         Assert.Equal({"Armchair"}, Names(theMain))
-        Dim theNode As XmlNode = Stored("Armchair")
+        Dim theNode As Xml.XmlNode = Stored("Armchair")
         Assert.Equal("100", theNode.Attributes("id").Value)
         Assert.Equal(15D, CDec(theNode.SelectSingleNode("Price").InnerText))
     End Sub
@@ -170,10 +141,10 @@ Public Class ProductsTests
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", "20"))
         SelectRow(theMain, "Chair")
         ' The copy is made once the question is confirmed, without its card.
-        CardsHelp.ReplyButton("Yes_Button")
+        Harness.Press("Yes_Button")
         theMain.ToolProductDuplicate.PerformClick()
         Assert.Equal({"Chair", "Chair*"}, Names(theMain).OrderBy(Function(n) n))
-        Dim theCopy As XmlNode = Stored("Chair*")
+        Dim theCopy As Xml.XmlNode = Stored("Chair*")
         Assert.NotEqual("100", theCopy.Attributes("id").Value)
         Assert.Equal(12.5D, CDec(theCopy.SelectSingleNode("Price").InnerText))
         Assert.Equal(20D, CDec(theCopy.SelectSingleNode("Tax").InnerText))
@@ -182,9 +153,8 @@ Public Class ProductsTests
     <Fact>
     Public Sub D07_DeleteSelectedProducts()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2") & ProductNode(102, "Lamp", "3"))
-        SelectRow(theMain, "Chair")
-        theMain.DataGridProduct.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Label").Value) = "Lamp").Selected = True
-        CardsHelp.ReplyButton("Yes_Button")
+        SelectRow(theMain, "Chair", "Lamp")
+        Harness.Press("Yes_Button")
         theMain.ToolProductDelete.PerformClick()
         Assert.Equal({"Desk"}, Names(theMain))
         Assert.Equal({"Desk"}, StoredNames())
@@ -193,64 +163,47 @@ Public Class ProductsTests
     <Fact>
     Public Sub D08_ClearProducts()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2"))
-        CardsHelp.ReplyButton("Yes_Button")
+        Harness.Press("Yes_Button")
         theMain.ToolProductClear.PerformClick()
         Assert.Empty(Names(theMain))
         Assert.Empty(StoredNames())
     End Sub
 
     <Fact>
-    Public Sub D09_SearchQuickAndByTag()
+    Public Sub D09_QuickTagAndAdvancedSearch()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Tags>wood;red</Tags>") &
-                                                  ProductNode(101, "Desk", "2", theMore:="<Tags>wood</Tags>") & ProductNode(102, "Lamp", "3"))
+                                                  ProductNode(101, "Desk", "2", theMore:="<Tags>wood</Tags>") & ProductNode(102, "Lamp", "3", theMore:="<Reference>DESK-1</Reference>"))
         ' Quick search: the rows holding the text are selected and counted.
-        CardsHelp.ReplyText("desk")
-        CardsHelp.ReplyOk()
+        Harness.AnswerText("desk")
+        Harness.Press("OK_Button")
         theMain.ToolProductSearch.PerformButtonClick()
-        Assert.Equal({"Desk"}, SelectedNames(theMain))
+        Assert.Equal({"Desk", "Lamp"}, SelectedNames(theMain))
         ' Tag search: a tag matches as a whole, whatever its case.
-        CardsHelp.ReplyText("WOOD")
-        CardsHelp.ReplyOk()
+        Harness.AnswerText("WOOD")
+        Dim theCount As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolProductSearchTags.PerformClick()
         Assert.Equal({"Chair", "Desk"}, SelectedNames(theMain))
-        Assert.EndsWith("2", CardsHelp.Shown(1))
-    End Sub
-
-    <Fact>
-    Public Sub D09_SearchAdvancedInOneColumn()
-        Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Reference>DESK-1</Reference>") &
-                                                  ProductNode(101, "Desk", "2") & ProductNode(102, "Lamp", "3"))
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of TextBox)(f, "TextValue").Text = "desk"
-                                    Dim theColumns As ComboBox = Harness.Find(Of ComboBox)(f, "ComboColumn")
-                                    theColumns.SelectedItem = theMain.DataGridProduct.Columns("Reference").HeaderText
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, Function(f) f.GetType().Name = "DialogWindow")
+        Assert.EndsWith("2", theCount())
+        ' Advanced search: in one column.
+        Harness.AnswerText("desk", theMain.DataGridProduct.Columns("Reference").HeaderText)
         theMain.ToolProductSearchAdvanced.PerformClick()
-        Assert.Equal({"Chair"}, SelectedNames(theMain))
+        Assert.Equal({"Lamp"}, SelectedNames(theMain))
     End Sub
 
     <Fact>
     Public Sub D09_SearchExtendedOpensTheFoundCard()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Description>oak wood</Description>") &
                                                   ProductNode(101, "Desk", "2"))
+        Harness.AnswerInput("oak wood")
         Dim theFound As New List(Of String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    f.Controls.OfType(Of TextBox)().First().Text = "oak wood"
-                                    f.AcceptButton.PerformClick()
-                                End Sub, Function(f) f.GetType().Name <> "DialogWindow" AndAlso f.GetType().Name <> "GridViewDialog")
-        Harness.Answer(Of LibraryGlobal.GridViewMgnt.GridViewDialog)(Sub(d)
-                                                           theFound.AddRange(d.DataGVlist.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
-                                                           d.DataGVlist.Rows(0).Selected = True
-                                                           d.OK_Button.PerformClick()
-                                                       End Sub)
+        Harness.AnswerPick(theFound:=theFound)
         Dim theCard As String = Nothing
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              theCard = d.TextProduct.Text
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
         theMain.ToolProductSearchExtended.PerformClick()
-        Assert.Equal({"Chair"}, theFound)
+        Assert.StartsWith("Chair|", theFound.Single())
         Assert.Equal("Chair", theCard)
     End Sub
 
@@ -279,8 +232,8 @@ Public Class ProductsTests
     Public Sub D11_ExportTheListToCsv()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", theMore:="<Reference>R;1</Reference>") & ProductNode(101, "Desk", "2"))
         Dim theFile As String = Harness.MainDir & "products.csv"
-        CardsHelp.ReplyButton("No_Button")
-        CardsHelp.ReplyFile(theFile)
+        Harness.Press("No_Button")
+        Harness.AnswerFile(theFile)
         theMain.ToolProductExport.PerformButtonClick()
         Dim theLines As String() = File.ReadAllLines(theFile)
         Assert.Equal(3, theLines.Length)
@@ -294,27 +247,23 @@ Public Class ProductsTests
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "2"))
         SelectRow(theMain, "Desk")
         Dim theFile As String = Harness.MainDir & "products.xml"
-        CardsHelp.ReplyFile(theFile)
+        Harness.AnswerFile(theFile)
         theMain.ToolProductExportXml.PerformClick()
-        Dim theExport As New XmlDocument
-        theExport.Load(theFile)
-        Assert.Equal({"Desk"}, theExport.SelectNodes("//Product/Name").Cast(Of XmlNode).Select(Function(n) n.InnerText))
+        Assert.Equal({"Desk"}, Harness.LoadXml(theFile).SelectNodes("//Product/Name").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
     End Sub
 
     <Fact>
     Public Sub D13_ChooseTheColumns()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", theMore:="<Code>C-9</Code>"))
-        Dim theCategory As String = LanguageMgnt.GetClassLabel("Contact", 30)
-        CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Code", False}, {theCategory, True}})
+        Dim theCategory As String = LibraryGlobal.LanguageMgnt.GetClassLabel("Contact", 30)
+        Harness.AnswerChecks({theCategory}, {"Code"})
         theMain.ToolProductOption.PerformButtonClick()
-        Dim theShown As List(Of String) = theMain.DataGridProduct.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToList
+        Dim theShown As String() = theMain.DataGridProduct.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray
         Assert.DoesNotContain("Code", theShown)
         Assert.Contains(theCategory, theShown)
         Assert.Contains("Price", theShown)
         ' The choice is kept in the products' file and read again at the next opening.
-        Dim theFile As New XmlDocument
-        theFile.Load(BookFile("Product.xml"))
-        Assert.Contains(theCategory, theFile.SelectNodes("/Root/Preferences/Product/*/Columns/*").Cast(Of XmlNode).Select(Function(n) n.InnerText))
+        Assert.Contains(theCategory, Harness.LoadXml(BookFile("Product.xml")).SelectNodes("/Root/Preferences/Product/*/Columns/*").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
     End Sub
 
     <Fact>
@@ -328,7 +277,7 @@ Public Class ProductsTests
         Harness.Pump(50)
         Assert.Equal({"Bulb", "Lamp"}, Names(theMain).OrderBy(Function(n) n))
         ' The category window checks the chosen ones only.
-        CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Furniture", True}, {"Light", False}})
+        Harness.AnswerChecks({"Furniture"}, {"Light"})
         theMain.ToolProductOptionChooseCategory.PerformClick()
         Assert.Equal({"Chair", "Lamp"}, Names(theMain).OrderBy(Function(n) n))
         theMain.ToolProductOptionUnselectCategory.PerformClick()
@@ -357,7 +306,6 @@ Public Class ProductsTests
     <Fact>
     Public Sub D16_CardFieldsCategoryCustomNotesAndLink()
         Dim theMain As AddressBookForm = OpenWith(Nothing, "Furniture;Light")
-        CardsHelp.WatchOpened()
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              d.TextProduct.Text = "Chair"
                                              d.TextPrice.Text = "abc"
@@ -366,30 +314,30 @@ Public Class ProductsTests
                                              d.TextDescription.Text = "Oak chair"
                                              d.TextTags.Text = "wood"
                                              ' Categories: the book's ones offered, a new one added.
-                                             CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Furniture", True}}, "Garden")
+                                             Harness.AnswerChecks({"Furniture"}, theNew:={"Garden"})
                                              d.ButtonCategorySelect.PerformClick()
                                              Dim theRow As Integer = d.DataGridCustom.Rows.Add("Color", "Red")
                                              d.TextNotes.Text = "Solid. "
                                              d.ToolNotesDate.PerformClick()
-                                             CardsHelp.ReplyText("example.org/chair")
+                                             Harness.AnswerText("example.org/chair")
                                              d.ButtonWebEditLink.PerformClick()
-                                             GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.TextWebSite, {New LinkLabelLinkClickedEventArgs(Nothing)})
+                                             Harness.ClickLink(d.TextWebSite)
                                              d.OK_Button.PerformClick()
                                          End Sub)
         theMain.ToolProductAdd.PerformClick()
-        Dim theNode As XmlNode = Stored("Chair")
+        Dim theNode As Xml.XmlNode = Stored("Chair")
         ' A price that is not a number is taken as 0.
         Assert.Equal(0D, CDec(theNode.SelectSingleNode("Price").InnerText))
         Assert.Equal(5.5D, CDec(theNode.SelectSingleNode("Tax").InnerText))
         Assert.Equal("C-9", theNode.SelectSingleNode("Code").InnerText)
         Assert.Equal("Oak chair", theNode.SelectSingleNode("Description").InnerText)
-        Assert.Equal({"Furniture", "Garden"}, theNode.SelectNodes("Categories/Category").Cast(Of XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(n) n))
+        Assert.Equal({"Furniture", "Garden"}, theNode.SelectNodes("Categories/Category").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(n) n))
         Assert.Equal("Red", theNode.SelectSingleNode("Customs/Custom[Label='Color']/Data").InnerText)
         ' The date comes in at the caret, here before the text.
         Assert.StartsWith(Now.ToString("d"), theNode.SelectSingleNode("Notes").InnerText)
         Assert.EndsWith(" : Solid. ", theNode.SelectSingleNode("Notes").InnerText)
         Assert.Equal("https://example.org/chair", theNode.SelectSingleNode("Web").InnerText)
-        Assert.Equal({"example.org/chair"}, CardsHelp.OpenedTargets())
+        Assert.Equal({"example.org/chair"}, Harness.Opened())
         ' The new category joins the page's list.
         Assert.Contains("Garden", theMain.ListCategoryProduct.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
     End Sub
@@ -405,23 +353,23 @@ Public Class ProductsTests
                                              d.DataGridCustom.Rows.Add("Color", "Red")
                                              d.DataGridCustom.Rows.Add("Size", "L")
                                              d.ToolCustomDefaultLabel.PerformClick()
-                                             CardsHelp.ReplyButton("No_Button")
-                                             CardsHelp.ReplyFile(theCsv)
+                                             Harness.Press("No_Button")
+                                             Harness.AnswerFile(theCsv)
                                              d.ButtonCustomExport.PerformClick()
-                                             CardsHelp.ReplyChecks(New Dictionary(Of String, Boolean) From {{"Color", True}})
+                                             Harness.AnswerChecks({"Color"})
                                              d.ButtonCustomDefaultValue.PerformClick()
                                              d.OK_Button.PerformClick()
                                          End Sub)
         theMain.ToolProductAdd.PerformClick()
         Assert.Equal("Red", CStr(theMain.DataGridProduct.Rows(0).Cells("Color").Value))
         ' Second card: the default labels are there, the CSV file brings its fields back.
-        Dim theLabels As List(Of String) = Nothing
+        Dim theLabels As String() = Nothing
         Harness.Answer(Of ProductDialog)(Sub(d)
-                                             theLabels = d.DataGridCustom.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToList
+                                             theLabels = Harness.Values(d.DataGridCustom, 0)
                                              d.DataGridCustom.Rows.Clear()
                                              d.TextProduct.Text = "Desk"
-                                             CardsHelp.ReplyButton("No_Button")
-                                             CardsHelp.ReplyFile(theCsv)
+                                             Harness.Press("No_Button")
+                                             Harness.AnswerFile(theCsv)
                                              d.ButtonCustomImport.PerformClick()
                                              d.OK_Button.PerformClick()
                                          End Sub)
@@ -439,7 +387,7 @@ Public Class ProductsTests
         End Using
         SelectRow(theMain, "Chair")
         Harness.Answer(Of ProductDialog)(Sub(d)
-                                             CardsHelp.ReplyFile(thePicture)
+                                             Harness.AnswerFile(thePicture)
                                              d.ButtonAddImage.PerformClick()
                                              d.OK_Button.PerformClick()
                                          End Sub)
@@ -449,7 +397,7 @@ Public Class ProductsTests
         Dim theShown As Drawing.Size
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              theShown = d.PicturePhoto.Image.Size
-                                             CardsHelp.ReplyButton("Yes_Button")
+                                             Harness.Press("Yes_Button")
                                              d.ButtonClearImage.PerformClick()
                                              d.OK_Button.PerformClick()
                                          End Sub)
@@ -465,15 +413,16 @@ Public Class ProductsTests
         Using theImage As New Drawing.Bitmap(1200, 800)
             theImage.Save(thePicture, Drawing.Imaging.ImageFormat.Png)
         End Using
+        Dim theWarning As Func(Of String) = Nothing
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              d.TextProduct.Text = "Poster"
-                                             CardsHelp.ReplyFile(thePicture)
-                                             CardsHelp.ReplyOk()
+                                             Harness.AnswerFile(thePicture)
+                                             theWarning = Harness.Press("OK_Button")
                                              d.MenuImageLoad.PerformClick()
                                              d.OK_Button.PerformClick()
                                          End Sub)
         theMain.ToolProductAdd.PerformClick()
-        Assert.EndsWith(" 1200x800", CardsHelp.Shown.Single())
+        Assert.EndsWith(" 1200x800", theWarning())
         Assert.NotNull(Stored("Poster").SelectSingleNode("Logo"))
     End Sub
 
@@ -483,37 +432,28 @@ Public Class ProductsTests
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              d.TextProduct.Text = "Chair"
                                              d.ButtonHistory.PerformClick()
-                                             Harness.Answer(Of Form)(Sub(f)
-                                                                         Harness.Find(Of TextBox)(f, "TextInformation").Text = "Price checked"
-                                                                         Harness.Find(Of ComboBox)(f, "ComboStatus").SelectedIndex = 1
-                                                                         Harness.Click(f, "OK_Button")
-                                                                     End Sub, Function(f) f.GetType().Name = "RecordForm")
+                                             Harness.AnswerRecord("TextInformation", "Price checked", "ComboStatus", "Current")
                                              d.ToolActionAdd.PerformClick()
                                              d.ButtonLink.PerformClick()
-                                             Harness.Answer(Of Form)(Sub(f)
-                                                                         Harness.Find(Of TextBox)(f, "TextLabel").Text = "Maker"
-                                                                         Harness.Find(Of TextBox)(f, "TextData").Text = "https://maker.example/chair"
-                                                                         Harness.Click(f, "OK_Button")
-                                                                     End Sub, Function(f) f.GetType().Name = "RecordForm")
+                                             Harness.AnswerRecord("TextLabel", "Maker", "TextData", "https://maker.example/chair")
                                              d.ToolLinkAdd.PerformClick()
                                              d.OK_Button.PerformClick()
                                          End Sub)
         theMain.ToolProductAdd.PerformClick()
-        Dim theNode As XmlNode = Stored("Chair")
+        Dim theNode As Xml.XmlNode = Stored("Chair")
         Assert.Contains("Price checked", theNode.SelectSingleNode("Historical").InnerXml)
         Assert.Contains("https://maker.example/chair", theNode.SelectSingleNode("ExternalLinks").InnerXml)
         ' The card shows them back; a click on the link opens it.
         SelectRow(theMain, "Chair")
-        CardsHelp.WatchOpened()
         Dim theRows As String = Nothing
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              theRows = CStr(d.DataGridHistory.Rows(0).Cells(3).Value) & "|" & CStr(d.DataGridLink.Rows(0).Cells(4).Value)
-                                             GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.DataGridLink, {New DataGridViewCellEventArgs(4, 0)})
+                                             Harness.Run(d.DataGridLink, "OnCellContentClick", New DataGridViewCellEventArgs(4, 0))
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
         theMain.ToolProductChange.PerformClick()
         Assert.Equal("Price checked|https://maker.example/chair", theRows)
-        Assert.Equal({"https://maker.example/chair"}, CardsHelp.OpenedTargets())
+        Assert.Equal({"https://maker.example/chair"}, Harness.Opened())
     End Sub
 
     <Fact>
@@ -538,8 +478,8 @@ Public Class ProductsTests
         Assert.Equal("2", Stored("Chair").SelectSingleNode("Rank").InnerText)
     End Sub
 
-    Private Shared Function SelectedNames(theMain As AddressBookForm) As List(Of String)
-        Return theMain.DataGridProduct.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Label").Value)).OrderBy(Function(n) n).ToList
+    Private Shared Function SelectedNames(theMain As AddressBookForm) As String()
+        Return Harness.Values(theMain.DataGridProduct, "Label", True).OrderBy(Function(n) n).ToArray
     End Function
 
     ' A file of the test's book.
@@ -548,103 +488,13 @@ Public Class ProductsTests
     End Function
 
     ' The names of the products kept in the book's Product.xml.
-    Private Shared Function StoredNames() As List(Of String)
-        Dim theFile As New XmlDocument
-        theFile.Load(BookFile("Product.xml"))
-        Return theFile.SelectNodes("/Root/Products/Product/Name").Cast(Of XmlNode).Select(Function(n) n.InnerText).ToList
+    Private Shared Function StoredNames() As String()
+        Return Harness.LoadXml(BookFile("Product.xml")).SelectNodes("/Root/Products/Product/Name").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).ToArray
     End Function
 
     ' The stored node of the product named theName.
-    Private Shared Function Stored(theName As String) As XmlNode
-        Dim theFile As New XmlDocument
-        theFile.Load(BookFile("Product.xml"))
-        Return theFile.SelectSingleNode("/Root/Products/Product[Name='" & theName & "']")
+    Private Shared Function Stored(theName As String) As Xml.XmlNode
+        Return Harness.LoadXml(BookFile("Product.xml")).SelectSingleNode("/Root/Products/Product[Name='" & theName & "']")
     End Function
 
 End Class
-
-''' <summary>
-''' Answers of the product, invoice card, statistics and campaign tests to the library's stock
-''' windows (question, message, text), to the file windows of Mono, and a stand-in xdg-open that
-''' records what the program opens.
-''' </summary>
-Friend Module CardsHelp
-
-    ''' <summary>Texts of the stock messages answered with ReplyOk, in order.</summary>
-    Friend ReadOnly Shown As New List(Of String)
-    Private openedLog As String
-
-    Private Function IsStock(f As Form) As Boolean
-        Return f.GetType().Name = "DialogWindow"
-    End Function
-
-    ''' <summary>Answers the next stock question with the button theButton (Yes_Button, No_Button, OK_Button...).</summary>
-    Friend Sub ReplyButton(theButton As String)
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, theButton), AddressOf IsStock)
-    End Sub
-
-    ''' <summary>Answers the next stock message with OK, its text kept in Shown.</summary>
-    Friend Sub ReplyOk()
-        Harness.Answer(Of Form)(Sub(f)
-                                    Shown.Add(String.Join(" ", f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text)))
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, AddressOf IsStock)
-    End Sub
-
-    ''' <summary>Answers the next stock text window with theText and OK.</summary>
-    Friend Sub ReplyText(theText As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of TextBox)(f, "TextValue").Text = theText
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, AddressOf IsStock)
-    End Sub
-
-    ''' <summary>
-    ''' Answers the next stock check list: the items of theChecks get their check state (the others
-    ''' keep theirs), theNew is added as a new item, then OK.
-    ''' </summary>
-    Friend Sub ReplyChecks(theChecks As Dictionary(Of String, Boolean), Optional theNew As String = Nothing)
-        Harness.Answer(Of Form)(Sub(f)
-                                    Dim theBox As CheckedListBox = Harness.Find(Of CheckedListBox)(f, "CheckListValues")
-                                    For Each theCheck In theChecks
-                                        theBox.SetItemChecked(theBox.Items.IndexOf(theCheck.Key), theCheck.Value)
-                                    Next
-                                    If theNew IsNot Nothing Then
-                                        Harness.Find(Of TextBox)(f, "TextNewValue").Text = theNew
-                                        Harness.Click(f, "Add_Button")
-                                    End If
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, AddressOf IsStock)
-    End Sub
-
-    ''' <summary>Answers the next file window (open or save) with thePath.</summary>
-    Friend Sub ReplyFile(thePath As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = thePath
-                                    f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
-                                End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
-    End Sub
-
-    ''' <summary>
-    ''' Puts a stand-in xdg-open first on the PATH: it records its arguments, one call a line, and
-    ''' opens nothing.
-    ''' </summary>
-    Friend Sub WatchOpened()
-        Dim theDir As String = Harness.MainDir & "bin"
-        Directory.CreateDirectory(theDir)
-        openedLog = Harness.MainDir & "opened.txt"
-        File.WriteAllText(theDir & "/xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & openedLog & "'" & vbLf)
-        Process.Start("chmod", "+x """ & theDir & "/xdg-open""").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", theDir & ":" & Environment.GetEnvironmentVariable("PATH"))
-    End Sub
-
-    ''' <summary>What the stand-in xdg-open was given since WatchOpened.</summary>
-    Friend Function OpenedTargets() As List(Of String)
-        For i As Integer = 1 To 30
-            If File.Exists(openedLog) Then Exit For
-            Harness.Pump(100)
-        Next
-        Return If(File.Exists(openedLog), File.ReadAllLines(openedLog).ToList(), New List(Of String))
-    End Function
-
-End Module

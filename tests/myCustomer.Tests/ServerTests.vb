@@ -1,7 +1,3 @@
-Imports System.Reflection
-Imports myCustomer
-Imports myCustomer.ContactServerMgnt
-
 ''' <summary>
 ''' The contact server (service mode) on a free loopback port over an address book made by the
 ''' test, asked as the client asks it: the book commands of each domain, a missing book, the
@@ -10,22 +6,25 @@ Imports myCustomer.ContactServerMgnt
 Public Class ServerTests
     Implements IDisposable
 
-    Private ReadOnly testFolder As String = Path.Combine(Path.GetTempPath(), "server-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
-    Private ReadOnly rootFolder As String = testFolder & "data" & Path.DirectorySeparatorChar
-    Private ReadOnly bookFolder As String = rootFolder & "book" & Path.DirectorySeparatorChar
+    Private ReadOnly testFolder As String
+    Private ReadOnly rootFolder As String
+    Private ReadOnly bookFolder As String
     Private port As Integer
-    Private ReadOnly theServer As ContactServer
+    Private ReadOnly theServer As ContactServerMgnt.ContactServer
     Private ReadOnly theHeaders As New Dictionary(Of String, String) From {{"Licence-ID", "ServerTests"}}
     ' Per domain: the record's id and a word of it.
     Private ReadOnly theRecords As New Dictionary(Of String, String())
 
     Public Sub New()
         Harness.Start()
+        testFolder = Harness.MainDir
+        rootFolder = testFolder & "data" & Path.DirectorySeparatorChar
+        bookFolder = rootFolder & "book" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(bookFolder)
         ' The service's data folder has its web folder (HttpRoot) for the admin pages.
         Directory.CreateDirectory(rootFolder & "www")
         Environment.SetEnvironmentVariable("HTTP_SERVER_ADDRESS", "127.0.0.1")
-        theServer = New ContactServer(False, rootFolder, "ServerTests", True)
+        theServer = New ContactServerMgnt.ContactServer(False, rootFolder, "ServerTests", True)
         port = FreePort()
         LibraryGlobal.PreferencesMgnt.SetPreferences("Port", port, "HttpNetwork")
         MakeBook()
@@ -34,7 +33,6 @@ Public Class ServerTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         theServer.StopServer()
-        Directory.Delete(testFolder, True)
         Harness.Finish()
     End Sub
 
@@ -89,8 +87,8 @@ Public Class ServerTests
 
     ' A POST as the client sends it (AddressBookClient.ServerPOSTrequest).
     Private Function Post(ByVal theBody As String, Optional ByVal theRole As String = "LOGIN", Optional ByVal thePassword As String = Nothing) As String
-        theHeaders("CAM-ROLE") = localCode(theRole)
-        theHeaders("CAM-ACCESS") = localCode(thePassword)
+        theHeaders("CAM-ROLE") = ContactServerMgnt.localCode(theRole)
+        theHeaders("CAM-ACCESS") = ContactServerMgnt.localCode(thePassword)
         Return LibraryHTTP.HttpClientMod.POSTrequest("https://127.0.0.1:" & port, theBody, Nothing, Nothing, 0, 30000, "application/x-www-form-urlencoded", Nothing, Nothing, theHeaders, "", "")
     End Function
 
@@ -167,10 +165,10 @@ Public Class ServerTests
         Recorded("Uncompatible role mode")
 
         ' A password is set through the headers of a request; the server restarts on its port.
-        theHeaders("CAM-ACCESS1") = localCode("secret")
-        theHeaders("CAM-ACCESS2") = localCode("other")
+        theHeaders("CAM-ACCESS1") = ContactServerMgnt.localCode("secret")
+        theHeaders("CAM-ACCESS2") = ContactServerMgnt.localCode("other")
         Assert.Equal("ACCESS=False]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN", "").Trim())
-        theHeaders("CAM-ACCESS2") = localCode("secret")
+        theHeaders("CAM-ACCESS2") = ContactServerMgnt.localCode("secret")
         Assert.Equal("REBOOT=True]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN", "").Trim())
         theHeaders.Remove("CAM-ACCESS1")
         theHeaders.Remove("CAM-ACCESS2")
@@ -180,7 +178,7 @@ Public Class ServerTests
         Assert.Equal("ACCESS=True]|[", Post("ADMIN]|[ACCESS_CHECK=]|[", "ADMIN", "secret").Trim())
 
         Assert.Equal("200 OK", Post("ADMIN]|[BACKUP=True]|[BACKUPVALUE=4]|[TRACE=True]|[", "ADMIN", "secret").Trim())
-        Dim theSettings As String = Post("ADMIN]|[ACCESS=" & localCode("secret") & "]|[", "ADMIN", "secret")
+        Dim theSettings As String = Post("ADMIN]|[ACCESS=" & ContactServerMgnt.localCode("secret") & "]|[", "ADMIN", "secret")
         Assert.StartsWith("ACCESS=True]|[FOLDER=", theSettings)
         For Each theSetting In {"PORT=" & port, "TRACE=True", "BACKUP=True", "BACKUPVALUE=4"}
             Assert.Contains("]|[" & theSetting & "]|[", theSettings)
@@ -215,11 +213,6 @@ Public Class ServerTests
         port = oldPort
     End Sub
 
-    ' Runs a private member of a window, as its buttons do.
-    Private Shared Function RunOn(ByVal theForm As Form, ByVal theMember As String, ParamArray theArguments As Object()) As Object
-        Return theForm.GetType().GetMethod(theMember, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(theForm, theArguments)
-    End Function
-
     <Fact>
     Public Sub ClientWindowListsOpensViewsImportsAndAdministers()
         Dim localFolder As String = testFolder & "local" & Path.DirectorySeparatorChar
@@ -230,39 +223,36 @@ Public Class ServerTests
             theClient.Show()
             theClient.TextServer.Text = "127.0.0.1"
             theClient.TextPort.Text = port.ToString
-            RunOn(theClient, "ButtonCheckServer_Click", Nothing, EventArgs.Empty)
+            Harness.Run(theClient, "ButtonCheckServer_Click", Nothing, EventArgs.Empty)
             Assert.Equal({"book"}, theClient.ListViewRemoteDB.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
-            RunOn(theClient, "ToolMainCommandAccess_Click", Nothing, EventArgs.Empty)
+            Harness.Run(theClient, "ToolMainCommandAccess_Click", Nothing, EventArgs.Empty)
             Assert.True(theClient.ButtonAdminServer.Visible)
 
             theClient.ListViewRemoteDB.Items(0).Selected = True
-            RunOn(theClient, "ListViewRemoteDB_MouseDoubleClick", Nothing, Nothing)
+            Harness.Run(theClient, "ListViewRemoteDB_MouseDoubleClick", Nothing, Nothing)
             Harness.Pump()
             Assert.True(theClient.ToolMainCommandData.Enabled)
             Assert.Equal("North customers", theClient.ListViewInfoDB.Items(0).SubItems(1).Text)
             Assert.Equal({"Friends"}, theClient.ListViewRemoteCategories.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
 
             theClient.ListViewRemoteCategories.Items(0).Checked = True
-            RunOn(theClient, "ButtonRemoteRecordList_Click", Nothing, EventArgs.Empty)
+            Harness.Run(theClient, "ButtonRemoteRecordList_Click", Nothing, EventArgs.Empty)
             Assert.Equal("1", theClient.LabelRecordCount.Text)
             theClient.DataGridRemoteData.Rows.Clear()
-            Harness.Answer(Of Form)(Sub(f)
-                                        Harness.Find(Of TextBox)(f, "TextValue").Text = "Lovelace"
-                                        Harness.Click(f, "OK_Button")
-                                    End Sub)
-            RunOn(theClient, "ButtonRemoteRecordSearch_Click", Nothing, EventArgs.Empty)
+            Harness.AnswerText("Lovelace")
+            Harness.Run(theClient, "ButtonRemoteRecordSearch_Click", Nothing, EventArgs.Empty)
             Assert.Equal(theRecords("CONTACT")(0), theClient.DataGridRemoteData.Rows(0).Cells("id").Value.ToString)
             theClient.DataGridRemoteData.Rows(0).Selected = True
-            Assert.True(CBool(RunOn(theClient, "ViewSelectedRecord", New Object() {Nothing})))
+            Assert.True(CBool(Harness.Run(theClient, "ViewSelectedRecord", New Object() {Nothing})))
 
-            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "Yes_Button"))
-            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "OK_Button"))
-            RunOn(theClient, "ImportSelectedRecord", New Object() {Nothing})
+            Harness.Press("Yes_Button")
+            Harness.Press("OK_Button")
+            Harness.Run(theClient, "ImportSelectedRecord", New Object() {Nothing})
             Assert.NotNull(localBook.theContacts.FindElement("/Root/Contacts", "Contact", "id", theRecords("CONTACT")(0)))
 
-            RunOn(theClient, "ButtonAdminServer_Click", Nothing, EventArgs.Empty)
+            Harness.Run(theClient, "ButtonAdminServer_Click", Nothing, EventArgs.Empty)
             Assert.Equal(port.ToString, theClient.TextNetworkConfPort.Text)
-            RunOn(theClient, "ButtonNetworkUserList_Click", Nothing, EventArgs.Empty)
+            Harness.Run(theClient, "ButtonNetworkUserList_Click", Nothing, EventArgs.Empty)
             Assert.True(theClient.ToolMainCommandAdmin.Visible)
         End Using
     End Sub
@@ -285,10 +275,10 @@ Public Class ServerTests
                                                           a.ButtonCancel.PerformClick()
                                                       End Sub)
         Using theOptions As New AddressBookOptions(testFolder)
-            RunOn(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
+            Harness.Run(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
             Assert.Equal("book|True|1", theListed)
             Assert.Equal(otherFolder, LibraryGlobal.PreferencesMgnt.GetPreferences("Directory", Nothing, "Global"))
-            RunOn(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
+            Harness.Run(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
             Assert.Equal(otherFolder, LibraryGlobal.PreferencesMgnt.GetPreferences("Directory", Nothing, "Global"))
         End Using
 
@@ -297,18 +287,15 @@ Public Class ServerTests
         Using theAdmin As New talvaVo.ContactServerAdmin()
             theAdmin.Show()
             theAdmin.LabelDirectoryData.Text = rootFolder
-            RunOn(theAdmin, "ToolDbRefreshList_Click", Nothing, EventArgs.Empty)
+            Harness.Run(theAdmin, "ToolDbRefreshList_Click", Nothing, EventArgs.Empty)
             Assert.Equal("False", theAdmin.DataGridDbList.Rows(0).Cells(1).Value.ToString)
             theAdmin.DataGridDbList.CurrentCell = theAdmin.DataGridDbList.Rows(0).Cells(0)
-            Harness.Answer(Of AddressBookProperties)(Sub(d)
-                                                         d.PropertyTitle.Text = "South customers"
-                                                         d.ButtonOK.PerformClick()
-                                                     End Sub)
-            RunOn(theAdmin, "ButtonDbProperties_Click", Nothing, EventArgs.Empty)
+            Harness.AnswerProperties("South customers")
+            Harness.Run(theAdmin, "ButtonDbProperties_Click", Nothing, EventArgs.Empty)
             Assert.Contains("<Title>South customers</Title>", File.ReadAllText(bookFolder & "AddressBook.xml"))
             theAdmin.DataGridDbList.CurrentCell = theAdmin.DataGridDbList.Rows(0).Cells(0)
-            Harness.Answer(Of Form)(Sub(f) Harness.Click(f, "Yes_Button"))
-            RunOn(theAdmin, "ButtonDbDelete_Click", Nothing, EventArgs.Empty)
+            Harness.Press("Yes_Button")
+            Harness.Run(theAdmin, "ButtonDbDelete_Click", Nothing, EventArgs.Empty)
             Assert.False(Directory.Exists(bookFolder))
             Assert.Equal(0, theAdmin.DataGridDbList.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
         End Using

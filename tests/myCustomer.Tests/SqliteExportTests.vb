@@ -5,14 +5,17 @@
 Public Class SqliteExportTests
     Implements IDisposable
 
-    Private ReadOnly theDir As String = Path.Combine(Path.GetTempPath(), "sqliteexport-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly theDir As String
 
+    ' Each test starts as the program does, its files in the folder of the run.
     Public Sub New()
-        Directory.CreateDirectory(theDir)
+        Harness.Start()
+        theDir = Harness.MainDir
     End Sub
 
+    ' Each test ends on the harness's checks: no error recorded.
     Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(theDir, True)
+        Harness.Finish()
     End Sub
 
     ''' <summary>The rows of a query, each value as text joined by ";".</summary>

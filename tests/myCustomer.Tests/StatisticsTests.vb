@@ -1,5 +1,3 @@
-Imports System.Xml
-
 ''' <summary>
 ''' The statistics (jobs.md K01-K06): the metrics list and chart of each page, the statistics
 ''' windows with their CSV export, the record counts kept in AddressBook.xml; run from the
@@ -32,10 +30,9 @@ Public Class StatisticsTests
 
     Private Function OpenBook() As AddressBookForm
         Harness.Start()
-        CardsHelp.Shown.Clear()
         Dim theBook As String = Harness.NewBook()
         For Each theFile In Records
-            File.WriteAllText(theBook & theFile.Key & ".xml", "<?xml version=""1.0"" encoding=""UTF-8""?><Root>" & theFile.Value & "</Root>")
+            Harness.WriteRecords(theBook, theFile.Key, theFile.Value)
         Next
         Return Harness.ShowMain(theBook)
     End Function
@@ -73,63 +70,72 @@ Public Class StatisticsTests
     End Sub
 
     ' Opens the statistics window of theButton, checks theChoice (a radio button of it), exports
-    ' the values shown to a CSV file; returns the label of the choice, the chart's points and
-    ' the file's lines.
-    Private Shared Function Statistics(theButton As ToolStripItem, theChoice As String) As Tuple(Of String, String, String())
+    ' the values shown to a CSV file; gives back the label of the choice, the values of the chart's
+    ' points, its legend, how many of the points' colours it paints, and the file's lines.
+    Private Shared Function Statistics(theButton As ToolStripItem, theChoice As String) As (Label As String, Points As String, Legend As String(), Painted As Integer, Lines As String())
         Dim theFile As String = Harness.MainDir & theChoice & ".csv"
-        Dim theLabel As String = Nothing
-        Dim thePoints As String = Nothing
+        Dim theResult As (Label As String, Points As String, Legend As String(), Painted As Integer, Lines As String())
         Harness.Answer(Of Form)(Sub(d)
                                     Dim theRadio As RadioButton = Harness.Find(Of RadioButton)(d, theChoice)
                                     theRadio.Checked = True
-                                    theLabel = theRadio.Text
-                                    thePoints = String.Join(",", AllControls(d).OfType(Of DataVisualization.Charting.Chart).First.Series(0).Points.Select(Function(p) p.YValues(0).ToString))
-                                    CardsHelp.ReplyFile(theFile)
+                                    theResult.Label = theRadio.Text
+                                    Dim theChart As DataVisualization.Charting.Chart = Harness.Descendants(d).OfType(Of DataVisualization.Charting.Chart).First
+                                    theResult.Points = String.Join(",", theChart.Series(0).Points.Select(Function(p) p.YValues(0).ToString))
+                                    theResult.Legend = theChart.Legends(0).CustomItems.Select(Function(i) i.Name).ToArray
+                                    Using theImage As New Drawing.Bitmap(theChart.Width, theChart.Height)
+                                        theChart.DrawToBitmap(theImage, New Drawing.Rectangle(0, 0, theChart.Width, theChart.Height))
+                                        Dim thePixels As IEnumerable(Of Integer) = From x In Enumerable.Range(0, theImage.Width \ 2) From y In Enumerable.Range(0, theImage.Height \ 2) Select theImage.GetPixel(2 * x, 2 * y).ToArgb
+                                        theResult.Painted = theChart.Series(0).Points.Select(Function(p) p.Color.ToArgb).Distinct.Intersect(thePixels).Count
+                                    End Using
+                                    Harness.AnswerFile(theFile)
                                     Harness.Click(d, "ButtonExport")
                                     Harness.Click(d, "Cancel_Button")
                                 End Sub, Function(f) f.GetType().Name.EndsWith("MetricDialog"))
-        CardsHelp.WatchOpened()
         theButton.PerformClick()
-        Return Tuple.Create(theLabel, thePoints, File.ReadAllLines(theFile))
+        theResult.Lines = File.ReadAllLines(theFile)
+        Return theResult
     End Function
 
     <Fact>
     Public Sub K02_ContactStatisticsAndExport()
         Dim theMain As AddressBookForm = OpenBook()
         Dim theResult = Statistics(theMain.ToolContactStatistic, "RadioButtonReminder")
-        Assert.Equal("100,0", theResult.Item2)
-        Assert.Equal({"Label;Value;%", theResult.Item1 & ";1;100%", "without;0;0%"}, theResult.Item3)
+        Assert.Equal("100,0", theResult.Points)
+        Assert.Equal({"Label;Value;%", theResult.Label & ";1;100%", "without;0;0%"}, theResult.Lines)
         ' The exported file is opened (xdg-open).
-        Assert.Equal({Harness.MainDir & "RadioButtonReminder.csv"}, CardsHelp.OpenedTargets())
+        Assert.Equal({Harness.MainDir & "RadioButtonReminder.csv"}, Harness.Opened())
     End Sub
 
     <Fact>
     Public Sub K03_CompanyStatisticsAndExport()
         Dim theMain As AddressBookForm = OpenBook()
         Dim theResult = Statistics(theMain.ToolCompanyStatistic, "RadioButtonCategory")
-        Assert.Equal("50,50", theResult.Item2)
-        Assert.Equal({"Label;Value;%", "Client;1;50%", "Supplier;1;50%"}, theResult.Item3)
+        Assert.Equal("50,50", theResult.Points)
+        Assert.Equal({"Label;Value;%", "Client;1;50%", "Supplier;1;50%"}, theResult.Lines)
     End Sub
 
     <Fact>
     Public Sub K04_ProductStatisticsAndExport()
         Dim theMain As AddressBookForm = OpenBook()
         Dim theResult = Statistics(theMain.ToolProductStatistic, "RadioButtonCategory")
-        Assert.Equal("66.7,33.3", theResult.Item2)
-        Assert.Equal({"Furniture;2;66.7", "Light;1;33.3"}, theResult.Item3)
+        Assert.Equal("66.7,33.3", theResult.Points)
+        Assert.Equal({"Furniture;2;66.7", "Light;1;33.3"}, theResult.Lines)
+        ' The chart keeps a slice a value with its legend, and paints them.
+        Assert.Equal({"Furniture 66.7%", "Light 33.3%"}, theResult.Legend)
+        Assert.Equal(2, theResult.Painted)
         theResult = Statistics(theMain.ToolProductStatistic, "RadioButtonPrice")
-        Assert.Equal({theResult.Item1 & ";2;66.7", "without;1;33.3"}, theResult.Item3)
+        Assert.Equal({theResult.Label & ";2;66.7", "without;1;33.3"}, theResult.Lines)
     End Sub
 
     <Fact>
     Public Sub K05_InvoiceStatisticsAndExport()
         Dim theMain As AddressBookForm = OpenBook()
         Dim theResult = Statistics(theMain.ToolInvoiceStatistic, "RadioButtonStatus")
-        Assert.Equal("0,50,0,50,0,0", theResult.Item2)
-        Assert.Contains("Working;1;50%", theResult.Item3)
-        Assert.Contains("Finished;1;50%", theResult.Item3)
+        Assert.Equal("0,50,0,50,0,0", theResult.Points)
+        Assert.Contains("Working;1;50%", theResult.Lines)
+        Assert.Contains("Finished;1;50%", theResult.Lines)
         theResult = Statistics(theMain.ToolInvoiceStatistic, "RadioButtonType")
-        Assert.Equal({"Label;Value;%", "Quote;1;50%", "Invoice;1;50%", "Receipt;0;0%", "Order;0;0%", "Delivry;0;0%"}, theResult.Item3)
+        Assert.Equal({"Label;Value;%", "Quote;1;50%", "Invoice;1;50%", "Receipt;0;0%", "Order;0;0%", "Delivry;0;0%"}, theResult.Lines)
     End Sub
 
     <Fact>
@@ -141,15 +147,10 @@ Public Class StatisticsTests
                                              d.OK_Button.PerformClick()
                                          End Sub)
         theMain.ToolProductAdd.PerformClick()
-        Harness.Answer(Of AddressBookProperties)(Sub(d) d.ButtonOK.PerformClick())
+        Harness.AnswerProperties()
         theMain.BaseMenuItemProperties.PerformClick()
-        Dim theProperties As New XmlDocument
-        theProperties.Load(Harness.MainDir & "Book" & Path.DirectorySeparatorChar & "AddressBook.xml")
+        Dim theProperties As Xml.XmlDocument = Harness.LoadXml(Harness.MainDir & "Book" & Path.DirectorySeparatorChar & "AddressBook.xml")
         Assert.Equal({"4", "2", "1", "2"}, {"Product", "Company", "Contact", "Invoice"}.Select(Function(n) theProperties.SelectSingleNode("/Root/AddressBook/" & n).Attributes("count").Value))
     End Sub
-
-    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
 
 End Class

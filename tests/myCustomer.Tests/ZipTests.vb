@@ -5,19 +5,13 @@
 Public Class ZipTests
     Implements IDisposable
 
-    Public Sub New()
-        ZipOptsDialogs.Messages.Clear()
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
         Harness.Finish()
     End Sub
 
     ''' <summary>The entries of a zip file: "zip;city;region;country" each.</summary>
     Private Shared Function Entries(theFile As String) As List(Of String)
-        Dim theXml As New Xml.XmlDocument
-        theXml.Load(theFile)
-        Return theXml.SelectNodes("//ziplist/zipdata").Cast(Of Xml.XmlNode).
+        Return Harness.LoadXml(theFile).SelectNodes("//ziplist/zipdata").Cast(Of Xml.XmlNode).
             Select(Function(n) String.Join(";", {"zipcode", "city", "region", "country"}.Select(Function(f) n.SelectSingleNode(f)?.Attributes("tag")?.Value))).ToList()
     End Function
 
@@ -40,20 +34,19 @@ Public Class ZipTests
     Public Sub G02_ZipCodesAreBuiltFromTheAddressesOfTheBook()
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
-        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "07200;Saint Privat;Ardeche;France", "26000;Valence;Drome;France")
+        Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "07200;Saint Privat;Ardeche;France", "26000;Valence;Drome;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         theMain.TabDatabase.SelectedTab = theMain.TabPageContact
-        ZipOptsDialogs.AnswerButton("Yes_Button")
-        ZipOptsDialogs.AnswerOk()
+        Harness.Press("Yes_Button")
+        Dim theCount As Func(Of String) = Harness.Press("OK_Button")
         theMain.BaseMenuItemZipCodUpdate.PerformClick()
-        Assert.EndsWith("3", ZipOptsDialogs.Messages.Single())
+        Assert.EndsWith("3", theCount())
         Assert.Equal({"07200;AUBENAS;ARDECHE;FRANCE", "26000;VALENCE;DROME;FRANCE", "07200;SAINT PRIVAT;ARDECHE;FRANCE"}, Entries(theBook & "Zipcode.xml"))
         ' Asked again, nothing new is found and no count is shown; "No" changes nothing.
-        ZipOptsDialogs.AnswerButton("Yes_Button")
+        Harness.Press("Yes_Button")
         theMain.BaseMenuItemZipCodUpdate.PerformClick()
-        ZipOptsDialogs.AnswerButton("No_Button")
+        Harness.Press("No_Button")
         theMain.BaseMenuItemZipCodUpdate.PerformClick()
-        Assert.Single(ZipOptsDialogs.Messages)
         Assert.Equal(3, Entries(theBook & "Zipcode.xml").Count)
     End Sub
 
@@ -61,31 +54,24 @@ Public Class ZipTests
     Public Sub G03_TheCompanyCardPicksAZipAndFillsTheCity()
         Harness.Start()
         Dim theBook As String = Harness.NewBook()
-        ZipOptsDialogs.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
+        Dim theZips As New ZipCodeMgnt.ClassZipCodeDB(theBook & "Zipcode.xml")
+        Assert.True(theZips.SetIt("07200", "Aubenas", "Ardeche", "France", True) AndAlso theZips.SetIt("26000", "Valence", "Drome", "France", True))
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
-        theMain.TabDatabase.SelectedTab = theMain.TabPageContact
-        ZipOptsDialogs.AnswerButton("Yes_Button")
-        ZipOptsDialogs.AnswerOk()
-        theMain.BaseMenuItemZipCodUpdate.PerformClick()
         Dim theFields As New List(Of String)
-        Dim lostFocus = Sub(theText As TextBox) GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(theText, {EventArgs.Empty})
         Harness.Answer(Of CompanyDialog)(Sub(d)
                                              ' The picker: the second row chosen.
-                                             Harness.Answer(Of ZipCodeDialog)(Sub(z)
-                                                                                  z.DataGridZipCod.Rows(1).Selected = True
-                                                                                  z.OK_Button.PerformClick()
-                                                                              End Sub)
+                                             Harness.AnswerZip("26000")
                                              d.ButtonDisplayZipcod.PerformClick()
                                              theFields.Add(String.Join(";", d.TextZipCode.Text, d.TextCity.Text, d.ComboState.Text, d.ComboCountry.Text))
                                              ' A zip code typed in an empty address gives its city.
                                              d.TextCity.Text = ""
                                              d.TextZipCode.Text = "07200"
-                                             lostFocus(d.TextZipCode)
+                                             Harness.Run(d.TextZipCode, "OnLostFocus", EventArgs.Empty)
                                              theFields.Add(String.Join(";", d.TextZipCode.Text, d.TextCity.Text, d.ComboState.Text, d.ComboCountry.Text))
                                              ' A city typed in an empty address gives its zip code.
                                              d.TextZipCode.Text = ""
                                              d.TextCity.Text = "valence"
-                                             lostFocus(d.TextCity)
+                                             Harness.Run(d.TextCity, "OnLostFocus", EventArgs.Empty)
                                              theFields.Add(String.Join(";", d.TextZipCode.Text, d.TextCity.Text, d.ComboState.Text, d.ComboCountry.Text))
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
@@ -107,15 +93,15 @@ Public Class ZipTests
         Dim theHeaders As String = Nothing
         Harness.Answer(Of ZipCodeDialog)(Sub(d)
                                              d.DataGridZipCod.Rows.Add("07200", "AUBENAS", "ARDECHE", "FRANCE")
-                                             ZipOptsDialogs.AnswerButton("Yes_Button")
-                                             ZipOptsDialogs.AnswerFile(theTsv)
+                                             Harness.Press("Yes_Button")
+                                             Harness.AnswerFile(theTsv)
                                              d.TSVToolStripMenuItem.PerformClick()
-                                             ZipOptsDialogs.AnswerButton("No_Button")
-                                             ZipOptsDialogs.AnswerFile(theCsv)
+                                             Harness.Press("No_Button")
+                                             Harness.AnswerFile(theCsv)
                                              d.CSVFormatToolStripMenuItem.PerformClick()
                                              theHeaders = String.Join(";", d.DataGridZipCod.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
-                                             ZipOptsDialogs.AnswerButton("No_Button")
-                                             ZipOptsDialogs.AnswerFile(theExport)
+                                             Harness.Press("No_Button")
+                                             Harness.AnswerFile(theExport)
                                              d.ToolZipCodExport.PerformClick()
                                              d.OK_Button.PerformClick()
                                          End Sub)
@@ -127,8 +113,8 @@ Public Class ZipTests
         Dim theOther As String = Harness.NewBook("Other")
         theMain = Harness.ShowMain(theOther)
         Harness.Answer(Of ZipCodeDialog)(Sub(d)
-                                             ZipOptsDialogs.AnswerButton("No_Button")
-                                             ZipOptsDialogs.AnswerFile(theExport)
+                                             Harness.Press("No_Button")
+                                             Harness.AnswerFile(theExport)
                                              d.CSVFormatToolStripMenuItem.PerformClick()
                                              d.OK_Button.PerformClick()
                                          End Sub)
@@ -148,7 +134,7 @@ Public Class ZipTests
         Dim theShown As New List(Of String)
         Harness.Answer(Of AddressBookProperties)(Sub(p)
                                                      p.TabProperty.SelectedTab = p.TabPageDatabase
-                                                     ZipOptsDialogs.AnswerFile(theChosen)
+                                                     Harness.AnswerFile(theChosen)
                                                      p.ButtonSelectZipcod.PerformClick()
                                                      theShown.Add(p.TextZipcodFile.Text)
                                                      ' Its list is shown from the properties too.
@@ -158,14 +144,12 @@ Public Class ZipTests
                                                                                       End Sub)
                                                      p.ButtonDisplayZipcod.PerformClick()
                                                      ' The file, outside the book's folder, is copied into it.
-                                                     ZipOptsDialogs.AnswerButton("Yes_Button")
+                                                     Harness.Press("Yes_Button")
                                                      p.ButtonOK.PerformClick()
                                                  End Sub)
         theMain.BaseMenuItemProperties.PerformClick()
         Assert.Equal({"Alps.xml", "GRENOBLE"}, theShown)
-        Dim theProperties As New Xml.XmlDocument
-        theProperties.Load(theBook & "AddressBook.xml")
-        Assert.Equal(theBook & "Alps.xml", theProperties.SelectSingleNode("/Root/AddressBook/Zipcode").InnerText)
+        Assert.Equal(theBook & "Alps.xml", Harness.LoadXml(theBook & "AddressBook.xml").SelectSingleNode("/Root/AddressBook/Zipcode").InnerText)
         Assert.Equal({"38000;GRENOBLE;ISERE;FRANCE"}, Entries(theBook & "Alps.xml"))
         ' The book opened again uses that file: the zip database shows its entry.
         theMain = Harness.ShowMain(theBook)
@@ -183,19 +167,11 @@ Public Class ZipTests
         ' is saved, once filled, in the book's folder (no shared file in the documents main folder).
         Harness.Start()
         Assert.False(File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Zipcode-backup.xml")))
-        ShowAddressBook(Nothing)
-        Harness.Pump()
-        Dim theMain As AddressBookForm = mainForm
-        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Harness.MainDir & "Desktop")
-        Dim theNew As String = Harness.MainDir & "Desktop" & Path.DirectorySeparatorChar & "New"
-        Directory.CreateDirectory(theNew)
-        Try
-            ZipOptsDialogs.AnswerFolder(theNew)
-            Harness.Answer(Of AddressBookProperties)(Sub(p) p.ButtonOK.PerformClick())
-            theMain.BaseMenuItemNew.PerformClick()
-        Finally
-            Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Nothing)
-        End Try
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
+        Dim theNew As String = Directory.CreateDirectory(Harness.MainDir & "New").FullName
+        Harness.AnswerFolder(theNew)
+        Harness.AnswerProperties()
+        theMain.BaseMenuItemNew.PerformClick()
         Dim theRows As Integer = -1
         Harness.Answer(Of ZipCodeDialog)(Sub(d)
                                              theRows = d.DataGridZipCod.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow)
@@ -212,21 +188,21 @@ Public Class ZipTests
     Public Sub G04_TheZipDialogSearchesMapsChangesInBulkAndKeepsItsOptions()
         Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
-        Harness.Opened()
         Dim theFound As New List(Of Integer)
         Dim theLegend As String = Nothing
+        Dim theMessage As Func(Of String) = Nothing
         Harness.Answer(Of ZipCodeDialog)(Sub(d)
                                              d.DataGridZipCod.Rows.Add("07200", "Aubenas", "Ardeche", "France")
                                              d.DataGridZipCod.Rows.Add("26000", "Valence", "Drome", "France")
                                              d.DataGridZipCod.Rows.Add("1000", "Bruxelles", "Brabant", "Belgique")
-                                             ZipOptsDialogs.AnswerText("valence")
-                                             ZipOptsDialogs.AnswerOk()
+                                             Harness.AnswerText("valence")
+                                             theMessage = Harness.Press("OK_Button")
                                              d.ToolZipCodSearch.PerformClick()
                                              theFound.AddRange(d.DataGridZipCod.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) r.Index))
                                              d.ToolZipCodMapGoogle.PerformClick()
                                              d.ToolZipCodMapRequest.PerformClick()
                                              d.DataGridZipCod.Rows(0).Selected = True
-                                             ZipOptsDialogs.AnswerText("Rhone-Alpes")
+                                             Harness.AnswerText("Rhone-Alpes")
                                              d.ToolZipCodMultiChangeRegion.PerformClick()
                                              d.OptionMenuUpCaseCity.PerformClick()
                                              d.ToolZipCodDisplayColumnCountry.PerformClick()
@@ -237,7 +213,7 @@ Public Class ZipTests
         theMain.BaseMenuItemZipCod.PerformClick()
 
         Assert.Equal({1}, theFound)
-        Assert.Equal("Number of selected rows according to the search process: 1", ZipOptsDialogs.Messages.Single())
+        Assert.Equal("Number of selected rows according to the search process: 1", theMessage())
         Assert.Equal({"https://www.google.com/maps?q=VALENCE,+26000,+France,+",
                       "https://www.mapquest.fr/mq/maps/mapAddress.do?cboCountry=FR&txtCity=VALENCE&txtPostcode=26000"}, Harness.Opened().OrderBy(Function(u) u.Length))
         Assert.Equal("Region = 2", theLegend)
@@ -257,85 +233,3 @@ Public Class ZipTests
     End Sub
 
 End Class
-
-''' <summary>
-''' Answers of the zip, options and import/export tests to the library's stock windows (question,
-''' text, message), to the file, folder and colour windows of Mono, and the test's own records.
-''' </summary>
-Friend Module ZipOptsDialogs
-
-    ''' <summary>Texts of the stock messages answered with AnswerOk, in order.</summary>
-    Friend ReadOnly Messages As New List(Of String)
-
-    Private Function IsStock(f As Form) As Boolean
-        Return f.GetType().Name = "DialogWindow"
-    End Function
-
-    ''' <summary>Answers the next stock question with the button theButton (Yes_Button, No_Button...).</summary>
-    Friend Sub AnswerButton(theButton As String)
-        Harness.Answer(Of Form)(Sub(f) Harness.Click(f, theButton), AddressOf IsStock)
-    End Sub
-
-    ''' <summary>Answers the next stock text window with theText and OK.</summary>
-    Friend Sub AnswerText(theText As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of TextBox)(f, "TextValue").Text = theText
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, AddressOf IsStock)
-    End Sub
-
-    ''' <summary>Answers the next stock message with OK, its text kept in Messages.</summary>
-    Friend Sub AnswerOk()
-        Harness.Answer(Of Form)(Sub(f)
-                                    Messages.Add(String.Join(" ", f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text)))
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, AddressOf IsStock)
-    End Sub
-
-    ''' <summary>Answers the next colour window with a colour of its palette (dark cyan).</summary>
-    Friend Sub AnswerColor()
-        Harness.Answer(Of Form)(Sub(f)
-                                    Dim theColors As Control = f.Controls.Cast(Of Control).First(Function(c) c.GetType().Name = "BaseColorControl")
-                                    OptionsTests.Raise(theColors.Controls(30), "OnClick", EventArgs.Empty)
-                                    f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
-                                End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" AndAlso f.Text = "Color")
-    End Sub
-
-    ''' <summary>
-    ''' Answers the next folder window with thePath, a folder under the Desktop folder of the
-    ''' user's home (the window's root).
-    ''' </summary>
-    Friend Sub AnswerFolder(thePath As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    Dim theTree As TreeView = f.Controls.OfType(Of TreeView)().First()
-                                    theTree.GetType().GetProperty("SelectedPath").SetValue(theTree, thePath)
-                                    f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
-                                End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" AndAlso f.Controls.OfType(Of TreeView)().Any())
-    End Sub
-
-    ''' <summary>Answers the next file window (open or save) with thePath.</summary>
-    Friend Sub AnswerFile(thePath As String)
-        Harness.Answer(Of Form)(Sub(f)
-                                    f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = thePath
-                                    f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
-                                End Sub, Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
-    End Sub
-
-    ''' <summary>Puts contacts with an address (zip;city;state;country, then a category if given) and a phone in the book's file.</summary>
-    Friend Sub AddContacts(theBook As String, ParamArray theAddresses As String())
-        Dim theContacts As New myCustomer.ClassContactMgnt.ClassContactDB(theBook & "Contact.xml")
-        Dim theId As Long = 100
-        For Each theAddress As String In theAddresses
-            theId += 1
-            Dim theParts() As String = theAddress.Split(";"c)
-            Dim theContact As New ClassContactView() With {.Id = theId}
-            theContact.Contact = New myCustomer.ClassPersonMgnt.ClassPersonView(theId) With {.firstName = "Ann", .lastName = "Lee" & theId}
-            theContact.SetAddress("Home", "1 rue Haute", theParts(0), theParts(1), theParts(2), theParts(3))
-            theContact.AddPhone("04 75 12 34 " & (theId - 100), "Home")
-            If theParts.Length > 4 Then theContact.theCategory = New LibraryGlobal.ClassCategoryMgnt.ClassCategory(False, theParts(4)) With {.CategorySelected = New List(Of String) From {theParts(4)}}
-            Assert.True(theContacts.Import(theContact))
-        Next
-        Assert.True(theContacts.SaveIt(True))
-    End Sub
-
-End Module
