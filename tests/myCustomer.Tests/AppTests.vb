@@ -3,16 +3,10 @@
 ''' from the program's start on books that each test makes, through the main window's own handlers.
 ''' </summary>
 Public Class AppTests
-    Implements IDisposable
-
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
-    End Sub
+    Inherits ProgramTest
 
     <Fact>
     Public Sub A01_CreateAnAddressBook()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Dim theDir As String = Harness.MainDir & "New" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(theDir)
@@ -33,7 +27,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A02_OpenAnAddressBook()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Harness.AnswerFolder(theBook)
@@ -55,7 +48,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A03_A05_CloseAndReopenFromTheRecentFiles()
-        Harness.Start()
         Dim theOld As String = Harness.NewBook("Old")
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theOld)
@@ -82,7 +74,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A07_DeleteTheAddressBook()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         ' Not confirmed: nothing is deleted.
@@ -102,7 +93,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A00_TheProgramStartsOnItsDocumentsFolder()
-        Harness.Start()
         ' The program itself, in a home of its own: it sets its documents folder with the preferences,
         ' the language and the log, opens its main window and runs until it is ended.
         Dim theHome As String = Directory.CreateDirectory(Harness.MainDir & "home").FullName
@@ -127,7 +117,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A04_TheLastBookOpensAtStartWhenAsked()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Assert.True(theMain.ButtonStatusOpenLastFile.Checked)
@@ -150,7 +139,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A06_TheBookClosesAfterInactivity()
-        Harness.Start()
         LibraryGlobal.PreferencesMgnt.SetPreferences("AutomaticCloseDuration", 2, "Global")
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
@@ -172,7 +160,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A08_RestoreAFileFromItsBackup()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Harness.AnswerProperties("My customers")
@@ -201,7 +188,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A09_A10_QuitTheWindowThenExitTheProgram()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         ' Quit: the window goes, its layout is kept; the program goes on and shows a new window.
@@ -236,7 +222,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A12_A15_TheViewMenuShowsAndHidesThePanels()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
         ' Pages.
         theMain.ToolButtonCompany.PerformClick()
@@ -273,7 +258,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A16_TheStatusBarTools()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Harness.AnswerShareware()
         ShowAddressBook(theBook, True)
@@ -313,7 +297,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A17_TheDocumentsFolderIsChosen()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Assert.True(theMain.ButtonStatusMyDocuments.Checked)
         ' Cancelled: nothing changes.
@@ -335,7 +318,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A18_A19_TheBrowserAndTheReleaseCheckOptions()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         ' The system's browser, then a browser program chosen.
         Assert.False(theMain.ButtonStatusBrowser.Checked)
@@ -364,7 +346,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A20_TheLanguageIsChangedInTheOptions()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Harness.Answer(Of AddressBookOptions)(Sub(d)
                                                   d.ListLanguage.SelectedItem = "France"
@@ -382,7 +363,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A21_A24_HelpPagesAndOpinionGoToTheSystemOpener()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         theMain.HelpMenuManual.PerformClick()
         theMain.ToolApplicationHelp.PerformClick()
@@ -403,7 +383,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A22_TheReleaseCheckAsksTheHostOfTheLabels()
-        Harness.Start()
         ' The host of the program's pages is a label (message 100): here a listener of the test.
         Dim theListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         theListener.Start()
@@ -424,7 +403,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A23_AboutTheProgramAndTheSystem()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Dim theAssemblies As New List(Of String)
         Dim theSystem As String = Nothing
@@ -449,7 +427,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A25_AKeyEnteredIsRefused()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Harness.Answer(Of Form)(Sub(f)
                                     Harness.Find(Of TextBox)(f, "TextLabel1").Text = "Anne Martin"
@@ -470,7 +447,6 @@ Public Class AppTests
 
     <Fact>
     Public Sub A27_AnEditionIsTriedInMemoryOnly()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         ' A product, an invoice and a prospect of the free edition.

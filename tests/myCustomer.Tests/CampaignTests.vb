@@ -3,19 +3,13 @@
 ''' companies, run from the program's start on a book that each test makes.
 ''' </summary>
 Public Class CampaignTests
-    Implements IDisposable
-
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
-    End Sub
+    Inherits ProgramTest
 
     Private Const Stamp As String = " created=""01/02/2026 10:00:00"" changed=""01/02/2026 10:00:00"" "
 
     ' A book of two contacts and two companies with phones and a contact without, as the program
     ' stores them.
     Private Function OpenBook() As AddressBookForm
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Harness.WriteRecords(theBook, "Contact", "<Contacts>" & ContactNode(301, "Anne", "MARTIN", "0102030405") & ContactNode(302, "Paul", "DURAND", "0607080910") &
                              ContactNode(303, "Lea", "NOPHONE", "") & "</Contacts>")

@@ -4,19 +4,13 @@
 ''' card's own handlers; then the rules (the free edition's 25 companies) and error paths.
 ''' </summary>
 Public Class CompaniesTests
-    Implements IDisposable
-
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
-    End Sub
+    Inherits ProgramTest
 
     Private theBook As String
     Private theMain As AddressBookForm
 
     ' The program started on a new book of the test's own (holding theCompanies).
     Private Sub StartOnNewBook(ParamArray theCompanies As String())
-        Harness.Start()
         theBook = Harness.NewBook()
         If theCompanies.Length > 0 Then Harness.AddCompanies(theBook, theCompanies)
         theMain = Harness.ShowMain(theBook)
@@ -224,10 +218,9 @@ Public Class CompaniesTests
     Public Sub C12_PrintCompanyList()
         StartOnNewBook()
         AddCompany("Acme")
-        ' This machine has no printer: the program says so instead of printing.
-        Dim theMessage As Func(Of String) = Harness.Press("OK_Button")
+        Dim theTitle As Func(Of String) = Harness.AnswerPrint()
         theMain.ToolCompanyPrint.PerformClick()
-        Assert.StartsWith("No printer", theMessage())
+        Assert.Equal(theMain.TabPageCompany.Text, theTitle())
     End Sub
 
     <Fact>

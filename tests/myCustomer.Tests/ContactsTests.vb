@@ -3,21 +3,15 @@
 ''' on a book that each test makes, through the main window's and the card's own handlers.
 ''' </summary>
 Public Class ContactsTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly theBook As String
     Private ReadOnly theMain As AddressBookForm
 
     ' Every test starts the program on a new book of its own.
     Public Sub New()
-        Harness.Start()
         theBook = Harness.NewBook()
         theMain = Harness.ShowMain(theBook)
-    End Sub
-
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
     End Sub
 
     ' Adds a contact through the Add button and its card; fillIt fills more of the card.
@@ -294,20 +288,9 @@ Public Class ContactsTests
     <Fact>
     Public Sub B13_ThePrintOfTheListIsOffered()
         AddContact("Martin", "Anne")
-        Dim theShown As String = Nothing
-        If Drawing.Printing.PrinterSettings.InstalledPrinters.Count > 0 Then
-            Harness.Answer(Of PrintPreviewDialog)(Sub(f)
-                                                      theShown = f.Document.DocumentName
-                                                      f.Close()
-                                                  End Sub)
-            theMain.ToolContactPrint.PerformClick()
-            Assert.NotNull(theShown)
-        Else
-            ' No printer on the machine: the program says so.
-            Dim theMessage As Func(Of String) = Harness.Press("OK_Button")
-            theMain.ToolContactPrint.PerformClick()
-            Assert.False(String.IsNullOrEmpty(theMessage()))
-        End If
+        Dim theTitle As Func(Of String) = Harness.AnswerPrint()
+        theMain.ToolContactPrint.PerformClick()
+        Assert.Equal(theMain.TabPageContact.Text, theTitle())
     End Sub
 
     <Fact>

@@ -103,16 +103,30 @@ Friend Module Harness
     End Sub
 
     ''' <summary>
-    ''' When the next window holding the button theButton shows (a question, a message; theTitle: of
-    ''' that title), presses it; gives back the window's message once it was answered.
+    ''' When the next window holding the button theButton shows (a question, a message), presses it;
+    ''' gives back the window's message once it was answered.
     ''' </summary>
-    Friend Function Press(theButton As String, Optional theTitle As String = Nothing) As Func(Of String)
+    Friend Function Press(theButton As String) As Func(Of String)
         Dim theMessage As String = Nothing
         Answer(Of Form)(Sub(f)
                             theMessage = String.Join(vbLf, f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text))
                             Click(f, theButton)
-                        End Sub, Function(f) f.Controls.Find(theButton, True).Length > 0 AndAlso (theTitle Is Nothing OrElse f.Text = theTitle))
+                        End Sub, Function(f) f.Controls.Find(theButton, True).Length > 0)
         Return Function() theMessage
+    End Function
+
+    ''' <summary>
+    ''' Answers the print of a grid: closes its preview, or the message that no printer is installed;
+    ''' gives back the title under which it was printed (the document's name, or the message's).
+    ''' </summary>
+    Friend Function AnswerPrint() As Func(Of String)
+        Dim theTitle As String = Nothing
+        Answer(Of Form)(Sub(f)
+                            theTitle = If(TypeOf f Is PrintPreviewDialog, DirectCast(f, PrintPreviewDialog).Document.DocumentName, f.Text)
+                            If Not TypeOf f Is PrintPreviewDialog Then Assert.Equal("No printer is installed.", String.Join(vbLf, f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text)))
+                            f.Close()
+                        End Sub)
+        Return Function() theTitle
     End Function
 
     ''' <summary>
@@ -500,6 +514,23 @@ Friend Class SmtpListener
 
     Public Sub Dispose() Implements IDisposable.Dispose
         theListener.Stop()
+    End Sub
+
+End Class
+
+''' <summary>
+''' A test of the program: it starts behind the licence check as the program's start does
+''' (Harness.Start), and ends on the harness's checks (no error recorded, no window left unanswered).
+''' </summary>
+Public MustInherit Class ProgramTest
+    Implements IDisposable
+
+    Protected Sub New()
+        Harness.Start()
+    End Sub
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        Harness.Finish()
     End Sub
 
 End Class

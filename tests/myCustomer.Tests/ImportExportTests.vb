@@ -4,11 +4,7 @@
 ''' windows' own handlers.
 ''' </summary>
 Public Class ImportExportTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
-    End Sub
+    Inherits ProgramTest
 
     ''' <summary>
     ''' Imports theFile into the shown page through the import window: each field (its number in the
@@ -36,7 +32,6 @@ Public Class ImportExportTests
 
     <Fact>
     Public Sub I01_CsvAndTsvFilesAreImportedIntoContactsCompaniesAndProducts()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theFile As String = Harness.MainDir & "people.csv"
@@ -82,7 +77,6 @@ Public Class ImportExportTests
 
     <Fact>
     Public Sub I02_AnXmlFileOfTheProgramIsImportedIntoTheShownPage()
-        Harness.Start()
         Dim theSource As String = Harness.NewBook("Source")
         Harness.AddContacts(theSource, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
         Harness.AddCompanies(theSource, "Acme")
@@ -120,7 +114,6 @@ Public Class ImportExportTests
 
     <Fact>
     Public Sub I03_AnOlderReleaseFileGivesContactsCompaniesAndCategories()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theFile As String = Harness.MainDir & "old.xml"
@@ -152,7 +145,6 @@ Public Class ImportExportTests
 
     <Fact>
     Public Sub I03_AFileOfAnotherReleaseIsRefused()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theFile As String = Harness.MainDir & "old.xml"
@@ -167,7 +159,6 @@ Public Class ImportExportTests
 
     <Fact>
     Public Sub I05_ContactsOfTheCategoriesChosenAreExportedToCsvOrTsv()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theCategories As New List(Of String) From {"Friends", "Family"}
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France;Friends", "26000;Valence;Drome;France;Family")
@@ -210,7 +201,6 @@ Public Class ImportExportTests
 
     <Fact>
     Public Sub I07_TheShownGridIsExportedToCsv()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
         Harness.AddCompanies(theBook, "Acme; and Co")
@@ -238,7 +228,6 @@ Public Class ImportExportTests
 
     <Fact>
     Public Sub I08_TheSelectedRecordsAreExportedToXml()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "38000;Grenoble;Isere;France")
         Harness.AddCompanies(theBook, "Acme", "Bolt")

@@ -3,12 +3,7 @@
 ''' program's start on a book that each test makes, through the card's own handlers.
 ''' </summary>
 Public Class InvoiceCardTests
-    Implements IDisposable
-
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
-    End Sub
+    Inherits ProgramTest
 
     ' The company, the contact and the products of the test's books, as the program stores them.
     Private Const Companies As String = "<Companies><Company id=""200"" created=""01/02/2026 10:00:00"" changed=""01/02/2026 10:00:00"" Personal=""False"" Reminder=""False"">" &
@@ -25,7 +20,6 @@ Public Class InvoiceCardTests
     ' Opens the main window on a new book holding the company Acme, the contact Anne Martin and
     ' the product Chair, and shows the Invoices page.
     Private Function OpenBook() As AddressBookForm
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Harness.WriteRecords(theBook, "Company", Companies)
         Harness.WriteRecords(theBook, "Contact", Contacts)

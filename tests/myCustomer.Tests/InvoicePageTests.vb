@@ -4,22 +4,16 @@
 ''' the main window's own handlers.
 ''' </summary>
 Public Class InvoicePageTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly theBook As String
     Private theMain As AddressBookForm
 
     ' Every test starts the program on a new book of its own, its Invoices page shown.
     Public Sub New()
-        Harness.Start()
         theBook = Harness.NewBook()
         theMain = Harness.ShowMain(theBook)
         theMain.ToolButtonInvoice.PerformClick()
-    End Sub
-
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
     End Sub
 
     ''' <summary>Answers the next invoice card with theTitle and OK.</summary>
@@ -322,9 +316,9 @@ Public Class InvoicePageTests
     Public Sub E09_InvoicesArePrintedAndExportedToCsvAndXml()
         AddInvoice("Repair")
         AddInvoice("Audit")
-        ' No printer here: the grid's print says so, under the page's title.
-        Harness.Press("OK_Button", theMain.TabPageInvoice.Text)
+        Dim theTitle As Func(Of String) = Harness.AnswerPrint()
         theMain.ToolInvoicePrint.PerformClick()
+        Assert.Equal(theMain.TabPageInvoice.Text, theTitle())
 
         Harness.Press("No_Button")
         Harness.AnswerFile(theBook & "list.csv")

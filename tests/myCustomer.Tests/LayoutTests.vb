@@ -3,12 +3,7 @@
 ''' program's start and shows each of its pages, with the page's grids on screen, without an error.
 ''' </summary>
 Public Class LayoutTests
-    Implements IDisposable
-
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
-    End Sub
+    Inherits ProgramTest
 
     ' thePage is the page shown, and each grid of it is shown whole inside its window.
     Private Shared Sub Shows(theWindow As Form, thePage As TabPage, ParamArray theGrids As DataGridView())
@@ -24,7 +19,6 @@ Public Class LayoutTests
 
     <Fact>
     Public Sub TheMainWindowShowsItsFivePages()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
         Assert.Same(theMain.MenuApplication, theMain.MainMenuStrip)
         Assert.True(theMain.KeyPreview)
@@ -41,7 +35,6 @@ Public Class LayoutTests
 
     <Fact>
     Public Sub TheContactCardShowsItsPagesToAddAndToChange()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
         For Each theName As String In {"MARTIN", "DURAND"}
             Harness.Answer(Of ContactDialog)(Sub(d)
@@ -65,7 +58,6 @@ Public Class LayoutTests
 
     <Fact>
     Public Sub TheCompanyCardShowsItsPagesToAddAndToChange()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
         theMain.ToolButtonCompany.PerformClick()
         For Each theName As String In {"Acme", "Acme Ltd"}

@@ -3,20 +3,19 @@
 ''' cards' Outlook menu, through the program's own handlers, on the harness's program start.
 ''' </summary>
 Public Class OfficeTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Public Sub New()
-        Harness.Start()
         Environment.SetEnvironmentVariable("OUTLOOK_CONTACTS_FILE", Harness.MainDir & "Outlook.xml")
         ' The record classes register their default labels when first built (the program's
         ' start builds them all).
         Dim theLabels As Object() = {New ClassPersonMgnt.ClassPhoneView(), New ClassPersonMgnt.ClassEmailView(), New ClassPersonMgnt.ClassStreetView()}
     End Sub
 
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
+    ' The Outlook stand-in's contacts are this test's only.
+    Public Overrides Sub Dispose()
         Environment.SetEnvironmentVariable("OUTLOOK_CONTACTS_FILE", Nothing)
-        Harness.Finish()
+        MyBase.Dispose()
     End Sub
 
     ''' <summary>A contact with names, job, notes, web site, e-mail, phone and address.</summary>

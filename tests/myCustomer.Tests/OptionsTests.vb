@@ -3,12 +3,7 @@
 ''' each test makes, through the options, launcher and properties windows' own handlers.
 ''' </summary>
 Public Class OptionsTests
-    Implements IDisposable
-
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
-    End Sub
+    Inherits ProgramTest
 
     ' A new folder theName in the test's folder.
     Private Shared Function NewFolder(theName As String) As String
@@ -29,7 +24,6 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub H01_EachOptionIsSaved()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
         Dim theXsl As String = NewFolder("xsl")
         Dim theBackup As String = NewFolder("Backup")
@@ -96,7 +90,6 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub H02_TheLauncherOpensTheProgramAndTheRecentBooks()
-        Harness.Start()
         Dim theFirst As String = Harness.NewBook("First")
         Dim theSecond As String = Harness.NewBook("Second")
         Harness.ShowMain(theFirst)
@@ -144,7 +137,6 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub H01_TheOptionsAreUsed()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
@@ -205,7 +197,6 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub H03_APasswordEncryptsEveryFileOfTheBookThatThenOpensWithIt()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
@@ -250,7 +241,6 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub H03_AWrongPasswordOrNoneOpensNothing()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
@@ -277,7 +267,6 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub H04_TheCategoriesOfABookAreChosenAndShown()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theTexts As New List(Of String)
@@ -316,7 +305,6 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub H05_TheHistoryStatusLabelsAreRenamedAndReset()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theLabels As New List(Of String)

@@ -3,17 +3,11 @@
 ''' start on a book that each test makes, through the main window's and the card's own handlers.
 ''' </summary>
 Public Class ProductsTests
-    Implements IDisposable
-
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
-    End Sub
+    Inherits ProgramTest
 
     ' Opens the main window on a new book holding Product.xml made of theProducts (Product nodes)
     ' and the product categories theCategories, and shows the Products page.
     Private Function OpenWith(theProducts As String, Optional theCategories As String = Nothing) As AddressBookForm
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         If theCategories IsNot Nothing Then
             Dim theProperties As Xml.XmlDocument = Harness.LoadXml(theBook & "AddressBook.xml")
@@ -210,22 +204,9 @@ Public Class ProductsTests
     <Fact>
     Public Sub D10_PrintTheList()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2"))
-        ' The preview of the list's pages, or the library's message on a machine without printer.
-        Dim theShown As String = Nothing
-        Harness.Answer(Of Form)(Sub(f)
-                                    If TypeOf f Is PrintPreviewDialog Then
-                                        theShown = DirectCast(f, PrintPreviewDialog).Document.DocumentName
-                                    Else
-                                        theShown = String.Join(" ", f.Controls.Find("LabelMessage", True).Select(Function(c) c.Text))
-                                    End If
-                                    f.Close()
-                                End Sub)
+        Dim theTitle As Func(Of String) = Harness.AnswerPrint()
         theMain.ToolProductPrint.PerformClick()
-        If Drawing.Printing.PrinterSettings.InstalledPrinters.Count > 0 Then
-            Assert.Equal(theMain.TabPageProduct.Text, theShown)
-        Else
-            Assert.Equal("No printer is installed.", theShown)
-        End If
+        Assert.Equal(theMain.TabPageProduct.Text, theTitle())
     End Sub
 
     <Fact>

@@ -3,22 +3,16 @@
 ''' start on a book that each test makes, through the main window's and the dialog's own handlers.
 ''' </summary>
 Public Class ProspectTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly theBook As String
     Private theMain As AddressBookForm
 
     ' Every test starts the program on a new book of its own, its Prospects page shown.
     Public Sub New()
-        Harness.Start()
         theBook = Harness.NewBook()
         theMain = Harness.ShowMain(theBook)
         theMain.ToolButtonProspect.PerformClick()
-    End Sub
-
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
     End Sub
 
     ''' <summary>Adds a prospect of the campaign theCampaign through the Add button and its dialog.</summary>
@@ -123,8 +117,9 @@ Public Class ProspectTests
         theMain.ToolProspectSearchExtended.PerformClick()
         Assert.Equal("Autumn", theShown)
 
-        Harness.Press("OK_Button", theMain.TabPageProspect.Text)
+        Dim theTitle As Func(Of String) = Harness.AnswerPrint()
         theMain.ToolProspectPrint.PerformClick()
+        Assert.Equal(theMain.TabPageProspect.Text, theTitle())
 
         Harness.Press("No_Button")
         Harness.AnswerFile(theBook & "list.csv")

@@ -4,7 +4,7 @@
 ''' admin commands, and the client window itself.
 ''' </summary>
 Public Class ServerTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly testFolder As String
     Private ReadOnly rootFolder As String
@@ -16,7 +16,6 @@ Public Class ServerTests
     Private ReadOnly theRecords As New Dictionary(Of String, String())
 
     Public Sub New()
-        Harness.Start()
         testFolder = Harness.MainDir
         rootFolder = testFolder & "data" & Path.DirectorySeparatorChar
         bookFolder = rootFolder & "book" & Path.DirectorySeparatorChar
@@ -31,9 +30,9 @@ Public Class ServerTests
         Assert.True(theServer.StartServer())
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         theServer.StopServer()
-        Harness.Finish()
+        MyBase.Dispose()
     End Sub
 
     Private Shared Function FreePort() As Integer

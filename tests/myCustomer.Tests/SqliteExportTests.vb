@@ -3,20 +3,7 @@
 ''' go to a new SQLite file through ExportSQLite and the schema scripts of My.Resources.
 ''' </summary>
 Public Class SqliteExportTests
-    Implements IDisposable
-
-    Private ReadOnly theDir As String
-
-    ' Each test starts as the program does, its files in the folder of the run.
-    Public Sub New()
-        Harness.Start()
-        theDir = Harness.MainDir
-    End Sub
-
-    ' Each test ends on the harness's checks: no error recorded.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
-    End Sub
+    Inherits ProgramTest
 
     ''' <summary>The rows of a query, each value as text joined by ";".</summary>
     Private Shared Function Rows(theDBfile As String, theSQL As String) As List(Of String)
@@ -38,7 +25,7 @@ Public Class SqliteExportTests
 
     <Fact>
     Public Sub ExportSQLite_writes_the_contacts_of_a_book()
-        Dim theContacts As New myCustomer.ClassContactMgnt.ClassContactDB(Path.Combine(theDir, "Contact.xml"))
+        Dim theContacts As New myCustomer.ClassContactMgnt.ClassContactDB(Path.Combine(Harness.MainDir, "Contact.xml"))
         For Each person In {(101L, "Ann", "Lee", "555-1"), (102L, "Bob", "Moe", "555-2"), (103L, "Cy", "Roe", "555-3")}
             Dim theContact As New myCustomer.ClassContactView() With {.Id = person.Item1}
             theContact.Contact = New myCustomer.ClassPersonMgnt.ClassPersonView(person.Item1) With {.firstName = person.Item2, .lastName = person.Item3}
@@ -50,7 +37,7 @@ Public Class SqliteExportTests
             End If
             Assert.True(theContacts.Import(theContact))
         Next
-        Dim theDBfile As String = Path.Combine(theDir, "contacts.db")
+        Dim theDBfile As String = Path.Combine(Harness.MainDir, "contacts.db")
 
         Assert.Equal(3, theContacts.ExportSQLite(theDBfile, Nothing, False))
 
@@ -63,7 +50,7 @@ Public Class SqliteExportTests
 
     <Fact>
     Public Sub ExportSQLite_writes_the_companies_of_a_book()
-        Dim theCompanies As New myCustomer.CompanyMgnt.ClassCompanyDB(Path.Combine(theDir, "Company.xml"))
+        Dim theCompanies As New myCustomer.CompanyMgnt.ClassCompanyDB(Path.Combine(Harness.MainDir, "Company.xml"))
         For Each company In {(201L, "Acme"), (202L, "Bolt")}
             Dim theCompany As New myCustomer.ClassCompanyView(company.Item1) With {.companyName = company.Item2, .Email = "info@" & LCase(company.Item2) & ".example.org"}
             theCompany.Phones = New Dictionary(Of Integer, myCustomer.ClassPersonMgnt.ClassPhoneView) From {{1, Phone("01-" & company.Item1, "office")}, {2, Phone("02-" & company.Item1, "fax")}}
@@ -71,7 +58,7 @@ Public Class SqliteExportTests
                 {"Office", New myCustomer.ClassPersonMgnt.ClassStreetView() With {.Street = "1 Main St", .City = company.Item2 & "ville", .defaultStreet = True}}}
             Assert.True(theCompanies.Import(theCompany))
         Next
-        Dim theDBfile As String = Path.Combine(theDir, "companies.db")
+        Dim theDBfile As String = Path.Combine(Harness.MainDir, "companies.db")
 
         Assert.Equal(2, theCompanies.ExportSQLite(theDBfile, Nothing, False))
 

@@ -4,12 +4,7 @@
 ''' program's start on a book that each test makes.
 ''' </summary>
 Public Class StatisticsTests
-    Implements IDisposable
-
-    ' Each test ends on the harness's checks: no error recorded, no window left unanswered.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
-    End Sub
+    Inherits ProgramTest
 
     Private Const Stamp As String = " created=""01/02/2026 10:00:00"" changed=""01/02/2026 10:00:00"" "
 
@@ -29,7 +24,6 @@ Public Class StatisticsTests
             "<Invoice id=""401""" & Stamp & "Personal=""False"" Reminder=""True"" type=""Invoice"" status=""Finished""><Title>Second</Title><Categories><Category>Repair</Category></Categories></Invoice></Invoices>"}}
 
     Private Function OpenBook() As AddressBookForm
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         For Each theFile In Records
             Harness.WriteRecords(theBook, theFile.Key, theFile.Value)

@@ -3,11 +3,7 @@
 ''' makes, through the main window's, the cards' and the zip dialog's own handlers.
 ''' </summary>
 Public Class ZipTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Harness.Finish()
-    End Sub
+    Inherits ProgramTest
 
     ''' <summary>The entries of a zip file: "zip;city;region;country" each.</summary>
     Private Shared Function Entries(theFile As String) As List(Of String)
@@ -17,7 +13,6 @@ Public Class ZipTests
 
     <Fact>
     Public Sub G01_TheZipDatabaseIsShownChangedAndSaved()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Harness.Answer(Of ZipCodeDialog)(Sub(d)
@@ -32,7 +27,6 @@ Public Class ZipTests
 
     <Fact>
     Public Sub G02_ZipCodesAreBuiltFromTheAddressesOfTheBook()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "07200;Saint Privat;Ardeche;France", "26000;Valence;Drome;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
@@ -52,7 +46,6 @@ Public Class ZipTests
 
     <Fact>
     Public Sub G03_TheCompanyCardPicksAZipAndFillsTheCity()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theZips As New ZipCodeMgnt.ClassZipCodeDB(theBook & "Zipcode.xml")
         Assert.True(theZips.SetIt("07200", "Aubenas", "Ardeche", "France", True) AndAlso theZips.SetIt("26000", "Valence", "Drome", "France", True))
@@ -82,7 +75,6 @@ Public Class ZipTests
 
     <Fact>
     Public Sub G05_ZipCodesAreImportedFromTsvAndCsvAndExportedToCsv()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theTsv As String = Harness.MainDir & "zips.tsv"
@@ -124,7 +116,6 @@ Public Class ZipTests
 
     <Fact>
     Public Sub G06_TheBookTakesAZipFileChosenInItsProperties()
-        Harness.Start()
         Dim theBook As String = Harness.NewBook()
         Directory.CreateDirectory(Harness.MainDir & "Shared")
         Dim theChosen As String = Harness.MainDir & "Shared" & Path.DirectorySeparatorChar & "Alps.xml"
@@ -165,7 +156,6 @@ Public Class ZipTests
     Public Sub G01_ANewBookWithoutASeedFileStartsAnEmptyListOfItsOwn()
         ' No Zipcode-backup.xml ships beside the program: a new book's zip list starts empty and
         ' is saved, once filled, in the book's folder (no shared file in the documents main folder).
-        Harness.Start()
         Assert.False(File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Zipcode-backup.xml")))
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Dim theNew As String = Directory.CreateDirectory(Harness.MainDir & "New").FullName
@@ -186,7 +176,6 @@ Public Class ZipTests
 
     <Fact>
     Public Sub G04_TheZipDialogSearchesMapsChangesInBulkAndKeepsItsOptions()
-        Harness.Start()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
         Dim theFound As New List(Of Integer)
         Dim theLegend As String = Nothing
