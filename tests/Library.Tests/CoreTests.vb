@@ -3,7 +3,6 @@
 ''' encrypted, backups), record cards and preferences. These use module state, so they run in
 ''' one collection.
 ''' </summary>
-<Collection("Core")>
 Public Class CoreTests
     Implements IDisposable
 

@@ -1,7 +1,4 @@
-Imports LibraryGlobal
-
 ''' <summary>The stock dialogs give their callers the answer chosen with their own buttons, and the declined one without a display.</summary>
-<Collection("Gui")>
 Public Class GuiDialogTests
 
     <Fact>

@@ -1,15 +1,11 @@
-Imports LibraryGlobal
-
 ''' <summary>Answers the modal window that a call opens, with the window's own controls, from a timer of the calling thread.</summary>
 Friend Module GuiDriver
 
     ''' <summary>Runs theCall; the first modal window it opens is handed to theAnswer (a failure there closes the window and is thrown afterwards).</summary>
     Friend Function Answer(Of T)(theAnswer As Action(Of Form), theCall As Func(Of T)) As T
         Dim theFailure As Exception = Nothing
-        Dim theTicks As Integer = 0
         Using theTimer As New Timer With {.Interval = 100}
             AddHandler theTimer.Tick, Sub()
-                                          theTicks += 1
                                           Dim theForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal)
                                           If theForm Is Nothing Then Return
                                           theTimer.Stop()

@@ -1,7 +1,4 @@
-Imports LibraryGlobal
-
 ''' <summary>Grid jobs: search, CSV round trip, kept sort, printed pages.</summary>
-<Collection("Gui")>
 Public Class GuiGridTests
 
     Private Shared ReadOnly People As String()() = {

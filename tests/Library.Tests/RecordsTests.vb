@@ -1,39 +1,18 @@
 ''' <summary>
 ''' Record parts (categories, links, history) written to and read from a record's XML node as the
-''' view classes do, the licence refusing every key, and a mailing reaching a local SMTP listener.
+''' view classes do, and the licence refusing every key.
 ''' </summary>
 Public Class RecordsTests
-
-    ' Runs showIt, which opens a modal window, and fills that window with fillIt once it shows.
-    ' A window still open after 10 seconds is closed, so a test can't hang.
-    Private Shared Function WithDialog(Of T)(fillIt As Action(Of Form), showIt As Func(Of T)) As T
-        Dim theTicks As Integer = 0
-        Using theTimer As New Timer With {.Interval = 100}
-            AddHandler theTimer.Tick, Sub()
-                                          theTicks += 1
-                                          Dim theForm As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
-                                          If theForm Is Nothing AndAlso theTicks < 100 Then Return
-                                          theTimer.Stop()
-                                          If theForm IsNot Nothing AndAlso theTicks < 100 Then fillIt(theForm) Else If theForm IsNot Nothing Then theForm.Close()
-                                      End Sub
-            theTimer.Start()
-            Return showIt()
-        End Using
-    End Function
-
-    Private Shared Function Find(Of T As Control)(theForm As Form, theName As String) As T
-        Return DirectCast(theForm.Controls.Find(theName, True).Single(), T)
-    End Function
 
     <Fact>
     Public Sub CategoryAddedInItsDialogIsSelectedAndKeptInTheRecordNode()
         Dim theCategory As New LibraryGlobal.ClassCategoryMgnt.ClassCategory(False, "Service")
-        Dim isDone As Boolean = WithDialog(Sub(theForm)
+        Dim isDone As Boolean = Answer(Sub(theForm)
                                                Find(Of TextBox)(theForm, "TextNewCategory").Text = "VIP"
-                                               Find(Of Button)(theForm, "ButtonAddCategory").PerformClick()
+                                               Click(theForm, "ButtonAddCategory")
                                                Dim theList As CheckedListBox = Find(Of CheckedListBox)(theForm, "ListCategory")
                                                theList.SetItemChecked(theList.Items.IndexOf("Client"), True)
-                                               Find(Of Button)(theForm, "OK_Button").PerformClick()
+                                               Click(theForm, "OK_Button")
                                            End Sub,
                                            Function() theCategory.DisplaySelected(New List(Of String) From {"Client", "Supplier"}, "Contact categories", Nothing))
         Assert.True(isDone)
@@ -156,11 +135,11 @@ Public Class RecordsTests
             Assert.StartsWith("Shareware", theLicence.GetLabelEdition())
 
             ' The key-entry window keeps what was entered; SaveKeys writes it.
-            Dim isEntered As Boolean = WithDialog(Sub(theForm)
+            Dim isEntered As Boolean = Answer(Sub(theForm)
                                                       Find(Of TextBox)(theForm, "TextLabel1").Text = "Ann Smith"
                                                       Find(Of TextBox)(theForm, "TextKey1").Text = "ABCD-1234"
                                                       Find(Of TextBox)(theForm, "TextKey2").Text = "EFGH-5678"
-                                                      Find(Of Button)(theForm, "OK_Button").PerformClick()
+                                                      Click(theForm, "OK_Button")
                                                   End Sub,
                                                   Function() theLicence.GetDialog(AddUser:=True, AddDemo:=True, CancelAdvert:=True, RemoveDurationProtection:=False,
                                                                                   VersionMention:=Nothing, BuyAdress:=Nothing))
