@@ -7,15 +7,17 @@ Public Class CampaignTests
 
     Private Const Stamp As String = " created=""01/02/2026 10:00:00"" changed=""01/02/2026 10:00:00"" "
 
-    ' A book of two contacts and two companies with phones and a contact without, as the program
-    ' stores them.
-    Private Function OpenBook() As AddressBookForm
+    Private ReadOnly theMain As AddressBookForm
+
+    ' Every test starts on a book of two contacts and two companies with phones and a contact
+    ' without, as the program stores them.
+    Public Sub New()
         Dim theBook As String = Harness.NewBook()
         Harness.WriteRecords(theBook, "Contact", "<Contacts>" & ContactNode(301, "Anne", "MARTIN", "0102030405") & ContactNode(302, "Paul", "DURAND", "0607080910") &
                              ContactNode(303, "Lea", "NOPHONE", "") & "</Contacts>")
         Harness.WriteRecords(theBook, "Company", "<Companies>" & CompanyNode(201, "Acme", "0908070605") & CompanyNode(202, "Bolt", "0504030201") & "</Companies>")
-        Return Harness.ShowMain(theBook)
-    End Function
+        theMain = Harness.ShowMain(theBook)
+    End Sub
 
     Private Shared Function ContactNode(theId As Integer, theFirst As String, theLast As String, thePhone As String) As String
         Return "<Contact id=""" & theId & """" & Stamp & "><Contact id=""" & theId & "1""" & Stamp & "Personal=""False"" Reminder=""False"" Gender=""0""><Firstname>" & theFirst &
@@ -55,7 +57,6 @@ Public Class CampaignTests
 
     <Fact>
     Public Sub F01_PhoneCampaignOverSelectedContacts()
-        Dim theMain As AddressBookForm = OpenBook()
         theMain.DataGridContact.SelectAll()
         Dim theList As List(Of String) = CallTheFirst("Lastname")
         theMain.ToolContactPhoneCampaign.PerformClick()
@@ -70,7 +71,6 @@ Public Class CampaignTests
 
     <Fact>
     Public Sub F01_CampaignNeedsPhonesAndAskBeforeClosingDuringACall()
-        Dim theMain As AddressBookForm = OpenBook()
         ' Only people with a phone are called: no campaign for a contact without.
         Harness.SelectOnly(theMain.DataGridContact, "id", "303")
         theMain.ToolContactPhoneCampaign.PerformClick()
@@ -97,7 +97,6 @@ Public Class CampaignTests
 
     <Fact>
     Public Sub F02_PhoneCampaignOverSelectedCompanies()
-        Dim theMain As AddressBookForm = OpenBook()
         theMain.DataGridCompany.SelectAll()
         Dim theList As List(Of String) = CallTheFirst(CompanyMgnt.XmlCpyName)
         theMain.ToolCompanyPhoneCampaign.PerformClick()

@@ -17,21 +17,22 @@ Public Class InvoiceCardTests
     Private Const Products As String = "<Products><Product id=""100"" created=""01/02/2026 10:00:00"" changed=""01/02/2026 10:00:00"" Personal=""False"" Reminder=""False"">" &
         "<Name>Chair</Name><Reference>CH-1</Reference><Price value=""1"">50</Price><Discount>0</Discount><Tax>20</Tax><Rank>0</Rank></Product></Products>"
 
-    ' Opens the main window on a new book holding the company Acme, the contact Anne Martin and
-    ' the product Chair, and shows the Invoices page.
-    Private Function OpenBook() As AddressBookForm
+    Private ReadOnly theMain As AddressBookForm
+
+    ' Every test opens the main window on a new book holding the company Acme, the contact Anne
+    ' Martin and the product Chair, and shows the Invoices page.
+    Public Sub New()
         Dim theBook As String = Harness.NewBook()
         Harness.WriteRecords(theBook, "Company", Companies)
         Harness.WriteRecords(theBook, "Contact", Contacts)
         Harness.WriteRecords(theBook, "Product", Products)
-        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        theMain = Harness.ShowMain(theBook)
         theMain.TabDatabase.SelectedTab = theMain.TabPageInvoice
         Harness.Pump(100)
-        Return theMain
-    End Function
+    End Sub
 
     ' Adds an invoice from the main window: fillIt fills its card and presses OK or Cancel.
-    Private Shared Sub AddInvoice(theMain As AddressBookForm, fillIt As Action(Of InvoiceDialog))
+    Private Sub AddInvoice(fillIt As Action(Of InvoiceDialog))
         Harness.Answer(Of InvoiceDialog)(fillIt)
         theMain.ToolInvoiceAdd.PerformClick()
     End Sub
@@ -43,9 +44,8 @@ Public Class InvoiceCardTests
 
     <Fact>
     Public Sub E11_HeaderTypeStatusCategoryDateAndId()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theId As String = Nothing
-        AddInvoice(theMain, Sub(d)
+        AddInvoice(Sub(d)
                                 d.ListInvoiceType.SelectedIndex = InvoiceMgnt.InvoiceType.Quote
                                 d.ListInvoiceStatus.SelectedIndex = InvoiceMgnt.InvoiceStatus.Finished
                                 Harness.AnswerChecks(theNew:={"Repair"})
@@ -71,9 +71,8 @@ Public Class InvoiceCardTests
 
     <Fact>
     Public Sub E11_TitleRequiredAndCancelStoresNothing()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theStates As New List(Of Boolean)
-        AddInvoice(theMain, Sub(d)
+        AddInvoice(Sub(d)
                                 d.TextTitle.Text = "Chairs"
                                 theStates.Add(d.OK_Button.Enabled)
                                 d.TextTitle.Text = ""
@@ -99,9 +98,8 @@ Public Class InvoiceCardTests
 
     <Fact>
     Public Sub E12_ShipperRecipientAndDeliveryPicked()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theShown As New Dictionary(Of String, List(Of String))
-        AddInvoice(theMain, Sub(d)
+        AddInvoice(Sub(d)
                                 d.TextTitle.Text = "Chairs"
                                 ReplyPick()
                                 d.ButtonShipperCompany.PerformClick()
@@ -163,9 +161,8 @@ Public Class InvoiceCardTests
 
     <Fact>
     Public Sub E12_AddressLinesEditedDeletedAndCleared()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theSteps As New List(Of String)
-        AddInvoice(theMain, Sub(d)
+        AddInvoice(Sub(d)
                                 d.TextTitle.Text = "Chairs"
                                 ReplyPick()
                                 d.ButtonRecipientCompany.PerformClick()
@@ -200,10 +197,9 @@ Public Class InvoiceCardTests
 
     <Fact>
     Public Sub E13_D20_ProductAndServiceLinesWithTotals()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theTotals As New Dictionary(Of String, String)
         Dim theLine As String = Nothing
-        AddInvoice(theMain, Sub(d)
+        AddInvoice(Sub(d)
                                 d.TextTitle.Text = "Chairs"
                                 ' A service typed in the product line window.
                                 Harness.Answer(Of ProductViewDialog)(Sub(v)
@@ -262,11 +258,10 @@ Public Class InvoiceCardTests
 
     <Fact>
     Public Sub E13_LinesChangedDuplicatedDeletedClearedAndCsv()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theCsv As String = Harness.MainDir & "lines.csv"
         Dim theSteps As New List(Of String)
         Dim lineNames = Function(d As InvoiceDialog) String.Join(",", d.DataGridProductService.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("LabelProduct").Value)))
-        AddInvoice(theMain, Sub(d)
+        AddInvoice(Sub(d)
                                 d.TextTitle.Text = "Chairs"
                                 Harness.AnswerPick()
                                 Harness.Answer(Of ProductViewDialog)(Sub(v) v.OK_Button.PerformClick())
@@ -310,7 +305,6 @@ Public Class InvoiceCardTests
 
     <Fact>
     Public Sub E14_NotesPrivateNotesCustomFieldsAndLogo()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theLogo As String = Harness.MainDir & "logo.png"
         Using theImage As New Drawing.Bitmap(30, 20)
             theImage.Save(theLogo, Drawing.Imaging.ImageFormat.Png)
@@ -318,7 +312,7 @@ Public Class InvoiceCardTests
         Dim theText As String = Harness.MainDir & "terms.txt"
         File.WriteAllText(theText, "Paid in 30 days.")
         Dim theCustomLabels As List(Of String) = Nothing
-        AddInvoice(theMain, Sub(d)
+        AddInvoice(Sub(d)
                                 d.TextTitle.Text = "Chairs"
                                 d.TextInformation.Text = "Thanks. "
                                 d.TextInformation.SelectionStart = d.TextInformation.Text.Length
@@ -355,8 +349,7 @@ Public Class InvoiceCardTests
 
     <Fact>
     Public Sub H06_CardDefaultsKeptForTheNextInvoice()
-        Dim theMain As AddressBookForm = OpenBook()
-        AddInvoice(theMain, Sub(d)
+        AddInvoice(Sub(d)
                                 d.TextTitle.Text = "First"
                                 d.ListInvoiceType.SelectedIndex = InvoiceMgnt.InvoiceType.Order
                                 d.ListInvoiceStatus.SelectedIndex = InvoiceMgnt.InvoiceStatus.Differed
@@ -385,7 +378,7 @@ Public Class InvoiceCardTests
                                 d.OK_Button.PerformClick()
                             End Sub)
         Dim theNext As New List(Of String)
-        AddInvoice(theMain, Sub(d)
+        AddInvoice(Sub(d)
                                 theNext.Add(d.ListInvoiceType.SelectedIndex & "/" & d.ListInvoiceStatus.SelectedIndex)
                                 theNext.Add(String.Join(",", Lines(d.SetShipper)))
                                 theNext.Add(d.CheckSpecialTax1.Checked & "/" & d.TextSpecialTaxLabel1.Text & "/" & CDec(d.TextSpecialTax1.Text) & "/" & CDec(d.TextDepositAmount.Text))

@@ -26,6 +26,9 @@ Public Class ServerTests
         theServer = New ContactServerMgnt.ContactServer(False, rootFolder, "ServerTests", True)
         port = FreePort()
         LibraryGlobal.PreferencesMgnt.SetPreferences("Port", port, "HttpNetwork")
+        ' The client trusts the first certificate a host:port shows (and that one only): the servers
+        ' of this run show one certificate, since a free port may come again.
+        LibraryGlobal.PreferencesMgnt.SetPreferences("Certificate", Path.Combine(Path.GetTempPath(), "mc-server-" & Process.GetCurrentProcess.Id & ".pfx"), "HttpNetwork")
         MakeBook()
         Assert.True(theServer.StartServer())
     End Sub
@@ -63,14 +66,6 @@ Public Class ServerTests
         Assert.True(theBook.theCompanies.Import(theCompany))
         Assert.True(theBook.theCompanies.Save())
         theRecords("COMPANY") = {theCompany.Id.ToString, "Analytical"}
-        Assert.True(theBook.SetCategories("Contact", "Friends"))
-        ' The counts kept in the book's properties, as its properties dialog saves them.
-        theBook.CheckRecordCount()
-        Assert.True(theBook.SaveDB())
-        ' Invoices and products open as the server opens them, in its own edition.
-        Assert.Null(theServer.OpenNetRequestDB(Nothing, bookFolder, Nothing))
-        theBook = New AddressBookManager(Nothing, 0, False, False, False)
-        Assert.True(theBook.SetDatabaseDirectory(bookFolder, Nothing, Nothing, Nothing, False, False, False, False))
         Dim theProduct As New ClassProductMgnt.ClassProductView(False, 12D) With {.Name = "Difference engine", .Reference = "DE-1"}
         theProduct.theCategory.SetSelectedFromListString(New List(Of String) From {"Friends"})
         Assert.True(theBook.theProducts.Import(theProduct))
@@ -82,6 +77,10 @@ Public Class ServerTests
         Assert.True(theBook.theBills.Import(theInvoice))
         Assert.True(theBook.theBills.Save())
         theRecords("INVOICE") = {theInvoice.Id.ToString, "Spring"}
+        Assert.True(theBook.SetCategories("Contact", "Friends"))
+        ' The counts kept in the book's properties, as its properties dialog saves them.
+        theBook.CheckRecordCount()
+        Assert.True(theBook.SaveDB())
     End Sub
 
     ' A POST as the client sends it (AddressBookClient.ServerPOSTrequest).

@@ -23,13 +23,16 @@ Public Class StatisticsTests
             "<Invoice id=""400""" & Stamp & "Personal=""False"" Reminder=""False"" type=""Quote"" status=""Working""><Title>First</Title><Categories><Category>Service</Category></Categories></Invoice>" &
             "<Invoice id=""401""" & Stamp & "Personal=""False"" Reminder=""True"" type=""Invoice"" status=""Finished""><Title>Second</Title><Categories><Category>Repair</Category></Categories></Invoice></Invoices>"}}
 
-    Private Function OpenBook() As AddressBookForm
+    Private ReadOnly theMain As AddressBookForm
+
+    ' Every test starts on that book.
+    Public Sub New()
         Dim theBook As String = Harness.NewBook()
         For Each theFile In Records
             Harness.WriteRecords(theBook, theFile.Key, theFile.Value)
         Next
-        Return Harness.ShowMain(theBook)
-    End Function
+        theMain = Harness.ShowMain(theBook)
+    End Sub
 
     ' The rows of a metrics list: "group/label" = value.
     Private Shared Function Metrics(theList As ListView) As Dictionary(Of String, String)
@@ -38,7 +41,6 @@ Public Class StatisticsTests
 
     <Fact>
     Public Sub K01_MetricsListAndChartOfEachPage()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theProducts As Dictionary(Of String, String) = Metrics(theMain.ListProductMetric)
         Assert.Equal("3", theProducts("Global metrics/# Record"))
         Assert.Equal("1", theProducts("Global metrics/# Private"))
@@ -92,7 +94,6 @@ Public Class StatisticsTests
 
     <Fact>
     Public Sub K02_ContactStatisticsAndExport()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theResult = Statistics(theMain.ToolContactStatistic, "RadioButtonReminder")
         Assert.Equal("100,0", theResult.Points)
         Assert.Equal({"Label;Value;%", theResult.Label & ";1;100%", "without;0;0%"}, theResult.Lines)
@@ -102,7 +103,6 @@ Public Class StatisticsTests
 
     <Fact>
     Public Sub K03_CompanyStatisticsAndExport()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theResult = Statistics(theMain.ToolCompanyStatistic, "RadioButtonCategory")
         Assert.Equal("50,50", theResult.Points)
         Assert.Equal({"Label;Value;%", "Client;1;50%", "Supplier;1;50%"}, theResult.Lines)
@@ -110,7 +110,6 @@ Public Class StatisticsTests
 
     <Fact>
     Public Sub K04_ProductStatisticsAndExport()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theResult = Statistics(theMain.ToolProductStatistic, "RadioButtonCategory")
         Assert.Equal("66.7,33.3", theResult.Points)
         Assert.Equal({"Furniture;2;66.7", "Light;1;33.3"}, theResult.Lines)
@@ -123,7 +122,6 @@ Public Class StatisticsTests
 
     <Fact>
     Public Sub K05_InvoiceStatisticsAndExport()
-        Dim theMain As AddressBookForm = OpenBook()
         Dim theResult = Statistics(theMain.ToolInvoiceStatistic, "RadioButtonStatus")
         Assert.Equal("0,50,0,50,0,0", theResult.Points)
         Assert.Contains("Working;1;50%", theResult.Lines)
@@ -134,7 +132,6 @@ Public Class StatisticsTests
 
     <Fact>
     Public Sub K06_RecordCountsKeptInTheBook()
-        Dim theMain As AddressBookForm = OpenBook()
         ' A product more, then the book's properties are confirmed: they keep the counts.
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              d.TextProduct.Text = "Lamp"
