@@ -160,7 +160,11 @@ Partial Public Module AddressBookMgnt
                         ' Headers matched above never reach this branch. Others, including hash,
                         ' stay blank unless the Customs table has a column named by the
                         ' upper-cased header.
-                        If srcData.Tables.Contains("Customs") AndAlso srcData.Tables.Item("Customs").Columns.Contains(oColumn.HeaderText.ToUpper) Then theRow(iRow) = srcData.Tables.Item("Customs").Columns(oColumn.HeaderText.ToUpper).ToString
+                        If srcData.Tables.Contains("Customs") AndAlso srcData.Tables.Item("Customs").Columns.Contains(oColumn.HeaderText.ToUpper) Then
+                            For Each customRow As DataRow In theDataRow.GetChildRows("customID")
+                                If Not IsDBNull(customRow(oColumn.HeaderText.ToUpper)) Then theRow(iRow) = customRow(oColumn.HeaderText.ToUpper).ToString
+                            Next
+                        End If
                 End Select
                 ' The index advances for every column, matched or not, keeping theRow aligned with
                 ' column positions.

@@ -110,7 +110,9 @@ Partial Public Module AddressBookMgnt
 
                     Case Else
                         If srcData.Tables.Contains("Customs") AndAlso srcData.Tables("Customs").Columns.Contains(UCase(col.HeaderText)) Then
-                            theRow(i) = srcData.Tables("Customs").Columns(col.HeaderText.ToUpper).ToString
+                            For Each customRow As DataRow In theDataRow.GetChildRows("customID")
+                                If Not IsDBNull(customRow(col.HeaderText.ToUpper)) Then theRow(i) = customRow(col.HeaderText.ToUpper).ToString
+                            Next
                         End If
                 End Select
                 ' The index advances for every column, including ones left blank, so the array

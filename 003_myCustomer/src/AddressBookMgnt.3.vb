@@ -213,7 +213,9 @@ Partial Public Module AddressBookMgnt
                     Case Else
                         If srcData.Tables.Contains("Customs") Then
                             If srcData.Tables("Customs").Columns.Contains(oColumn.HeaderText.ToUpper) Then
-                                theRow(ind) = srcData.Tables("Customs").Columns(oColumn.HeaderText.ToUpper).ToString
+                                For Each customRow As DataRow In theDataRow.GetChildRows("customID")
+                                    If Not IsDBNull(customRow(oColumn.HeaderText.ToUpper)) Then theRow(ind) = customRow(oColumn.HeaderText.ToUpper).ToString
+                                Next
                             End If
                         End If
 

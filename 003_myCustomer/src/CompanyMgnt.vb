@@ -1058,6 +1058,7 @@ Public Module CompanyMgnt
                 End If
 
                 '   build custom table
+                customsTable = New DataTable("Customs")
                 If customsTable IsNot Nothing Then
 
                     theDataSet.Tables.Add(customsTable)
