@@ -1819,7 +1819,6 @@ Partial Class AddressBookForm
         'ToolCompanyOptionHidePrivate
         '
         Me.ToolCompanyOptionHidePrivate.Image = Global.myCustomer.My.Resources.Resources.Shieldx16
-        Me.ToolCompanyOptionHidePrivate.Checked = True
         Me.ToolCompanyOptionHidePrivate.Name = "ToolCompanyOptionHidePrivate"
         Me.ToolCompanyOptionHidePrivate.Text = "Show the private records"
         '
@@ -2790,7 +2789,7 @@ Partial Class AddressBookForm
         '
         Me.ToolProductOptionHidePrivate.Image = Global.myCustomer.My.Resources.Resources.Shieldx16
         Me.ToolProductOptionHidePrivate.Name = "ToolProductOptionHidePrivate"
-        Me.ToolProductOptionHidePrivate.Text = "Hide the private records"
+        Me.ToolProductOptionHidePrivate.Text = "Show the private records"
         '
         'ToolProductOptionSeparator2
         '

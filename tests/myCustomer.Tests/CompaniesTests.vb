@@ -81,6 +81,7 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C01_ListCompaniesOnOpening()
         StartOnNewBook()
+        theMain.ToolCompanyOptionHidePrivate.PerformClick() ' private companies shown (hidden at first)
         AddCompany("Beta", Sub(d) d.CheckPersonal.Checked = True)
         AddCompany("Acme", Sub(d) d.CheckReminder.Checked = True)
         Reopen()
@@ -328,6 +329,7 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C15_PrivateAndReminder()
         StartOnNewBook()
+        theMain.ToolCompanyOptionHidePrivate.PerformClick() ' private companies shown (hidden at first)
         AddCompany("Acme")
         AddCompany("Beta")
         ' Set private: saved, row coloured, still listed while private companies are shown.
@@ -476,6 +478,7 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C20_CardIdentityGroupCategoryRankLogoNotes()
         StartOnNewBook()
+        theMain.ToolCompanyOptionHidePrivate.PerformClick() ' private companies shown (hidden at first)
         AddCompany("Acme", Sub(d) d.TextGroup.Text = "Acme Holding")
         Dim theLogo As String = Harness.MainDir & "logo.png"
         Using theImage As New Drawing.Bitmap(40, 20)
