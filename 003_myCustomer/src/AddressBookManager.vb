@@ -131,7 +131,7 @@ Public Class AddressBookManager
             currentLanguage.SetClassMessage(InfoLabel, 13, "Alien", tmpCultureStr, True, updateMsg)
             currentLanguage.SetClassMessage(InfoLabel, 14, "Animal", tmpCultureStr, True, updateMsg)
             currentLanguage.SetClassMessage(InfoLabel, 19, "Contact", tmpCultureStr, True, updateMsg)
-            currentLanguage.SetClassMessage(InfoLabel, 20, "Lastame", tmpCultureStr, True, updateMsg)
+            currentLanguage.SetClassMessage(InfoLabel, 20, "Lastname", tmpCultureStr, True, updateMsg)
             currentLanguage.SetClassMessage(InfoLabel, 21, "Firstname", tmpCultureStr, True, updateMsg)
             currentLanguage.SetClassMessage(InfoLabel, 22, "Job", tmpCultureStr, True, updateMsg)
             currentLanguage.SetClassMessage(InfoLabel, 23, "Email", tmpCultureStr, True, updateMsg)

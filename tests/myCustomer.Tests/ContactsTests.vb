@@ -365,13 +365,13 @@ Public Class ContactsTests
     <Fact>
     Public Sub B14_TheChosenColumnsAreShownAndKeptInTheBook()
         AddContact("Martin", "Anne", Sub(d) AddEmailAndPhone(d, "anne@example.org", "0102"))
-        AnswerCheckList("Lastame", "Email")
+        AnswerCheckList("Lastname", "Email")
         theMain.ToolContactOption.PerformButtonClick()
         Dim theShown As String() = theMain.DataGridContact.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray
-        Assert.Equal({"Lastame", "Email"}, theShown.Take(2))
+        Assert.Equal({"Lastname", "Email"}, theShown.Take(2))
         Assert.DoesNotContain("City", theShown)
         Assert.Equal("anne@example.org", CStr(Row("MARTIN").Cells(1).Value))
-        Assert.Equal({"Lastame", "Email"}, ContactFile().SelectNodes("/Root/Preferences/Contact/English/Columns/*").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
+        Assert.Equal({"Lastname", "Email"}, ContactFile().SelectNodes("/Root/Preferences/Contact/English/Columns/*").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
         ' The book opened again shows the same columns.
         Harness.ShowMain(theBook)
         Assert.Equal(theShown, theMain.DataGridContact.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray)
