@@ -36,7 +36,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
     End Class
 
     ''' <summary>
-    ''' The chart areas, legends, series or titles of a chart, found by index or by name.
+    ''' The chart areas, legends, series or titles of a chart, found by index.
     ''' </summary>
     Public Class ChartNamedElementCollection(Of T As ChartNamedElement)
         Inherits ObjectModel.Collection(Of T)
@@ -45,17 +45,6 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Friend Sub New(chart As Chart)
             theChart = chart
         End Sub
-
-        ''' <summary>
-        ''' The element with the name; an ArgumentException when there is none.
-        ''' </summary>
-        Default Public Overloads ReadOnly Property Item(name As String) As T
-            Get
-                Dim theElement As T = Me.FirstOrDefault(Function(e) e.Name = name)
-                If theElement Is Nothing Then Throw New ArgumentException("No chart element is named " & name & ".", NameOf(name))
-                Return theElement
-            End Get
-        End Property
 
         Protected Overrides Sub InsertItem(index As Integer, item As T)
             MyBase.InsertItem(index, item)

@@ -138,7 +138,6 @@ Public Class GuiGridTests
         Try
             theGrid.Rows(5).Visible = False
             Using theDocument As New GridViewMgnt.GridPrintDocument(theGrid, "Contacts")
-                Assert.Equal(119, theDocument.RowCount)
                 ' As a preview print controller does: each page drawn on a page image until none is left.
                 Dim thePages As New List(Of Drawing.Bitmap)
                 theDocument.Restart()

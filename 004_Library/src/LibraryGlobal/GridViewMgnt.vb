@@ -763,13 +763,6 @@ Namespace LibraryGlobal
                 Next
             End Sub
 
-            ''' <summary>Number of rows to print.</summary>
-            Friend ReadOnly Property RowCount As Integer
-                Get
-                    Return theRows.Count
-                End Get
-            End Property
-
             ''' <summary>Starts again from the first row.</summary>
             Friend Sub Restart()
                 nextRow = 0

@@ -117,10 +117,6 @@ Namespace LibraryGlobal
             Private ReadOnly theColumns As New List(Of String)
 
             ''' <summary>Empty store.</summary>
-            Public Sub New()
-            End Sub
-
-            ''' <summary>Empty store.</summary>
             Public Sub New(traceActivity As Boolean)
             End Sub
 

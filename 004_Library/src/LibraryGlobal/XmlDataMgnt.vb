@@ -24,27 +24,6 @@ Namespace LibraryGlobal
                 _count = theCount
             End Sub
 
-            ''' <summary>
-            ''' Number of matching nodes, -1 when the path does not exist.
-            ''' </summary>
-            Public ReadOnly Property Count As Integer
-                Get
-                    Return _count
-                End Get
-            End Property
-
-            Public Shared Widening Operator CType(ByVal v As XmlPathCount) As Integer
-                Return v._count
-            End Operator
-            Public Shared Narrowing Operator CType(ByVal v As XmlPathCount) As Boolean
-                Return v._count >= 0
-            End Operator
-            Public Shared Operator IsTrue(ByVal v As XmlPathCount) As Boolean
-                Return v._count >= 0
-            End Operator
-            Public Shared Operator IsFalse(ByVal v As XmlPathCount) As Boolean
-                Return v._count < 0
-            End Operator
             Public Shared Operator Not(ByVal v As XmlPathCount) As Boolean
                 Return v._count < 0
             End Operator
@@ -53,12 +32,6 @@ Namespace LibraryGlobal
             End Operator
             Public Shared Operator <>(ByVal v As XmlPathCount, ByVal b As Boolean) As Boolean
                 Return (v._count >= 0) <> b
-            End Operator
-            Public Shared Operator =(ByVal v As XmlPathCount, ByVal n As Integer) As Boolean
-                Return v._count = n
-            End Operator
-            Public Shared Operator <>(ByVal v As XmlPathCount, ByVal n As Integer) As Boolean
-                Return v._count <> n
             End Operator
             Public Shared Operator >(ByVal v As XmlPathCount, ByVal n As Integer) As Boolean
                 Return v._count > n
