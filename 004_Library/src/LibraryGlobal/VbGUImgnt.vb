@@ -74,24 +74,23 @@ Namespace LibraryGlobal
 
         ''' <summary>Items of a combo as a collection of texts.</summary>
         Public Function GetCollFromCombo(theCombo As ToolStripComboBox) As Collection
-            Dim theList As New Collection
-            If theCombo IsNot Nothing Then
-                For Each theItem As Object In theCombo.Items
-                    theList.Add(If(theItem Is Nothing, "", theItem.ToString))
-                Next
-            End If
-            Return theList
+            Return GetCollFromItems(If(theCombo Is Nothing, Nothing, theCombo.Items))
         End Function
 
         ''' <summary>Items of a list box as a collection of texts.</summary>
         Public Function GetCollFromListBox(theList As ListBox) As Collection
-            Dim theItems As New Collection
-            If theList IsNot Nothing Then
-                For Each theItem As Object In theList.Items
-                    theItems.Add(If(theItem Is Nothing, "", theItem.ToString))
+            Return GetCollFromItems(If(theList Is Nothing, Nothing, theList.Items))
+        End Function
+
+        ''' <summary>Texts of items as a collection (an empty text for Nothing).</summary>
+        Private Function GetCollFromItems(theItems As IList) As Collection
+            Dim theList As New Collection
+            If theItems IsNot Nothing Then
+                For Each theItem As Object In theItems
+                    theList.Add(If(theItem Is Nothing, "", theItem.ToString))
                 Next
             End If
-            Return theItems
+            Return theList
         End Function
 
         ''' <summary>Fills a list box with the texts of a collection and selects selectedValue.</summary>
