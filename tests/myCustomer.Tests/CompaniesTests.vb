@@ -56,6 +56,7 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C01_ListCompaniesOnOpening()
         StartOnNewBook()
+        theMain.ToolCompanyOptionHidePrivate.PerformClick() ' private companies shown (hidden at first)
         AddCompany("Beta", Sub(d) d.CheckPersonal.Checked = True)
         AddCompany("Acme", Sub(d) d.CheckReminder.Checked = True)
         Reopen()
@@ -242,6 +243,21 @@ Public Class CompaniesTests
         Assert.Contains("Country", theMain.DataGridCompany.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
     End Sub
 
+    <Fact>
+    Public Sub C13_CustomFieldChosenAsAColumnShowsEachCompanysValue()
+        StartOnNewBook()
+        For Each theCompany As String() In {({"Acme", "Retail"}), ({"Beta", "Bank"})}
+            AddCompany(theCompany(0), Sub(d)
+                                          d.DataGridCustom.Rows.Add("Sector", theCompany(1))
+                                          ' The field becomes a column of the list.
+                                          Harness.AnswerChecks({"Sector"})
+                                          d.ButtonCustomDefaultValue.PerformClick()
+                                      End Sub)
+        Next
+        ' Each row shows its company's value, not the field's name.
+        Assert.Equal({"Bank", "Retail"}, Harness.Values(theMain.DataGridCompany, "Sector").OrderBy(Function(s) s))
+    End Sub
+
     ' Companies listed, in the order of the grid.
     Private Function Listed() As String()
         Return Harness.Values(theMain.DataGridCompany, "Company").OrderBy(Function(n) n).ToArray
@@ -270,6 +286,7 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C15_PrivateAndReminder()
         StartOnNewBook()
+        theMain.ToolCompanyOptionHidePrivate.PerformClick() ' private companies shown (hidden at first)
         AddCompany("Acme")
         AddCompany("Beta")
         ' Set private: saved, row coloured, still listed while private companies are shown.
@@ -402,6 +419,7 @@ Public Class CompaniesTests
     <Fact>
     Public Sub C20_CardIdentityGroupCategoryRankLogoNotes()
         StartOnNewBook()
+        theMain.ToolCompanyOptionHidePrivate.PerformClick() ' private companies shown (hidden at first)
         AddCompany("Acme", Sub(d) d.TextGroup.Text = "Acme Holding")
         Dim theLogo As String = Harness.MainDir & "logo.png"
         Using theImage As New Drawing.Bitmap(40, 20)
