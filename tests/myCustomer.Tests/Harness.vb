@@ -428,9 +428,10 @@ Friend Module Harness
         Pump(100)
         Dim theLeft As Integer = answers.Count
         answers.Clear()
-        watcher.Stop()
+        ' The watcher still closes a window that the closing shows, rather than leave it waiting.
         If mainForm IsNot Nothing AndAlso Not mainForm.IsDisposed Then mainForm.Dispose()
         mainForm = Nothing
+        watcher.Stop()
         Dim theErrors As List(Of String) = LibraryGlobal.ErrorListMgnt.theErrorList.Items().Select(Function(i) i.Message & " | " & i.Detail).ToList()
         Assert.True(Problems.Count = 0 AndAlso theErrors.Count = 0 AndAlso theLeft = 0,
                     String.Join(vbLf, Problems.Concat(theErrors)) & If(theLeft > 0, vbLf & theLeft & " answer(s) not used", ""))
