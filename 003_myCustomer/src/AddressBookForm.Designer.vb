@@ -1071,6 +1071,7 @@ Partial Class AddressBookForm
         Me.ToolApplicationOutlookSync.Image = Global.myCustomer.My.Resources.Resources.Synchro
         Me.ToolApplicationOutlookSync.Name = "ToolApplicationOutlookSync"
         Me.ToolApplicationOutlookSync.Text = "Outlook"
+        Me.ToolApplicationOutlookSync.Visible = False
         '
         'ToolApplicationSeparator2
         '
