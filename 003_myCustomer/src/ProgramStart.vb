@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Start of the program: its documents folder with the preferences, the licence and the language,
 ''' then the main window. The message loop runs until the program is closed (ExitProgram, through
-''' AppMgnt.CloseProgram); closing only the main window keeps it running.
+''' AppMgnt.CloseProgram); closing only the main window keeps it running, with the launcher.
 ''' </summary>
 Module ProgramStart
 
@@ -31,10 +31,28 @@ Module ProgramStart
             End If
 
             ShowAddressBook(Nothing, LibraryGlobal.PreferencesMgnt.GetPreferences("Log", False, "Global"))
+            AddHandler Application.Idle, AddressOf ShowLauncher
             Application.Run()
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("Program- starting operation failed.|" & ex.Message)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' When no window is left (Quit closes only the main window), the launcher shows: its Launch
+    ''' button and recent books open the main window again; closing it ends the program.
+    ''' </summary>
+    Friend Sub ShowLauncher(sender As Object, e As EventArgs)
+        If Application.OpenForms.Count > 0 Then Return
+        RemoveHandler Application.Idle, AddressOf ShowLauncher
+        Using theLauncher As New AddressBookOptions(ProgramMainDir, True)
+            theLauncher.ShowDialog()
+        End Using
+        If Application.OpenForms.Count = 0 Then
+            LibraryGlobal.AppMgnt.CloseProgram()
+        Else
+            AddHandler Application.Idle, AddressOf ShowLauncher
+        End If
     End Sub
 
 End Module
