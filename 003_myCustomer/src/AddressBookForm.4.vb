@@ -421,6 +421,13 @@ Partial Public Class AddressBookForm
 
             If TheAddressBook.theProspects Is Nothing Then Exit Try
 
+            ' The category list is the book's (a prospect card adds to it), its checks kept.
+            Dim CategOk As String = TheAddressBook.GetCategories(ClassProspectingMgnt.XmlProspect)
+            If Not ListViewMgnt.ListVtoString(Me.ListCategoryProspect, ";", 0) = CategOk Then
+                ListViewMgnt.SetListVfromString(Me.ListCategoryProspect, CategOk, ";", True)
+                PreferencesMgnt.GetPreferencesCheck(Me.ListCategoryProspect.Name.ToString, Me.ListCategoryProspect, "Category")
+            End If
+
             If TheAddressBook.theProspects.GetTable(True, , , idProspect) Then
                 SetProspectTableContent(CategoryList, idProspect, clearItBefore)
 

@@ -100,9 +100,10 @@ Public Class ProspectingDialog
         Try
             PreferencesMgnt.LoadFormSizePrefs(Me)
             GridViewMgnt.SetGridViewStyle(DataGridCustomPro, AddressBookGeneric.GetTableColor1, AddressBookGeneric.GetTableColor2, AddressBookGeneric.GetBackgroundColor, AddressBookGeneric.GetTableTextColor)
-            ' The categories and statuses kept by the address book are offered with the record's own.
+            ' The statuses kept by the address book are offered with the record's own (the category
+            ' combo holds the record's categories only: the book's are offered by its button).
             If myAddressBook IsNot Nothing Then
-                For Each aList As KeyValuePair(Of String, ComboBox) In New Dictionary(Of String, ComboBox) From {{ClassProspectingMgnt.XmlProspect, ListProspectCategory}, {"ProspectStatus", ListProspectStatus}}
+                For Each aList As KeyValuePair(Of String, ComboBox) In New Dictionary(Of String, ComboBox) From {{"ProspectStatus", ListProspectStatus}}
                     For Each anItem As String In Split(myAddressBook.GetCategories(aList.Key), ";")
                         If Len(anItem) > 0 AndAlso Not aList.Value.Items.Contains(anItem) Then aList.Value.Items.Add(anItem)
                     Next

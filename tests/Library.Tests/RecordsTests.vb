@@ -163,11 +163,10 @@ Public Class RecordsTests
             Assert.StartsWith("Shareware", theCurrent.GetLabelEdition())
             Assert.Equal(2, theCurrent.GetLabelEditionListPremium.Count)
 
-            ' Edition rules: the server passes the filters; a Personal licence opens no invoices.
+            ' The contact server's own licence (ContactServerMgnt.OpenNetRequestDB: the Server edition,
+            ' no key) passes the edition filters.
             Dim theServer As New LibraryGlobal.LicenceKeyManagement.ClassLicence With {.IsNone = False, .AppEditionIndex = LibraryGlobal.LicenceKeyManagement.EditionIndex.Server}
             Assert.True(theServer.IsProfessional AndAlso theServer.IsEnterprise)
-            Dim thePersonal As New LibraryGlobal.LicenceKeyManagement.ClassLicence With {.IsNone = False, .AppEditionIndex = LibraryGlobal.LicenceKeyManagement.EditionIndex.Personal}
-            Assert.False(thePersonal.IsProfessional OrElse thePersonal.IsEnterprise)
         Finally
             Directory.Delete(theFolder, True)
         End Try

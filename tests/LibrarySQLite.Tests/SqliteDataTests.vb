@@ -216,4 +216,40 @@ Public Class SqliteDataTests
         Assert.True(SQLiteData.CheckSQLitePasswordIsNeed(Path.Combine(theDir, "locked.db")))
     End Sub
 
+    <Fact>
+    Public Sub GetSQLiteDbfile_gives_the_path_chosen_freed_of_its_old_file()
+        ' In a folder that stays (the file window keeps its last folder for the next one).
+        Dim theFolder As String = Path.GetTempPath().TrimEnd(Path.DirectorySeparatorChar)
+        Dim theDBfile As String = Path.Combine(theFolder, Path.GetFileName(theDir) & ".db")
+        File.Copy(SampleDb(), theDBfile)
+        LibraryGlobal.LanguageMgnt.currentLanguage = New LibraryGlobal.LanguageMgnt.Language(Path.Combine(theDir, "Language.xml"))
+        Try
+            ' The save window, in the folder given: the old file chosen, its replacement confirmed (OK).
+            Dim theShown As String = Nothing
+            Dim thePath As String = Answer(Sub(f)
+                                               theShown = DirectCast(f.GetType.GetField("owner", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SaveFileDialog).InitialDirectory
+                                               Dim theControls As List(Of Control) = Controls(f).ToList
+                                               theControls.OfType(Of ComboBox).Single(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = theDBfile
+                                               Answer(Sub(m) Controls(m).OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick(),
+                                                      Function() As Object
+                                                          theControls.OfType(Of Button).Single(Function(b) b.Text = "Save").PerformClick()
+                                                          Return Nothing
+                                                      End Function)
+                                           End Sub, Function() SQLiteData.GetSQLiteDbfile(Path.GetFileNameWithoutExtension(theDBfile), theFolder))
+            Assert.Equal(theFolder, theShown.TrimEnd(Path.DirectorySeparatorChar))
+            Assert.Equal(theDBfile, thePath)
+            Assert.False(File.Exists(theDBfile))
+            ' Cancelled: no path.
+            Assert.Null(Answer(Sub(f) f.DialogResult = DialogResult.Cancel, Function() SQLiteData.GetSQLiteDbfile("sample", theFolder)))
+        Finally
+            LibraryGlobal.LanguageMgnt.currentLanguage = Nothing
+            File.Delete(theDBfile)
+        End Try
+    End Sub
+
+    ''' <summary>The controls of a window and of its children.</summary>
+    Private Shared Function Controls(theControl As Control) As IEnumerable(Of Control)
+        Return theControl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Controls(c)))
+    End Function
+
 End Class

@@ -426,14 +426,9 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A25_AKeyEnteredIsRefused()
+    Public Sub A25_A26_AKeyEnteredIsRefused()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
-        Harness.Answer(Of Form)(Sub(f)
-                                    Harness.Find(Of TextBox)(f, "TextLabel1").Text = "Anne Martin"
-                                    Harness.Find(Of TextBox)(f, "TextKey1").Text = "AAAA-BBBB"
-                                    Harness.Find(Of TextBox)(f, "TextKey2").Text = "CCCC-DDDD"
-                                    Harness.Click(f, "OK_Button")
-                                End Sub, Function(f) f.Text.StartsWith("Licence"))
+        AnswerLicence("AAAA-BBBB")
         theMain.HelpMenuLicense.PerformClick()
         ' The key is written, then refused: the free edition goes on.
         Assert.True(File.Exists(Harness.MainDir & "Licence.lic"))
@@ -443,6 +438,28 @@ Public Class AppTests
         Dim theErrors = LibraryGlobal.ErrorListMgnt.theErrorList.Items()
         Assert.StartsWith("AddressBookDlg- ", theErrors.Single().Message)
         LibraryGlobal.ErrorListMgnt.theErrorList.Clear()
+
+        ' The licence that removes the adverts: its menu item and tool button are hidden from the window's
+        ' start (no advert shows in this edition); its tool button's handler writes the key, which
+        ' is refused as well, and the adverts stay off.
+        Assert.False(theMain.HelpMenuLicenceAdvert.Visible OrElse theMain.ToolApplicationAdvert.Visible)
+        AnswerLicence("EEEE-FFFF")
+        theMain.ToolApplicationAdvert.PerformClick()
+        Assert.Contains("EEEE-FFFF", File.ReadAllText(Harness.MainDir & "Licence.lic"))
+        Assert.True(LibraryGlobal.LicenceKeyManagement.currentLicence.IsNone)
+        Assert.EndsWith("Shareware", theMain.Text)
+        Assert.False(LibraryGlobal.LicenceKeyManagement.AdvertizingView)
+        Assert.False(theMain.BrowserAdv.Visible OrElse theMain.ToolApplicationAdvert.Visible)
+    End Sub
+
+    ' Answers the next licence window with a customer name and the key theKey (twice).
+    Private Shared Sub AnswerLicence(theKey As String)
+        Harness.Answer(Of Form)(Sub(f)
+                                    Harness.Find(Of TextBox)(f, "TextLabel1").Text = "Anne Martin"
+                                    Harness.Find(Of TextBox)(f, "TextKey1").Text = theKey
+                                    Harness.Find(Of TextBox)(f, "TextKey2").Text = theKey
+                                    Harness.Click(f, "OK_Button")
+                                End Sub, Function(f) f.Text.StartsWith("Licence"))
     End Sub
 
     <Fact>

@@ -45,6 +45,8 @@ Friend Module Harness
         firstSeen.Clear()
         ' Pages, mails and calls go to the stand-in opener from the start of the run.
         Opened(0)
+        ' A file window given no folder opens on the desktop (or the last folder, when it still exists): here MainDir.
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", MainDir)
         If watcher Is Nothing Then
             watcher = New Timer With {.Interval = 50}
             AddHandler watcher.Tick, AddressOf Watch

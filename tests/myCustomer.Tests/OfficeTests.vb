@@ -112,38 +112,48 @@ Public Class OfficeTests
     End Sub
 
     <Fact>
-    Public Sub I09_Selected_contacts_and_companies_saved_to_one_vcard_file_are_read_back_by_their_cards()
-        Dim theBook As New AddressBookManager(Harness.MainDir & "Backup", 2, True, False, False)
-        Assert.True(theBook.SetDatabaseDirectory(Harness.NewBook(), Nothing, Nothing, Nothing, False, False, False, False))
-        ' Each record is saved as its card saves it.
-        Dim theIds As New Collection
-        For Each theName As String In {"MARTIN", "DURAND"}
+    Public Sub I09_The_contacts_and_companies_selected_go_to_one_vcard_file_read_back_by_their_cards()
+        Dim theDir As String = Harness.NewBook()
+        ' Each record stored in the book as its card saves it.
+        Dim theContacts As New ClassContactMgnt.ClassContactDB(theDir & "Contact.xml")
+        For Each theName As String In {"MARTIN", "DURAND", "LEROY"}
             Dim theContact As ClassContactView = NewContact()
             theContact.Contact.lastName = theName
+            ' Listed: private contacts are hidden at first.
+            theContact.Contact.Personal = False
             Dim theSaved As New ClassContactView()
             Assert.True(theSaved.SetFromWindow(ContactCard(theContact)))
-            Assert.True(theBook.theContacts.Import(theSaved))
-            theIds.Add(theSaved.Id.ToString)
+            Assert.True(theContacts.Import(theSaved))
         Next
+        Assert.True(theContacts.SaveIt(True))
+        Dim theCompanies As New CompanyMgnt.ClassCompanyDB(theDir & "Company.xml")
+        For Each theName As String In {"North Tools", "South Tools"}
+            Dim theSaved As New ClassCompanyView()
+            Assert.True(theSaved.SetFromWindow(CompanyCard(NewCompany())))
+            theSaved.companyName = theName
+            Assert.True(theCompanies.Import(theSaved))
+        Next
+        Assert.True(theCompanies.SaveIt(True))
+        Dim theMain As AddressBookForm = Harness.ShowMain(theDir)
+
+        ' The contacts selected on their page, in one file.
+        Harness.SelectOnly(theMain.DataGridContact, 0, "MARTIN", "DURAND")
         Dim theFile As String = Harness.MainDir & "contacts.vcf"
-        theBook.theContacts.SaveVCardNodes(theIds, theFile)
-        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(File.ReadAllText(theFile), "BEGIN:VCARD").Count)
+        Harness.AnswerFile(theFile)
+        theMain.ToolContactExportVCard.PerformClick()
+        Assert.Equal({"DURAND", "MARTIN"}, Text.RegularExpressions.Regex.Matches(File.ReadAllText(theFile), "(?m)^N:([A-Z]+);").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value).OrderBy(Function(n) n))
         Dim theCard As ContactDialog = ContactCard()
         Harness.AnswerFile(theFile)
         Harness.Run(theCard, "ButtonImportVCard_Click", Nothing, EventArgs.Empty)
         AssertContact(theCard)
-        Assert.Equal("MARTIN", theCard.TextLastname.Text)
 
-        theIds.Clear()
-        For i As Integer = 1 To 2
-            Dim theSaved As New ClassCompanyView()
-            Assert.True(theSaved.SetFromWindow(CompanyCard(NewCompany())))
-            Assert.True(theBook.theCompanies.Import(theSaved))
-            theIds.Add(theSaved.Id.ToString)
-        Next
+        ' The company selected on its page.
+        theMain.ToolButtonCompany.PerformClick()
+        Harness.SelectOnly(theMain.DataGridCompany, "Company", "North Tools")
         theFile = Harness.MainDir & "companies.vcf"
-        theBook.theCompanies.SaveVCardNodes(theIds, theFile)
-        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(File.ReadAllText(theFile), "BEGIN:VCARD").Count)
+        Harness.AnswerFile(theFile)
+        theMain.ToolCompanyExportVCard.PerformClick()
+        Assert.Equal(1, Text.RegularExpressions.Regex.Matches(File.ReadAllText(theFile), "BEGIN:VCARD").Count)
         Dim theCompanyCard As CompanyDialog = CompanyCard()
         Harness.AnswerFile(theFile)
         Harness.Run(theCompanyCard, "ButtonImportVCard_Click", Nothing, EventArgs.Empty)

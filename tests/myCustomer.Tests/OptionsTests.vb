@@ -102,37 +102,50 @@ Public Class OptionsTests
                                               End Sub)
         theMain.ButtonStatusOptionsDisplay.PerformClick()
         Assert.Equal({False, False}, theStates)
-        theMain.Dispose()
 
-        ' The launcher, as the program's host shows it: the recent books, newest first.
-        Dim theLauncher As New AddressBookOptions(Harness.MainDir, True)
-        theLauncher.Show()
-        Harness.Pump()
-        Assert.True(theLauncher.ButtonLaunchCAM.Visible)
-        Assert.Equal({theSecond, theFirst, ""}, {theLauncher.FileMenuRecentFile1.Text, theLauncher.FileMenuRecentFile2.Text, theLauncher.FileMenuRecentFile3.Text})
-        ' A new main window opens the last book (the option's default), then the one clicked.
-        For i As Integer = 1 To 2
-            Harness.AnswerShareware()
-        Next
-        Harness.ClickLink(theLauncher.FileMenuRecentFile2)
-        Harness.Pump()
-        Assert.True(theLauncher.IsDisposed)
+        ' Quit leaves no window: the program shows the launcher (on Idle), with the recent books,
+        ' newest first. A recent book clicked opens a new main window: the last book (the option's
+        ' default), then the one clicked.
+        Dim theRecent As String() = Nothing
+        Harness.Answer(Of AddressBookOptions)(Sub(o)
+                                                  theStates.Add(o.ButtonLaunchCAM.Visible)
+                                                  theRecent = {o.FileMenuRecentFile1.Text, o.FileMenuRecentFile2.Text, o.FileMenuRecentFile3.Text}
+                                                  Harness.ClickLink(o.FileMenuRecentFile2)
+                                              End Sub)
+        Harness.AnswerShareware()
+        Harness.AnswerShareware()
+        theMain.BaseMenuItemQuit.PerformClick()
+        Assert.True(theMain.IsDisposed)
+        RunLauncher()
+        Assert.Equal({False, False, True}, theStates)
+        Assert.Equal({theSecond, theFirst, ""}, theRecent)
         Assert.True(mainForm.Visible)
         Assert.Equal(theFirst, mainForm.LabelStatusDir.Text)
 
         ' Launch opens the main window, on the last book.
-        mainForm.Dispose()
-        theLauncher = New AddressBookOptions(Harness.MainDir, True)
-        theLauncher.Show()
-        Harness.Pump()
-        Assert.Equal(theFirst, theLauncher.FileMenuRecentFile1.Text)
+        Harness.Answer(Of AddressBookOptions)(Sub(o)
+                                                  theRecent = {o.FileMenuRecentFile1.Text}
+                                                  o.ButtonLaunchCAM.PerformClick()
+                                              End Sub)
         Harness.AnswerShareware()
-        theLauncher.ButtonLaunchCAM.PerformClick()
-        Harness.Pump()
-        Assert.True(theLauncher.IsDisposed)
-        Assert.False(mainForm.IsDisposed)
+        theMain = mainForm
+        theMain.BaseMenuItemQuit.PerformClick()
+        RunLauncher()
+        Assert.Equal({theFirst}, theRecent)
+        Assert.NotSame(theMain, mainForm)
         Assert.True(mainForm.Visible)
         Assert.Equal(theFirst, mainForm.LabelStatusDir.Text)
+    End Sub
+
+    ' Runs the program's launcher as the Idle event does once no window is left; the program
+    ' waits for the next Idle again afterwards, which a test does not.
+    Private Shared Sub RunLauncher()
+        Try
+            ProgramStart.ShowLauncher(Nothing, EventArgs.Empty)
+        Finally
+            RemoveHandler Application.Idle, AddressOf ProgramStart.ShowLauncher
+        End Try
+        Harness.Pump()
     End Sub
 
     <Fact>

@@ -151,6 +151,40 @@ Public Class ProspectTests
     End Sub
 
     <Fact>
+    Public Sub F04_TheCategoriesChosenFilterTheProspectsAndThePanelsShowAndHide()
+        ' A prospect of a category that its card's category button adds to the book.
+        Harness.Answer(Of ProspectingDialog)(Sub(d)
+                                                 d.TextProspectCampaign.Text = "Spring"
+                                                 Harness.AnswerChecks(theNew:={"Works"})
+                                                 d.ButtonCategory.PerformClick()
+                                                 d.OK_Button.PerformClick()
+                                             End Sub)
+        theMain.ToolProspectAdd.PerformClick()
+        AddProspect("Autumn")
+        Assert.Contains("Works", theMain.ListCategoryProspect.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        ' Only the prospects of the categories chosen are listed, all of them once unselected.
+        Harness.AnswerChecks({"Works"})
+        theMain.ToolProspectOptionChooseCategory.PerformClick()
+        Assert.Equal({"Works"}, theMain.ListCategoryProspect.CheckedItems.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        Assert.Equal({"Spring"}, Campaigns())
+        theMain.ToolProspectOptionUnselectCategory.PerformClick()
+        Assert.Equal(0, theMain.ListCategoryProspect.CheckedItems.Count)
+        Assert.Equal(2, theMain.DataGridProspect.RowCount)
+        ' A category checked in the list filters alike.
+        theMain.ListCategoryProspect.FindItemWithText("Works").Checked = True
+        Assert.Equal({"Spring"}, Campaigns())
+
+        ' The metrics panel and the category list show and hide.
+        Dim theMetrics As Boolean = theMain.SplitContainerProspect.Panel1Collapsed
+        theMain.ToolProspectSplit.PerformClick()
+        Assert.Equal(Not theMetrics, theMain.SplitContainerProspect.Panel1Collapsed)
+        Assert.Equal(theMetrics, theMain.DisplayMenuMetricsList.Checked)
+        Dim theList As Boolean = theMain.SplitContainerProspectTable.Panel1Collapsed
+        theMain.ToolProspectSplitCategory.PerformClick()
+        Assert.Equal(Not theList, theMain.SplitContainerProspectTable.Panel1Collapsed)
+    End Sub
+
+    <Fact>
     Public Sub F05_TheProspectDialogKeepsTheProspectedContactAndItsDetails()
         Harness.Answer(Of ContactDialog)(Sub(d)
                                              d.TextLastname.Text = "Martin"
