@@ -28,9 +28,11 @@ Namespace LibraryGlobal
             Return -1
         End Function
 
-        ''' <summary>True when an item holds theValue in column theColumn (numbered from 1; below 0: any column).</summary>
+        ''' <summary>True when an item holds theValue in column theColumn (numbered from 1; below 0: any column); the first such item is selected (its caller opens the selected item).</summary>
         Public Function IsExistItemString(theList As ListView, theValue As String, theColumn As Integer, wholeText As Boolean, matchCase As Boolean) As Boolean
-            Return SearchListVPositionValue(theList, theValue, theColumn, wholeText, matchCase) >= 0
+            Dim theIndex As Integer = SearchListVPositionValue(theList, theValue, theColumn, wholeText, matchCase)
+            If theIndex >= 0 Then theList.Items(theIndex).Selected = True
+            Return theIndex >= 0
         End Function
 
         ''' <summary>Texts of column theColumn (numbered from 1; 0 or 1: the items) joined by theSeparator.</summary>
