@@ -32,6 +32,9 @@ Friend Module Harness
         ' lock in the temp folder): a test run of another worktree must not count as one.
         Dim theLock As Reflection.FieldInfo = GetType(Library.Tool.DetectUsing).GetField("lockFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
         If theLock.GetValue(Nothing) Is Nothing Then theLock.SetValue(Nothing, New FileStream(Path.Combine(Path.GetTempPath(), "mc-run-" & Process.GetCurrentProcess.Id & ".lock"), FileMode.Create))
+        ' Mono's file windows open in the folder where the last one closed, kept for the whole
+        ' machine; one since deleted turns to its Desktop place, missing here, which takes no file.
+        GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue", Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Invoke(Nothing, New Object() {"FileDialog", "LastFolder", MainDir})
         LibraryGlobal.PreferencesMgnt.ChangePrefsDirectory(MainDir)
         LibraryGlobal.PreferencesMgnt.SetPreferences("Language", "English", "Global")
         LibraryGlobal.LogEventManagement.ChangeLogDirectory(MainDir & "Log")
