@@ -46,7 +46,7 @@ Public Class ServerTests
     End Function
 
     ' A book with one contact, one company, one product and one invoice, each in category
-    ' "Friends", made through the program's own classes.
+    ' "Friends", and a second contact in "Family", made through the program's own classes.
     Private Sub MakeBook()
         Dim theBook As New AddressBookManager(Nothing, 0, False, False, False)
         Assert.True(theBook.SetDatabaseDirectory(bookFolder, Nothing, Nothing, Nothing, True, False, False, False))
@@ -61,6 +61,11 @@ Public Class ServerTests
         Assert.True(theBook.theContacts.Import(theContact))
         Assert.True(theBook.theContacts.Save())
         theRecords("CONTACT") = {theContact.Id.ToString, "Lovelace"}
+        Dim otherContact As New ClassContactView()
+        otherContact.Contact = New ClassPersonMgnt.ClassPersonView() With {.firstName = "Charles", .lastName = "Babbage"}
+        otherContact.theCategory.SetSelectedFromListString(New List(Of String) From {"Family"})
+        Assert.True(theBook.theContacts.Import(otherContact))
+        Assert.True(theBook.theContacts.Save())
         Dim theCompany As New ClassCompanyView() With {.companyName = "Analytical Engines"}
         theCompany.theCategory.SetSelectedFromListString(New List(Of String) From {"Friends"})
         Assert.True(theBook.theCompanies.Import(theCompany))
@@ -77,7 +82,7 @@ Public Class ServerTests
         Assert.True(theBook.theBills.Import(theInvoice))
         Assert.True(theBook.theBills.Save())
         theRecords("INVOICE") = {theInvoice.Id.ToString, "Spring"}
-        Assert.True(theBook.SetCategories("Contact", "Friends"))
+        Assert.True(theBook.SetCategories("Contact", New List(Of String) From {"Friends", "Family"}))
         ' The counts kept in the book's properties, as its properties dialog saves them.
         theBook.CheckRecordCount()
         Assert.True(theBook.SaveDB())
@@ -115,9 +120,9 @@ Public Class ServerTests
         Dim theProperties As New Xml.XmlDocument
         theProperties.LoadXml(Post("DB]|[" & bookFolder & "]|[]|["))
         Assert.Equal("North customers", theProperties.SelectSingleNode("/AddressBook/Title").InnerText)
-        Assert.Equal("Friends", theProperties.SelectSingleNode("/AddressBook/ContactCategory").InnerText.Trim(";"c))
+        Assert.Equal("Friends;Family", theProperties.SelectSingleNode("/AddressBook/ContactCategory").InnerText.Trim(";"c))
         For Each theDomain In {"Contact", "Company", "Product", "Invoice"}
-            Assert.Equal("1", theProperties.SelectSingleNode("/AddressBook/" & theDomain & "/@count").Value)
+            Assert.Equal(If(theDomain = "Contact", "2", "1"), theProperties.SelectSingleNode("/AddressBook/" & theDomain & "/@count").Value)
         Next
 
         Dim missingBook As String = rootFolder & "missing" & Path.DirectorySeparatorChar
@@ -187,7 +192,7 @@ Public Class ServerTests
         Assert.Contains("ADMIN", [Get](theUsersPage))
         Dim theLogsPage As String = Post("ADMIN]|[LISTTRACE]|[", "ADMIN", "secret")
         Assert.Equal("LogsList.html", theLogsPage.Trim())
-        Assert.Contains("</table>", [Get](theLogsPage))
+        Assert.Contains("Admin activate trace: True", [Get](theLogsPage))
 
         File.WriteAllText(rootFolder & "www" & Path.DirectorySeparatorChar & "hello.txt", "Hello from the server")
         Assert.Equal("Hello from the server", [Get]("hello.txt"))
@@ -211,72 +216,187 @@ Public Class ServerTests
         port = oldPort
     End Sub
 
+    ''' <summary>
+    ''' The runtime's browser control has no engine under Mono, so the page that the window shows
+    ''' would be lost: this engine put in its place keeps it as its document's HTML.
+    ''' </summary>
+    Private Class PageEngine
+        Inherits Runtime.Remoting.Proxies.RealProxy
+        Private ReadOnly theRoot As PageEngine
+        Private thePage As String = ""
+
+        Private Sub New(theType As Type, theFirst As PageEngine)
+            MyBase.New(theType)
+            theRoot = If(theFirst, Me)
+        End Sub
+
+        Friend Shared Sub Install(theBrowser As WebBrowser)
+            Dim theHost As Reflection.FieldInfo = GetType(WebBrowserBase).GetField("webHost", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            theHost.SetValue(theBrowser, New PageEngine(theHost.FieldType, Nothing).GetTransparentProxy())
+        End Sub
+
+        Public Overrides Function Invoke(theMessage As Runtime.Remoting.Messaging.IMessage) As Runtime.Remoting.Messaging.IMessage
+            Dim theCall As Runtime.Remoting.Messaging.IMethodCallMessage = DirectCast(theMessage, Runtime.Remoting.Messaging.IMethodCallMessage)
+            Dim theType As Type = DirectCast(theCall.MethodBase, Reflection.MethodInfo).ReturnType
+            ' Its document, navigation... are such engines too; other members answer their type's default.
+            Dim theResult As Object = Nothing
+            If theType.IsInterface Then
+                theResult = New PageEngine(theType, theRoot).GetTransparentProxy()
+            ElseIf theType.IsValueType AndAlso theType IsNot GetType(Void) Then
+                theResult = Activator.CreateInstance(theType)
+            End If
+            If theCall.MethodName = "set_OuterHTML" Then theRoot.thePage = CStr(theCall.InArgs(0))
+            If theCall.MethodName = "get_OuterHTML" Then theResult = theRoot.thePage
+            Return New Runtime.Remoting.Messaging.ReturnMessage(theResult, Nothing, 0, theCall.LogicalCallContext, theCall)
+        End Function
+    End Class
+
+    ' The client window as its user drives it: its buttons clicked, its lists double-clicked.
+    Private Function ShowClient(Optional theBook As AddressBookManager = Nothing) As AddressBookClient
+        ShowClient = New AddressBookClient(rootFolder) With {.CurrentAddressBook = theBook}
+        PageEngine.Install(ShowClient.BrowserResult)
+        ShowClient.Show()
+        ShowClient.TextServer.Text = "127.0.0.1"
+        ShowClient.TextPort.Text = port.ToString
+        ShowClient.ButtonCheckServer.PerformClick()
+        Assert.Equal({"book"}, ShowClient.ListViewRemoteDB.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        ShowClient.ListViewRemoteDB.Items(0).Selected = True
+    End Function
+
     <Fact>
-    Public Sub ClientWindowListsOpensViewsImportsAndAdministers()
+    Public Sub ClientWindowListsOpensSearchesViewsImportsAndExports()
         Dim localFolder As String = testFolder & "local" & Path.DirectorySeparatorChar
         Dim localBook As New AddressBookManager(Nothing, 0, False, False, False)
         Assert.True(localBook.SetDatabaseDirectory(localFolder, Nothing, Nothing, Nothing, True, False, False, False))
-        Using theClient As New AddressBookClient(rootFolder)
-            theClient.CurrentAddressBook = localBook
-            theClient.Show()
-            theClient.TextServer.Text = "127.0.0.1"
-            theClient.TextPort.Text = port.ToString
-            Harness.Run(theClient, "ButtonCheckServer_Click", Nothing, EventArgs.Empty)
-            Assert.Equal({"book"}, theClient.ListViewRemoteDB.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
-            Harness.Run(theClient, "ToolMainCommandAccess_Click", Nothing, EventArgs.Empty)
-            Assert.True(theClient.ButtonAdminServer.Visible)
-
-            theClient.ListViewRemoteDB.Items(0).Selected = True
-            Harness.Run(theClient, "ListViewRemoteDB_MouseDoubleClick", Nothing, Nothing)
-            Harness.Pump()
-            Assert.True(theClient.ToolMainCommandData.Enabled)
+        Using theClient As AddressBookClient = ShowClient(localBook)
+            Harness.Run(theClient.ListViewRemoteDB, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+            Assert.Same(theClient.TabPageNetworkCategories, theClient.TabNetworkDB.SelectedTab)
             Assert.Equal("North customers", theClient.ListViewInfoDB.Items(0).SubItems(1).Text)
-            Assert.Equal({"Friends"}, theClient.ListViewRemoteCategories.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Assert.Equal({"Friends", "Family"}, theClient.ListViewRemoteCategories.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
 
+            ' One category lists its record; the all-or-none box checks every category, then none.
             theClient.ListViewRemoteCategories.Items(0).Checked = True
-            Harness.Run(theClient, "ButtonRemoteRecordList_Click", Nothing, EventArgs.Empty)
-            Assert.Equal("1", theClient.LabelRecordCount.Text)
-            theClient.DataGridRemoteData.Rows.Clear()
-            Harness.AnswerText("Lovelace")
-            Harness.Run(theClient, "ButtonRemoteRecordSearch_Click", Nothing, EventArgs.Empty)
-            Assert.Equal(theRecords("CONTACT")(0), theClient.DataGridRemoteData.Rows(0).Cells("id").Value.ToString)
-            theClient.DataGridRemoteData.Rows(0).Selected = True
-            Assert.True(CBool(Harness.Run(theClient, "ViewSelectedRecord", New Object() {Nothing})))
+            theClient.ButtonRemoteRecordList.PerformClick()
+            Assert.Equal({"Lovelace"}, Harness.Values(theClient.DataGridRemoteData, 0))
+            Harness.Run(theClient.CheckAllOrNot, "OnClick", EventArgs.Empty)
+            Assert.True(theClient.ListViewRemoteCategories.Items.Cast(Of ListViewItem).All(Function(i) i.Checked))
+            theClient.ButtonRemoteRecordList.PerformClick()
+            Assert.Equal("2", theClient.LabelRecordCount.Text)
+            Assert.Equal({"Babbage", "Lovelace"}, Harness.Values(theClient.DataGridRemoteData, 0).OrderBy(Function(n) n))
 
+            ' The grid's tools: its rows written to a CSV file, a search selecting the row found.
+            Dim theFile As String = testFolder & "remote.csv"
+            Harness.Press("No_Button")
+            Harness.AnswerFile(theFile)
+            theClient.ButtonExportTable.PerformClick()
+            Assert.Equal(Harness.Values(theClient.DataGridRemoteData, 0), File.ReadAllLines(theFile).Skip(1).Select(Function(l) l.Split(";"c)(0)))
+            Harness.AnswerText("Babbage")
+            Dim theFound As Func(Of String) = Harness.Press("OK_Button")
+            theClient.ButtonSearchTable.PerformClick()
+            Assert.Equal({"Babbage"}, Harness.Values(theClient.DataGridRemoteData, 0, True))
+            Assert.EndsWith("1", theFound())
+            Harness.Run(theClient.CheckAllOrNot, "OnClick", EventArgs.Empty)
+            Assert.True(theClient.ListViewRemoteCategories.Items.Cast(Of ListViewItem).All(Function(i) Not i.Checked))
+
+            ' A remote search fills the grid; the record found is shown, then imported into the open book.
+            theClient.ListViewRemoteCategories.Items(0).Checked = True
+            Harness.AnswerText("Lovelace")
+            theClient.ButtonRemoteRecordSearch.PerformClick()
+            Assert.Equal({theRecords("CONTACT")(0)}, Harness.Values(theClient.DataGridRemoteData, "id"))
+            theClient.DataGridRemoteData.Rows(0).Selected = True
+            theClient.ButtonViewRecord.PerformClick()
+            Assert.Same(theClient.TabPageNetworkDisplay, theClient.TabNetworkDB.SelectedTab)
+            Assert.Contains("Lovelace", theClient.BrowserResult.DocumentText)
+            Assert.True(theClient.ToolMainCommandDisplay.Enabled)
+
+            theClient.ToolMainCommandData.PerformClick()
             Harness.Press("Yes_Button")
             Harness.Press("OK_Button")
-            Harness.Run(theClient, "ImportSelectedRecord", New Object() {Nothing})
+            theClient.ButtonImportRecord.PerformClick()
             Assert.NotNull(localBook.theContacts.FindElement("/Root/Contacts", "Contact", "id", theRecords("CONTACT")(0)))
-
-            Harness.Run(theClient, "ButtonAdminServer_Click", Nothing, EventArgs.Empty)
-            Assert.Equal(port.ToString, theClient.TextNetworkConfPort.Text)
-            Harness.Run(theClient, "ButtonNetworkUserList_Click", Nothing, EventArgs.Empty)
-            Assert.True(theClient.ToolMainCommandAdmin.Visible)
         End Using
     End Sub
 
     <Fact>
-    Public Sub ServerAdminWindowOpensFromTheOptionsListsDeletesAndSavesTheFolder()
+    Public Sub ClientWindowAdministersTheServerAndKeepsItsOptions()
+        Using theClient As AddressBookClient = ShowClient()
+            ' The options: auto-load, auto-open of the selected book, the server list.
+            theClient.StatusInfoOptionAutoLoad.PerformClick()
+            theClient.StatusInfoOptionAutoOpen.PerformClick()
+            Assert.True(CBool(LibraryGlobal.PreferencesMgnt.GetPreferences("HttpServerAuto", False, "HttpNetwork")))
+            Assert.True(CBool(LibraryGlobal.PreferencesMgnt.GetPreferences("HttpServerOpen", False, "HttpNetwork")))
+            Assert.Equal("book", LibraryGlobal.PreferencesMgnt.GetPreferences("HttpServerOpenDB", "", "HttpNetwork"))
+            Harness.AnswerChecks(theNew:={"localhost"})
+            theClient.StatusInfoOptionServerList.PerformClick()
+            Assert.Equal({"127.0.0.1", "localhost"}, LibraryGlobal.PreferencesMgnt.GetPreferencesColl("HttpServerListStore", "HttpNetwork").Cast(Of String))
+            theClient.TextServer.Text = "127.0.0.1"
+
+            ' The server's settings shown, changed and saved on the server.
+            theClient.ToolMainCommandAccess.PerformClick()
+            theClient.ButtonAdminServer.PerformClick()
+            Assert.Same(theClient.TabPageNetworkProperties, theClient.TabNetworkDB.SelectedTab)
+            Assert.Equal(port.ToString, theClient.TextNetworkConfPort.Text)
+            Assert.Equal(rootFolder, theClient.TextNetworkConfFolder.Text)
+            theClient.CheckNetworkConfSetAutoBackup.Checked = True
+            theClient.NetworkConfNumberAutoBackup.Value = 5
+            theClient.CheckNetworkConfSetTrace.Checked = True
+            theClient.ButtonNetworkConfSave.PerformClick()
+            Dim theSettings As String = Post("ADMIN]|[ACCESS=]|[", "ADMIN")
+            For Each theSetting In {"BACKUP=True", "BACKUPVALUE=5", "TRACE=True", "PORT=" & port}
+                Assert.Contains("]|[" & theSetting & "]|[", theSettings)
+            Next
+
+            ' The connected users and the logs pages shown in the window.
+            theClient.ButtonNetworkUserList.PerformClick()
+            Assert.Same(theClient.TabPageNetworkDisplay, theClient.TabNetworkDB.SelectedTab)
+            Assert.Contains(Environment.UserName, theClient.BrowserResult.DocumentText)
+            Assert.Contains("ADMIN", theClient.BrowserResult.DocumentText)
+            theClient.ToolMainCommandAdmin.PerformClick()
+            theClient.ButtonNetworkLogs.PerformClick()
+            Assert.Contains("Admin activate trace: True", theClient.BrowserResult.DocumentText)
+        End Using
+
+        ' A new window lists the server's books and opens the saved one by itself.
+        Using theClient As New AddressBookClient(rootFolder)
+            ' Mono's list view keeps no selection before its handle exists (it lies on a hidden tab
+            ' page), as .NET's does: its handle is made first.
+            Assert.NotEqual(IntPtr.Zero, theClient.ListViewRemoteDB.Handle)
+            theClient.Show()
+            Assert.Equal({"127.0.0.1", "localhost"}, theClient.ListServer.Items.Cast(Of String))
+            Assert.Same(theClient.TabPageNetworkCategories, theClient.TabNetworkDB.SelectedTab)
+            Assert.Equal("North customers", theClient.ListViewInfoDB.Items(0).SubItems(1).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ServerAdminWindowOpensFromTheOptionsAddsDeletesAndSavesBooks()
         ' The Options' server configuration button opens the server's administration window:
-        ' it lists the book with its counts, and OK saves the data folder it shows.
+        ' it lists the book with its counts; its tool bar adds a book in a folder chosen (named in
+        ' the book's properties dialog) and OK saves the data folder it shows.
         Dim otherFolder As String = testFolder & "other" & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(otherFolder)
-        Dim theListed As String = Nothing
+        Directory.CreateDirectory(otherFolder & "added")
+        Dim theListed As New List(Of String)
         Harness.Answer(Of talvaVo.ContactServerAdmin)(Sub(a)
-                                                          theListed = a.DataGridDbList.Rows(0).Cells(0).Value & "|" & a.DataGridDbList.Rows(0).Cells(1).Value & "|" & a.DataGridDbList.Rows(0).Cells(2).Value
+                                                          theListed.Add(a.DataGridDbList.Rows(0).Cells(0).Value & "|" & a.DataGridDbList.Rows(0).Cells(1).Value & "|" & a.DataGridDbList.Rows(0).Cells(2).Value)
                                                           a.LabelDirectoryData.Text = otherFolder
+                                                          Harness.AnswerFolder(otherFolder & "added")
+                                                          Harness.AnswerProperties("Added book")
+                                                          a.ButtonDbAdd.PerformClick()
+                                                          theListed.AddRange(Harness.Values(a.DataGridDbList, 0))
                                                           a.ButtonOK.PerformClick()
                                                       End Sub)
-        ' Cancel closes it without saving the folder.
-        Harness.Answer(Of talvaVo.ContactServerAdmin)(Sub(a)
-                                                          a.LabelDirectoryData.Text = rootFolder
-                                                          a.ButtonCancel.PerformClick()
-                                                      End Sub)
         Using theOptions As New AddressBookOptions(testFolder)
-            Harness.Run(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
-            Assert.Equal("book|True|1", theListed)
+            ' The network group shows only for the Enterprise edition: the button's own click.
+            Harness.Run(theOptions.ButtonConfHTTP, "OnClick", EventArgs.Empty)
+            Assert.Equal({"book|True|2", "added"}, theListed)
+            Assert.Contains("<Title>Added book</Title>", File.ReadAllText(otherFolder & "added" & Path.DirectorySeparatorChar & "AddressBook.xml"))
             Assert.Equal(otherFolder, LibraryGlobal.PreferencesMgnt.GetPreferences("Directory", Nothing, "Global"))
-            Harness.Run(theOptions, "ButtonConfHTTP_Click", Nothing, EventArgs.Empty)
+            ' Cancel closes it without saving the folder.
+            Harness.Answer(Of talvaVo.ContactServerAdmin)(Sub(a)
+                                                              a.LabelDirectoryData.Text = rootFolder
+                                                              a.ButtonCancel.PerformClick()
+                                                          End Sub)
+            Harness.Run(theOptions.ButtonConfHTTP, "OnClick", EventArgs.Empty)
             Assert.Equal(otherFolder, LibraryGlobal.PreferencesMgnt.GetPreferences("Directory", Nothing, "Global"))
         End Using
 
@@ -285,17 +405,17 @@ Public Class ServerTests
         Using theAdmin As New talvaVo.ContactServerAdmin()
             theAdmin.Show()
             theAdmin.LabelDirectoryData.Text = rootFolder
-            Harness.Run(theAdmin, "ToolDbRefreshList_Click", Nothing, EventArgs.Empty)
+            theAdmin.ToolDbRefreshList.PerformClick()
             Assert.Equal("False", theAdmin.DataGridDbList.Rows(0).Cells(1).Value.ToString)
             theAdmin.DataGridDbList.CurrentCell = theAdmin.DataGridDbList.Rows(0).Cells(0)
             Harness.AnswerProperties("South customers")
-            Harness.Run(theAdmin, "ButtonDbProperties_Click", Nothing, EventArgs.Empty)
+            theAdmin.ButtonDbProperties.PerformClick()
             Assert.Contains("<Title>South customers</Title>", File.ReadAllText(bookFolder & "AddressBook.xml"))
             theAdmin.DataGridDbList.CurrentCell = theAdmin.DataGridDbList.Rows(0).Cells(0)
             Harness.Press("Yes_Button")
-            Harness.Run(theAdmin, "ButtonDbDelete_Click", Nothing, EventArgs.Empty)
+            theAdmin.ButtonDbDelete.PerformClick()
             Assert.False(Directory.Exists(bookFolder))
-            Assert.Equal(0, theAdmin.DataGridDbList.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+            Assert.Empty(Harness.Values(theAdmin.DataGridDbList, 0))
         End Using
     End Sub
 
