@@ -87,6 +87,9 @@ Public Class GuiDialogTests
     <Fact>
     Public Sub WithoutDisplayTheAnswerIsDeclined()
         Dim theDisplay As String = Environment.GetEnvironmentVariable("DISPLAY")
+        ' The window system starts once a process, on the display there is then: it starts here first.
+        Using theWindow As New Form
+        End Using
         Try
             Environment.SetEnvironmentVariable("DISPLAY", Nothing)
             Assert.Equal(MsgBoxResult.Cancel, DialogMgnt.DialogYesNo("Close?", Nothing, MsgBoxStyle.YesNoCancel))
