@@ -239,6 +239,8 @@ Friend Module Harness
                                 f.DialogResult = DialogResult.Cancel
                                 Return
                             End If
+                            ' The window first settles (it fills the list of its folder).
+                            Pump(300)
                             Dim theControls As List(Of Control) = Descendants(f).ToList
                             theControls.OfType(Of ComboBox).Single(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = thePath
                             theControls.OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
