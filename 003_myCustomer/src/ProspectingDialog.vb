@@ -103,10 +103,8 @@ Public Class ProspectingDialog
             ' The statuses kept by the address book are offered with the record's own (the category
             ' combo holds the record's categories only: the book's are offered by its button).
             If myAddressBook IsNot Nothing Then
-                For Each aList As KeyValuePair(Of String, ComboBox) In New Dictionary(Of String, ComboBox) From {{"ProspectStatus", ListProspectStatus}}
-                    For Each anItem As String In Split(myAddressBook.GetCategories(aList.Key), ";")
-                        If Len(anItem) > 0 AndAlso Not aList.Value.Items.Contains(anItem) Then aList.Value.Items.Add(anItem)
-                    Next
+                For Each anItem As String In Split(myAddressBook.GetCategories("ProspectStatus"), ";")
+                    If Len(anItem) > 0 AndAlso Not ListProspectStatus.Items.Contains(anItem) Then ListProspectStatus.Items.Add(anItem)
                 Next
             End If
             ToolProspectCompany.Enabled = myAddressBook IsNot Nothing AndAlso myAddressBook.theCompanies IsNot Nothing
