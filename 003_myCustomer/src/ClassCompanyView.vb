@@ -1983,9 +1983,9 @@ Optional linkType As LibraryGlobal.ExternalLinkMgnt.ExternalType = Nothing) As B
             '----------------------------------
             If initializeBefore = True Then theWindow.DataGridColleague.Rows.Clear()
             If RelationShip Is Nothing = False Then
-                ' The array gets one slot per column plus one. Slot 0 holds the colleague id, and
+                ' The array gets one slot per column. Slot 0 holds the colleague id, and
                 ' the "]|["-separated parts of the stored text fill the following slots.
-                ReDim theItems(theWindow.DataGridColleague.Columns.Count)
+                ReDim theItems(theWindow.DataGridColleague.Columns.Count - 1)
                 Dim posiCol As Integer = 0
 
                 For Each theKey In RelationShip.Keys

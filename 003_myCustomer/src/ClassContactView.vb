@@ -1578,11 +1578,10 @@ Public Class ClassContactView
 
                     theWindow.DataGridColleague.Rows.Clear()
                     If Not Me.Professional.RelationShip Is Nothing Then
-                        ' Visual Basic arrays take the upper bound, so theRow has one slot more
-                        ' than the grid has columns. Cell 0 holds the colleague id. The others
+                        ' One value a column. Cell 0 holds the colleague id. The others
                         ' take the parts of the relation text split on "]|[": "Ann]|[Sales" fills
                         ' cells 1 and 2.
-                        Dim theRow(theWindow.DataGridColleague.Columns.Count) As String
+                        Dim theRow(theWindow.DataGridColleague.Columns.Count - 1) As String
                         dim cptcell as integer = 0
                         For Each theKey In Me.Professional.RelationShip.Keys
                             cptcell = 1
