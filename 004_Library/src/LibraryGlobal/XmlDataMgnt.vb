@@ -799,10 +799,13 @@ Namespace LibraryGlobal
 
             ''' <summary>
             ''' Reads a list written by XmlPushDictionaryList (Custom elements of Label and Data)
-            ''' into theList. False when the node is missing or empty.
+            ''' into theList, made for the caller when it is Nothing and a pair is read. False
+            ''' when the node is missing or empty.
             ''' </summary>
-            Public Function XmlSetDictionaryList(ByVal theNode As XmlNode, ByVal theList As Dictionary(Of String, String)) As Boolean
-                Return ReadPairs(theNode, Sub(k, v) theList(k) = v, theList IsNot Nothing)
+            Public Function XmlSetDictionaryList(ByVal theNode As XmlNode, ByRef theList As Dictionary(Of String, String)) As Boolean
+                Dim theRead As Dictionary(Of String, String) = If(theList, New Dictionary(Of String, String))
+                XmlSetDictionaryList = ReadPairs(theNode, Sub(k, v) theRead(k) = v, True)
+                If XmlSetDictionaryList Then theList = theRead
             End Function
 
             ''' <summary>
