@@ -435,8 +435,20 @@ Partial Public Class ContactDialog
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Offers the custom labels of the grid as columns of the Contacts list: the checked ones are
+    ''' kept in customValueList, which the card's OK gives to the list.
+    ''' </summary>
     Private Sub ToolCustomDefaultValue_Click(sender As Object, e As EventArgs) Handles ToolCustomDefaultValue.Click
-
+        Try
+            If customValueList Is Nothing Then customValueList = New Dictionary(Of String, Boolean)
+            For Each row As DataGridViewRow In DataGridCustom.Rows
+                If row.Cells(0).Value IsNot Nothing AndAlso Not customValueList.ContainsKey(row.Cells(0).Value.ToString) Then customValueList.Add(row.Cells(0).Value.ToString, False)
+            Next
+            DialogMgnt.DialogCheckList(customValueList, Nothing, Nothing, False, False, True, Nothing, Nothing)
+        Catch ex As Exception
+            ErrorListMgnt.AddError("ContactDialog- setting default contact customs operation failed.|" & ex.Message, True, False, True, True, TypeOfLog.Error)
+        End Try
     End Sub
 
     ''' <summary>
