@@ -127,11 +127,17 @@ Namespace LibraryGlobal
             ''' <summary>Date.</summary>
             Public Property aDate As Date
 
+            ' The labels of the links given to a grid row, by id: the row has no label cell, and
+            ' SetFromRow takes the label back from here.
+            Private Shared ReadOnly rowLabels As New Dictionary(Of Long, String)
+
             ''' <summary>
-            ''' Cells of a link grid row: id, date, kind, category, target, parameters, notes.
+            ''' Cells of a link grid row: id, date, kind, category, target, parameters, notes (the
+            ''' label goes with the id).
             ''' </summary>
             Public ReadOnly Property GetRow As String()
                 Get
+                    rowLabels(Id) = Label
                     Return {Id.ToString, aDate.ToString, GetLinkTypeName(Type), Category, Data, Parameters, Notes}
                 End Get
             End Property
@@ -182,12 +188,13 @@ Namespace LibraryGlobal
             End Function
 
             ''' <summary>
-            ''' Reads the link from the cells of a link grid row (see GetRow).
+            ''' Reads the link from the cells of a link grid row (see GetRow), its label by its id.
             ''' </summary>
             ''' <returns>False when there are fewer than 5 cells.</returns>
             Public Function SetFromRow(theValues As String(), traceActivity As Boolean) As Boolean
                 If theValues Is Nothing OrElse theValues.Length < 5 Then Return False
                 If IsNumeric(theValues(0)) AndAlso CLng(theValues(0)) > 0 Then Id = CLng(theValues(0))
+                If rowLabels.ContainsKey(Id) Then Label = rowLabels(Id)
                 If IsDate(theValues(1)) Then aDate = CDate(theValues(1))
                 Type = GetLinkTypeFromName(theValues(2))
                 Category = theValues(3)
@@ -318,12 +325,10 @@ Namespace LibraryGlobal
             End Function
 
             ''' <summary>
-            ''' Replaces the links by the rows of the link grid (see ClassExternalLink.GetRow). A
-            ''' row of a link already held keeps that link's label.
+            ''' Replaces the links by the rows of the link grid (see ClassExternalLink.GetRow).
             ''' </summary>
             Public Function SetLinkListFromGrid(theGrid As DataGridView) As Boolean
                 If theGrid Is Nothing Then Return False
-                Dim theOldList As Dictionary(Of Long, ClassExternalLink) = LinkList
                 LinkList = New Dictionary(Of Long, ClassExternalLink)
                 For Each theRow As DataGridViewRow In theGrid.Rows
                     If theRow.IsNewRow Then Continue For
@@ -333,7 +338,6 @@ Namespace LibraryGlobal
                     Next
                     Dim theLink As New ClassExternalLink(logActivity)
                     If Not theLink.SetFromRow(theValues, logActivity) Then Continue For
-                    If theOldList.ContainsKey(theLink.Id) Then theLink.Label = theOldList(theLink.Id).Label
                     Insert(theLink)
                 Next
                 Return True
