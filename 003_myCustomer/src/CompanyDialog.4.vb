@@ -120,6 +120,8 @@ Partial Public Class CompanyDialog
                         addressList.Add(AddressLabel, New ClassPersonMgnt.ClassStreetView(logActivity))
                     End If
 
+                    ' The address on screen is stored under its label before the new one shows.
+                    SetAddress(ComboAddressType.Text)
                     ComboAddressType.SelectedIndex = ComboAddressType.Items.Add(AddressLabel)
                     DisplayAddressContact(AddressLabel)
 
