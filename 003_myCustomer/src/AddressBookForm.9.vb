@@ -573,9 +573,9 @@ Partial Public Class AddressBookForm
 						LogIt("Exporting contact data to CSV operation failed.", False)
 
 					ElseIf exportDlgChoice.autoOpen Then
-						' Opens the exported file with the application Windows associates with its
+						' Opens the exported file with the application the system associates with its
 						' extension.
-						Process.Start(exportDlgChoice.FileExport)
+						AppMgnt.OpenWithDefaultHandler(exportDlgChoice.FileExport)
 
 					End If
 
@@ -586,7 +586,7 @@ Partial Public Class AddressBookForm
 						LogIt("Exporting company data to CSV operation failed.", False)
 
 					ElseIf exportDlgChoice.autoOpen Then
-						Process.Start(exportDlgChoice.FileExport)
+						AppMgnt.OpenWithDefaultHandler(exportDlgChoice.FileExport)
 
 					End If
 			End Select

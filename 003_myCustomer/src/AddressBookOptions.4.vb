@@ -481,7 +481,7 @@ Partial Public Class AddressBookOptions
             End If
 
             'Displays the specified help topic.
-            Process.Start(Me.ButtonHelp.Tag.ToString)
+            AppMgnt.OpenWithDefaultHandler(Me.ButtonHelp.Tag.ToString)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("OptionsDlg- " & "accessing to help window operation failed." & "|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)

@@ -242,7 +242,7 @@ Public Class AddressBookOutlookImport
             If ButtonHelp.Tag Is Nothing Then ButtonHelp.Enabled = False : Exit Sub
 
             ' Display the link in your Web browser
-            Process.Start(ButtonHelp.Tag.ToString())
+            LibraryGlobal.AppMgnt.OpenWithDefaultHandler(ButtonHelp.Tag.ToString())
 
         Catch ex As Exception
             ErrorListMgnt.AddError("OutlookImportDlg- accessing to help window operation failed." & "|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)

@@ -203,8 +203,8 @@ Partial Public Class AddressBookProperties
             If Me.ButtonHelp.Tag Is Nothing Then
                 Me.ButtonHelp.Enabled = False
             Else
-                ' Process.Start opens the target with the program associated with it by the shell.
-                System.Diagnostics.Process.Start(Me.ButtonHelp.Tag.ToString())
+                ' OpenWithDefaultHandler opens the target with the program associated with it.
+                LibraryGlobal.AppMgnt.OpenWithDefaultHandler(Me.ButtonHelp.Tag.ToString())
             End If
 
         Catch ex As Exception
@@ -801,7 +801,7 @@ Partial Public Class AddressBookProperties
             Me.logIt("Launching of Xsl Contact File with external default program.")
 
             ' The style sheet opens in whatever program the system associates with its type.
-            Process.Start(Me.TextContactFileXsl.Tag.ToString())
+            LibraryGlobal.AppMgnt.OpenWithDefaultHandler(Me.TextContactFileXsl.Tag.ToString())
 
         Catch ex As Exception
             AddError("CTMpropertiesDlg- clicking contact Xsl link operation failed.|" + ex.Message, True, False, True, True, TypeOfLog.File)

@@ -51,9 +51,9 @@ Partial Public Class AddressBookProperties
             ' since it was chosen.
             If File.Exists(TextCompanyFileXsl.Tag.ToString) Then
                 logIt("Launching of Xsl Company File with external default program.")
-                ' Process.Start on a document path opens it with the program associated with its
+                ' OpenWithDefaultHandler on a document path opens it with the program associated with its
                 ' extension.
-                System.Diagnostics.Process.Start(TextCompanyFileXsl.Tag.ToString)
+                AppMgnt.OpenWithDefaultHandler(TextCompanyFileXsl.Tag.ToString)
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError("CTMpropertiesDlg- clicking company Xsl link operation failed.|" & ex.Message, True, False, True, True, TypeOfLog.Error)
@@ -84,7 +84,7 @@ Partial Public Class AddressBookProperties
             If TextInvoiceFileXsl.Tag Is Nothing Then Exit Sub
             If File.Exists(TextInvoiceFileXsl.Tag.ToString) Then
                 logIt("Launching of Xsl Invoice File with external default program.")
-                System.Diagnostics.Process.Start(TextInvoiceFileXsl.Tag.ToString)
+                AppMgnt.OpenWithDefaultHandler(TextInvoiceFileXsl.Tag.ToString)
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError("CTMpropertiesDlg- clicking Invoice Xsl link operation failed.|" & ex.Message, True, False, True, True, TypeOfLog.Error)
@@ -114,7 +114,7 @@ Partial Public Class AddressBookProperties
             If TextProductFileXsl.Tag Is Nothing Then Exit Sub
             If File.Exists(TextProductFileXsl.Tag.ToString) Then
                 logIt("Launching of Xsl Product File with external default program.")
-                System.Diagnostics.Process.Start(TextProductFileXsl.Tag.ToString)
+                AppMgnt.OpenWithDefaultHandler(TextProductFileXsl.Tag.ToString)
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError("CTMpropertiesDlg- clicking Product Xsl link operation failed.|" & ex.Message, True, False, True, True, TypeOfLog.Error)
@@ -156,11 +156,11 @@ Partial Public Class AddressBookProperties
     Private Sub TextContactDirXsl_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles TextContactDirXsl.LinkClicked
         Try
             ' The folder links take the path from Text, not Tag. The existence check stops a stale
-            ' or typed path from reaching Process.Start.
+            ' or typed path from reaching OpenWithDefaultHandler.
             If Directory.Exists(TextContactDirXsl.Text) Then
                 logIt("Opening of Xsl Contact directory...")
                 ' Starting a folder path through the shell opens it in the file browser.
-                Process.Start(TextContactDirXsl.Text)
+                AppMgnt.OpenWithDefaultHandler(TextContactDirXsl.Text)
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError("CTMpropertiesDlg- clicking contact Xsl directory link operation failed.|" & ex.Message, True, False, True, True, TypeOfLog.Error)
@@ -198,7 +198,7 @@ Partial Public Class AddressBookProperties
         Try
             If Directory.Exists(TextCompanyDirXsl.Text) Then
                 logIt("Opening of Xsl Company directory...")
-                Process.Start(TextCompanyDirXsl.Text)
+                AppMgnt.OpenWithDefaultHandler(TextCompanyDirXsl.Text)
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError("CTMpropertiesDlg- clicking company Xsl directory link operation failed.|" & ex.Message, True, False, True, True, TypeOfLog.Error)
@@ -227,7 +227,7 @@ Partial Public Class AddressBookProperties
         Try
             If Directory.Exists(TextInvoiceDirXsl.Text) Then
                 logIt("Opening of Xsl Invoice directory...")
-                Process.Start(TextInvoiceDirXsl.Text)
+                AppMgnt.OpenWithDefaultHandler(TextInvoiceDirXsl.Text)
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError("CTMpropertiesDlg- clicking invoice Xsl directory link operation failed.|" & ex.Message, True, False, True, True, TypeOfLog.Error)
@@ -431,13 +431,13 @@ Partial Public Class AddressBookProperties
     Private Sub ButtonHelpCategory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelpCategory.Click
         Try
             ' A button without a Tag is disabled on its first click, so later clicks cannot reach
-            ' Process.Start with no target.
+            ' OpenWithDefaultHandler with no target.
             If ButtonHelpCategory.Tag Is Nothing Then
                 ButtonHelpCategory.Enabled = False
                 Exit Sub
             End If
             ' The Tag value is handed to the shell, which opens it with its default handler.
-            Process.Start(ButtonHelpCategory.Tag.ToString)
+            AppMgnt.OpenWithDefaultHandler(ButtonHelpCategory.Tag.ToString)
         Catch ex As Exception
             ErrorListMgnt.AddError("CTMpropertiesDlg- accessing to category help window operation failed.|" & ex.Message, False, False, True, True, TypeOfLog.Error)
         End Try

@@ -125,7 +125,7 @@ Partial Public Class AddressBookProperties
             LabelShareware.LinkVisited = True
 
             ' Open web browser with project URL
-            System.Diagnostics.Process.Start("https://" & GetMessage(eMsg.ProjectURL, Nothing) & "/ContactManager/")
+            LibraryGlobal.AppMgnt.OpenWithDefaultHandler("https://" & GetMessage(eMsg.ProjectURL, Nothing) & "/ContactManager/")
 
         Catch ex As Exception
             AddError("CTMpropertiesDlg- clicking software web site operation failed.|" _

@@ -812,7 +812,7 @@ Public Class AddressBookRestore
                 ButtonHelp.Enabled = False
                 Exit Sub
             End If
-            Process.Start(ButtonHelp.Tag.ToString)
+            AppMgnt.OpenWithDefaultHandler(ButtonHelp.Tag.ToString)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("DBrestoreDlg- accessing to help window operation failed.|" & ex.Message, False, False, True, True)

@@ -436,7 +436,7 @@ Partial Public Class AddressBookClient
     ''' <remarks></remarks>
     Private Sub ButtonHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         ' ButtonHelp.Tag holds the base help address. Without it the button is disabled, so later
-        ' clicks cannot reach Process.Start with no target.
+        ' clicks cannot reach OpenWithDefaultHandler with no target.
         Try
             'Exit with someting wrong
             If ButtonHelp.Tag Is Nothing Then
@@ -447,12 +447,12 @@ Partial Public Class AddressBookClient
             'Display web page
             If TabNetworkDB.SelectedTab.Name = TabPageNetworkProperties.Name Then
                 ' The anchor follows the current tab: "#server" on the properties tab and
-                ' "#client" on any other tab. Process.Start opens the address in the default
+                ' "#client" on any other tab. OpenWithDefaultHandler opens the address in the default
                 ' browser.
-                Process.Start(ButtonHelp.Tag.ToString() & "#server")
+                AppMgnt.OpenWithDefaultHandler(ButtonHelp.Tag.ToString() & "#server")
 
             Else
-                Process.Start(ButtonHelp.Tag.ToString() & "#client")
+                AppMgnt.OpenWithDefaultHandler(ButtonHelp.Tag.ToString() & "#client")
             End If
 
         Catch ex As Exception

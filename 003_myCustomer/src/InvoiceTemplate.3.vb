@@ -148,7 +148,7 @@ Partial Public Class InvoiceTemplate
             ' Without a Tag there is nothing to open, so the button is disabled and the click
             ' ends.
             If ButtonHelp.Tag Is Nothing Then ButtonHelp.Enabled = False : Exit Sub
-            Process.Start(ButtonHelp.Tag.ToString)
+            AppMgnt.OpenWithDefaultHandler(ButtonHelp.Tag.ToString)
         Catch ex As Exception
             ErrorListMgnt.AddError("InvoiceTemplate- accessing to help window operation failed.|" & ex.Message)
         End Try
@@ -200,11 +200,11 @@ Partial Public Class InvoiceTemplate
     Private Sub TextTemplateFile_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles TextTemplateFile.LinkClicked
         Try
             logIt("Launching MS Excel on external template file: " & TextTemplateFile.Text)
-            ' TextTemplateFile is a link label, and Process.Start opens the path with its
+            ' TextTemplateFile is a link label, and OpenWithDefaultHandler opens the path with its
             ' associated program. An empty path is logged above but nothing is opened.
             If Len(TextTemplateFile.Text) <= 0 Then Exit Sub
             TextTemplateFile.LinkVisited = True
-            Process.Start(TextTemplateFile.Text)
+            AppMgnt.OpenWithDefaultHandler(TextTemplateFile.Text)
         Catch ex As Exception
             ErrorListMgnt.AddError("InvoiceTemplate- opening MS Excel template operation failed.|" & ex.Message)
         End Try
@@ -242,7 +242,7 @@ Partial Public Class InvoiceTemplate
             logIt("Opening template destination: " & TextDestinationFile.Text)
             If Len(TextDestinationFile.Text) <= 0 Then Exit Sub
             TextDestinationFile.LinkVisited = True
-            Process.Start(TextDestinationFile.Text)
+            AppMgnt.OpenWithDefaultHandler(TextDestinationFile.Text)
         Catch ex As Exception
             ErrorListMgnt.AddError("InvoiceTemplate- opening Template destination operation failed.|" & ex.Message)
         End Try

@@ -634,7 +634,7 @@ EndOperation:
             If IO.File.Exists(LinkZipCodFile.Text) Then
                 ' Opens the file with its associated program, and only when the path in the link
                 ' text exists.
-                System.Diagnostics.Process.Start(LinkZipCodFile.Text)
+                AppMgnt.OpenWithDefaultHandler(LinkZipCodFile.Text)
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError("ZipCodeDlg- selecting Country option operation failed." & "|" & ex.Message)

@@ -220,7 +220,7 @@ Public Class AddressBookCampaign
             End If
 
             ' Open PDF file linked to this screen !
-            Process.Start(ButtonHelp.Tag.ToString)
+            AppMgnt.OpenWithDefaultHandler(ButtonHelp.Tag.ToString)
         Catch ex As Exception
             ' Store the error and quit.
             AddError("CampaignContactDlg- accessing to help window operation failed." & "|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)

@@ -191,10 +191,12 @@ Public Class ImportExportTests
         Harness.Answer(Of LibraryGlobal.ExportMgnt.ExportDailogChoice)(Sub(w)
                                                                            Harness.Find(Of TextBox)(w, "TextSeparator").Text = ","
                                                                            Harness.Find(Of CheckBox)(w, "CheckHeader").Checked = False
+                                                                           Harness.Find(Of CheckBox)(w, "CheckOpen").Checked = True
                                                                            Harness.Find(Of TextBox)(w, "TextFile").Text = theFile
                                                                            Harness.Click(w, "OK_Button")
                                                                        End Sub)
         theMain.BaseMenuItemExportCSVorTSV.PerformClick()
+        Assert.Equal({theFile}, Harness.Opened())
         theLines = File.ReadAllLines(theFile)
         Assert.Equal({"Lee101", "Lee102"}, theLines.Select(Function(l) l.Split(","c).Select(Function(t) t.Trim(""""c)).First(Function(t) t.StartsWith("Lee"))).OrderBy(Function(n) n))
     End Sub

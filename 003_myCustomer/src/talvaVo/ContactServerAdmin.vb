@@ -134,11 +134,11 @@ Public Class ContactServerAdmin
 	Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
 		Try
 			' Without a Tag there is nothing to open, so the button disables itself. The Tag text
-			' is passed as is to Process.Start.
+			' is passed as is to OpenWithDefaultHandler.
 			If ButtonHelp.Tag Is Nothing Then
 				ButtonHelp.Enabled = False
 			Else
-				Process.Start(ButtonHelp.Tag.ToString)
+				AppMgnt.OpenWithDefaultHandler(ButtonHelp.Tag.ToString)
 			End If
 		Catch ex As Exception
 			ErrorListMgnt.AddError("ServerAdminDlg- accessing to help window operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
