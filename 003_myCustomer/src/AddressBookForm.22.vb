@@ -562,6 +562,7 @@ Partial Public Class AddressBookForm
             For Each theRow As DataGridViewRow In DataGridInvoice.SelectedRows
                 Dim theInvoice As InvoiceMgnt.ClassInvoiceView = TheAddressBook.theBills.GetInvoice(CLng(theRow.Cells("id").Value))
                 If theInvoice Is Nothing OrElse If(setPrivate, theInvoice.Personal, theInvoice.Reminder) Then Continue For
+                TheAddressBook.theBills.SubstractStatistics(theInvoice)
                 If setPrivate Then theInvoice.Personal = True Else theInvoice.Reminder = True
                 If Not TheAddressBook.theBills.Import(theInvoice, False) Then
                     LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- setting private or reminder Invoice value operation failed.|" & CStr(theRow.Cells("id").Value), False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.ApplicationError)
@@ -942,6 +943,7 @@ Partial Public Class AddressBookForm
             For Each theRow As DataGridViewRow In DataGridProspect.SelectedRows
                 Dim theProspect As ClassProspectingMgnt.ClassProspectView = TheAddressBook.theProspects.GetProspect(CLng(theRow.Cells("id").Value))
                 If theProspect Is Nothing OrElse If(setPrivate, theProspect.Personal, theProspect.Reminder) Then Continue For
+                TheAddressBook.theProspects.SubstractStatistics(theProspect)
                 If setPrivate Then theProspect.Personal = True Else theProspect.Reminder = True
                 If Not TheAddressBook.theProspects.Import(theProspect, False) Then
                     LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- setting private or reminder Prospect value operation failed.|" & CStr(theRow.Cells("id").Value), False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.ApplicationError)

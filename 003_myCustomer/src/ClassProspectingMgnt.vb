@@ -662,7 +662,7 @@ Public Module ClassProspectingMgnt
         ''' Reverses AddStatistics for one record and also decrements the total. An empty dictionary
         ''' means nothing was counted, so nothing is subtracted.
         ''' </summary>
-        Private Sub SubstractStatistics(ByVal theProspecting As ClassProspectView)
+        Friend Sub SubstractStatistics(ByVal theProspecting As ClassProspectView)
 
             Try
 

@@ -509,7 +509,7 @@ Partial Public Module InvoiceMgnt
         ''' Remove statistics of an invoice record
         ''' </summary>
         ''' <param name="theBill"></param>
-        Private Sub SubstractStatistics(theBill As ClassInvoiceView)
+        Friend Sub SubstractStatistics(theBill As ClassInvoiceView)
 
             Try
 

@@ -351,6 +351,7 @@ Public Class InvoicePageTests
         ' Private invoices are not shown unless asked: the one made private leaves the list.
         theMain.ToolInvoiceOptionSetPrivate.PerformClick()
         Assert.Equal({"Repair"}, Titles())
+        Assert.Equal("2", theMain.ListInvoiceMetric.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Invoice").SubItems(1).Text)
         Dim theAudit As Xml.XmlNode = Stored().SelectSingleNode("/Root/Invoices/Invoice[Title='Audit']")
         Assert.Equal({"True", "True"}, {theAudit.Attributes("Personal").Value, theAudit.Attributes("Reminder").Value})
         theMain.ToolInvoiceOptionHidePrivate.PerformClick()
