@@ -60,6 +60,9 @@ Public Class AddressBookCampaign
         Try
             ' Cet appel est requis par le concepteur.
             InitializeComponent()
+            ' The OK button's handler closes the window: under Mono the button's own DialogResult
+            ' closes it before the question asked during a call could keep it open.
+            OK_Button.DialogResult = DialogResult.None
 
             logActivity = traceActivity
 
@@ -195,8 +198,6 @@ Public Class AddressBookCampaign
             ' Case of running call !
             If ButtonCallStart.Enabled = False Then
                 If DialogMgnt.DialogYesNo("Un appel est, a priori, en cours. Confirmez-vous la fermeture de l'écran ?", Nothing, MsgBoxStyle.YesNoCancel) <> MsgBoxResult.Yes Then
-                    ' The button closes the window by itself (its DialogResult): it stays open.
-                    DialogResult = DialogResult.None
                     Exit Sub
                 End If
             End If
