@@ -152,6 +152,9 @@ Partial Public Class AddressBookForm
                 AddRecentDatabase(theDir)
 
                 TheAddressBook.Display(True)
+                ' The category lists take the book's categories, as Properties does.
+                SetContactCategories()
+                SetCompanyCategories()
 
                 NewDataBase = True
             End If

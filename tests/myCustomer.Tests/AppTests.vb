@@ -22,6 +22,8 @@ Public Class AppTests
         Assert.True(Directory.Exists(theDir & "Log"))
         Assert.Equal(theDir, CStr(LibraryGlobal.PreferencesMgnt.GetPreferences("LastDatabase", Nothing, "Global")))
         Assert.Equal(theDir, theMain.LabelStatusDir.Text)
+        Assert.NotEmpty(theMain.ListCategoryContact.Items)
+        Assert.NotEmpty(theMain.ListCategoryCompany.Items)
         Assert.Equal("My customers", Harness.LoadXml(theDir & "AddressBook.xml").SelectSingleNode("/Root/AddressBook/Title").InnerText)
     End Sub
 
