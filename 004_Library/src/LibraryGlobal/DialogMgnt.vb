@@ -504,7 +504,7 @@ Namespace LibraryGlobal
                     If Len(theHint) > 0 Then theWindow.AddRow(New Label With {.AutoSize = True, .MaximumSize = New Size(360, 0), .Text = ToDisplayText(theHint)})
                     If Len(helpLink) > 0 Then
                         Dim theLink As New LinkLabel With {.AutoSize = True, .Text = GuiLabel(9, "Help")}
-                        AddHandler theLink.LinkClicked, Sub() Process.Start(helpLink)
+                        AddHandler theLink.LinkClicked, Sub() AppMgnt.OpenWithDefaultHandler(helpLink)
                         theWindow.AddRow(theLink)
                     End If
                     theWindow.AddOkCancel()

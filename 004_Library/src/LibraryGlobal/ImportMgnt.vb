@@ -109,7 +109,7 @@ Namespace LibraryGlobal
                     If theColumns IsNot Nothing AndAlso theColumns.Count > 0 AndAlso Len(theColumns(1)) > 0 Then ColumnField.HeaderText = theColumns(1).ToString
                     If Len(helpLink) > 0 Then
                         LinkHelp.Visible = True
-                        AddHandler LinkHelp.LinkClicked, Sub() Process.Start(helpLink)
+                        AddHandler LinkHelp.LinkClicked, Sub() AppMgnt.OpenWithDefaultHandler(helpLink)
                     End If
                     If Not DialogMgnt.CanShowDialog() OrElse ShowDialog(TryCast(theOwner, IWin32Window)) <> DialogResult.OK OrElse theRecords.Count <= 0 Then Return False
                     theGrid.Rows.Clear()
