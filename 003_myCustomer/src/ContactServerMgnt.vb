@@ -1468,28 +1468,29 @@ Public Module ContactServerMgnt
                                 errorStep = 42510
                                 Dim searchResult As DataSet = newDB.theContacts.Search(privateData(0), CBool(privateData(1)), CBool(privateData(2)), "/Root/", CBool(privateData(3)))
                                 errorStep = 42511
-                                returnData = searchResult.GetXml
+                                returnData = searchResult?.GetXml
                             Case "COMPANY"
                                 If newDB.theCompanies Is Nothing Then Exit Select
                                 errorStep = 42520
                                 Dim searchResult As DataSet = newDB.theCompanies.Search(privateData(0), CBool(privateData(1)), CBool(privateData(2)), "/Root/", CBool(privateData(3)))
                                 errorStep = 42521
-                                returnData = searchResult.GetXml
+                                returnData = searchResult?.GetXml
                             Case "INVOICE"
                                 If newDB.theBills Is Nothing Then Exit Select
                                 errorStep = 42530
                                 Dim searchResult As DataSet = newDB.theBills.Search(privateData(0), CBool(privateData(1)), CBool(privateData(2)), "/Root/", CBool(privateData(3)))
                                 errorStep = 42531
-                                returnData = searchResult.GetXml
+                                returnData = searchResult?.GetXml
                             Case "PRODUCT"
                                 If newDB.theProducts Is Nothing Then Exit Select
                                 errorStep = 42540
                                 Dim searchResult As DataSet = newDB.theProducts.Search(privateData(0), CBool(privateData(1)), CBool(privateData(2)), "/Root/", CBool(privateData(3)))
                                 errorStep = 42541
-                                returnData = searchResult.GetXml
+                                returnData = searchResult?.GetXml
                             Case Else
                                 returnData = "ERROR 404 NOT FOUND - DB SEARCH"
                         End Select
+                        If Len(returnData) <= 0 Then returnData = "ERROR 404 NOT FOUND - SEARCH"
                     End If
                 End If
                 errorStep = 435
