@@ -80,7 +80,9 @@ Partial Public Class AddressBookClient
                         End If
                         ListViewRemoteDomains.Items(3).SubItems(1).Text = ListViewInfoDB.Items(8).SubItems(1).Text
                         ListViewRemoteDomains.Enabled = True
-                        ' Selects a default domain so that a later record request has one to use.
+                        ' Selects a default domain anew, so that this book's categories are listed and
+                        ' a later record request has one to use.
+                        ListViewRemoteDomains.SelectedItems.Clear()
                         ListViewRemoteDomains.Items(0).Selected = True
                         PanelRemoteData.Enabled = True
                         isOpen = True
