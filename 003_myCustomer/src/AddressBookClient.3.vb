@@ -31,14 +31,18 @@ Partial Public Class AddressBookClient
                 ' Lets the window paint before the blocking server request.
                 Application.DoEvents()
 
-                GetDBlistFromServer(TextServer.Text, TextPort.Text)
+                ' The list's page is shown (its list then selects) and the pages' tool buttons
+                ' enabled as the server check and the double-click on a book do.
+                ToolMainCommandDB.Enabled = GetDBlistFromServer(TextServer.Text, TextPort.Text)
+                If ToolMainCommandDB.Enabled Then TabNetworkDB.SelectedTab = TabPageDBlist
 
                 ' Auto-open only runs when the stored database name is in the list just fetched;
                 ' otherwise the stored name is cleared so it is not retried.
                 If StatusInfoOptionAutoOpen.Checked AndAlso Not StatusInfoOptionAutoOpen.Tag Is Nothing Then
                     If ListViewMgnt.IsExistItemString(ListViewRemoteDB, StatusInfoOptionAutoOpen.Tag.ToString, -1, True, False) Then
 
-                        If OpenRemoteDB() Then
+                        ToolMainCommandData.Enabled = OpenRemoteDB()
+                        If ToolMainCommandData.Enabled Then
 
                             TabNetworkDB.SelectedTab = TabPageNetworkCategories
 
