@@ -7,7 +7,7 @@ Public Class ServerTests
     Inherits ProgramTest
 
     Private ReadOnly testFolder As String
-    Private ReadOnly rootFolder As String
+    Friend ReadOnly rootFolder As String
     Private ReadOnly bookFolder As String
     Private port As Integer
     Private ReadOnly theServer As ContactServerMgnt.ContactServer
@@ -252,7 +252,7 @@ Public Class ServerTests
     End Class
 
     ' The client window as its user drives it: its buttons clicked, its lists double-clicked.
-    Private Function ShowClient(Optional theBook As AddressBookManager = Nothing) As AddressBookClient
+    Friend Function ShowClient(Optional theBook As AddressBookManager = Nothing) As AddressBookClient
         ShowClient = New AddressBookClient(rootFolder) With {.CurrentAddressBook = theBook}
         PageEngine.Install(ShowClient.BrowserResult)
         ShowClient.Show()
@@ -356,15 +356,18 @@ Public Class ServerTests
             Assert.Contains("Admin activate trace: True", theClient.BrowserResult.DocumentText)
         End Using
 
-        ' A new window lists the server's books and opens the saved one by itself.
-        Using theClient As New AddressBookClient(rootFolder)
-            ' Mono's list view keeps no selection before its handle exists (it lies on a hidden tab
-            ' page), as .NET's does: its handle is made first.
-            Assert.NotEqual(IntPtr.Zero, theClient.ListViewRemoteDB.Handle)
-            theClient.Show()
+        ' A new window, opened from the main window's menu (shown once an edition is tried), lists
+        ' the server's books and opens the saved one by itself.
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
+        Harness.Press("OK_Button")
+        theMain.HelpMenuLicenseTest.PerformClick()
+        Assert.True(theMain.BaseMenuItemSearchNetwork.Available)
+        theMain.BaseMenuItemSearchNetwork.PerformClick()
+        Using theClient As AddressBookClient = Application.OpenForms.OfType(Of AddressBookClient).Single
             Assert.Equal({"127.0.0.1", "localhost"}, theClient.ListServer.Items.Cast(Of String))
             Assert.Same(theClient.TabPageNetworkCategories, theClient.TabNetworkDB.SelectedTab)
             Assert.Equal("North customers", theClient.ListViewInfoDB.Items(0).SubItems(1).Text)
+            Assert.True(theClient.ToolMainCommandDB.Enabled AndAlso theClient.ToolMainCommandData.Enabled)
         End Using
     End Sub
 
