@@ -218,11 +218,11 @@ Public Class SqliteDataTests
 
     <Fact>
     Public Sub GetSQLiteDbfile_gives_the_path_chosen_freed_of_its_old_file()
-        ' In a folder that stays (the file window keeps its last folder for the next one).
+        ' Called as a plain program calls it, with no language loaded; in a folder that stays (the
+        ' file window keeps its last folder for the next one).
         Dim theFolder As String = Path.GetTempPath().TrimEnd(Path.DirectorySeparatorChar)
         Dim theDBfile As String = Path.Combine(theFolder, Path.GetFileName(theDir) & ".db")
         File.Copy(SampleDb(), theDBfile)
-        LibraryGlobal.LanguageMgnt.currentLanguage = New LibraryGlobal.LanguageMgnt.Language(Path.Combine(theDir, "Language.xml"))
         Try
             ' The save window, in the folder given: the old file chosen, its replacement confirmed (OK).
             Dim theShown As String = Nothing
@@ -242,7 +242,6 @@ Public Class SqliteDataTests
             ' Cancelled: no path.
             Assert.Null(Answer(Sub(f) f.DialogResult = DialogResult.Cancel, Function() SQLiteData.GetSQLiteDbfile("sample", theFolder)))
         Finally
-            LibraryGlobal.LanguageMgnt.currentLanguage = Nothing
             File.Delete(theDBfile)
         End Try
     End Sub

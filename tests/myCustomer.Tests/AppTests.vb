@@ -436,7 +436,7 @@ Public Class AppTests
         Assert.EndsWith("Shareware", theMain.Text)
         Assert.True(theMain.HelpMenuLicenseTest.Available)
         Dim theErrors = LibraryGlobal.ErrorListMgnt.theErrorList.Items()
-        Assert.StartsWith("AddressBookDlg- ", theErrors.Single().Message)
+        Assert.Equal("AddressBookDlg- licence key refused: the free edition goes on.", theErrors.Single().Message)
         LibraryGlobal.ErrorListMgnt.theErrorList.Clear()
 
         ' The licence that removes the adverts: its menu item and tool button are hidden from the window's

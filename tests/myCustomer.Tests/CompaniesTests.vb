@@ -338,6 +338,7 @@ Public Class CompaniesTests
         AddCompany("Acme", Sub(d)
                                d.TextEmail.Text = "info@acme.example"
                                d.CheckEmail.Checked = True
+                               d.DataGridPhone.Rows.Add("01 23 45 67 89", Nothing)
                            End Sub)
         AddCompany("Beta", Sub(d)
                                d.TextEmail.Text = "desk@beta.example"
@@ -351,14 +352,14 @@ Public Class CompaniesTests
                                                                 d.NumericSmtpPort.Value = theServer.Port
                                                                 d.TextFrom.Text = "me@example.org"
                                                                 d.TextSubject.Text = "News"
-                                                                d.TextMessage.Text = "Dear <Company name>,"
+                                                                d.TextMessage.Text = "Dear <Company name>, <Main phone> <Email>"
                                                                 d.OK_Button.PerformClick()
                                                             End Sub)
             theMain.ToolCompanyEmailEmailing.PerformClick()
             Dim theMails As List(Of String) = theServer.Mails(1)
             Assert.Single(theMails)
             Assert.Contains("RCPT TO:<info@acme.example>", theMails(0))
-            Assert.Contains("Dear Acme,", theMails(0))
+            Assert.Contains("Dear Acme, 01 23 45 67 89 info@acme.example", theMails(0))
             ' The free edition signs its mails.
             Assert.Contains("send with", theMails(0))
         End Using

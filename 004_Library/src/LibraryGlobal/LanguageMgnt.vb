@@ -44,9 +44,10 @@ Namespace LibraryGlobal
         Private ReadOnly _optimizedLabels As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
 
         ''' <summary>
-        ''' The loaded labels (Nothing until LoadAppLanguage).
+        ''' The loaded labels: until LoadAppLanguage, the default language (in memory, with the
+        ''' labels that ship with the program).
         ''' </summary>
-        Public Property currentLanguage As Language = Nothing
+        Public Property currentLanguage As Language = New Language()
 
         ''' <summary>
         ''' The labels store (an XML file of Label elements: kind, owner, id, culture, text).
@@ -83,7 +84,7 @@ Namespace LibraryGlobal
                 Next
                 For Each entry As KeyValuePair(Of String, String) In DefaultMessages()
                     Dim parts As String() = entry.Key.Split("|"c)
-                    SetLabel("Message", "", parts(2), parts(3), entry.Value, True, False)
+                    SetLabel(parts(0), parts(1), parts(2), parts(3), entry.Value, True, False)
                 Next
             End Sub
 
@@ -220,10 +221,11 @@ Namespace LibraryGlobal
             End Function
 
             ''' <summary>
-            ''' Message theId of the form theForm.
+            ''' Message theId of the form theForm, else label theId of the class of that name (the
+            ''' program reads the class labels of "AddressBook" as its messages too).
             ''' </summary>
             Public Function GetFormMessage(ByVal theForm As String, ByVal theId As Integer, Optional ByVal theCountry As String = Nothing) As String
-                Return Lookup("Form", theForm, theId.ToString, theCountry)
+                Return If(Lookup("Form", theForm, theId.ToString, theCountry), Lookup("Class", theForm, theId.ToString, theCountry))
             End Function
 
             ''' <summary>
@@ -303,19 +305,20 @@ Namespace LibraryGlobal
         End Class
 
         ''' <summary>
-        ''' The numbered messages that ship with the program (Language\Messages.xml beside it),
-        ''' by "Message||id|culture".
+        ''' The labels that ship with the program (Language\Messages.xml beside these libraries,
+        ''' which lie beside the program): its numbered messages and the labels no class or form
+        ''' registers, by "kind|owner|id|culture".
         ''' </summary>
         Friend Function DefaultMessages() As Dictionary(Of String, String)
             If _defaultMessages IsNot Nothing Then Return _defaultMessages
             Dim result As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
             Try
-                Dim theFile As String = Path.Combine(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Language"), "Messages.xml")
+                Dim theFile As String = Path.Combine(Path.Combine(Path.GetDirectoryName(GetType(Language).Assembly.Location), "Language"), "Messages.xml")
                 If File.Exists(theFile) Then
                     Dim theDoc As New XmlDocument() With {.XmlResolver = Nothing}
                     theDoc.Load(theFile)
-                    For Each theLabel As XmlElement In theDoc.SelectNodes("/Root/Labels/Label[@kind='Message']")
-                        result("Message||" & theLabel.GetAttribute("id") & "|" & theLabel.GetAttribute("culture")) = theLabel.InnerText
+                    For Each theLabel As XmlElement In theDoc.SelectNodes("/Root/Labels/Label")
+                        result(String.Join("|", {"kind", "owner", "id", "culture"}.Select(Function(a) theLabel.GetAttribute(a)))) = theLabel.InnerText
                     Next
                 End If
             Catch ex As Exception
