@@ -240,11 +240,12 @@ Partial Public Class AddressBookForm
             End If
 
             ' Each message is keyed by form name, id and language. The French and English blocks
-            ' must cover the same ids so every message exists in both languages. Ids 4, 6 and 17
+            ' must cover the same ids so every message exists in both languages. Ids 6 and 17
             ' get no default here.
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 1, "Sélectionnez le dossier de la Base Contact Manager à créer", SelectedLanguage, True, updateMsg)
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 2, "Sélectionnez le dossier de la Base Contact Manager à ouvrir", SelectedLanguage, True, updateMsg)
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 3, "Confirmez-vous la suppression des enregistrements sélectionnés ?", SelectedLanguage, True, updateMsg)
+            LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 4, "Aucun numéro de téléphone dans la sélection.", SelectedLanguage, True, updateMsg)
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 5, "Confirmez-vous la duplication des enregistrements sélectionnés ?", SelectedLanguage, True, updateMsg)
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 7, "Vous avez demandé à quitter définitivement le programme.[BR]Cette opération ferme aussi l'icone (Tray) de la barre des tâches Windows.[BR]Confirmez-vous ?", SelectedLanguage, True, updateMsg)
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 8, "Impossible de réaliser une importation viable sans une base de messages accessible.", SelectedLanguage, True, updateMsg)
@@ -301,6 +302,7 @@ Partial Public Class AddressBookForm
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 2, "Select the Contact Manager Database folder to open", SelectedLanguage, True, updateMsg)
 
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 3, "Do you confirm to delete all selected records?", SelectedLanguage, True, updateMsg)
+            LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 4, "No phone number in the selection.", SelectedLanguage, True, updateMsg)
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 5, "Do you confirm to clone all selected records?", SelectedLanguage, True, updateMsg)
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 7, "If you are exit Program, icon (Tray) from Windows task bar will be close too.[BR]Are you sure you want to exit?", SelectedLanguage, True, updateMsg)
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 8, "Unable to access to Messages Database, import process is stopped.", SelectedLanguage, True, updateMsg)

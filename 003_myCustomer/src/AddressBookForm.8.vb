@@ -548,6 +548,9 @@ Partial Public Class AddressBookForm
             End Select
 
 
+            ' The Street, Phone and Email labels are registered by the first object of each.
+            Dim theViews As Object() = {New ClassPersonMgnt.ClassStreetView, New ClassPersonMgnt.ClassPhoneView, New ClassPersonMgnt.ClassEmailView}
+
             'contact-company address
             For street As Integer = 1 To 5
                 itemIndex = itemIndex + 1

@@ -305,7 +305,7 @@ Partial Public Class ContactDialog
             ErrorListMgnt.AddError("Error on exporting contact contact to MS Outlook." & "|" & contactview.Contact.lastName & " " & contactview.Contact.firstName)
          Else
             logIt("Exporting contact values to MS Outlook operation succeeded: " & contactview.Contact.lastName & " " & contactview.Contact.firstName)
-            If DialogYesNo(LanguageMgnt.GetFormMessage(Name, 5)) = vbYes Then
+            If DialogYesNo(LanguageMgnt.GetFormMessage(Name, 4)) = vbYes Then
                OutlookLib.DispayOutlookContact(Split(outlookResult, "]|[")(0), Split(outlookResult, "]|[")(1))
             End If
          End If

@@ -258,7 +258,7 @@ Partial Module InvoiceMgnt
 
         ''' <summary>
         ''' French and English use the same message numbers, so a label added for one language needs
-        ''' the same number in the other. Numbers 15, 16 and 26 to 29 are not set here.
+        ''' the same number in the other. Numbers 15, 16, 26, 27 and 29 are not set here.
         ''' </summary>
         Private Function SetDefaultLabels(Optional theInfoLabel As String = "Invoice", Optional updateMsg As Boolean = False) As Boolean
             Dim resultValue = False
@@ -304,6 +304,7 @@ Partial Module InvoiceMgnt
                     currentLanguage.SetClassMessage(theInfoLabel, 23, "Terminé", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 24, "Gratuit", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 25, "Impayé", theLanguage, True, updateMsg)
+                    currentLanguage.SetClassMessage(theInfoLabel, 28, "Voulez-vous créer une facture de cette fiche ? Elle est d'abord enregistrée.", theLanguage, True, updateMsg)
 
                     currentLanguage.SetClassMessage(theInfoLabel, 30, "Service Professionel", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 31, "Test & Démonstration", theLanguage, True, updateMsg)
@@ -352,6 +353,7 @@ Partial Module InvoiceMgnt
                     currentLanguage.SetClassMessage(theInfoLabel, 23, XmlFinished, theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 24, XmlFreecharge, theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 25, "Outstanding", theLanguage, True, updateMsg)
+                    currentLanguage.SetClassMessage(theInfoLabel, 28, "Do you want to make an invoice from this card? It is saved first.", theLanguage, True, updateMsg)
 
                     currentLanguage.SetClassMessage(theInfoLabel, 30, "Professional Service", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 31, "Test & Demonstration", theLanguage, True, updateMsg)

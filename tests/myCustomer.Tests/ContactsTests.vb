@@ -118,7 +118,7 @@ Public Class ContactsTests
         SelectRows("PETIT")
         Dim theMessage As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolContactPhone.PerformButtonClick()
-        Assert.NotNull(theMessage())
+        Assert.Equal("No phone number in the selection.", theMessage())
         Assert.Empty(Harness.Opened(300))
     End Sub
 

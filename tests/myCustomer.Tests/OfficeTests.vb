@@ -183,8 +183,9 @@ Public Class OfficeTests
 
     <Fact>
     Public Sub B33_A_contact_card_exported_to_Outlook_is_imported_into_a_card_and_synchronized_both_ways()
-        Harness.Press("No_Button")
+        Dim theQuestion As Func(Of String) = Harness.Press("No_Button")
         Harness.Run(ContactCard(NewContact()), "OutlookLinkedExport_Click", Nothing, EventArgs.Empty)
+        Assert.StartsWith("Successful export.", theQuestion())
         Dim theItem As Microsoft.Office.Interop.Outlook.ContactItem = OutlookItems.Single
         Assert.Equal({"Alice", "MARTIN", "North Tools", "alice@martin.example"}, {theItem.FirstName, theItem.LastName, theItem.CompanyName, theItem.Email1Address})
 
