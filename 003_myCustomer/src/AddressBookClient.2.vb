@@ -72,6 +72,11 @@ Partial Public Class AddressBookClient
         Call LogIt("Unable to read labels' List dialog")
       End If
 
+      ' The lists of remote records read the labels of the address book (its first object
+      ' registers them) and of its contacts: no book may be open yet.
+      Dim theLabels As New AddressBookManager()
+      ClassContactMgnt.ClassContactDB.SetDefaultLabels()
+
       ' set the current licence headers
       Call SetLicenceHeaders(OtherHeaders)
 

@@ -153,7 +153,7 @@ Partial Public Module ClassContactMgnt
         ''' failed title is logged, and the messages are still set. The results of SetClassMessage
         ''' are not checked.
         ''' </summary>
-        Private Function SetDefaultLabels(Optional theInfoLabel As String = XmlCustomer, Optional updateMsg As Boolean = False) As Boolean
+        Friend Shared Function SetDefaultLabels(Optional theInfoLabel As String = XmlCustomer, Optional updateMsg As Boolean = False) As Boolean
             SetDefaultLabels = False
 
             Try
@@ -328,7 +328,7 @@ Partial Public Module ClassContactMgnt
                     Return True
                 End If
             Catch ex As Exception
-                AddError(Me.InfoLabel & "- setting default contact class labels operation failed: " & updateMsg & "|" & ex.Message)
+                AddError(theInfoLabel & "- setting default contact class labels operation failed: " & updateMsg & "|" & ex.Message)
             End Try
         End Function
 
