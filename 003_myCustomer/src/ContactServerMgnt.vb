@@ -282,7 +282,7 @@ Public Module ContactServerMgnt
                 myLogHead = My.Resources.HTMLheadPage.ToString
                 myLogBody = My.Resources.HTMLbodyUserList.ToString
                 If Len(myLogHead) > 0 Then
-                    myLogHead = myLogHead.Replace("[LANG]", My.Application.Culture.TwoLetterISOLanguageName)
+                    myLogHead = myLogHead.Replace("[LANG]", If(theLanguage = "France", "fr", "en"))
                     myLogHead = myLogHead.Replace("[TITLE]", My.Application.Info.ProductName)
                     myLogHead = myLogHead.Replace("[DATE-BULLETIN]", Format(Now, "yyyy/MM/dd"))
                     myLogHead = myLogHead.Replace("[DATE-REVISION]", Format(Now, "yyyyMMdd"))
@@ -482,7 +482,7 @@ Public Module ContactServerMgnt
                 If _clientsListOfServer IsNot Nothing Then theLanguage = If(InStr(_clientsListOfServer.First.Value.userLanguage, theLanguage) > 0, "France", "English")
 
                 If Len(myLogHead) > 0 Then
-                    myLogHead = myLogHead.Replace("[LANG]", My.Application.Culture.TwoLetterISOLanguageName)
+                    myLogHead = myLogHead.Replace("[LANG]", If(theLanguage = "France", "fr", "en"))
                     myLogHead = myLogHead.Replace("[TITLE]", My.Application.Info.ProductName)
                     myLogHead = myLogHead.Replace("[DATE-BULLETIN]", Format(Now, "yyyy/MM/dd"))
                     myLogHead = myLogHead.Replace("[DATE-REVISION]", Format(Now, "yyyyMMdd"))
@@ -494,13 +494,14 @@ Public Module ContactServerMgnt
                     myLogHead2 = StrBefore(StrAfter(myLogTable, "[HEAD_START]"), "[LINE_START]")
                     myLogLoop = StrBefore(StrAfter(myLogTable, "[LINE_START]"), "[LINE_END]")
                     myLogTable = StrBefore(StrAfter(myLogBody, "[TABLE_START]"), "[HEAD_START]")
+                    ' The log's table registers its labels (the title too) before they are read.
+                    Dim errorList As DataTable = GetTableLogs(True, theLanguage)
                     myLogTable = myLogTable.Replace("[LABEL_TITLE]", GetFormTitle("DialogLogEvent", theLanguage))
 
                     myLogFoot = StrAfter(myLogBody, "[TABLE_END]")
                     myLogBody = StrBefore(myLogBody, "[TABLE_START]")
                     myLogBody &= vbCrLf & myLogTable & vbCrLf
 
-                    Dim errorList As DataTable = GetTableLogs(True, theLanguage)
                     If errorList IsNot Nothing Then
                         myLogHead2 = myLogHead2.Replace("[LABEL_ID]", errorList.Columns(0).ColumnName)
                         myLogHead2 = myLogHead2.Replace("[LABEL_HOUR]", errorList.Columns(1).ColumnName)

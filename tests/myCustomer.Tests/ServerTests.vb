@@ -189,10 +189,16 @@ Public Class ServerTests
 
         Dim theUsersPage As String = Post("ADMIN]|[LISTLOGIN]|[", "ADMIN", "secret")
         Assert.Equal("UsersList.html", theUsersPage.Trim())
-        Assert.Contains("ADMIN", [Get](theUsersPage))
+        Dim theUsers As String = [Get](theUsersPage)
+        Assert.Contains("ADMIN", theUsers)
+        ' The pages in the client's language, with their headings.
+        Assert.Contains("<html lang=""en"">", theUsers)
+        Assert.Contains("<h1>Connected users</h1>", theUsers)
+        Assert.Contains("<tr><th>Date</th><th>Host</th><th>User</th><th>Role</th><th>Licence</th></tr>", theUsers)
         Dim theLogsPage As String = Post("ADMIN]|[LISTTRACE]|[", "ADMIN", "secret")
         Assert.Equal("LogsList.html", theLogsPage.Trim())
         Assert.Contains("Admin activate trace: True", [Get](theLogsPage))
+        Assert.Contains("<caption>Activity log</caption>", [Get](theLogsPage))
 
         File.WriteAllText(rootFolder & "www" & Path.DirectorySeparatorChar & "hello.txt", "Hello from the server")
         Assert.Equal("Hello from the server", [Get]("hello.txt"))
