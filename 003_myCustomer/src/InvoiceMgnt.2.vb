@@ -258,7 +258,7 @@ Partial Module InvoiceMgnt
 
         ''' <summary>
         ''' French and English use the same message numbers, so a label added for one language needs
-        ''' the same number in the other. Numbers 15, 16, 26, 27 and 29 are not set here.
+        ''' the same number in the other. Numbers 16, 26, 27 and 29 are not set here.
         ''' </summary>
         Private Function SetDefaultLabels(Optional theInfoLabel As String = "Invoice", Optional updateMsg As Boolean = False) As Boolean
             Dim resultValue = False
@@ -295,6 +295,7 @@ Partial Module InvoiceMgnt
                     currentLanguage.SetClassMessage(theInfoLabel, 12, "Reçu", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 13, "Commande", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 14, "Livraison", theLanguage, True, updateMsg)
+                    currentLanguage.SetClassMessage(theInfoLabel, 15, "L'adresse a été mise à jour depuis la fiche modifiée.", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 17, "Réf. Client", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 18, "Compte", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 19, "Facturation", theLanguage, True, updateMsg)
@@ -344,6 +345,7 @@ Partial Module InvoiceMgnt
                     currentLanguage.SetClassMessage(theInfoLabel, 12, XmlReceipt, theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 13, XmlOrder, theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 14, XmlDelivry, theLanguage, True, updateMsg)
+                    currentLanguage.SetClassMessage(theInfoLabel, 15, "The address was refreshed from the changed card.", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 17, "Customer ID", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 18, "Account", theLanguage, True, updateMsg)
                     currentLanguage.SetClassMessage(theInfoLabel, 19, "Billing", theLanguage, True, updateMsg)
