@@ -178,10 +178,10 @@ Partial Public Class AddressBookForm
                         ' The Contains checks let this run repeatedly without duplicating the Tags
                         ' and id columns.
                         If Not Me.DataGridProduct.Columns.Contains("Tags") Then
-                            AddColumn(Me.DataGridProduct, "Tags", Nothing)
+                            AddColumn(Me.DataGridProduct, "Tags", Nothing, True)
                         End If
                         If Not Me.DataGridProduct.Columns.Contains("id") Then
-                            AddColumn(Me.DataGridProduct, "id", Nothing)
+                            AddColumn(Me.DataGridProduct, "id", Nothing, True)
                         End If
                         ' Skips the default layout. The default is used only when the address book
                         ' or products are missing or UpdateColumnsTable returns False.

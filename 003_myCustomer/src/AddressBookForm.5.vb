@@ -112,13 +112,13 @@ Partial Public Class AddressBookForm
                 ' The id column is needed even with a custom layout: EnableDisableCompanyGUI reads
                 ' the selected company from it.
                 If Not DataGridCompany.Columns.Contains("Tags") Then
-                    GridViewMgnt.AddColumn(DataGridCompany, "Tags",,,, DataGridViewContentAlignment.MiddleLeft, False)
+                    GridViewMgnt.AddColumn(DataGridCompany, "Tags",, True,, DataGridViewContentAlignment.MiddleLeft, False)
                 End If
                 If Not DataGridCompany.Columns.Contains("id") Then
-                    GridViewMgnt.AddColumn(DataGridCompany, "id",,,, DataGridViewContentAlignment.MiddleLeft, False)
+                    GridViewMgnt.AddColumn(DataGridCompany, "id",, True,, DataGridViewContentAlignment.MiddleLeft, False)
                 End If
                 If Not DataGridCompany.Columns.Contains("hash") Then
-                    GridViewMgnt.AddColumn(DataGridCompany, "hash",,,, DataGridViewContentAlignment.MiddleLeft, False)
+                    GridViewMgnt.AddColumn(DataGridCompany, "hash",, True,, DataGridViewContentAlignment.MiddleLeft, False)
                 End If
             End If
         Catch ex As Exception
@@ -341,18 +341,18 @@ Partial Public Class AddressBookForm
     Private Sub SetContactTableView()
         Try
             ' The default layout is used when the stored columns cannot be applied. Otherwise the
-            ' Tags, id and hash columns are made sure to exist.
+            ' Tags, id and hash columns are made sure to exist, hidden as SetDefaultContactTable makes them.
             If TheAddressBook Is Nothing OrElse TheAddressBook.theContacts Is Nothing OrElse Not TheAddressBook.theContacts.UpdateColumnsTable(DataGridContact) Then
                 SetDefaultContactTable(DataGridContact)
             Else
                 If Not DataGridContact.Columns.Contains("Tags") Then
-                    GridViewMgnt.AddColumn(DataGridContact, "Tags",,,, DataGridViewContentAlignment.MiddleLeft, False)
+                    GridViewMgnt.AddColumn(DataGridContact, "Tags",, True,, DataGridViewContentAlignment.MiddleLeft, False)
                 End If
                 If Not DataGridContact.Columns.Contains("id") Then
-                    GridViewMgnt.AddColumn(DataGridContact, "id",,,, DataGridViewContentAlignment.MiddleLeft, False)
+                    GridViewMgnt.AddColumn(DataGridContact, "id",, True,, DataGridViewContentAlignment.MiddleLeft, False)
                 End If
                 If Not DataGridContact.Columns.Contains("hash") Then
-                    GridViewMgnt.AddColumn(DataGridContact, "hash",,,, DataGridViewContentAlignment.MiddleLeft, False)
+                    GridViewMgnt.AddColumn(DataGridContact, "hash",, True,, DataGridViewContentAlignment.MiddleLeft, False)
                 End If
             End If
         Catch ex As Exception
