@@ -167,7 +167,7 @@ Optional linkType As LibraryGlobal.ExternalLinkMgnt.ExternalType = Nothing) As B
                     ' are ignored.
                     Select Case theHead
                         ' The constructors always create theCategory, so normally the row's value
-                        ' is added to the selected categories rather than replacing the category.
+                        ' is added to the selected categories, of which it becomes the main one.
                         Case "Column" & 1
                             '"Category",
                             If theCategory Is Nothing Then

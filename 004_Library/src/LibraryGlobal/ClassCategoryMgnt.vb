@@ -31,8 +31,21 @@ Namespace LibraryGlobal
                 CategoryUnSelected = New List(Of String)
             End Sub
 
-            ''' <summary>Main category.</summary>
+            Private theMain As String
+
+            ''' <summary>
+            ''' Main category: the one set, or the first selected one when the selection (filled
+            ''' by a caller too) does not hold it, as the record's node stores it first.
+            ''' </summary>
             Public Property Category As String
+                Get
+                    If CategorySelected IsNot Nothing AndAlso CategorySelected.Count > 0 AndAlso Not CategorySelected.Contains(theMain) Then Return CategorySelected(0)
+                    Return theMain
+                End Get
+                Set(value As String)
+                    theMain = value
+                End Set
+            End Property
             ''' <summary>Selected categories.</summary>
             Public Property CategorySelected As List(Of String)
             ''' <summary>Offered categories that are not selected.</summary>
@@ -151,7 +164,7 @@ Namespace LibraryGlobal
             ''' <summary>
             ''' Selects the categories of a list. The main category becomes theCategory when given
             ''' (and is selected too), else stays when it is in the list, else becomes the first of
-            ''' the list, or the default one when the list is empty.
+            ''' the list, or the default one (selected too) when the list is empty.
             ''' </summary>
             Public Function SetSelectedFromListString(theList As List(Of String), Optional theCategory As String = Nothing) As Boolean
                 CategorySelected = New List(Of String)
@@ -212,20 +225,21 @@ Namespace LibraryGlobal
                 CategoryUnSelected.Remove(theValue)
             End Sub
 
-            ' Sets the main category and puts it at the head of the selection. With no given
-            ' category and an empty selection, the default main category comes back unselected.
+            ' Sets the main category and puts it at the head of the selection (by its field: the
+            ' property follows the list while it changes). With no given category and an empty
+            ' selection, the default main category is selected.
             Private Function SetMain(theCategory As String) As Boolean
                 If Len(Trim(theCategory)) > 0 Then
                     Category = Trim(theCategory)
                 ElseIf CategorySelected.Count <= 0 Then
                     Category = mainCategory
-                    Return True
-                ElseIf Not CategorySelected.Contains(Category) Then
+                    If Len(Trim(Category)) <= 0 Then Return True
+                ElseIf Not CategorySelected.Contains(theMain) Then
                     Category = CategorySelected(0)
                 End If
-                CategorySelected.Remove(Category)
-                CategorySelected.Insert(0, Category)
-                CategoryUnSelected.Remove(Category)
+                CategorySelected.Remove(theMain)
+                CategorySelected.Insert(0, theMain)
+                CategoryUnSelected.Remove(theMain)
                 Return True
             End Function
 
