@@ -107,6 +107,9 @@ Partial Public Class ContactDialog
             VbGUImgnt.ComboBoxCheckValue(ComboTitle, "", True, True)
 
             'Email and phone types
+            ' The Street, Phone and Email labels (read here and by the vCard import) are registered
+            ' by the first object of each.
+            Dim theViews As Object() = {New ClassPersonMgnt.ClassStreetView, New ClassPersonMgnt.ClassPhoneView, New ClassPersonMgnt.ClassEmailView}
             Dim typeLabel As String = Nothing
             For iType As Integer = 4 To 32
                 typeLabel = LanguageMgnt.GetClassLabel("Email", iType, Nothing, False)

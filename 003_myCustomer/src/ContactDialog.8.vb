@@ -110,32 +110,32 @@ Partial Public Class ContactDialog
                                 Case vCardDeliveryAddressTypes.None,
                                      vCardDeliveryAddressTypes.Work
 
-                                    theAddress = LanguageMgnt.GetClassLabel("Street", 6)
+                                    theAddress = LanguageMgnt.GetClassLabel("Street", 8)
                                     'Work
 
                                 Case vCardDeliveryAddressTypes.Postal,
                                      vCardDeliveryAddressTypes.Parcel
 
-                                    theAddress = LanguageMgnt.GetClassLabel("Street", 7)
-                                    'Postal
+                                    theAddress = LanguageMgnt.GetClassLabel("Street", 9)
+                                    'Postal: Delivery
 
                                 Case vCardDeliveryAddressTypes.Domestic
 
-                                    theAddress = LanguageMgnt.GetClassLabel("Street", 10)
-                                    'Domestic
+                                    theAddress = LanguageMgnt.GetClassLabel("Street", 11)
+                                    'Domestic: Other
 
                                 Case vCardDeliveryAddressTypes.Home
 
-                                    theAddress = LanguageMgnt.GetClassLabel("Street", 9)
+                                    theAddress = LanguageMgnt.GetClassLabel("Street", 7)
                                     'Home
 
                                 Case vCardDeliveryAddressTypes.Intl
 
-                                    theAddress = LanguageMgnt.GetClassLabel("Street", 8)
+                                    theAddress = LanguageMgnt.GetClassLabel("Street", 11)
                                     'Other
 
                                 Case Else
-                                    theAddress = LanguageMgnt.GetClassLabel("Street", 6)
+                                    theAddress = LanguageMgnt.GetClassLabel("Street", 8)
                                     'Work
 
                             End Select
@@ -225,37 +225,37 @@ Partial Public Class ContactDialog
                             Select Case phoneElement.PhoneType
                                 Case vCardPhoneTypes.Car
 
-                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 16)
+                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 14)
                                     'Car
 
                                 Case vCardPhoneTypes.Fax
 
-                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 14)
+                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 6)
                                     'Fax
 
                                 Case vCardPhoneTypes.Home, vCardPhoneTypes.Home Or vCardPhoneTypes.Voice
 
-                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 2)
+                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 1)
                                     'Home
 
                                 Case vCardPhoneTypes.Pager, vCardPhoneTypes.Pref Or vCardPhoneTypes.Pager
 
-                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 6)
+                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 9)
                                     'Pager
 
                                 Case vCardPhoneTypes.Cell, vCardPhoneTypes.Cell Or vCardPhoneTypes.Voice
 
-                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 1)
+                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 2)
                                     'Mobile
 
                                 Case vCardPhoneTypes.Msg
 
-                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 15)
-                                    'Message
+                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 13)
+                                    'Message: Voice Mail
 
                                 Case vCardPhoneTypes.Isdn
 
-                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 13)
+                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 15)
                                     'ISDN
 
                                 Case vCardPhoneTypes.Pcs
@@ -265,8 +265,8 @@ Partial Public Class ContactDialog
 
                                 Case vCardPhoneTypes.Tty
 
-                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 9)
-                                    'Telemax
+                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 7)
+                                    'Telemax: Other phone
 
                                 Case vCardPhoneTypes.Video
 
@@ -275,18 +275,18 @@ Partial Public Class ContactDialog
 
                                 Case vCardPhoneTypes.Pref, vCardPhoneTypes.Voice Or vCardPhoneTypes.Pref
 
-                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 3)
-                                    'Phone
+                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 5)
+                                    'Phone: Telephone
 
                                 Case vCardPhoneTypes.None
 
-                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 10)
+                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 7)
                                     'Other
 
                                 Case vCardPhoneTypes.Mobile
 
-                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 5)
-                                    'Business
+                                    thePhone = LanguageMgnt.GetClassLabel("Phone", 3)
+                                    'Business: Office phone
 
                                 Case Else
 
