@@ -642,7 +642,7 @@ Optional linkType As LibraryGlobal.ExternalLinkMgnt.ExternalType = Nothing) As B
             If Streets IsNot Nothing Then
                 Dim adressKey = LibraryGlobal.LanguageMgnt.GetClassLabel("Contact", 40, , False)
                 If Len(adressKey) <= 0 Then Exit Function
-                If Streets.ContainsKey(adressKey) = False Then Streets.Add(adressKey, New ClassPersonMgnt.ClassStreetView(logActivity, False))
+                If Streets.ContainsKey(adressKey) = False Then Streets.Add(adressKey, New ClassPersonMgnt.ClassStreetView(logActivity, False) With {.defaultStreet = True})
                 If Streets.ContainsKey(adressKey) Then
                     Select Case theField
                         Case "Street"

@@ -106,11 +106,11 @@ Public Class ClassContactView
             End If
             If Not Contact.Streets Is Nothing Then
 
-                ' The principal address is kept under the label GetClassLabel("Contact", 40).
-                ' Column 41 of the grid import uses the same label as its e-mail type.
+                ' The principal address is kept under the label GetClassLabel("Contact", 40), as the
+                ' default one. Column 41 of the grid import uses the same label as its e-mail type.
                 Dim locationStreet As String = GetClassLabel("Contact", 40)
                 If Not Contact.Streets.ContainsKey(locationStreet) Then
-                    Contact.Streets.Add(locationStreet, New ClassStreetView(Me.logActivity))
+                    Contact.Streets.Add(locationStreet, New ClassStreetView(Me.logActivity) With {.defaultStreet = True})
                 End If
                 If Contact.Streets.ContainsKey(locationStreet) Then
                     Select Case theField
