@@ -10,7 +10,7 @@ Public Class ImportExportTests
     ''' Imports theFile into the shown page through the import window: each field (its number in the
     ''' window) takes the column of the file given (1 the first); hasHeader: its first line names the columns.
     ''' </summary>
-    Private Shared Sub ImportFile(theMain As AddressBookForm, theFile As String, hasHeader As Boolean, ParamArray theFields As Integer())
+    Friend Shared Sub ImportFile(theMain As AddressBookForm, theFile As String, hasHeader As Boolean, ParamArray theFields As Integer())
         Harness.Answer(Of LibraryGlobal.ImportMgnt.ImportCSVMgnt)(Sub(w)
                                                                       Harness.AnswerFile(theFile)
                                                                       Harness.Click(w, "ButtonFile")

@@ -68,7 +68,7 @@ Public Class StatisticsTests
     ' Opens the statistics window of theButton, checks theChoice (a radio button of it), exports
     ' the values shown to a CSV file; gives back the label of the choice, the values of the chart's
     ' points, its legend, how many of the points' colours it paints, and the file's lines.
-    Private Shared Function Statistics(theButton As ToolStripItem, theChoice As String) As (Label As String, Points As String, Legend As String(), Painted As Integer, Lines As String())
+    Friend Shared Function Statistics(theButton As ToolStripItem, theChoice As String) As (Label As String, Points As String, Legend As String(), Painted As Integer, Lines As String())
         Dim theFile As String = Harness.MainDir & theChoice & ".csv"
         Dim theResult As (Label As String, Points As String, Legend As String(), Painted As Integer, Lines As String())
         Harness.Answer(Of Form)(Sub(d)
