@@ -167,7 +167,7 @@ Optional linkType As LibraryGlobal.ExternalLinkMgnt.ExternalType = Nothing) As B
                     ' are ignored.
                     Select Case theHead
                         ' The constructors always create theCategory, so normally the row's value
-                        ' is added to the selected categories rather than replacing the category.
+                        ' is added to the selected categories, of which it becomes the main one.
                         Case "Column" & 1
                             '"Category",
                             If theCategory Is Nothing Then
@@ -642,7 +642,7 @@ Optional linkType As LibraryGlobal.ExternalLinkMgnt.ExternalType = Nothing) As B
             If Streets IsNot Nothing Then
                 Dim adressKey = LibraryGlobal.LanguageMgnt.GetClassLabel("Contact", 40, , False)
                 If Len(adressKey) <= 0 Then Exit Function
-                If Streets.ContainsKey(adressKey) = False Then Streets.Add(adressKey, New ClassPersonMgnt.ClassStreetView(logActivity, False))
+                If Streets.ContainsKey(adressKey) = False Then Streets.Add(adressKey, New ClassPersonMgnt.ClassStreetView(logActivity, False) With {.defaultStreet = True})
                 If Streets.ContainsKey(adressKey) Then
                     Select Case theField
                         Case "Street"
