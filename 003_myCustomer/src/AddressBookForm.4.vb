@@ -359,7 +359,7 @@ Partial Public Class AddressBookForm
             If Not TheAddressBook Is Nothing Then
                 If Not TheAddressBook.theProspects Is Nothing Then
                     If TheAddressBook.theProspects.UpdateColumnsTable(DataGridProspect) Then
-                        AddColumn(Me.DataGridProspect, "id", Nothing)
+                        AddColumn(Me.DataGridProspect, "id", Nothing, True)
                         Exit Try
                     End If
                 End If
@@ -560,7 +560,7 @@ Partial Public Class AddressBookForm
             If Not TheAddressBook Is Nothing Then
                 If Not TheAddressBook.theBills Is Nothing Then
                     If TheAddressBook.theBills.UpdateColumnsTable(DataGridInvoice) Then
-                        AddColumn(Me.DataGridInvoice, "id", Nothing)
+                        AddColumn(Me.DataGridInvoice, "id", Nothing, True)
                         Exit Try
                     End If
                 End If

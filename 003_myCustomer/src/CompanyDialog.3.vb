@@ -354,7 +354,7 @@ Done:
                 BusyMgnt.Busy(ButtonInvoice.Text & "...")
 
                 'update invoice table
-                If theInvoices.UpdateColumnsTable(DataGridInvoice) Then GridViewMgnt.AddColumn(DataGridInvoice, "id") Else AddressBookMgnt.SetDefaultInvoiceTable(DataGridInvoice)
+                If theInvoices.UpdateColumnsTable(DataGridInvoice) Then GridViewMgnt.AddColumn(DataGridInvoice, "id", Nothing, True) Else AddressBookMgnt.SetDefaultInvoiceTable(DataGridInvoice)
 
                 'List invoice type
                 ToolInvoiceTypeList.Items.Add(LanguageMgnt.GetControlLabel("InvoiceDialog", "LabelShipper"))

@@ -13,7 +13,8 @@ Public Class CardListTests
     Public Sub TheProgramsColumnsStayHiddenAfterAColumnChoice()
         For Each thePage In {(theMain.ToolContactOptionConfiguration, theMain.DataGridContact, "Lastname"),
                              (theMain.ToolCompanyOptionConfiguration, theMain.DataGridCompany, "Company"),
-                             (theMain.ToolProductOptionConfiguration, theMain.DataGridProduct, "Price")}
+                             (theMain.ToolProductOptionConfiguration, theMain.DataGridProduct, "Price"),
+                             (theMain.ToolProspectOptionConfiguration, theMain.DataGridProspect, "Campaign")}
             Harness.AnswerChecks({thePage.Item3}, uncheckOthers:=True)
             thePage.Item1.PerformClick()
             Assert.Equal({thePage.Item3}, thePage.Item2.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText))
