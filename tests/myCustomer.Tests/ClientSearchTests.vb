@@ -27,7 +27,7 @@ Public Class ClientSearchTests
             Harness.AnswerText("Nobody")
             Dim theMessage As Func(Of String) = Harness.Press("OK_Button")
             theClient.ButtonRemoteRecordSearch.PerformClick()
-            Assert.Equal("No database found on the server.", theMessage())
+            Assert.Equal("No record found on the server.", theMessage())
         End Using
     End Sub
 
