@@ -2256,8 +2256,8 @@ Public Module CompanyMgnt
                         Else
                             theEmailGroupObject.theSmtpAccess.SetValueFrom(theEmailDialog)
 
-                            ' One company object is reused for every id and loaded again by
-                            ' SetFromXml each time.
+                            ' A fresh company object is loaded by SetFromXml for each id, so no
+                            ' value of the previous company is kept.
                             theCompany = New ClassCompanyView(MyBase.logActivity)
                             If theCompany Is Nothing Then
 
@@ -2268,6 +2268,7 @@ Public Module CompanyMgnt
                                 Dim aPatternValue As String = Nothing
                                 For Each currentID As Long In idList
                                     If currentID > 0 Then
+                                        theCompany = New ClassCompanyView(MyBase.logActivity)
                                         If Not theCompany.SetFromXml(Me, currentID, XmlCompanies, 0) Then
                                             MyBase.logIt("Unable to access object from Xml Company values with this Id: " & currentID, False, False, EventLogEntryType.Information)
                                         Else

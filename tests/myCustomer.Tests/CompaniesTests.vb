@@ -370,6 +370,37 @@ Public Class CompaniesTests
         Assert.Contains("0", theMessage())
     End Sub
 
+    ' A company with no phone and no notes gets none of the company mailed before it.
+    <Fact>
+    Public Sub C17_MassEmailingTakesNothingFromThePreviousCompany()
+        StartOnNewBook()
+        AddCompany("Acme", Sub(d)
+                               d.TextEmail.Text = "info@acme.example"
+                               d.CheckEmail.Checked = True
+                               d.DataGridPhone.Rows.Add("01 23 45 67 89", Nothing)
+                               d.TextNotes.Text = "Anvil notes"
+                           End Sub)
+        AddCompany("Echo", Sub(d)
+                               d.TextEmail.Text = "desk@echo.example"
+                               d.CheckEmail.Checked = True
+                           End Sub)
+        Using theServer As New SmtpListener
+            SelectOnly("Acme", "Echo")
+            Harness.Answer(Of LibraryGlobal.DialogEmailing)(Sub(d)
+                                                                d.TextSmtpServer.Text = "127.0.0.1"
+                                                                d.NumericSmtpPort.Value = theServer.Port
+                                                                d.TextFrom.Text = "me@example.org"
+                                                                d.TextSubject.Text = "News"
+                                                                d.TextMessage.Text = "phone [<Main phone>] notes [<Notes>]"
+                                                                d.OK_Button.PerformClick()
+                                                            End Sub)
+            theMain.ToolCompanyEmailEmailing.PerformClick()
+            Dim theMails As List(Of String) = theServer.Mails(2)
+            Assert.Contains("phone [01 23 45 67 89] notes [Anvil notes]", theMails.Single(Function(m) m.Contains("RCPT TO:<info@acme.example>")))
+            Assert.Contains("phone [] notes []", theMails.Single(Function(m) m.Contains("RCPT TO:<desk@echo.example>")))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub C18_CallAndCopyPhones()
         StartOnNewBook()
