@@ -621,9 +621,8 @@ Public Module ClassProspectingMgnt
         End Sub
 
         ''' <summary>
-        ''' Adds one record's rank and date to the buckets. The total counter is not changed here;
-        ''' UpdateStats sets it from the node count. The result reflects only the date step, and the
-        ''' rank step's outcome is ignored.
+        ''' Adds one record to the total and its rank and date to the buckets. The result reflects
+        ''' only the date step, and the rank step's outcome is ignored.
         ''' </summary>
         Private Function AddStatistics(ByVal theProspecting As ClassProspectView) As Boolean
             AddStatistics = False
@@ -637,6 +636,8 @@ Public Module ClassProspectingMgnt
                 If theCounters.Count <= 0 Then SetUpStatistics()
 
                 If theProspecting IsNot Nothing Then
+
+                    If theCounters.ContainsKey(XmlProspects) Then theCounters(XmlProspects) += 1
 
                     ''' --------------
                     ''' --------------
@@ -714,8 +715,6 @@ Public Module ClassProspectingMgnt
 
                 If theNode IsNot Nothing Then
 
-                    theCounters(XmlProspects) = theNode.ChildNodes.Count
-
                     For i As Integer = 0 To theNode.ChildNodes.Count - 1
 
                         ' A fresh view is made for each node because fields such as Rank and Notes
@@ -732,6 +731,8 @@ Public Module ClassProspectingMgnt
                         theProspecting = Nothing
 
                     Next
+
+                    theCounters(XmlProspects) = theNode.ChildNodes.Count
 
                     ''' --------------
                     ''' --------------

@@ -243,4 +243,15 @@ Public Class ProspectTests
         Assert.Equal({"Spring"}, Campaigns())
     End Sub
 
+    <Fact>
+    Public Sub F06_TheRecordCountFollowsAnAddAndASetReminder()
+        Dim theCount = Function() theMain.ListProspectMetric.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "# Record").SubItems(1).Text
+        AddProspect("Spring")
+        Assert.Equal("1", theCount())
+        ' The reminder set, the prospect still counts once: the next add shows 2.
+        theMain.ToolProspectOptionSetReminder.PerformClick()
+        AddProspect("Autumn")
+        Assert.Equal("2", theCount())
+    End Sub
+
 End Class
