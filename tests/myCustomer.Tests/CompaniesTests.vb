@@ -339,27 +339,34 @@ Public Class CompaniesTests
                                d.TextEmail.Text = "info@acme.example"
                                d.CheckEmail.Checked = True
                                d.DataGridPhone.Rows.Add("01 23 45 67 89", Nothing)
+                               d.TextNotes.Text = "Anvil notes"
                            End Sub)
         AddCompany("Beta", Sub(d)
                                d.TextEmail.Text = "desk@beta.example"
                                d.CheckEmail.Checked = False
                            End Sub)
+        ' Echo, with no phone and no notes, gets none of the company mailed before it.
+        AddCompany("Echo", Sub(d)
+                               d.TextEmail.Text = "desk@echo.example"
+                               d.CheckEmail.Checked = True
+                           End Sub)
         Using theServer As New SmtpListener
-            SelectOnly("Acme", "Beta")
+            SelectOnly("Acme", "Beta", "Echo")
             Harness.Answer(Of LibraryGlobal.DialogEmailing)(Sub(d)
-                                                                Assert.Equal("info@acme.example", d.TextReceivers.Text)
+                                                                Assert.Equal("info@acme.example;desk@echo.example", d.TextReceivers.Text)
                                                                 d.TextSmtpServer.Text = "127.0.0.1"
                                                                 d.NumericSmtpPort.Value = theServer.Port
                                                                 d.TextFrom.Text = "me@example.org"
                                                                 d.TextSubject.Text = "News"
-                                                                d.TextMessage.Text = "Dear <Company name>, <Main phone> <Email>"
+                                                                d.TextMessage.Text = "Dear <Company name>, <Main phone> <Email> [<Notes>]"
                                                                 d.OK_Button.PerformClick()
                                                             End Sub)
             theMain.ToolCompanyEmailEmailing.PerformClick()
-            Dim theMails As List(Of String) = theServer.Mails(1)
-            Assert.Single(theMails)
+            Dim theMails As List(Of String) = theServer.Mails(2)
+            Assert.Equal(2, theMails.Count)
             Assert.Contains("RCPT TO:<info@acme.example>", theMails(0))
-            Assert.Contains("Dear Acme, 01 23 45 67 89 info@acme.example", theMails(0))
+            Assert.Contains("Dear Acme, 01 23 45 67 89 info@acme.example [Anvil notes]", theMails(0))
+            Assert.Contains("Dear Echo,  desk@echo.example []", theMails.Single(Function(m) m.Contains("RCPT TO:<desk@echo.example>")))
             ' The free edition signs its mails.
             Assert.Contains("send with", theMails(0))
         End Using
@@ -368,37 +375,6 @@ Public Class CompaniesTests
         Dim theMessage As Func(Of String) = Harness.Press("OK_Button")
         theMain.ToolCompanyEmailEmailing.PerformClick()
         Assert.Contains("0", theMessage())
-    End Sub
-
-    ' A company with no phone and no notes gets none of the company mailed before it.
-    <Fact>
-    Public Sub C17_MassEmailingTakesNothingFromThePreviousCompany()
-        StartOnNewBook()
-        AddCompany("Acme", Sub(d)
-                               d.TextEmail.Text = "info@acme.example"
-                               d.CheckEmail.Checked = True
-                               d.DataGridPhone.Rows.Add("01 23 45 67 89", Nothing)
-                               d.TextNotes.Text = "Anvil notes"
-                           End Sub)
-        AddCompany("Echo", Sub(d)
-                               d.TextEmail.Text = "desk@echo.example"
-                               d.CheckEmail.Checked = True
-                           End Sub)
-        Using theServer As New SmtpListener
-            SelectOnly("Acme", "Echo")
-            Harness.Answer(Of LibraryGlobal.DialogEmailing)(Sub(d)
-                                                                d.TextSmtpServer.Text = "127.0.0.1"
-                                                                d.NumericSmtpPort.Value = theServer.Port
-                                                                d.TextFrom.Text = "me@example.org"
-                                                                d.TextSubject.Text = "News"
-                                                                d.TextMessage.Text = "phone [<Main phone>] notes [<Notes>]"
-                                                                d.OK_Button.PerformClick()
-                                                            End Sub)
-            theMain.ToolCompanyEmailEmailing.PerformClick()
-            Dim theMails As List(Of String) = theServer.Mails(2)
-            Assert.Contains("phone [01 23 45 67 89] notes [Anvil notes]", theMails.Single(Function(m) m.Contains("RCPT TO:<info@acme.example>")))
-            Assert.Contains("phone [] notes []", theMails.Single(Function(m) m.Contains("RCPT TO:<desk@echo.example>")))
-        End Using
     End Sub
 
     <Fact>
