@@ -33,6 +33,25 @@ Public Class LayoutTests
         Next
     End Sub
 
+    ' Companies' Email, on its tool bar's second row, opens its menu from its arrow, pressed through the
+    ' bar's own mouse handling (issue 29).
+    <Fact>
+    Public Sub ASplitButtonOnTheToolBarsSecondRowOpensItsMenuFromItsArrow()
+        Dim theBook As String = Harness.NewBook()
+        Harness.AddCompanies(theBook, "Acme")
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        theMain.ToolButtonCompany.PerformClick()
+        Harness.Pump(50)
+        Dim theButton As ToolStripSplitButton = theMain.ToolCompanyEmail
+        Assert.True(theButton.Bounds.Top >= theButton.Height, "not on the second row")
+        Dim theArrow As New MouseEventArgs(MouseButtons.Left, 1, theButton.Bounds.Right - 3, theButton.Bounds.Top + theButton.Height \ 2, 0)
+        For Each theEvent As String In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+            Harness.Run(theMain.ToolCompany, theEvent, theArrow)
+        Next
+        Assert.True(theButton.DropDown.Visible, "the menu is not open")
+        theButton.DropDown.Close()
+    End Sub
+
     <Fact>
     Public Sub TheContactCardShowsItsPagesToAddAndToChange()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
