@@ -580,4 +580,14 @@ Public Module AddressBookGeneric
     End Try
   End Sub
 
+  ''' <summary>
+  ''' Opens theButton's menu when its arrow was pressed and Mono's own test missed it: Mono's arrow
+  ''' bounds start at the top of the bar, so off its first row a press there opens nothing. Called
+  ''' on the button's MouseUp (e in the bar's coordinates under Mono); on .NET, and on a first row,
+  ''' the arrow bounds hold the press and the framework has opened the menu itself.
+  ''' </summary>
+  Friend Sub ShowDropDownFromArrow(theButton As ToolStripSplitButton, e As MouseEventArgs)
+    If e.X >= theButton.ButtonBounds.Right AndAlso Not theButton.DropDownButtonBounds.Contains(e.Location) Then theButton.ShowDropDown()
+  End Sub
+
 End Module

@@ -50,13 +50,8 @@ Partial Public Class ContactDialog
 
 #End Region
 
-    ''' <summary>
-    ''' Opens a split button's menu from its arrow where Mono's own test misses it: its arrow bounds
-    ''' start at the top of the bar, so off the first row a press there opens nothing.
-    ''' </summary>
+    ' A split button's arrow off the bar's first row opens its menu under Mono too.
     Private Sub SplitButton_MouseUp(sender As Object, e As MouseEventArgs) Handles ButtonImport.MouseUp, ButtonExport.MouseUp, OutlookLinked.MouseUp
-        With DirectCast(sender, ToolStripSplitButton)
-            If e.X >= .ButtonBounds.Right AndAlso Not .DropDownButtonBounds.Contains(e.Location) Then .ShowDropDown()
-        End With
+        ShowDropDownFromArrow(DirectCast(sender, ToolStripSplitButton), e)
     End Sub
 End Class
