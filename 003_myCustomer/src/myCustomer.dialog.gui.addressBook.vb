@@ -392,7 +392,7 @@ Partial Public Class AddressBookForm
             myMsg = GridViewMgnt.GetSelectedRowsContent(DataGridCompany) &
                      If(DataGridCompany.SelectedRows.Count > 5, vbCrLf & "...", "")
 
-            If DialogTrueFalse(LanguageMgnt.GetFormMessage(TheFormName, 5) & vbCrLf & myMsg, Application.ProductName) = False Then
+            If DialogTrueFalse(LanguageMgnt.GetFormMessage(TheFormName, 3) & vbCrLf & myMsg, Application.ProductName) = False Then
                 LogIt("Company deletion is cancelled.")
                 Exit Sub
             End If
