@@ -450,9 +450,9 @@ Partial Public Module ClassContactMgnt
                     If theContact.Contact.Streets IsNot Nothing Then
 
                         If Me.theCounters("Addresses") < 0 Then
-                            Me.theCounters("Addresses") = 0 + theContact.Contact.Streets.Count
+                            Me.theCounters("Addresses") = 0 + theContact.Contact.Streets.Keys.Where(Function(k) Len(k) > 0).Count
                         Else
-                            Me.theCounters("Addresses") += theContact.Contact.Streets.Count
+                            Me.theCounters("Addresses") += theContact.Contact.Streets.Keys.Where(Function(k) Len(k) > 0).Count
                         End If
 
 

@@ -541,9 +541,9 @@ Public Module CompanyMgnt
                     If Len(Trim(theCompany.Notes)) > 0 Then theCounters("Notes") = If(theCounters("Notes") < 0, 1, theCounters("Notes") + 1)
 
                     If theCompany.Streets IsNot Nothing Then
-                        ' The address and phone counters add the full number of entries, and a
-                        ' negative total is taken as 0 first, so -2 plus 3 streets gives 3.
-                        theCounters(XmlAddresses) = If(theCounters(XmlAddresses) < 0, 0, theCounters(XmlAddresses)) + theCompany.Streets.Count
+                        ' Addresses count the entries with a key (one without is not stored), phones
+                        ' all of them; a negative total is taken as 0 first, so -2 plus 3 gives 3.
+                        theCounters(XmlAddresses) = If(theCounters(XmlAddresses) < 0, 0, theCounters(XmlAddresses)) + theCompany.Streets.Keys.Where(Function(k) Len(k) > 0).Count
                     End If
 
                     If theCompany.Phones IsNot Nothing Then

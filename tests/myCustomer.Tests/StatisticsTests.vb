@@ -144,4 +144,35 @@ Public Class StatisticsTests
         Assert.Equal({"4", "2", "1", "2"}, {"Product", "Company", "Contact", "Invoice"}.Select(Function(n) theProperties.SelectSingleNode("/Root/AddressBook/" & n).Attributes("count").Value))
     End Sub
 
+    <Fact>
+    Public Sub K01_TheAddressCountFollowsTheContactsAddedChangedAndDeleted()
+        ' Durand has no address, Petit one; both are changed, then deleted. Opening the book
+        ' counts 1 address while both are in, 0 after.
+        For Each theName As String In {"Durand", "Petit"}
+            Harness.Answer(Of ContactDialog)(Sub(d)
+                                                 d.TextLastname.Text = theName
+                                                 If theName = "Petit" Then
+                                                     Harness.AnswerText("Home")
+                                                     d.ToolAddressAdd.PerformClick()
+                                                     d.TextStreet.Text = "1 rue Haute"
+                                                 End If
+                                                 d.OK_Button.PerformClick()
+                                             End Sub)
+            theMain.ToolContactAdd.PerformClick()
+        Next
+        For Each theName As String In {"DURAND", "PETIT"}
+            Harness.SelectOnly(theMain.DataGridContact, 0, theName)
+            Harness.Answer(Of ContactDialog)(Sub(d)
+                                                 d.TextFirstname.Text = "Paul"
+                                                 d.OK_Button.PerformClick()
+                                             End Sub)
+            theMain.ToolContactChange.PerformClick()
+        Next
+        Assert.Equal("1", Metrics(theMain.ListContactMetric)("Global metrics/# Address"))
+        Harness.SelectOnly(theMain.DataGridContact, 0, "DURAND", "PETIT")
+        Harness.Press("Yes_Button")
+        theMain.ToolContactDelete.PerformClick()
+        Assert.Equal("0", Metrics(theMain.ListContactMetric)("Global metrics/# Address"))
+    End Sub
+
 End Class
