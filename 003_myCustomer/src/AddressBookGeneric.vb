@@ -590,4 +590,25 @@ Public Module AddressBookGeneric
     If e.X >= theButton.ButtonBounds.Right AndAlso Not theButton.DropDownButtonBounds.Contains(e.Location) Then theButton.ShowDropDown()
   End Sub
 
+  ''' <summary>
+  ''' Stacks the Right-aligned items of a vertical bar upward from its bottom in the order of Items, the
+  ''' first lowest, under Mono, which lays each of them at the bottom over the others, by the height it
+  ''' had before that layout: each gets its height first, and each one after the first a bottom margin
+  ''' that lifts it above those before it, with a top margin less by as much, so that the lift adds
+  ''' nothing to the room Mono counts for them. Called on the bar's Layout, before Mono places them.
+  ''' </summary>
+  Friend Sub StackRightItems(theBar As ToolStrip)
+    If Type.GetType("Mono.Runtime") Is Nothing OrElse theBar.Orientation = Orientation.Horizontal Then Return
+    Dim theFirst As ToolStripItem = Nothing, theLift As Integer = 0
+    For Each theItem As ToolStripItem In theBar.Items
+      If theItem.Alignment <> ToolStripItemAlignment.Right OrElse Not theItem.Available Then Continue For
+      If theFirst Is Nothing Then theFirst = theItem
+      Dim theHeight As Integer = theItem.GetPreferredSize(Size.Empty).Height
+      If theItem.Height <> theHeight Then theItem.Height = theHeight
+      Dim theMargin As New Padding(theItem.Margin.Left, theFirst.Margin.Top - theLift, theItem.Margin.Right, theFirst.Margin.Bottom + theLift)
+      If theItem.Margin <> theMargin Then theItem.Margin = theMargin
+      theLift += theFirst.Margin.Vertical + theHeight
+    Next
+  End Sub
+
 End Module

@@ -96,6 +96,11 @@ Partial Public Class InvoiceDialog
         End Try
     End Sub
 
+    ' OK and Cancel each in its own place on the bar under Mono too.
+    Private Sub ToolBarCommand_Layout(sender As Object, e As LayoutEventArgs) Handles ToolBarCommand.Layout
+        StackRightItems(ToolBarCommand)
+    End Sub
+
     Private Sub InvoiceDialog_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
         Try
             If ErrorListMgnt.theErrorList IsNot Nothing Then

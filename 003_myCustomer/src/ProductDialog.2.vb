@@ -188,6 +188,11 @@ Partial Public Class ProductDialog
         End Try
     End Sub
 
+    ' OK and Cancel each in its own place on the bar under Mono too.
+    Private Sub ToolBarCommand_Layout(sender As Object, e As LayoutEventArgs) Handles ToolBarCommand.Layout
+        StackRightItems(ToolBarCommand)
+    End Sub
+
     Private Sub ProductDialog_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Try
             If Not theErrorList Is Nothing Then

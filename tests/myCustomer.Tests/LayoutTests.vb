@@ -97,4 +97,26 @@ Public Class LayoutTests
         Assert.Contains(theMain.DataGridCompany.Rows.Cast(Of DataGridViewRow).Single().Cells.Cast(Of DataGridViewCell), Function(c) "Acme Ltd".Equals(c.Value))
     End Sub
 
+    ' The invoice card's and the product card's command bars, docked left, stack Cancel at the bottom, OK
+    ' above it and the separator above OK, each in its own place, so a click on OK validates (issue 32).
+    <Fact>
+    Public Sub TheInvoiceAndProductCardsShowOKAboveCancel()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
+        Dim OKAboveCancel As Action(Of ToolStripItem, ToolStripItem, ToolStripItem) =
+            Sub(theOK, theCancel, theSeparator) Assert.True(theOK.Bounds.Bottom <= theCancel.Bounds.Top AndAlso theSeparator.Bounds.Bottom <= theOK.Bounds.Top,
+                                                            theSeparator.Bounds.ToString & " " & theOK.Bounds.ToString & " " & theCancel.Bounds.ToString)
+        theMain.ToolButtonInvoice.PerformClick()
+        Harness.Answer(Of InvoiceDialog)(Sub(d)
+                                             OKAboveCancel(d.OK_Button, d.Cancel_Button, d.ToolBarCommandSeparator)
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolInvoiceAdd.PerformClick()
+        theMain.ToolButtonProduct.PerformClick()
+        Harness.Answer(Of ProductDialog)(Sub(d)
+                                             OKAboveCancel(d.OK_Button, d.Cancel_Button, d.ToolBarCommandSeparator)
+                                             d.Cancel_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolProductAdd.PerformClick()
+    End Sub
+
 End Class
