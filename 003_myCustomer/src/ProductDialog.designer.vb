@@ -462,6 +462,7 @@ Partial Class ProductDialog
         Me.TextProduct.Font = New System.Drawing.Font("Segoe UI", 9.0!)
         Me.TextProduct.Name = "TextProduct"
         Me.TextProduct.Size = New System.Drawing.Size(120, 25)
+        Me.TextProduct.TextBox.MinimumSize = New System.Drawing.Size(120, 0)
         Me.TextProduct.ToolTipText = "Obligatoire : label court de nommage"
         '
         'LabelReference
@@ -475,6 +476,7 @@ Partial Class ProductDialog
         Me.TextReference.Font = New System.Drawing.Font("Segoe UI", 9.0!)
         Me.TextReference.Name = "TextReference"
         Me.TextReference.Size = New System.Drawing.Size(90, 25)
+        Me.TextReference.TextBox.MinimumSize = New System.Drawing.Size(90, 0)
         Me.TextReference.ToolTipText = "Référence sur le Produit ou Service"
         '
         'ToolBarNameSeparator1

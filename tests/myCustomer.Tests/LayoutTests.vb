@@ -98,9 +98,10 @@ Public Class LayoutTests
     End Sub
 
     ' The invoice card's and the product card's command bars, docked left, stack Cancel at the bottom, OK
-    ' above it and the separator above OK, each in its own place, so a click on OK validates (issue 32).
+    ' above it and the separator above OK, each in its own place, so a click on OK validates; the product
+    ' card's name and reference boxes are wide enough to type in (issue 32).
     <Fact>
-    Public Sub TheInvoiceAndProductCardsShowOKAboveCancel()
+    Public Sub TheInvoiceAndProductCardsShowOKAboveCancelAndTheProductsNameBox()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
         Dim OKAboveCancel As Action(Of ToolStripItem, ToolStripItem, ToolStripItem) =
             Sub(theOK, theCancel, theSeparator) Assert.True(theOK.Bounds.Bottom <= theCancel.Bounds.Top AndAlso theSeparator.Bounds.Bottom <= theOK.Bounds.Top,
@@ -114,6 +115,7 @@ Public Class LayoutTests
         theMain.ToolButtonProduct.PerformClick()
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              OKAboveCancel(d.OK_Button, d.Cancel_Button, d.ToolBarCommandSeparator)
+                                             Assert.True(d.TextProduct.Width >= 120 AndAlso d.TextReference.Width >= 90, "no room to type the name " & d.TextProduct.Bounds.ToString & " " & d.TextReference.Bounds.ToString)
                                              d.Cancel_Button.PerformClick()
                                          End Sub)
         theMain.ToolProductAdd.PerformClick()
