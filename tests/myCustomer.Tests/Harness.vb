@@ -25,6 +25,11 @@ Friend Module Harness
     Friend Sub Start()
         If mainForm IsNot Nothing AndAlso Not mainForm.IsDisposed Then mainForm.Dispose()
         mainForm = Nothing
+        ' The last test's fonts are deleted now, while no window draws: libgdiplus may crash when the
+        ' finalizer thread deletes fonts during a drawing (the README's test command sets a nursery large
+        ' enough to leave the collections to this line).
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         MainDir = Path.Combine(Path.GetTempPath(), "mc-" & Guid.NewGuid.ToString("N").Substring(0, 8)) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(MainDir)
         ProgramMainDir = MainDir
