@@ -428,6 +428,10 @@ Partial Public Class AddressBookClient
             Call ErrorListMgnt.AddError("DBnetworkDlg- displaying Admin tab operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Errors)
         End Try
     End Sub
+    ' Fermer and Aide each in their own place on the bar under Mono too.
+    Private Sub ToolMainCommand_Layout(sender As Object, e As LayoutEventArgs) Handles ToolMainCommand.Layout
+        StackRightItems(ToolMainCommand)
+    End Sub
     ''' <summary>
     ''' Go to web page help
     ''' </summary>

@@ -449,6 +449,7 @@ Partial Class AddressBookCampaign
         Me.TextCampaignName.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextCampaignName.Name = "TextCampaignName"
         Me.TextCampaignName.Size = New System.Drawing.Size(190, 38)
+        Me.TextCampaignName.TextBox.MinimumSize = New System.Drawing.Size(190, 0)
         '
         'DataGridCampaign
         '

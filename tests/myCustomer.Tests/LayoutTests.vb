@@ -121,4 +121,24 @@ Public Class LayoutTests
         theMain.ToolProductAdd.PerformClick()
     End Sub
 
+    ' The network client's command bar, docked left, keeps Fermer and Aide apart, so a click on Aide opens the
+    ' help page; the phone campaign's name box is wide enough to type in (issue 35).
+    <Fact>
+    Public Sub TheNetworkClientShowsHelpApartFromCloseAndTheCampaignsNameBox()
+        Dim theBook As String = Harness.NewBook()
+        Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        theMain.BaseMenuItemSearchNetwork.PerformClick()
+        Using theClient As AddressBookClient = Application.OpenForms.OfType(Of AddressBookClient).Single
+            Harness.Pump(50)
+            Assert.False(theClient.ToolMainCommandExit.Bounds.IntersectsWith(theClient.ButtonHelp.Bounds), theClient.ToolMainCommandExit.Bounds.ToString & " " & theClient.ButtonHelp.Bounds.ToString)
+        End Using
+        theMain.DataGridContact.SelectAll()
+        Harness.Answer(Of AddressBookCampaign)(Sub(d)
+                                                   Assert.True(d.TextCampaignName.Width >= 190, "no room to type the name " & d.TextCampaignName.Bounds.ToString)
+                                                   d.OK_Button.PerformClick()
+                                               End Sub)
+        theMain.ToolContactPhoneCampaign.PerformClick()
+    End Sub
+
 End Class
