@@ -498,7 +498,8 @@ Public Class CompaniesTests
                                Assert.Equal({"Head office"}, d.ComboAddressType.Items.Cast(Of String).ToArray)
                                Assert.Equal("LYON", d.TextCity.Text)
                            End Sub)
-        Dim theLinks As List(Of String) = Harness.Opened()
+        ' The two maps open side by side: the order of their openers' lines is not kept.
+        Dim theLinks As List(Of String) = Harness.Opened(5000, 2).OrderBy(Function(l) l.StartsWith("https://www.mapquest.fr/")).ToList
         Assert.Equal(2, theLinks.Count)
         Assert.StartsWith("https://", theLinks(0))
         Assert.Contains("LYON", theLinks(0))
