@@ -164,7 +164,7 @@ Public NotInheritable Class AboutSoftwareDialog
                     Case "System.Runtime.InteropServices.ComCompatibleVersionAttribute"
                         Dim tA As System.Runtime.InteropServices.ComCompatibleVersionAttribute = DirectCast(ea, System.Runtime.InteropServices.ComCompatibleVersionAttribute)
 
-                        value = tA.MajorVersion & "." & tA.MinorVersion & "." & tA.RevisionNumber & "." & tA.BuildNumber
+                        value = tA.MajorVersion & "." & tA.MinorVersion & "." & tA.BuildNumber & "." & tA.RevisionNumber
                     Case "System.Runtime.InteropServices.ComVisibleAttribute"
 
                         value = DirectCast(ea, System.Runtime.InteropServices.ComVisibleAttribute).Value.ToString
@@ -248,7 +248,7 @@ Public NotInheritable Class AboutSoftwareDialog
     ''' failure is logged only if logActivity is set.
     ''' </summary>
     Private Function RegistryHklmValue(ByVal KeyName As String, ByVal SubKeyRef As String) As String
-        Dim rk As RegistryKey
+        Dim rk As RegistryKey = Nothing
         Dim RegKeyValue As String = Nothing
         Try
 
@@ -256,6 +256,8 @@ Public NotInheritable Class AboutSoftwareDialog
             RegKeyValue = CStr(rk.GetValue(SubKeyRef, ""))
         Catch e As Exception
             logIt("Reading HKLM Registry key value operation failed. " & e.Message)
+        Finally
+            If rk IsNot Nothing Then rk.Close()
         End Try
         Return RegKeyValue
     End Function
