@@ -398,7 +398,7 @@ Partial Public Class AddressBookClient
                 DisplayTheBrower()
                 isViewed = True
             Else
-                ErrorListMgnt.AddError("Unable to display Html content from remote Contact data: " & theId, True, False, True, True, TypeOfLog.Bug)
+                ErrorListMgnt.AddError("Unable to display Html content from remote Contact data: " & theRecordId, True, False, True, True, TypeOfLog.Bug)
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError("DBnetworkDlg- viewing content record operation failed.|" & ex.Message, False, False, True, True, TypeOfLog.Bug)
