@@ -141,6 +141,7 @@ Partial Public Class AddressBookForm
                         CloseDataBase()
                     End If
 
+                    Try
                     ' Restore checked file
                     For Each theItem As ListViewItem In theWindowRestore.ListViewRestore.Items
 
@@ -164,14 +165,14 @@ Partial Public Class AddressBookForm
                                 ' second part, so "Backup_Contact_sav" gives "Contact".
                                 ' Otherwise, with "bak" as the second part, the table is the
                                 ' first part.
-                                If theWordToRemove(2).ToUpper = "sav".ToUpper Then
+                                If theWordToRemove.Length > 2 AndAlso theWordToRemove(2).ToUpper = "sav".ToUpper Then
                                     theBaseName = theWordToRemove(1)
-                                ElseIf theWordToRemove(1).ToUpper = "bak".ToUpper Then
+                                ElseIf theWordToRemove.Length > 1 AndAlso theWordToRemove(1).ToUpper = "bak".ToUpper Then
                                     theBaseName = theWordToRemove(0)
                                 End If
                                 ' Both sides of each comparison below are uppercased, so the
                                 ' table part of the name matches in any letter case.
-                                Dim theTempFilename As String = theBaseName.ToUpper()
+                                Dim theTempFilename As String = If(theBaseName, "").ToUpper()
 
                                 'Check if it is assigned
                                 If theTempFilename = "AddressBook".ToUpper Then
@@ -225,11 +226,13 @@ Partial Public Class AddressBookForm
                     ' Notice 
                     DialogMgnt.DialogMessage(LanguageMgnt.GetFormMessage(theWindowRestore.Name, 6, Nothing, False), Nothing)
 
+                    Finally
                     ' Check re-open at the end
                     If bCloseAtTheEnd Then
                         ' Reopen database
                         OpenDataBase(IDbToRestore, False)
                     End If
+                    End Try
                 End If
             End If
 
