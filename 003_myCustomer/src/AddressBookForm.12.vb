@@ -540,6 +540,8 @@ Partial Public Class AddressBookForm
 
         Try
 
+            If StopTimer Then Return
+
             LogIt("Timer checking: " & Now.Hour & ":" & Now.Minute & ":" & Now.Second)
 
             TimerInstant.Tag = CType(TimerInstant.Tag, Integer) + 1
