@@ -690,6 +690,7 @@ Partial Public Class AddressBookForm
             Call EnableDisableContactGUI()  ' set widget button
             Call SetContactMetrics(False)   ' display metrics
             StopTimer = False
+            LibraryGlobal.BusyMgnt.NotBusy()  ' Cursor
         End Try
     End Sub
 
