@@ -85,7 +85,7 @@ Partial Public Class AddressBookForm
         Try
             DisplaySendMail(Nothing, Nothing, Nothing, Nothing, GetSelectedEmail(DataGridContact), Nothing, Nothing, Nothing, False, False, Nothing)
         Catch ex As Exception
-
+            ErrorListMgnt.AddError("AddressBookDlg- sending Contact email operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
         Finally
             StopTimer = False
         End Try
