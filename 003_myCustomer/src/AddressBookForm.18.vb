@@ -106,6 +106,8 @@ Partial Public Class AddressBookForm
             GridViewMgnt.ReadSortConfDGV(DataGridProspect)
         Catch ex As Exception
             ErrorListMgnt.AddError("AddressBookDlg- checking Prospect category operation failed." & "|" & ex.Message)
+        Finally
+            BusyMgnt.NotBusy()
         End Try
     End Sub
     Private Sub ListCategoryProspect_MouseHover(sender As Object, e As EventArgs) Handles ListCategoryProspect.MouseHover
@@ -210,9 +212,9 @@ Partial Public Class AddressBookForm
     Private Sub DataGridProspect_RowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles DataGridProspect.RowsAdded
         Try
             ToolProspectCount.Text = DataGridProspect.RowCount.ToString
-            ' New rows are sorted on the current sort column, ascending, so they do not stay at
+            ' New rows are sorted on the current sort column, in its direction, so they do not stay at
             ' the end of the grid.
-            If DataGridProspect.Rows Is Nothing = False And DataGridProspect.SortedColumn Is Nothing = False Then DataGridProspect.Sort(DataGridProspect.SortedColumn, ListSortDirection.Ascending)
+            If DataGridProspect.Rows Is Nothing = False And DataGridProspect.SortedColumn Is Nothing = False Then DataGridProspect.Sort(DataGridProspect.SortedColumn, If(DataGridProspect.SortOrder = SortOrder.Descending, ListSortDirection.Descending, ListSortDirection.Ascending))
         Catch ex As Exception
             ErrorListMgnt.AddError("AddressBookDlg- adding Prospect row operation failed." & "|" & ex.Message)
         End Try
@@ -231,7 +233,7 @@ Partial Public Class AddressBookForm
                 ' New Selection
                 If DataGridProspect.SelectedRows.Count > 0 Then CurrentProspect = DataGridProspect.SelectedRows(0).Cells("id").Value.ToString
                 ' A new line has been selected
-                If DataGridProspect.RowCount > 0 Then DisplaySelectedProspect(CurrentProspect)
+                If DataGridProspect.RowCount > 0 Then DisplaySelectedProspect()
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError("AddressBookDlg- selecting prospect table's row operation failed: " & CurrentProspect & "|" & ex.Message)
