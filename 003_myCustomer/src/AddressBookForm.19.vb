@@ -78,6 +78,7 @@ Partial Public Class AddressBookForm
             EnableDisableProductGUI()
             SetProductMetrics(False)
             StopTimer = False
+            NotBusy(False, False)
         End Try
     End Sub
     ''' <summary>
