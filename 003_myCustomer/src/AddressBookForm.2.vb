@@ -298,7 +298,7 @@ Partial Public Class AddressBookForm
             ' SelectedLanguage is reused, so everything below registers the English text under the
             ' same ids as the French block above.
             SelectedLanguage = "English"
-            LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 1, "Select the Contact Manager Database folder to create", SelectedLanguage, True, True)
+            LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 1, "Select the Contact Manager Database folder to create", SelectedLanguage, True, updateMsg)
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 2, "Select the Contact Manager Database folder to open", SelectedLanguage, True, updateMsg)
 
             LanguageMgnt.currentLanguage.SetFormMessage(TheFormName, 3, "Do you confirm to delete all selected records?", SelectedLanguage, True, updateMsg)
