@@ -535,10 +535,9 @@ Partial Public Class AddressBookForm
             ' The count label follows every add, as it does every removal below.
             ToolProductCount.Text = DataGridProduct.RowCount.ToString
 
-            ' Sorts on every added row, always ascending, whatever direction the column had
-            ' before.
+            ' Sorts on every added row, in the direction the column had before.
             If DataGridProduct.Rows IsNot Nothing And DataGridProduct.SortedColumn IsNot Nothing Then
-                DataGridProduct.Sort(DataGridProduct.SortedColumn, ListSortDirection.Ascending)
+                DataGridProduct.Sort(DataGridProduct.SortedColumn, If(DataGridProduct.SortOrder = SortOrder.Descending, ListSortDirection.Descending, ListSortDirection.Ascending))
             End If
 
         Catch ex As Exception
@@ -659,7 +658,7 @@ Partial Public Class AddressBookForm
             If PreferencesMgnt.GetPreferences("Splitter", True, "Global") = True Then
 
                 ' load splitter image
-                Dim img As Image = My.Resources.SplitVertical
+                Using img As Image = My.Resources.SplitVertical
 
                 ' Calculate the location of the image
                 Dim loc As New Point(sc.SplitterRectangle.Location.X, CInt(sc.SplitterRectangle.Location.Y + (sc.SplitterRectangle.Height - img.Height) / 2))
@@ -670,6 +669,7 @@ Partial Public Class AddressBookForm
 
                 ' Draw the image on the splitter
                 e.Graphics.DrawImage(img, rect, 0, 0, img.Width, img.Height, GraphicsUnit.Pixel)
+                End Using
 
             End If
 
