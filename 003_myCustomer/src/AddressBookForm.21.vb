@@ -38,7 +38,7 @@ Partial Public Class AddressBookForm
 
 			If PreferencesMgnt.GetPreferences("Splitter", True, "Global") Then
 
-				Dim img As Image = My.Resources.SplitHorizontal
+				Using img As Image = My.Resources.SplitHorizontal
 				Dim imgarea As Point = sp.SplitterRectangle.Location
 				' Centres the grip horizontally only, so Y stays at the splitter's top edge. "/"
 				' gives a Double that is rounded back to Integer, e.g. width 301 and image 40 give
@@ -52,6 +52,7 @@ Partial Public Class AddressBookForm
 
 				'Draw Image
 				e.Graphics.DrawImage(img, imgRect, 0, 0, img.Width, img.Height, GraphicsUnit.Pixel)
+				End Using
 			End If
 
 		Catch ex As Exception
