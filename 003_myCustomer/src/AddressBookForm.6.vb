@@ -256,9 +256,9 @@ Partial Public Class AddressBookForm
     End Sub
 
     Private Function CloseAddressBookDialog() As Boolean
-        ' The result starts True and only a False from CloseDataBase changes it. An exception
-        ' while saving preferences is caught below, skips CloseDataBase and Dispose, and still
-        ' returns True to ExitProgram.
+        ' The result starts True and becomes False when CloseDataBase fails or anything below
+        ' throws. An exception while saving preferences is caught below, skips CloseDataBase
+        ' and Dispose, and returns False to ExitProgram.
         CloseAddressBookDialog = True
         Try
             'Show thinking...
@@ -301,6 +301,7 @@ Partial Public Class AddressBookForm
                 End If
             End If
         Catch ex As Exception
+            CloseAddressBookDialog = False
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- closing address book window operation failed." & "|" & ex.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.Error)
             MsgBox("Ending address book form operation failed: " & Me.Name & vbCrLf & _
                     "Source: " & ex.Source & vbCrLf & _
@@ -365,6 +366,8 @@ Partial Public Class AddressBookForm
             End If
         Catch expt As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- displaying Company tab after DB opening operation failed." & "|" & expt.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.Error)
+        Finally
+            LibraryGlobal.BusyMgnt.NotBusy(False, False)
         End Try
     End Sub
 
@@ -388,6 +391,8 @@ Partial Public Class AddressBookForm
             End If
         Catch expt As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- displaying Invoice tab after DB opening operation failed." & "|" & expt.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.Error)
+        Finally
+            LibraryGlobal.BusyMgnt.NotBusy(False, False)
         End Try
     End Sub
 
@@ -411,6 +416,8 @@ Partial Public Class AddressBookForm
             End If
         Catch expt As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- displaying Prospect tab after DB opening operation failed." & "|" & expt.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.Error)
+        Finally
+            LibraryGlobal.BusyMgnt.NotBusy(False, False)
         End Try
     End Sub
 
@@ -434,6 +441,8 @@ Partial Public Class AddressBookForm
             End If
         Catch expt As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- displaying Product tab after DB opening operation failed." & "|" & expt.Message, False, False, True, True, LibraryGlobal.LogEventManagement.TypeOfLog.Error)
+        Finally
+            LibraryGlobal.BusyMgnt.NotBusy(False, False)
         End Try
     End Sub
 
