@@ -387,7 +387,7 @@ Public Module AddressBookGeneric
             valNode = phoneNode.SelectSingleNode("Data")
             If valNode IsNot Nothing Then theRow("Phone") = valNode.InnerText.Trim
             'case phone is mobile
-          ElseIf theRow.Table.Columns.Contains("PhoneMobile") Then
+          ElseIf theRow.Table.Columns.Contains("PhoneMobile") AndAlso StrIn(valNode.InnerText, {"MOBILE", strPHONE}) Then
             ' The literal type names are accepted besides the localized label, so untranslated
             ' data still matches.
             If StrIn(valNode.InnerText, {"MOBILE", strPHONE}) Then
@@ -476,7 +476,7 @@ Public Module AddressBookGeneric
         If customRow IsNot Nothing Then
           'field Label = column name
           valNode = cstNode.SelectSingleNode("Label")
-          If valNode IsNot Nothing Then colName = valNode.InnerText.Trim
+          colName = If(valNode IsNot Nothing, valNode.InnerText.Trim, Nothing)
           If Len(colName) <= 0 Then Continue For
 
           ' ToUpper uses the current culture. Labels that differ only in case share one column.
