@@ -1003,7 +1003,7 @@ Public Class AddressBookManager
                         If Not Me.thePostalCode Is Nothing Then
                             Me.thePostalCode.SetPassword(Nothing)
                             If Not Me.thePostalCode.Write(tmpFile, Me.PasswordValue) Then
-                                AddError(Me.InfoLabel & "- saving Postal Code DB operation failed." & "|" & Me.PasswordValue)
+                                AddError(Me.InfoLabel & "- saving Postal Code DB operation failed." & "|" & tmpFile)
                             End If
                         Else ' just change the password of the file saved on disk
                             logIt("Unable to change password of Postal Code object database.")
@@ -1047,7 +1047,7 @@ Public Class AddressBookManager
                         If Not Me.theContacts Is Nothing Then
                             Me.theContacts.SetPassword(Nothing)
                             If Not Me.theContacts.Save(Me.PasswordValue) Then
-                                AddError(Me.InfoLabel & "- saving contact DB operation failed." & "|" & Me.PasswordValue)
+                                AddError(Me.InfoLabel & "- saving contact DB operation failed." & "|" & tmpFile)
                             End If
                         Else ' just change the password of the file saved on disk
                             logIt("Unable to change password of Contact object database.")
@@ -1085,7 +1085,7 @@ Public Class AddressBookManager
                         If Not Me.theCompanies Is Nothing Then
                             Me.theCompanies.SetPassword(Nothing)
                             If Not Me.theCompanies.Save(Me.PasswordValue) Then
-                                AddError(Me.InfoLabel & "- saving company DB operation failed." & "|" & Me.PasswordValue)
+                                AddError(Me.InfoLabel & "- saving company DB operation failed." & "|" & tmpFile)
                             End If
                         Else ' just change the password of the file saved on disk
                             logIt("Unable to change password of Company object database.")
@@ -1123,7 +1123,7 @@ Public Class AddressBookManager
                         If Not Me.theBills Is Nothing Then
                             Me.theBills.SetPassword(Nothing)
                             If Not Me.theBills.Save(Me.PasswordValue) Then
-                                AddError(Me.InfoLabel & "- saving invoice DB operation failed." & "|" & Me.PasswordValue)
+                                AddError(Me.InfoLabel & "- saving invoice DB operation failed." & "|" & tmpFile)
                             End If
                         Else ' just change the password of the file saved on disk
                             logIt("Unable to change password of Invoice object database.")
@@ -1161,7 +1161,7 @@ Public Class AddressBookManager
                         If Not Me.theProducts Is Nothing Then
                             Me.theProducts.SetPassword(Nothing)
                             If Not Me.theProducts.Save(Me.PasswordValue) Then
-                                AddError(Me.InfoLabel & "- saving Product DB operation failed." & "|" & Me.PasswordValue)
+                                AddError(Me.InfoLabel & "- saving Product DB operation failed." & "|" & tmpFile)
                             End If
                         Else ' just change the password of the file saved on disk
                             logIt("Unable to change password of Product object database.")
@@ -1875,7 +1875,7 @@ Public Class AddressBookManager
             End If
             tmpStr = Me.GetCategories(theRootCategory)
             If Not ListContainsString(Split(tmpStr, ";"), newCategory) Then
-                tmpStr = tmpStr & ";" & newCategory
+                tmpStr = tmpStr & If(Len(tmpStr) > 0, ";", Nothing) & newCategory
                 retBool = Me.SaveCategories(theRootCategory, tmpStr)
             End If
         Catch ex As Exception
