@@ -496,6 +496,13 @@ Partial Public Module AddressBookMgnt
                 Dim theAttrib As XmlAttribute = Nothing
 
                 For Each aWebNode As XmlNode In myWebList.ChildNodes
+                    theAttrib = aWebNode.Attributes.GetNamedItem("nb")
+                    If theAttrib IsNot Nothing AndAlso Val(theAttrib.InnerText) = 1 Then
+                        isOK = True
+                    End If
+                Next
+
+                For Each aWebNode As XmlNode In myWebList.ChildNodes
 
                     theAttrib = aWebNode.Attributes.GetNamedItem("nb")
                     If theAttrib IsNot Nothing Then
@@ -509,9 +516,8 @@ Partial Public Module AddressBookMgnt
                         End If
                     End If
 
-                    ' isOK is never reset inside the loop. Once the nb = 1 entry is met, that
-                    ' entry and every entry after it are added as links, while entries before it
-                    ' are not.
+                    ' isOK is set before the loop when any entry has nb = 1. In that case every
+                    ' entry, before or after the main one, is added as a link.
                     If isOK Then
 
                         If externalLinks Is Nothing Then
