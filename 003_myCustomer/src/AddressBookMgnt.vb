@@ -115,7 +115,7 @@ Partial Public Module AddressBookMgnt
     Public Const HttpError As String = "ERROR "
     Public Const HttpError400 As String = "ERROR 400 BAD REQUEST"
     Public Const HttpError401 As String = "ERROR 401 UNAUTHORIZED"
-    Public Const HttpError403 As String = "ERROR 401 FORBIDDEN"
+    Public Const HttpError403 As String = "ERROR 403 FORBIDDEN"
     Public Const HttpError404 As String = "ERROR 404 NOT FOUND"
     Public Const HttpError500 As String = "ERROR 500 INTERNAL SERVER ERROR"
     Public Const HttpError501 As String = "ERROR 501 NOT IMPLEMENTED"
