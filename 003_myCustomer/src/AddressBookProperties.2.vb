@@ -594,8 +594,8 @@ Partial Public Class AddressBookProperties
             theProductFile = DialogFileOpen(currentLanguage.GetMessage(24, Nothing, False),
                                             "xml",
                                             theProductFile,
-                                            ".xml",
                                             currentLanguage.GetMessage(10, Nothing, False),
+                                            Nothing,
                                             False,
                                             False,
                                             True,
@@ -672,7 +672,7 @@ Partial Public Class AddressBookProperties
 
             theFolder = DialogFolderSelect(Me.PropertyBackupOn.Text,
                                            Environment.SpecialFolder.Desktop,
-                                           Nothing,
+                                           theFolder,
                                            True,
                                            Me.logActivity)
 
