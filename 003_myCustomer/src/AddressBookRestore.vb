@@ -314,6 +314,7 @@ Public Class AddressBookRestore
             ' The list is cleared before any check, so a folder that fails to open leaves no rows
             ' from the previous folder and the list stays disabled.
             ListViewRestore.Items.Clear()                                       ' -- Empty it 
+            ButtonOK.Enabled = False                                            ' -- No backup checked
             ToolTipLanguage.SetToolTip(FolderDbText, FolderDbText.Text)         ' Insert tool tips
             '
             ' ---- Check if path is valid 
@@ -324,7 +325,10 @@ Public Class AddressBookRestore
             '
             ' ---- Set main address book directory
             '
-            FolderDbText.Text = FileSystemLib.CheckPath(FolderDbText.Text)      ' Ensure path ends with Directory Separator
+            If FileSystemLib.CheckPath(FolderDbText.Text) <> FolderDbText.Text Then
+                FolderDbText.Text = FileSystemLib.CheckPath(FolderDbText.Text)  ' Ensure path ends with Directory Separator
+                Exit Sub                                                        ' -- The new text runs this analysis again
+            End If
             ' This is the default backup folder, for example "C:\Books\" gives "C:\Books\Backup".
             ' The Backup element of the database replaces it when that directory exists. Otherwise
             ' the "BackupFolder" preference is tried.
