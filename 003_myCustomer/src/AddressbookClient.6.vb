@@ -241,7 +241,7 @@ Partial Public Class AddressBookClient
         Try
 
             'Busy
-            Call BusyMgnt.Busy(StatusInfoLabel, ToolTipLanguage.GetToolTip(ButtonNetworkUserList) & "...", False, Nothing)
+            Call BusyMgnt.Busy(StatusInfoLabel, ToolTipLanguage.GetToolTip(ButtonNetworkLogs) & "...", False, Nothing)
 
             'Send a request for a trace list
             Result = ServerPOSTrequest(TextServer.Text.Trim(), TextPort.Text.Trim(), "ADMIN]|[LISTTRACE]|[", "ADMIN", TextNetworkConfPasswordOld.Text, Nothing)
@@ -321,7 +321,7 @@ Partial Public Class AddressBookClient
                 Call LogIt("Successful remote configuration saving on: " & TextServer.Text & ":" & TextPort.Text)
 
                 'Update password in
-                If Len(TextNetworkConfPasswordNew1.Text) > 0 And Len(TextNetworkConfPasswordNew1.Text) > 0 Then
+                If Len(TextNetworkConfPasswordNew1.Text) > 0 And Len(TextNetworkConfPasswordNew2.Text) > 0 Then
                     ' After a save the first new password becomes the old one, because every later
                     ' admin request sends TextNetworkConfPasswordOld. It must be copied before the
                     ' new fields are cleared. Clearing them fires their TextChanged handlers, and
@@ -543,9 +543,8 @@ Partial Public Class AddressBookClient
                         TextServer.Text = theOldCollect.Item(I).ToString()
                     End With
                 Next
-                ' The returned number is used both as a key text for Contains and as a 1-based
-                ' position for Item.
-                If theOldCollect.Contains(result.ToString()) Then TextServer.Text = theOldCollect.Item(result).ToString()
+                ' The returned number is used as a 1-based position for Item.
+                If result > 0 AndAlso result <= theOldCollect.Count() Then TextServer.Text = theOldCollect.Item(result).ToString()
 
                 'Set the collection
                 PreferencesMgnt.SetPreferences("HttpServerListStore", VbGUImgnt.GetCollFromListBox(ListServer), "HttpNetwork")
