@@ -112,11 +112,11 @@ Partial Public Module ClassContactMgnt
                                 Select Case myTag
                                     Case LanguageMgnt.GetClassLabel("AddressBook", 25)
                                         myKey = aContact.Contact.GetDefaultCity
-                                    Case LanguageMgnt.GetFormMessage("AddressBook", 24)
+                                    Case LanguageMgnt.GetClassLabel("AddressBook", 24)
                                         myKey = aContact.Contact.GetDefaultPhone()
-                                    Case LanguageMgnt.GetFormMessage("AddressBook", 23)
+                                    Case LanguageMgnt.GetClassLabel("AddressBook", 23)
                                         myKey = myReceiver
-                                    Case LanguageMgnt.GetFormMessage("AddressBook", 27)
+                                    Case LanguageMgnt.GetClassLabel("AddressBook", 27)
                                         If aContact.Professional IsNot Nothing Then myKey = aContact.Professional.CompanyName
                                     Case LanguageMgnt.GetClassLabel(theInfoLabel, 1)
                                         myKey = aContact.Contact.Title
@@ -345,6 +345,8 @@ Partial Public Module ClassContactMgnt
                 End If
             Catch ex As Exception
                 ErrorListMgnt.AddError(InfoLabel & "- unable to display Contact columns list: " & branchPath & "|" & ex.Message)
+            Finally
+                BusyMgnt.NotBusy()
             End Try
 
             Return myResult
