@@ -158,6 +158,8 @@ Partial Public Module ClassContactMgnt
                     End If
 
                     Dim theContent As XmlNode = Nothing
+                    Dim lastEmail As String = Nothing
+                    Dim otherEmail As String = Nothing
                     Dim emailNum = 0
                     If newRow.Table.Columns.Contains("Email2") Then
                         emailNum = 1
@@ -170,6 +172,8 @@ Partial Public Module ClassContactMgnt
                     For Each thisEmail As XmlNode In curNode.ChildNodes
                         theContent = thisEmail.SelectSingleNode("Data")
                         If theContent IsNot Nothing Then
+                            If emailNum = 1 Then otherEmail = lastEmail
+                            lastEmail = Trim(theContent.InnerText)
                             If emailNum <= 1 Then
                                 newRow("Email") = Trim(theContent.InnerText)
                             End If
@@ -188,7 +192,7 @@ Partial Public Module ClassContactMgnt
                                 ' Email2=b. A principal entry in any other state ends the loop.
                                 If emailNum = 1 Then
                                     emailNum = 2
-                                    newRow("Email2") = Nothing
+                                    newRow("Email2") = otherEmail
                                 Else
                                     Exit For
                                 End If
@@ -687,27 +691,27 @@ Partial Public Module ClassContactMgnt
 
                 Dim contactID As XmlAttribute = Nothing
                 Dim contactNode As XmlNode = Nothing
+                Dim addedIDs As New HashSet(Of String)
 
                 For Each recXml As XmlNode In searchResult
 
                     If recXml IsNot Nothing Then
 
                         ' Each hit is mapped to its enclosing customer node, and the id is read
-                        ' from that node's parent. Several hits in one contact each call
-                        ' SetTableFrom.
+                        ' from that node's parent. Several hits in one contact add it only once.
                         contactNode = GetParentNode(recXml, XmlCustomer)
                         If contactNode IsNot Nothing Then
 
                             If contactNode.ParentNode IsNot Nothing Then
                                 contactID = contactNode.ParentNode.Attributes.GetNamedItem("id")
 
-                                If contactID IsNot Nothing Then
+                                If contactID IsNot Nothing AndAlso addedIDs.Add(contactID.InnerText) Then
                                     SetTableFrom(ContactsTable,
                                         addressesTable,
                                         phonesTable,
                                         customsTable,
                                         contactID.InnerText,
-                                        recXml.ParentNode.ParentNode, contactNode, upCaseCustom:=True)
+                                        contactNode.ParentNode, contactNode, upCaseCustom:=True)
 
                                 End If
 
