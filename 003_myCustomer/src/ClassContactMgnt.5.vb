@@ -234,7 +234,10 @@ Partial Public Module ClassContactMgnt
                                     End If
 
                                     ' Save data into XML file
-                                    If Not Import(theContact) Then Exit Function
+                                    If Not Import(theContact) Then
+                                        RestoreStatistics(idContact)
+                                        Exit Function
+                                    End If
 
                                     logIt("Successful of Contact values setting from GUI. Now recording it.", False, False, EventLogEntryType.Information)
                                     ' save modification
@@ -246,6 +249,7 @@ Partial Public Module ClassContactMgnt
                                     ErrorListMgnt.AddError("Set From Window Dialog." & "|" &
                                                "Unable to update Contact values from Window dialog",
                                                True, , True, True)
+                                    RestoreStatistics(idContact)
                                     Exit Function
                                 End If
 
@@ -257,11 +261,11 @@ Partial Public Module ClassContactMgnt
 
                                 logIt("Deleting Contact card: " & theContact.Id.ToString, False, False, EventLogEntryType.Information)
 
-                                ' Statistics are removed before the node is deleted. If
+                                ' Statistics are removed once the node is deleted. If
                                 ' DeleteXmlNode fails, the function exits without Save.
-                                SubstractStatistics(theContact)
-
                                 If Not theContact.DeleteXmlNode(Me, XmlCustomers) Then Exit Function
+
+                                SubstractStatistics(theContact)
 
                                 ' save modification
                                 Save()
@@ -326,6 +330,15 @@ Partial Public Module ClassContactMgnt
             Return customerId
 
         End Function
+
+        '********************************************************
+        ' Purpose   : Adds back the statistics of the contact as stored in XML
+        ' Inputs    : idContact = the contact Id to read
+        '********************************************************
+        Private Sub RestoreStatistics(ByVal idContact As Long)
+            Dim storedContact As New ClassContactView(logActivity)
+            If storedContact.SetFromXml(Me, idContact, XmlCustomers) Then AddStatistics(storedContact)
+        End Sub
 
 
         '********************************************************
