@@ -247,6 +247,7 @@ Partial Public Module ClassContactMgnt
                                     End If
                                 Catch ex As Exception
                                     AddError(InfoLabel & "- inserting Professional data to SQLite operation failed: " & lProfID & "|" & ex.Message, False, False, True, True, TypeOfLog.SQL)
+                                    RollbackOpenTransaction(DBconnect)
                                 End Try
                             End If
 
@@ -293,6 +294,7 @@ Partial Public Module ClassContactMgnt
                                 NewCommon = lCommonId
                             Catch ex As Exception
                                 AddError(InfoLabel & "- inserting Common data to SQLite operation failed: " & lCommonId & "|" & ex.Message, False, False, True, True, TypeOfLog.SQL)
+                                RollbackOpenTransaction(DBconnect)
                             End Try
 
                             ' Check the Default datas
@@ -319,6 +321,7 @@ Partial Public Module ClassContactMgnt
                                 DBcmd.ExecuteNonQuery()
                             Catch ex As Exception
                                 AddError(InfoLabel & "- inserting Contact data to SQLite operation failed: " & theNewContact.Id & "|" & ex.Message, False, False, True, True, TypeOfLog.SQL)
+                                RollbackOpenTransaction(DBconnect)
                                 ' If the contact row cannot be written, none of its child rows are
                                 ' exported and the record does not count in LoopCounter.
                                 ' Professional and Common rows already inserted for it stay in the
@@ -517,6 +520,19 @@ Partial Public Module ClassContactMgnt
                 DBconnect = Nothing
             End Try
         End Function
+
+        ''' <summary>
+        ''' Rolls back the transaction left open by a failed BEGIN/INSERT/COMMIT batch, if any.
+        ''' </summary>
+        Friend Shared Sub RollbackOpenTransaction(ByVal DBconnect As SQLite.SQLiteConnection)
+            Try
+                Using rbCmd As New SQLite.SQLiteCommand("ROLLBACK;", DBconnect)
+                    rbCmd.ExecuteNonQuery()
+                End Using
+            Catch
+                ' No transaction was open
+            End Try
+        End Sub
 
         ''' <summary>
         ''' Writes the contact list, as built by GetTable with the given category filter, to a CSV
