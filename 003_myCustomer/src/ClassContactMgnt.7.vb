@@ -50,6 +50,7 @@ Partial Public Module ClassContactMgnt
 						node = Nothing
 					End If
 				Next
+				result = True
 
 			Catch ex As Exception
 				' The exception is logged, not rethrown.
