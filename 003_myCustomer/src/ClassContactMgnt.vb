@@ -409,7 +409,7 @@ Partial Public Module ClassContactMgnt
 
                         If Me.theCounters("Emails") < 0 Then
 
-                            Me.theCounters("Emails") = 1 + theContact.Contact.Emails.Count
+                            Me.theCounters("Emails") = 0 + theContact.Contact.Emails.Count
 
                         Else
 
@@ -685,7 +685,7 @@ Partial Public Module ClassContactMgnt
                 theStep = 7
 
                 '' Remove Tag counter
-                If Len(theContact.Contact.Tags) > 0 Then
+                If Len(Trim(theContact.Contact.Tags)) > 0 Then
                     If Me.theCounters("Tags") <= 0 Then
                         Me.theCounters("Tags") = 0
                     Else
