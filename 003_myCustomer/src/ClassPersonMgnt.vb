@@ -549,6 +549,7 @@ Public Module ClassPersonMgnt
                 If Len(City) > 0 Then theXml.AddElement(streetListNode, XmlCityItem, City, Nothing, "id")
                 If Len(State) > 0 Then theXml.AddElement(streetListNode, XmlStatItem, State, Nothing, "id")
                 If Len(Country) > 0 Then theXml.AddElement(streetListNode, XmlCtryItem, Country, Nothing, "id")
+                If Len(otherDetails) > 0 Then theXml.AddElement(streetListNode, XmlOtherItem, otherDetails, Nothing, "id")
 
                 If mainNode.AppendChild(streetListNode) Is Nothing Then
                     ErrorListMgnt.AddError(infoLabel & "- unable to add child node.|Address", False, False, True, True, TypeOfLog.[Error])
@@ -918,7 +919,7 @@ Public Module ClassPersonMgnt
 
                 If mainNode Is Nothing And dontDeletePrevious = False Then
 
-                    If DeleteXmlNode(theXml, XmlProfessionals, False, Nothing) Then
+                    If DeleteXmlNode(theXml, theRoot, False, Nothing) Then
                         'continue all if ok
                     Else
                         ErrorListMgnt.AddError(infoLabel & "- unable to push values to Xml database.|Existing path or  deleting operation failed.", False, False, True, True, TypeOfLog.[Error])
@@ -1330,7 +1331,7 @@ Public Module ClassPersonMgnt
                         If Phones.Item(theKey).aType = theLabel Then
                             retn = Phones.Item(theKey).aPhone
                             Return retn
-                        ElseIf thePhone = Nothing Or Phones.Item(theKey).aType.ToUpper = "PRINCIPAL" Then
+                        ElseIf thePhone = Nothing OrElse UCase(Phones.Item(theKey).aType) = "PRINCIPAL" Then
                             thePhone = Phones.Item(theKey).aPhone
                         End If
 
@@ -1359,7 +1360,7 @@ Public Module ClassPersonMgnt
                         If Emails.Item(theKey).aType = theLabel Then
                             retn = Emails.Item(theKey).anEmail
                             Exit For
-                        ElseIf theEmail = Nothing Or Emails.Item(theKey).aType.ToUpper = "PRINCIPAL" Then
+                        ElseIf theEmail = Nothing OrElse UCase(Emails.Item(theKey).aType) = "PRINCIPAL" Then
                             theEmail = Emails.Item(theKey).anEmail
                         End If
                     Next
@@ -2137,7 +2138,7 @@ Public Module ClassPersonMgnt
 
                 If mainNode Is Nothing And dontDeletePrevious = False Then
 
-                    If DeleteXmlNode(theXml, XmlContacts, False, Nothing) Then
+                    If DeleteXmlNode(theXml, theRoot, False, Nothing) Then
                         'continue all if ok
                     Else
                         ErrorListMgnt.AddError(infoLabel & "- unable to push values to Xml database.|Path already exist or delete operation failed.", False, False, True, True, TypeOfLog.[Error])
