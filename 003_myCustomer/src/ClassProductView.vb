@@ -18,8 +18,8 @@ Partial Module ClassProductMgnt
         Public Property Code As String = Nothing
 
         ''' <summary>
-        ''' The constructor and SetFromWindow assign these fields directly. Only the property
-        ''' setters keep _Total in step with them.
+        ''' The constructor and SetFromWindow assign these fields directly and then call CalcTotal.
+        ''' The property setters keep _Total in step with them.
         ''' </summary>
         Private _Quantity As Long = 1
         Private _UnitPrice As Decimal = Nothing
@@ -102,13 +102,13 @@ Partial Module ClassProductMgnt
                 logActivity = traceActivity
                 InfoLabel = XmlProduct
 
-                ' The constructor writes the backing fields, not the properties, so CalcTotal does
-                ' not run and Total stays zero until Quantity, UnitPrice, Discount or Tax is set
-                ' through its property.
+                ' The constructor writes the backing fields, not the properties, so CalcTotal is
+                ' called once after all of them are set.
                 _UnitPrice = theUnitPrice
                 _Quantity = theQuantity
                 _Discount = theDiscount
                 _Tax = theTax
+                CalcTotal()
 
                 theCategory = New ClassCategoryMgnt.ClassCategory(traceActivity, mainCategory)
             Catch ex As Exception
@@ -223,7 +223,7 @@ Partial Module ClassProductMgnt
                 ' is empty. Dates keep only the day, so a round trip through a row loses the time
                 ' of day. When theCategory is Nothing the Catch returns Nothing.
                 FunctionResult = {If(addID, Id.ToString, Nothing), Created.ToShortDateString, Changed.ToShortDateString,
-                    Reference, IIf(Len(Name) > 0, Name, Description).ToString, Code, Quantity.ToString,
+                    Reference, If(Len(Name) > 0, Name, Description), Code, Quantity.ToString,
                                 FormatNumber(UnitPrice, 2), FormatNumber(Discount, 2), FormatNumber(Tax, 2), FormatNumber(Total, 2),
                                 theCategory.Category, ListMgnt.ListToString(theCategory.CategorySelected, ";"),
                                 Description, Tags}
@@ -363,14 +363,15 @@ Partial Module ClassProductMgnt
                 End If
                 Name = theWindow.TextProduct.Text
                 Reference = theWindow.TextReference.Text
-                ' Price and tax go straight to the backing fields, so Total is not recomputed
-                ' here. It keeps its previous value until a property setter runs.
+                ' Price and tax go straight to the backing fields, so Total is recomputed once
+                ' after both are read.
                 If IsNumeric(theWindow.TextPrice.Text) Then
                     _UnitPrice = CDec(theWindow.TextPrice.Text)
                 End If
                 If IsNumeric(theWindow.TextTax.Text) Then
                     _Tax = CDec(theWindow.TextTax.Text)
                 End If
+                CalcTotal()
 
                 Code = theWindow.TextCode.Text
                 Description = theWindow.TextDescription.Text
@@ -602,11 +603,11 @@ Partial Module ClassProductMgnt
                 ' category, 11 selected categories, 12 description. SetFromWindowBill reads the
                 ' same indexes, so both methods must change together. SubItems(1).Tag names the
                 ' edit type of each row.
-                theWindow.SetProduct.Items(0).SubItems(0).Text = Created.ToLocalTime.ToShortDateString
+                theWindow.SetProduct.Items(0).SubItems(0).Text = Created.ToShortDateString
                 theWindow.SetProduct.Items(0).SubItems(0).Tag = Created
                 theWindow.SetProduct.Items(0).SubItems(1).Tag = "Date"
 
-                theWindow.SetProduct.Items(1).SubItems(0).Text = Changed.ToLocalTime.ToShortDateString
+                theWindow.SetProduct.Items(1).SubItems(0).Text = Changed.ToShortDateString
                 theWindow.SetProduct.Items(1).SubItems(0).Tag = Now
                 theWindow.SetProduct.Items(1).SubItems(1).Tag = "Date"
 
@@ -1027,7 +1028,7 @@ Partial Module ClassProductMgnt
                     ' A failed delete stops the push, so a record is never written next to an old
                     ' one it should have replaced.
                     If Not dontDeletePrevious Then
-                        If DeleteXmlNode(theXml) Then
+                        If DeleteXmlNode(theXml, theRoot) Then
                         Else
                             ErrorListMgnt.AddError(InfoLabel & "- unable to push values to Xml Product database" & "|" & "deleting operation failed from: " & thePath, False, False, True, True)
                             Exit Try
