@@ -940,8 +940,8 @@ Public Module ClassProspectingMgnt
         End Function
 
         ''' <summary>
-        ''' This overload names the table columns by the stored element names, the dictionary keys.
-        ''' The grid overload uses the values instead.
+        ''' Like the grid overload, this one names the columns by the chosen column names, the
+        ''' dictionary values.
         ''' </summary>
         Public Function UpdateColumnsTable(ByRef theTable As DataTable) As Boolean
 
@@ -955,7 +955,7 @@ Public Module ClassProspectingMgnt
 
                 If theTable.Columns.Count > 0 Then theTable.Columns.Clear()
 
-                For Each aKey As String In GetXmlColumns("Columns").Keys
+                For Each aKey As String In GetXmlColumns("Columns").Values
 
                     theTable.Columns.Add(aKey)
 
