@@ -245,7 +245,7 @@ Partial Public Class CompanyDialog
     Private Sub TextCompany_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TextCompany.Click
         Try
 
-            OK_Button.Enabled = Len(TextCompany.Text) > 0
+            OK_Button.Enabled = (Len(TextGroup.Text) > 0 Or Len(TextCompany.Text) > 0)
             ' The Outlook export button follows the OK button here, and only in this handler.
             OutlookLinkedExport.Enabled = OK_Button.Enabled
         Catch ex As Exception
@@ -339,6 +339,7 @@ Partial Public Class CompanyDialog
             End If
 
         Catch ex As Exception
+            searching = False
             LibraryGlobal.ErrorListMgnt.AddError(InfoLabel & "- searching city operation failed: " & TextZipCode.Text & "|" & ex.Message)
         Finally
             AList = Nothing
@@ -415,6 +416,7 @@ Partial Public Class CompanyDialog
             End If
 
         Catch ex As Exception
+            searching = False
             LibraryGlobal.ErrorListMgnt.AddError(InfoLabel & "- searching zipcode operation failed: " & TextCity.Text & "|" & ex.Message)
         Finally
             AList = Nothing
