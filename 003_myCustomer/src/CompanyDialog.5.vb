@@ -193,6 +193,8 @@ Partial Public Class CompanyDialog
                         ' returns True.
                         If linksPro(NewName).Display(NewName, True) Then
                             Me.ComboLink.SelectedIndex = ComboLink.Items.Add(NewName)
+                        Else
+                            linksPro.Remove(NewName)
                         End If
                     End If
                 End If
@@ -212,6 +214,10 @@ Partial Public Class CompanyDialog
                     ' For a new name, the current link is copied under that name first. The
                     ' original stays in place until Display confirms the edit. If the copy fails,
                     ' the new key is removed again and the original is left as it was.
+                    If NewName <> ComboLink.Text AndAlso linksPro.ContainsKey(NewName) Then
+                        ErrorListMgnt.AddError("Link name already in use.|Edit operation failed.", True, False, True, True, LogEventManagement.TypeOfLog.Error)
+                        Exit Sub
+                    End If
                     If Not linksPro.ContainsKey(NewName) Then
                         linksPro.Add(NewName, New ExternalLinkMgnt.ClassExternalLink(ExternalLinkMgnt.ExternalType.None, logActivity, False))
                         If Not linksPro(Me.ComboLink.Text).CopyTo(linksPro(NewName), True) Then
@@ -230,6 +236,8 @@ Partial Public Class CompanyDialog
                         linksPro.Remove(ComboLink.Text)
                         ComboLink.Items.Remove(ComboLink.Text)
                         Me.ComboLink.SelectedIndex = ComboLink.Items.Add(NewName)
+                    ElseIf NewName <> ComboLink.Text Then
+                        linksPro.Remove(NewName)
                     End If
                 End If
                 EnableListLink()
@@ -258,8 +266,9 @@ Partial Public Class CompanyDialog
                         If Not IO.File.Exists(Arg) Then
                             Exit Sub
                         End If
-                        ' Parameters are appended after a single space.
-                        Arg &= " " & linksPro(Me.ComboLink.Text).Parameters
+                        ' Parameters are passed as arguments, apart from the executable path.
+                        Diagnostics.Process.Start(Arg, linksPro(Me.ComboLink.Text).Parameters)
+                        Exit Sub
                     Case ExternalLinkMgnt.ExternalType.Internet
                         Arg &= " " & linksPro(Me.ComboLink.Text).Parameters
                     Case ExternalLinkMgnt.ExternalType.Email
