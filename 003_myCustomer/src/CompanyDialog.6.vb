@@ -194,9 +194,9 @@ Partial Public Class CompanyDialog
                 ' Add in custom List
                 If Len(contactCard.Mailer) > 0 Then GridViewMgnt.AddRow(DataGridCustom, New String() {"Mailer", contactCard.Mailer}, False)
 
-                ' Only values above zero are added, so a coordinate of 0 is treated as unset.
-                If contactCard.Longitude > 0 Then GridViewMgnt.AddRow(DataGridCustom, New String() {"Longitude", contactCard.Longitude.ToString}, False)
-                If contactCard.Latitude > 0 Then GridViewMgnt.AddRow(DataGridCustom, New String() {"Latitude", contactCard.Latitude.ToString}, False)
+                ' Only non-zero values are added, so a coordinate of 0 is treated as unset.
+                If contactCard.Longitude <> 0 Then GridViewMgnt.AddRow(DataGridCustom, New String() {"Longitude", contactCard.Longitude.ToString}, False)
+                If contactCard.Latitude <> 0 Then GridViewMgnt.AddRow(DataGridCustom, New String() {"Latitude", contactCard.Latitude.ToString}, False)
 
                 ' Set all Contact references or External links
                 If contactCard.Sources.Count > 0 Then
@@ -218,8 +218,8 @@ Partial Public Class CompanyDialog
                                 TextWebSite.Text = vCardWebsite.Url
                             Else
                                 ' Add new record
-                                linksPro.Add(vCardWebsite.Url, New ClassExternalLink(ExternalType.Website, logActivity, False))
-                                If linksPro.ContainsKey(vCardWebsite.Url) Then
+                                If Not linksPro.ContainsKey(vCardWebsite.Url) Then
+                                    linksPro.Add(vCardWebsite.Url, New ClassExternalLink(ExternalType.Website, logActivity, False))
                                     linksPro.Item(vCardWebsite.Url).Data = vCardWebsite.Url
                                     ComboLink.Items.Add(vCardWebsite.Url)
                                 End If
