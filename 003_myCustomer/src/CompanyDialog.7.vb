@@ -169,17 +169,17 @@ Partial Public Class CompanyDialog
                         ' active language.
                         Select Case elem.Cells(0).Value.ToString.ToUpper
                             Case "Longitude".ToUpper()
-                                If (IsNumeric(elem.Cells(0).Value.ToString)) Then
-                                    myvCard.Longitude = CSng(elem.Cells(0).Value.ToString)
+                                If (IsNumeric(elem.Cells(1).Value)) Then
+                                    myvCard.Longitude = CSng(elem.Cells(1).Value.ToString)
                                 End If
                             Case "Latitude".ToUpper()
-                                If (IsNumeric(elem.Cells(0).Value.ToString)) Then
-                                    myvCard.Latitude = CSng(elem.Cells(0).Value.ToString)
+                                If (IsNumeric(elem.Cells(1).Value)) Then
+                                    myvCard.Latitude = CSng(elem.Cells(1).Value.ToString)
                                 End If
                             Case "Mailer".ToUpper()
-                                myvCard.Mailer = elem.Cells(0).Value.ToString
+                                If elem.Cells(1).Value IsNot Nothing Then myvCard.Mailer = elem.Cells(1).Value.ToString
                             Case LanguageMgnt.GetClassLabel("Company", 49, Nothing, False).ToUpper()
-                                myvCard.Department = elem.Cells(0).Value.ToString
+                                If elem.Cells(1).Value IsNot Nothing Then myvCard.Department = elem.Cells(1).Value.ToString
                         End Select
 
                     End If
@@ -236,7 +236,7 @@ Partial Public Class CompanyDialog
     ' Delete History rows
     Private Function DeleteHistoryRows() As Boolean
         ' The function returns True only when the user confirmed and the selected rows were
-        ' removed. The UserDeletingRow handler relies on this.
+        ' removed.
         DeleteHistoryRows = False
         Try
             If DataGridHistory.SelectedRows.Count > 0 Then
@@ -459,11 +459,10 @@ Partial Public Class CompanyDialog
 
     Private Sub DataGridHistory_UserDeletingRow(ByVal sender As Object, ByVal e As DataGridViewRowCancelEventArgs) Handles DataGridHistory.UserDeletingRow
         Try
-            ' Declining the confirmation, or having no selected row, cancels the grid's own delete
-            ' so the row stays in place.
-            If DeleteHistoryRows() = False Then
-                e.Cancel = True
-            End If
+            ' DeleteHistoryRows asks for confirmation and removes the selected rows itself, so
+            ' the grid's own delete is always cancelled.
+            DeleteHistoryRows()
+            e.Cancel = True
 
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- deleting grid History operation failed" & "|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
