@@ -96,9 +96,9 @@ Partial Public Class CompanyDialog
             ' RowCount includes the new-row placeholder when users are allowed to add rows.
             Me.ToolInvoiceCount.Text = Me.DataGridInvoice.RowCount.ToString
             ' With no sorted column there is nothing to re-apply. Otherwise rows added later are
-            ' sorted ascending on that column.
+            ' sorted on that column in its current direction.
             If Me.DataGridInvoice.Rows Is Nothing Or Me.DataGridInvoice.SortedColumn Is Nothing Then Return
-            Me.DataGridInvoice.Sort(Me.DataGridInvoice.SortedColumn, System.ComponentModel.ListSortDirection.Ascending)
+            Me.DataGridInvoice.Sort(Me.DataGridInvoice.SortedColumn, If(Me.DataGridInvoice.SortOrder = System.Windows.Forms.SortOrder.Descending, System.ComponentModel.ListSortDirection.Descending, System.ComponentModel.ListSortDirection.Ascending))
         Catch ex As Exception
             ErrorListMgnt.AddError(Me.InfoLabel & "- adding Invoice row operation failed.|" & ex.Message, False, False)
         Finally
@@ -181,7 +181,7 @@ Partial Public Class CompanyDialog
             ' The grip is drawn unless the global "Splitter" preference turns it off. It defaults
             ' to True.
             If PreferencesMgnt.GetPreferences("Splitter", True, "Global") = True Then
-                Dim miniSplitVertical As Image = My.Resources.SplitVertical
+                Using miniSplitVertical As Image = My.Resources.SplitVertical
                 'default centering mode: middle
                 Dim locDefault As Point = theSplitVertical.SplitterRectangle.Location
                 ' Only Y is centred, and X stays at the splitter's left edge. Example: a height of
@@ -190,6 +190,7 @@ Partial Public Class CompanyDialog
                 Dim newRectangle As New Rectangle() With {.Location = locDefault, .Size = miniSplitVertical.Size}
                 ' The whole source image is drawn at its native size.
                 e.Graphics.DrawImage(miniSplitVertical, newRectangle, 0, 0, miniSplitVertical.Width, miniSplitVertical.Height, GraphicsUnit.Pixel)
+                End Using
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError(Me.InfoLabel & "- painting vertical splitter content operation failed.|" & ex.Message, False, False)
