@@ -202,7 +202,7 @@ ErrorHandler:
                         countValue.Add(key, (CInt(theRow("count"))).ToString)
                     End If
                     ' Compute total
-                    theTotal += CInt(countValue.Item(key))
+                    theTotal += CInt(theRow("count"))
                 Next
                 key = Nothing
 
@@ -229,7 +229,7 @@ ErrorHandler:
                         countValue.Add(key, (CInt(theRow("count"))).ToString)
                     End If
                     ' Compute total
-                    theTotal += CInt(countValue.Item(key))
+                    theTotal += CInt(theRow("count"))
                 Next
                 key = Nothing
 
@@ -256,7 +256,7 @@ ErrorHandler:
                         countValue.Add(key, (CInt(theRow("count"))).ToString)
                     End If
                     ' Compute total
-                    theTotal += CInt(countValue.Item(key))
+                    theTotal += CInt(theRow("count"))
                 Next
                 key = Nothing
 
