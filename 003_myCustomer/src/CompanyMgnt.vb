@@ -575,6 +575,14 @@ Public Module CompanyMgnt
 
         End Function
 
+        ''' <summary>
+        ''' Adds back the statistics of the company as stored in XML.
+        ''' </summary>
+        Private Sub RestoreStatistics(ByVal idCompany As Long)
+            Dim storedCompany As New ClassCompanyView(MyBase.logActivity)
+            If storedCompany.SetFromXml(Me, idCompany, XmlCompanies, 0) Then AddStatistics(storedCompany)
+        End Sub
+
         Private Sub SubstractStatistics(ByVal theCompany As ClassCompanyView)
 
             ' Every counter here is floored at 0: removing 3 phones from a total of 2 leaves 0,
@@ -1525,7 +1533,7 @@ Public Module CompanyMgnt
                 If theTable.Rows.Count > 0 Then theTable.Rows.Clear()
                 If theTable.Columns.Count > 0 Then theTable.Columns.Clear()
 
-                For Each itemKey As String In GetXmlColumns().Keys
+                For Each itemKey As String In GetXmlColumns().Values
                     theTable.Columns.Add(itemKey)
                 Next
 
@@ -2013,11 +2021,9 @@ Public Module CompanyMgnt
                     Exit Function
                 End If
 
-                ' Statistics are subtracted from the loaded values before the node is removed,
-                ' because the record cannot be read once it is gone.
-                SubstractStatistics(theCompany)
-
+                ' Statistics are subtracted from the loaded values once the node is removed.
                 If theCompany.DeleteXmlNode(Me, XmlCompanies, False, True) Then
+                    SubstractStatistics(theCompany)
                     If dontSaveDB Then Return True
                     Return Save()
                 End If
@@ -2699,9 +2705,12 @@ Public Module CompanyMgnt
                                         MyBase.logIt("Successful of Company card setting from Winow interface.", False, False, EventLogEntryType.Information)
                                         Save()
                                         Display = theCompany.Id.ToString
+                                    Else
+                                        RestoreStatistics(idCompany)
                                     End If
                                 Else
                                     AddError("Set From Window Dialog." & "|" & "Unable to update Company values from Window dialog", True, False, True, True, TypeOfLog.ERROR)
+                                    RestoreStatistics(idCompany)
                                     Exit Function
                                 End If
                             End If
@@ -2710,13 +2719,12 @@ Public Module CompanyMgnt
                             If theCompany IsNot Nothing Then
                                 MyBase.logIt("Deleting company card.", False, False, EventLogEntryType.Information)
 
-                                ' Statistics are taken from the loaded card before its node is
+                                ' Statistics are taken from the loaded card once its node is
                                 ' removed.
-                                SubstractStatistics(theCompany)
-
                                 If Not theCompany.DeleteXmlNode(Me, XmlCompanies, False, True) Then
                                     Exit Function
                                 End If
+                                SubstractStatistics(theCompany)
 
                                 ' The database is saved right after the deletion, and Display
                                 ' still returns Nothing in this mode.
@@ -3035,6 +3043,7 @@ Public Module CompanyMgnt
                                         savedComNr = CommonCount
                                     Catch ex As Exception
                                         AddError(MyBase.InfoLabel & "- inserting Common data to SQLite operation failed: " & CommonCount & "|" & ex.Message, False, False, True, True, TypeOfLog.ERROR)
+                                        ClassContactDB.RollbackOpenTransaction(theCmd.Connection)
                                     End Try
 
                                     Try
@@ -3049,6 +3058,7 @@ Public Module CompanyMgnt
                                         theCmd.ExecuteNonQuery()
                                     Catch ex As Exception
                                         AddError(MyBase.InfoLabel & "- inserting Company data to SQLite operation failed: " & theCompany.Id & "|" & ex.Message, False, False, True, True, TypeOfLog.ERROR)
+                                        ClassContactDB.RollbackOpenTransaction(theCmd.Connection)
                                         ' When the company row cannot be written, that company's
                                         ' streets, phones and other child rows are skipped too,
                                         ' and it is not counted in the returned total.
@@ -3274,6 +3284,7 @@ Public Module CompanyMgnt
                             photoNode = Nothing
                         End If
                     Next
+                    SaveVCardNodes = True
                 End If
 
             Catch ex As Exception
