@@ -354,7 +354,7 @@ Partial Public Class ContactDialog
                 ToolInvoiceTypeList.Items.Add(LanguageMgnt.GetControlLabel("InvoiceDialog", "LabelShipper", Nothing, False))
                 ToolInvoiceTypeList.Items.Add(LanguageMgnt.GetControlLabel("InvoiceDialog", "LabelRecipient", Nothing, False))
                 ToolInvoiceTypeList.Items.Add(LanguageMgnt.GetControlLabel("InvoiceDialog", "LabelDelivry", Nothing, False))
-                ToolInvoiceTypeList.SelectedItem = ToolInvoiceTypeList.Items.Add("")
+                ToolInvoiceTypeList.SelectedIndex = ToolInvoiceTypeList.Items.Add("")
                 ToolInvoiceTypeList_SelectedIndexChanged(sender, e)
                 ' The type list is usable only when currentId is positive.
                 ToolInvoiceTypeList.Enabled = If(currentId > 0, True, False)
