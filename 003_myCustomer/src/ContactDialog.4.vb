@@ -289,13 +289,12 @@ Partial Public Class ContactDialog
 
     ''' <summary>
     ''' Deleting with the keyboard goes through the same confirmation as the toolbar. If the user
-    ''' declines or nothing is selected, the grid's own deletion is cancelled and the row stays.
+    ''' declines or nothing is selected, the rows stay. The grid's own deletion is always cancelled.
     ''' </summary>
     Private Sub DataGridHistory_UserDeletingRow(sender As System.Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles DataGridHistory.UserDeletingRow
         Try
-            If Not DeleteHistoryRows() Then
-                e.Cancel = True
-            End If
+            e.Cancel = True
+            DeleteHistoryRows()
         Catch ex As Exception
             ErrorListMgnt.AddError("ContactDialog- deleting grid History operation failed|" + ex.Message)
         End Try
