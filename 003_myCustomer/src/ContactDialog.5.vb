@@ -11,6 +11,7 @@ Partial Public Class ContactDialog
         Static RunSub As Boolean = False
         Dim theClaZipCode As ClassZipCode = Nothing
         Dim theColZipCode As Collection = Nothing
+        Dim theSetRunSub As Boolean = False
 
         Try
             If RunSub Then Exit Sub
@@ -19,6 +20,7 @@ Partial Public Class ContactDialog
             If theZipData IsNot Nothing And Len(TextZipCode.Text) > 0 Then
 
                 RunSub = True
+                theSetRunSub = True
 
                 theColZipCode = theZipData.GetIt(TextZipCode.Text, ZipType.ZipCode, ZipType.All, False)
 
@@ -87,6 +89,7 @@ Partial Public Class ContactDialog
         Finally
             theClaZipCode = Nothing
             theColZipCode = Nothing
+            If theSetRunSub Then RunSub = False
         End Try
     End Sub
 
@@ -97,6 +100,7 @@ Partial Public Class ContactDialog
         Static RunSub As Boolean = False
         Dim theColZipCode As Collection = Nothing
         Dim theClaZipCode As ClassZipCode = Nothing
+        Dim theSetRunSub As Boolean = False
 
         Try
             If RunSub Then Exit Sub
@@ -116,6 +120,7 @@ Partial Public Class ContactDialog
                 If Len(TextZipCode.Text) > 0 Then Exit Sub
 
                 RunSub = True
+                theSetRunSub = True
 
                 theColZipCode = theZipData.GetIt(TextCity.Text, ZipType.City, ZipType.All, False)
 
@@ -176,6 +181,7 @@ Partial Public Class ContactDialog
         Finally
             theColZipCode = Nothing
             theClaZipCode = Nothing
+            If theSetRunSub Then RunSub = False
         End Try
     End Sub
 
