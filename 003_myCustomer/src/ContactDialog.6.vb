@@ -126,7 +126,7 @@ Partial Public Class ContactDialog
                 ' Categories are stored as one ";"-separated string. Each one not already present
                 ' is added unchecked, keyed by its name.
                 Dim myData As String = myAddressBook.GetCategories("Contact")
-                If Split(myData, ";").Length > 0 Then
+                If Len(myData) > 0 Then
                     For Each myCategory As String In Split(myData, ";")
                         If myReturn.Contains(myCategory) = False Then myReturn.Add(myCategory & "]#[" & False, myCategory)
                     Next
