@@ -334,12 +334,12 @@ Partial Public Class ContactDialog
                         GridViewMgnt.AddRow(DataGridCustom, {"Mailer", theCard.Mailer})
                     End If
 
-                    ' Zero is taken as not set; only values above zero are listed.
-                    If theCard.Longitude > 0 Then
+                    ' Zero is taken as not set; only other values are listed.
+                    If theCard.Longitude <> 0 Then
                         GridViewMgnt.AddRow(DataGridCustom, {"Longitude", theCard.Longitude.ToString})
                     End If
 
-                    If theCard.Latitude > 0 Then
+                    If theCard.Latitude <> 0 Then
                         GridViewMgnt.AddRow(DataGridCustom, {"Latitude", theCard.Latitude.ToString})
                     End If
 
