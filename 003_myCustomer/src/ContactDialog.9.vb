@@ -210,17 +210,17 @@ Partial Public Class ContactDialog
                                 Dim theType As String = theRow.Cells(0).Value.ToString.ToUpper
                                 Select Case theType
                                     Case "Longitude".ToUpper
-                                        If IsNumeric(theRow.Cells(0).Value.ToString) = True Then
-                                            theCard.Longitude = CSng(theRow.Cells(0).Value.ToString)
+                                        If IsNumeric(Convert.ToString(theRow.Cells(1).Value)) = True Then
+                                            theCard.Longitude = CSng(Convert.ToString(theRow.Cells(1).Value))
                                         End If
                                     Case "Latitude".ToUpper
-                                        If IsNumeric(theRow.Cells(0).Value.ToString) = True Then
-                                            theCard.Latitude = CSng(theRow.Cells(0).Value.ToString)
+                                        If IsNumeric(Convert.ToString(theRow.Cells(1).Value)) = True Then
+                                            theCard.Latitude = CSng(Convert.ToString(theRow.Cells(1).Value))
                                         End If
                                     Case "Mailer".ToUpper
-                                        theCard.Mailer = theRow.Cells(0).Value.ToString
+                                        theCard.Mailer = Convert.ToString(theRow.Cells(1).Value)
                                     Case LanguageMgnt.GetClassLabel("Company", 49).ToUpper
-                                        theCard.Department = theRow.Cells(0).Value.ToString
+                                        theCard.Department = Convert.ToString(theRow.Cells(1).Value)
                                 End Select
                             End If
                         End If
