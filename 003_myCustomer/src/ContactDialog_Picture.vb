@@ -84,13 +84,14 @@ Partial Public Class ContactDialog
     End Sub
 
     ''' <summary>
-    ''' A False result from deleteLinkRows cancels the deletion. If it throws, e.Cancel is still
-    ''' False and the row is deleted anyway.
+    ''' deleteLinkRows asks and removes the selected rows itself, so the grid's own deletion is
+    ''' always cancelled.
     ''' </summary>
     Private Sub DataGridLink_UserDeletingRow(sender As Object, e As DataGridViewRowCancelEventArgs) Handles DataGridLink.UserDeletingRow
         Try
             'ask confirmation for line deletion
-            If Not deleteLinkRows() Then e.Cancel = True
+            e.Cancel = True
+            deleteLinkRows()
         Catch ex As Exception
             ErrorListMgnt.AddError("ContactDialog- Link user deleting operation failed|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
         End Try
