@@ -218,7 +218,7 @@ Public Class ContactMetricDialog
                     End If
 
                     ' save total number
-                    theTotal = theTotal + CInt(graphDic(theKey))
+                    theTotal = theTotal + CInt(theRow("count"))
                 Next
 
                 ' theKey is cleared so the counter-style legend title is not used for table-based
@@ -259,7 +259,7 @@ Public Class ContactMetricDialog
                     End If
 
                     ' save total number
-                    theTotal = theTotal + CInt(graphDic(theKey))
+                    theTotal = theTotal + CInt(theRow("count"))
                 Next
 
                 theKey = Nothing
@@ -298,7 +298,7 @@ Public Class ContactMetricDialog
                     End If
 
                     ' save total number
-                    theTotal = theTotal + CInt(graphDic(theKey))
+                    theTotal = theTotal + CInt(theRow("count"))
                 Next
 
                 theKey = Nothing
@@ -337,7 +337,7 @@ Public Class ContactMetricDialog
                     End If
 
                     ' save total number
-                    theTotal = theTotal + CInt(graphDic(theKey))
+                    theTotal = theTotal + CInt(theRow("count"))
                 Next
 
                 theKey = Nothing
@@ -376,7 +376,7 @@ Public Class ContactMetricDialog
                     End If
 
                     ' save total number
-                    theTotal = theTotal + CInt(graphDic(theKey))
+                    theTotal = theTotal + CInt(theRow("count"))
                 Next
 
                 theKey = Nothing
