@@ -18,7 +18,7 @@ Partial Public Class InvoiceDialog
                             ' VAT is taken on the subtotal after the line discount. For example,
                             ' quantity 2, price 50 and discount 10 give a subtotal of 100, a
                             ' discount of 10, and 20 VAT on 90 adds 18.
-                            Dim SubTotal As Decimal = CType(row.Cells("Quantity").Value, Long) * CType(row.Cells("Price").Value, Decimal)
+                            Dim SubTotal As Decimal = CType(row.Cells("Quantity").Value, Decimal) * CType(row.Cells("Price").Value, Decimal)
                             If IsNumeric(row.Cells("Discount").Value) Then
                                 myDiscount += SubTotal * CType(row.Cells("Discount").Value, Decimal) / 100
                                 SubTotal -= SubTotal * CType(row.Cells("Discount").Value, Decimal) / 100
@@ -175,7 +175,7 @@ Partial Public Class InvoiceDialog
 
 
             ' Enable Button of List View depending on the existence of items
-            If SetShipper.Items IsNot Nothing Then
+            If SetShipper.Items.Count > 0 Then
                 ButtonShipperClear.Enabled = True
                 ' As there is user information, Button "Refresh" is enabled, to get the associated addressBook Entry
                 If SetShipper.Tag IsNot Nothing AndAlso Split(SetShipper.Tag.ToString, "]|[").Count >= 3 Then
@@ -185,7 +185,7 @@ Partial Public Class InvoiceDialog
                     ButtonShipperEmail.Enabled = If(Len(GetEmailAddress(SetShipper)) > 0, True, False)
                 End If
             End If
-            If SetRecipient.Items IsNot Nothing Then
+            If SetRecipient.Items.Count > 0 Then
                 ButtonRecipientClear.Enabled = True
                 ' As there is user information, Button "Refresh" is enabled, to get the associated addressBook Entry
                 If SetRecipient.Tag IsNot Nothing AndAlso Split(SetRecipient.Tag.ToString, "]|[").Count >= 3 Then
@@ -195,7 +195,7 @@ Partial Public Class InvoiceDialog
                     ButtonRecipientEmail.Enabled = If(Len(GetEmailAddress(SetRecipient)) > 0, True, False)
                 End If
             End If
-            If SetDelivry.Items IsNot Nothing Then
+            If SetDelivry.Items.Count > 0 Then
                 ButtonDelivryClear.Enabled = True
                 ' As there is user information, Button "Refresh" is enabled, to get the associated addressBook Entry
                 If SetDelivry.Tag IsNot Nothing AndAlso Split(SetDelivry.Tag.ToString, "]|[").Count >= 3 Then
@@ -241,7 +241,7 @@ Partial Public Class InvoiceDialog
             If myAddressBook IsNot Nothing Then
                 ' Add saved categories for this file
                 Dim fileCategories As String = myAddressBook.GetCategories("Invoice")
-                If Split(fileCategories, ";").Length > 0 Then
+                If Len(fileCategories) > 0 Then
                     For Each aCat In Split(fileCategories, ";")
                         If Not theList.Contains(aCat) Then
                             theList.Add(aCat & "]#[" & False, aCat) ' Categories in Preferences
@@ -306,6 +306,7 @@ Partial Public Class InvoiceDialog
             BusyMgnt.NotBusy(StatusInfoLabel, "Ok!",, False)
         Catch exp As Exception
             ErrorListMgnt.AddError("InvoiceDlg- setting default list selection operation failed.|" & exp.Message)
+            BusyMgnt.NotBusy(StatusInfoLabel)
         End Try
     End Sub
 
@@ -318,9 +319,8 @@ Partial Public Class InvoiceDialog
             If Len(ListInvoiceType.Text) > 0 Then theId = theId & ListInvoiceType.Text.First
             If Len(ListInvoiceStatus.Text) > 0 _
                 Then theId = theId & ListInvoiceStatus.Text.First
-            ' The date parts are added as numbers, not joined. For example, day 15, hour 10 and
-            ' second 30 add 55 on top of year plus month, and the single sum is appended.
-            theId = theId & String.Concat(Now.Year + Now.Month + Now.Day + Now.Hour + Now.Second)
+            ' The date and time of now are appended as yyyyMMddHHmmss.
+            theId = theId & Now.ToString("yyyyMMddHHmmss")
             TextID.Text = theId
 
         Catch exp As Exception
