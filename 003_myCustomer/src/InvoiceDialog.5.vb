@@ -148,7 +148,7 @@ Partial Public Class InvoiceDialog
 
             ButtonShipperClear.Enabled = SelectCompany(SetShipper, PictureLogo)
 
-            If Not SetShipper.Items Is Nothing Then
+            If SetShipper.Items.Count > 0 Then
                 ButtonShipperClear.Enabled = True
                 ' Tag holds the link to the source record, and refreshing needs that link. Phone
                 ' and email are enabled only when the loaded lines yield a number or an address.
@@ -187,7 +187,7 @@ Partial Public Class InvoiceDialog
             ButtonShipperClear.Enabled = SelectContact(SetShipper, PictureLogo)
 
 
-            If Not SetShipper.Items Is Nothing Then
+            If SetShipper.Items.Count > 0 Then
                 ButtonShipperClear.Enabled = True
                 ButtonShipperRefresh.Enabled = IIf(SetShipper.Tag Is Nothing, False, True)
                 ButtonShipperPhone.Enabled = IIf(Len(GetPhoneAddress(SetShipper)) > 0, True, False)
@@ -231,7 +231,7 @@ Partial Public Class InvoiceDialog
         Try
 
             If SetShipper.Tag Is Nothing Then ButtonShipperPhone.Enabled = False
-            If Len(SetShipper.Tag.ToString) <= 0 Then ButtonShipperPhone.Enabled = False
+            If SetShipper.Tag IsNot Nothing AndAlso Len(SetShipper.Tag.ToString) <= 0 Then ButtonShipperPhone.Enabled = False
 
             BusyMgnt.Busy(StatusInfoLabel, LabelShipper.Text & "...")
             ' The result of the call sets the enabled state, so a failed call leaves the button
@@ -250,7 +250,7 @@ Partial Public Class InvoiceDialog
         Try
 
             If SetShipper.Tag Is Nothing Then ButtonShipperEmail.Enabled = False
-            If Len(SetShipper.Tag.ToString) <= 0 Then ButtonShipperEmail.Enabled = False
+            If SetShipper.Tag IsNot Nothing AndAlso Len(SetShipper.Tag.ToString) <= 0 Then ButtonShipperEmail.Enabled = False
 
             BusyMgnt.Busy(StatusInfoLabel, LabelShipper.Text & "...")
 
@@ -330,6 +330,7 @@ Partial Public Class InvoiceDialog
 
         Catch ex As Exception
             ErrorListMgnt.AddError("InvoiceDlg- setting default Shipper selection operation failed." & "|" & ex.Message, True, , True, True)
+            BusyMgnt.NotBusy(StatusInfoLabel)
         End Try
     End Sub
 
@@ -408,7 +409,7 @@ Partial Public Class InvoiceDialog
             ' No logo box is passed here. Only the shipper side takes PictureLogo.
             ButtonRecipientClear.Enabled = SelectCompany(SetRecipient)
 
-            If Not SetRecipient.Items Is Nothing Then
+            If SetRecipient.Items.Count > 0 Then
                 ButtonRecipientClear.Enabled = True
                 ButtonRecipientRefresh.Enabled = IIf(SetRecipient.Tag Is Nothing, False, True)
                 ButtonRecipientPhone.Enabled = IIf(Len(GetPhoneAddress(SetRecipient)) > 0, True, False)
@@ -443,7 +444,7 @@ Partial Public Class InvoiceDialog
 
             ButtonRecipientClear.Enabled = SelectContact(SetRecipient)
 
-            If Not SetRecipient.Items Is Nothing Then
+            If SetRecipient.Items.Count > 0 Then
                 ButtonRecipientClear.Enabled = True
                 ButtonRecipientRefresh.Enabled = IIf(SetRecipient.Tag Is Nothing, False, True)
                 ButtonRecipientPhone.Enabled = IIf(Len(GetPhoneAddress(SetRecipient)) > 0, True, False)
@@ -483,7 +484,7 @@ Partial Public Class InvoiceDialog
         Try
 
             If SetRecipient.Tag Is Nothing Then ButtonRecipientPhone.Enabled = False
-            If Len(SetRecipient.Tag.ToString) <= 0 Then ButtonRecipientPhone.Enabled = False
+            If SetRecipient.Tag IsNot Nothing AndAlso Len(SetRecipient.Tag.ToString) <= 0 Then ButtonRecipientPhone.Enabled = False
 
             BusyMgnt.Busy(StatusInfoLabel, LabelRecipient.Text & "...")
             ' The result of the call sets the enabled state, so a failed call leaves the button
@@ -502,7 +503,7 @@ Partial Public Class InvoiceDialog
         Try
 
             If SetRecipient.Tag Is Nothing Then ButtonRecipientEmail.Enabled = False
-            If Len(SetRecipient.Tag.ToString) <= 0 Then ButtonRecipientEmail.Enabled = False
+            If SetRecipient.Tag IsNot Nothing AndAlso Len(SetRecipient.Tag.ToString) <= 0 Then ButtonRecipientEmail.Enabled = False
 
             BusyMgnt.Busy(StatusInfoLabel, LabelRecipient.Text & "...")
 
