@@ -106,7 +106,7 @@ Partial Public Class InvoiceDialog
             End If
 
             ButtonDelivryClear.Enabled = SelectCompany(SetDelivry, Nothing)
-            If SetDelivry.Items IsNot Nothing Then
+            If SetDelivry.Items.Count > 0 Then
                 ButtonDelivryClear.Enabled = True
                 ' Refresh needs the Tag filled in by the selection. Phone and Email are enabled
                 ' only when a non-empty number or address can be read from the list.
@@ -143,7 +143,7 @@ Partial Public Class InvoiceDialog
             End If
 
             ButtonDelivryClear.Enabled = SelectContact(SetDelivry, Nothing)
-            If SetDelivry.Items IsNot Nothing Then
+            If SetDelivry.Items.Count > 0 Then
                 ButtonDelivryClear.Enabled = True
                 ButtonDelivryRefresh.Enabled = SetDelivry.Tag IsNot Nothing
                 ButtonDelivryPhone.Enabled = Len(GetPhoneAddress(SetDelivry)) > 0
@@ -178,8 +178,10 @@ Partial Public Class InvoiceDialog
 
     Private Sub ButtonDelivryPhone_Click(sender As Object, e As EventArgs) Handles ButtonDelivryPhone.Click
         Try
-            If SetDelivry.Tag Is Nothing Then ButtonDelivryPhone.Enabled = False
-            If Len(SetDelivry.Tag.ToString) <= 0 Then ButtonDelivryPhone.Enabled = False
+            If SetDelivry.Tag Is Nothing OrElse Len(SetDelivry.Tag.ToString) <= 0 Then
+                ButtonDelivryPhone.Enabled = False
+                Exit Sub
+            End If
             BusyMgnt.Busy(StatusInfoLabel, TabRecipientDelivry.Text + "...")
             ' The button stays enabled only when CallThisNumber returns True.
             ButtonDelivryPhone.Enabled = CallThisNumber(GetPhoneAddress(SetDelivry))
@@ -192,8 +194,10 @@ Partial Public Class InvoiceDialog
 
     Private Sub ButtonDelivryEmail_Click(sender As Object, e As EventArgs) Handles ButtonDelivryEmail.Click
         Try
-            If SetDelivry.Tag Is Nothing Then ButtonDelivryEmail.Enabled = False
-            If Len(SetDelivry.Tag.ToString) <= 0 Then ButtonDelivryEmail.Enabled = False
+            If SetDelivry.Tag Is Nothing OrElse Len(SetDelivry.Tag.ToString) <= 0 Then
+                ButtonDelivryEmail.Enabled = False
+                Exit Sub
+            End If
             BusyMgnt.Busy(StatusInfoLabel, LabelDelivry.Text + "...")
             Dim EmailAddress As String = GetEmailAddress(SetDelivry)
 
@@ -361,15 +365,18 @@ Partial Public Class InvoiceDialog
                 ' Stored under the key "Custom", scoped by form name, next to the "Notes" default.
                 If Not SetPreferencesCollList("Custom", theList, Me.Name) Then
                     AddError("InvoiceDlg- recording default custom values operation failed.")
+                    BusyMgnt.NotBusy(StatusInfoLabel)
                 Else
                     ' The "Ok!" status is shown only after the preferences were written.
                     BusyMgnt.NotBusy(StatusInfoLabel, "Ok!")
                 End If
             Else
                 AddError("InvoiceDlg- building list of default custom values operation failed.")
+                BusyMgnt.NotBusy(StatusInfoLabel)
             End If
         Catch ex As Exception
             AddError("InvoiceDlg- setting default custom values operation failed.|" & ex.Message)
+            BusyMgnt.NotBusy(StatusInfoLabel)
         End Try
     End Sub
 
@@ -435,6 +442,7 @@ Partial Public Class InvoiceDialog
             BusyMgnt.NotBusy(StatusInfoLabel, "Ok!")
         Catch ex As Exception
             AddError("InvoiceDlg- setting default notes operation failed.|" & ex.Message)
+            BusyMgnt.NotBusy(StatusInfoLabel)
         End Try
     End Sub
 
