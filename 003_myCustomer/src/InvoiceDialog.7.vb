@@ -112,6 +112,7 @@ Partial Public Class InvoiceDialog
             If DataGridProductService.RowCount > 0 Then
                 If Not GridViewMgnt.DGVtoCollection(RowData, DataGridProductService) Then
                     ErrorListMgnt.AddError("InvoiceDlg- building list of default Product & Service values operation failed.", True, False, True, True)
+                    BusyMgnt.NotBusy(StatusInfoLabel, "")
                     Exit Sub
                 End If
             End If
@@ -119,6 +120,7 @@ Partial Public Class InvoiceDialog
             ' Updating in preference file
             If Not PreferencesMgnt.SetPreferencesCollList("Products", RowData, Me.Name) Then
                 ErrorListMgnt.AddError("InvoiceDlg- recording default Product & Service values operation failed.", True, False, True, True)
+                BusyMgnt.NotBusy(StatusInfoLabel, "")
                 Exit Sub
             End If
 
@@ -126,6 +128,7 @@ Partial Public Class InvoiceDialog
             BusyMgnt.NotBusy(StatusInfoLabel, "Ok!")
         Catch ex As Exception
             ErrorListMgnt.AddError("InvoiceDlg- setting default Product & Service operation failed.|" & ex.Message, True, False, True, True)
+            BusyMgnt.NotBusy(StatusInfoLabel, "")
         End Try
     End Sub
 
@@ -180,10 +183,9 @@ Partial Public Class InvoiceDialog
 
     Private Sub DataGridProductService_UserDeletingRow(sender As Object, e As DataGridViewRowCancelEventArgs) Handles DataGridProductService.UserDeletingRow
         Try
-            ' Delete row(s)
-            If Not DeleteProductServiceRows() Then
-                e.Cancel = True
-            End If
+            ' Delete row(s); they are removed there, so the grid's own deletion is cancelled
+            e.Cancel = True
+            DeleteProductServiceRows()
         Catch ex As Exception
             ErrorListMgnt.AddError("InvoiceDlg- deleting grid Product/Service operation failed.|" & ex.Message, True, False, True, True)
         End Try
