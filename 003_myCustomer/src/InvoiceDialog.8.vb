@@ -93,6 +93,8 @@ Partial Public Class InvoiceDialog
                     ' the delivery total stays untaxed.
                     Me.TextDelivryAmountTax.Text = "0"
                 End If
+            Else
+                Me.TextDelivryAmountTax.Text = "0"
             End If
             Me.TextDelivryCostTotal.Text = FormatCurrency(theAmount)
 
@@ -278,6 +280,7 @@ Partial Public Class InvoiceDialog
 
         Catch ex As Exception
             ErrorListMgnt.AddError("InvoiceDlg- setting current choices as default values operation failed.|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
+            BusyMgnt.NotBusy(Me.StatusInfoLabel)
         End Try
     End Sub
     Private Sub ToolBarPrivateFile_Click(sender As Object, e As EventArgs) Handles ToolBarPrivateFile.Click
