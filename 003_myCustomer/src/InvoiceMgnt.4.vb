@@ -184,7 +184,7 @@ Partial Public Module InvoiceMgnt
                                         Case XmlDelivry
                                             '------------------------------------------------------------------------------------
                                             mErrNo = 6043
-                                            If theTemplate.CheckRecipient.Checked Then
+                                            If theTemplate.CheckDelivry.Checked Then
                                                 xlsSheet.Range(theTemplate.TextColDelivry.Text & theTemplate.TextRowDelivry.Text, theTemplate.TextColDelivry.Text & theTemplate.TextRowDelivry.Text).Value = aAddress1
                                             End If
                                             '------------------------------------------------------------------------------------
