@@ -284,7 +284,7 @@ Partial Public Module InvoiceMgnt
 
                 ' Categories is cleared first so that an updated row does not keep a list from an
                 ' earlier load.
-                If InvoicesTable.Columns.Contains("Categories") Then DataRow("Categories") = Nothing
+                If InvoicesTable.Columns.Contains("Categories") Then DataRow("Categories") = DBNull.Value
                 If theCategory IsNot Nothing Then
                     DataRow("Category") = theCategory.Category
                     ' The Categories column exists only when no CategoryList was given, which is
@@ -522,8 +522,8 @@ Partial Public Module InvoiceMgnt
 
                 Dim theColumns As Dictionary(Of String, String) = GetXmlColumns("Columns")
                 For Each theColumnKey As String In theColumns.Keys
-                    ' Columns are named by the setting keys and take the default String type.
-                    theTable.Columns.Add(theColumnKey)
+                    ' Columns are named by the chosen column names, as in the grid, and take the default String type.
+                    theTable.Columns.Add(theColumns(theColumnKey))
                 Next
 
                 If theTable.Columns.Count > 0 Then UpdateColumnsTable = True
