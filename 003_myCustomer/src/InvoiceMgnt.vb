@@ -66,13 +66,14 @@ Partial Public Module InvoiceMgnt
                     Dim labelIndex As Integer = 1
 
                     If theList Is Nothing Then
-                        ReDim theList(IdLabelType.Length)
+                        ReDim theList(IdLabelType(1) - IdLabelType(0) + 1)
                     End If
 
                     For i As Integer = IdLabelType(0) To IdLabelType(1)
                         ' Each type label is found by its id offset by InvoiceTypeLanguageIndex in
                         ' the invoice language data.
                         theList(labelIndex) = GetClassLabel(InvoiceMgnt.XmlInvoiceDB, i + InvoiceTypeLanguageIndex, Nothing, False)
+                        labelIndex += 1
                     Next
 
                     'Return value
@@ -100,13 +101,14 @@ Partial Public Module InvoiceMgnt
                     Dim labelIndex As Integer = 1
 
                     If theList Is Nothing Then
-                        ReDim theList(IdLabelStatus.Length)
+                        ReDim theList(IdLabelStatus(1) - IdLabelStatus(0) + 1)
                     End If
 
                     For i As Integer = IdLabelStatus(0) To IdLabelStatus(1)
                         ' Status labels are offset by InvoiceStatusLanguageIndex in the same
                         ' language data.
                         theList(labelIndex) = GetClassLabel(InvoiceMgnt.XmlInvoiceDB, i + InvoiceStatusLanguageIndex, Nothing, False)
+                        labelIndex += 1
                     Next
 
                     'Return value
