@@ -391,7 +391,7 @@ Partial Public Class InvoiceTemplate
                     If Not IO.Directory.Exists(aDir) Then aDir = CheckPath(AppMgnt.GetDocumentsPath)
                 End If
             End If
-            Dim aNewFile As String = DialogFileOpen(LanguageMgnt.GetMessage(20), "txt", aDir & StringMgnt.StrBefore(aFile, ".") & ".pdf", LanguageMgnt.GetMessage(16))
+            Dim aNewFile As String = DialogFileOpen(LanguageMgnt.GetMessage(20), "txt", aDir & StringMgnt.StrBefore(aFile, ".") & ".txt", LanguageMgnt.GetMessage(16))
             ' The result is not checked. When nothing was loaded, the fields keep their earlier
             ' values.
             SetTemplateValuesFile(aNewFile)
