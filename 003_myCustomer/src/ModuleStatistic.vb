@@ -228,6 +228,8 @@ Module ModuleStatistic
                     theMonthBegin = 12 - (theMonthBegin * -1)
                     theYearBegin -= 1
                 End If
+            Else
+                theDayBegin -= 8
             End If
 
             ' New Date throws ArgumentOutOfRangeException for a day past the end of the month. The
@@ -248,6 +250,7 @@ Module ModuleStatistic
             Else
                 theDayBegin = Now.Day
                 theMonthBegin = Now.Month - 1
+                theYearBegin = Now.Year
                 If (theMonthBegin <= 0) Then
                     theMonthBegin = 12 - (theMonthBegin * -1)
                     theYearBegin -= 1
@@ -331,6 +334,8 @@ Module ModuleStatistic
                     theMonthBegin = 12 - (theMonthBegin * -1)
                     theYearBegin -= 1
                 End If
+            Else
+                theDayBegin -= 8
             End If
 
             If theDayBegin > 28 And theMonthBegin = 2 Then theDayBegin = 28
@@ -345,6 +350,7 @@ Module ModuleStatistic
             Else
                 theDayBegin = Now.Day
                 theMonthBegin = Now.Month - 1
+                theYearBegin = Now.Year
                 If (theMonthBegin <= 0) Then
                     theMonthBegin = 12 - (theMonthBegin * -1)
                     theYearBegin -= 1
@@ -439,6 +445,8 @@ Module ModuleStatistic
                     theMonthBegin = 12 - (theMonthBegin * -1)
                     theYearBegin -= 1
                 End If
+            Else
+                theDayBegin -= 8
             End If
             If theDayBegin > 28 And theMonthBegin = 2 Then theDayBegin = 28
             If theDayBegin > 30 Then theDayBegin = 30
@@ -450,6 +458,7 @@ Module ModuleStatistic
             Else
                 theDayBegin = Now.Day
                 theMonthBegin = Now.Month - 1
+                theYearBegin = Now.Year
                 If (theMonthBegin <= 0) Then
                     theMonthBegin = 12 - (theMonthBegin * -1)
                     theYearBegin -= 1
@@ -512,6 +521,8 @@ Module ModuleStatistic
                     theMonthBegin = 12 - (theMonthBegin * -1)
                     theYearBegin -= 1
                 End If
+            Else
+                theDayBegin -= 8
             End If
             If theDayBegin > 28 And theMonthBegin = 2 Then theDayBegin = 28
             If theDayBegin > 30 Then theDayBegin = 30
@@ -523,6 +534,7 @@ Module ModuleStatistic
             Else
                 theDayBegin = Now.Day
                 theMonthBegin = Now.Month - 1
+                theYearBegin = Now.Year
                 If (theMonthBegin <= 0) Then
                     theMonthBegin = 12 - (theMonthBegin * -1)
                     theYearBegin -= 1
