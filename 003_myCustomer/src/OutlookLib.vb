@@ -780,7 +780,7 @@ Public Module OutlookLib
             If Len(contactView.Contact.lastName) <= 0 Then
                 contactView.Contact.lastName = contactView.Contact.surName
             End If
-            If Len(contactView.Contact.lastName) > 0 Then contactView.Contact.lastName = contactView.Contact.lastName.ToUpperInvariant
+            If majName And Len(contactView.Contact.lastName) > 0 Then contactView.Contact.lastName = contactView.Contact.lastName.ToUpperInvariant
 
             idxError = 20
             ' When Outlook has no first or last name, the last name is replaced after the
@@ -857,16 +857,15 @@ Public Module OutlookLib
             If IsDate(outlookItem.Birthday) Then
                 If contactView.Contact.Celebration Is Nothing Then contactView.Contact.Celebration = New Dictionary(Of ClassPersonMgnt.CelebrationType, DateTime)
                 idxError = 51
-                ' Dictionary.Add refuses a key already present. A contact that already holds a
-                ' birthday therefore raises an exception here and the call returns False with
-                ' ERR-#51; the anniversary behaves the same way with ERR-#52.
-                contactView.Contact.Celebration.Add(ClassPersonMgnt.CelebrationType.Birthday, outlookItem.Birthday)
+                ' Assigning through the key replaces a date already present, so a contact that
+                ' already holds a birthday is updated; the anniversary behaves the same way.
+                contactView.Contact.Celebration.Item(ClassPersonMgnt.CelebrationType.Birthday) = outlookItem.Birthday
             End If
             ' Anniversary date
             If IsDate(outlookItem.Anniversary) Then
                 If contactView.Contact.Celebration Is Nothing Then contactView.Contact.Celebration = New Dictionary(Of ClassPersonMgnt.CelebrationType, DateTime)
                 idxError = 52
-                contactView.Contact.Celebration.Add(ClassPersonMgnt.CelebrationType.Celebration, outlookItem.Anniversary)
+                contactView.Contact.Celebration.Item(ClassPersonMgnt.CelebrationType.Celebration) = outlookItem.Anniversary
             End If
 
             ' Category
@@ -1079,10 +1078,11 @@ Public Module OutlookLib
             ' Category
             If Not contactView.theCategory Is Nothing Then
                 For Each it In contactView.theCategory.CategorySelected
-                    ' Local categories are appended after those the item already holds, joined by
-                    ' ";". For example, an item holding "A" with local "A", "B" ends with "A;A;B".
+                    ' Local categories missing from the item are appended after those it already
+                    ' holds, joined by ";". For example, an item holding "A" with local "A", "B"
+                    ' ends with "A;B".
                     If Len(outlookItem.Categories) > 0 Then
-                        outlookItem.Categories += ";" & it
+                        If Not Split(outlookItem.Categories, ";").Select(Function(c) Trim(c)).Contains(Trim(it)) Then outlookItem.Categories += ";" & it
                     Else
                         outlookItem.Categories = it
                     End If
@@ -1765,7 +1765,8 @@ Public Module OutlookLib
         ''' <summary>
         ''' Finds the executable through App Paths, first under the current user (default value),
         ''' then under the local machine ("Path" value). With blnFullPath, the upper-cased file name
-        ''' is appended to the value read, so a Path of "C:\Office\" yields "C:\Office\OUTLOOK.EXE".
+        ''' is appended to a value read that does not already end with it, so a Path of
+        ''' "C:\Office\" yields "C:\Office\OUTLOOK.EXE".
         ''' </summary>
         Private Function GetComponentPath(_component As MSOfficeApp, Optional blnFullPath As Boolean = False) As String
             GetComponentPath = Nothing
@@ -1800,12 +1801,14 @@ Public Module OutlookLib
                     regKey = regKey.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\App Paths\" & AppName, False)
                     If Not IsNothing(regKey) Then
                         strPath = regKey.GetValue(String.Empty).ToString
-                        If blnFullPath = True Then
+                        If blnFullPath = True AndAlso Not strPath.ToUpper.EndsWith(AppName) Then
                             strPath &= AppName
                         End If
                     End If
                 Catch
                     logIt(Me.InfoLabel & "- searching component path in CURRENT_USER operation failed.")
+                Finally
+                    If Not IsNothing(regKey) Then regKey.Close()
                 End Try
 
                 regKey = Registry.LocalMachine
