@@ -385,7 +385,7 @@ Partial Public Class ProductDialog
                 ' Database categories arrive as one string separated by ";" and are added only
                 ' when their name is not already a key.
                 Dim defaultCategories As String = myAddressBook.GetCategories("Product")
-                If Split(defaultCategories, ";").Length > 0 Then
+                If Len(defaultCategories) > 0 Then
                     For Each category As String In Split(defaultCategories, ";")
                         If Not userCategoryFull.Contains(category) Then
                             userCategoryFull.Add(category & "]#[" & False, category)
