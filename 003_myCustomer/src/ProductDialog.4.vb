@@ -71,7 +71,8 @@ Partial Public Class ProductDialog
     Private Sub DataGridHistory_UserDeletingRow(sender As Object, e As DataGridViewRowCancelEventArgs) Handles DataGridHistory.UserDeletingRow
 
         Try
-            If Not DeleteHistoryRows() Then e.Cancel = True
+            DeleteHistoryRows()
+            e.Cancel = True
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- deleting grid History operation failed|" & ex.Message, True)
         Finally
@@ -332,7 +333,8 @@ Partial Public Class ProductDialog
     Private Sub DataGridLink_UserDeletingRow(sender As Object, e As DataGridViewRowCancelEventArgs) Handles DataGridLink.UserDeletingRow
 
         Try
-            If Not deleteLinkRows() Then e.Cancel = True
+            deleteLinkRows()
+            e.Cancel = True
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- Link user deleting operation failed|" & ex.Message, True)
         Finally
@@ -350,7 +352,7 @@ Partial Public Class ProductDialog
             Dim theSplitContainer As SplitContainer = sender
             If theSplitContainer.SplitterWidth <> 9 Then theSplitContainer.SplitterWidth = 9
             If PreferencesMgnt.GetPreferences("Splitter", True, "Global") Then
-                Dim theImage As Image = My.Resources.SplitVertical
+                Using theImage As Image = My.Resources.SplitVertical
                 Dim thePoint As Point = theSplitContainer.SplitterRectangle.Location
                 thePoint.Y = thePoint.Y + (theSplitContainer.SplitterRectangle.Height - theImage.Height) / 2
                 Dim theDestinyRectangle As Rectangle = New Rectangle With {
@@ -358,6 +360,7 @@ Partial Public Class ProductDialog
                     .Size = theImage.Size
                 }
                 e.Graphics.DrawImage(theImage, theDestinyRectangle, 0, 0, theImage.Width, theImage.Height, GraphicsUnit.Pixel)
+                End Using
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- painting vertical splitter content operation failed.|" & ex.Message)
