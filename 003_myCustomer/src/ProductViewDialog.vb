@@ -184,7 +184,13 @@ Public Class ProductViewDialog
 
                 Case "Long", "Decimal", "Percent"
 
-                    If Not IsNumeric(e.Label.ToString) Then e.CancelEdit = True
+                    If Not IsNumeric(e.Label.ToString) Then
+                        e.CancelEdit = True
+                    Else
+                        ' The new text is applied now so the total is calculated from it.
+                        SelectedItem.Text = e.Label.ToString
+                        CalculateProduct()
+                    End If
 
             End Select
 
