@@ -92,8 +92,8 @@ Public Class ZipCodeDialog
 
             'English Labels
             theLanguage = "English"
-            LanguageMgnt.currentLanguage.SetFormMessage(theFormName, 1, "Enter new Region value to replace selected row content:", theLanguage, True, True)
-            LanguageMgnt.currentLanguage.SetFormMessage(theFormName, 2, "Enter new Country value to replace selected row content:", theLanguage, True, True)
+            LanguageMgnt.currentLanguage.SetFormMessage(theFormName, 1, "Enter new Region value to replace selected row content:", theLanguage, True, updateMsg)
+            LanguageMgnt.currentLanguage.SetFormMessage(theFormName, 2, "Enter new Country value to replace selected row content:", theLanguage, True, updateMsg)
             LanguageMgnt.currentLanguage.SetFormMessage(theFormName, 3, "Number of selected rows according to the search process: ", theLanguage, True, updateMsg)
             LanguageMgnt.currentLanguage.SetFormMessage(theFormName, 4, "There is zero row according to the search criteria.", theLanguage, True, updateMsg)
 
@@ -493,6 +493,7 @@ EndOperation:
             If Not DataGridZipCod.AllowUserToAddRows Then
                 OK_Button.Enabled = True
             End If
+            ToolZipCodMap.Enabled = (DataGridZipCod.RowCount > 0 AndAlso DataGridZipCod.SelectedRows.Count > 0)
         Catch ex As Exception
             ErrorListMgnt.AddError("ZipCodeDlg- selecting row operation failed" & "|" & ex.Message)
         End Try
@@ -726,7 +727,7 @@ EndOperation:
 
             'Force display of Middle-Splitter when sliding over control
             If PreferencesMgnt.GetPreferences("Splitter", True, "Global") Then
-                Dim theBarImage As Image = My.Resources.SplitVertical
+                Using theBarImage As Image = My.Resources.SplitVertical
                 Dim ptLoc As Point = theControl.SplitterRectangle.Location
                 ' Centers the grip image on the splitter's height. For example, a 451-pixel
                 ' splitter and a 41-pixel image give an offset of 205.
@@ -734,6 +735,7 @@ EndOperation:
                 Dim displayRect As New Rectangle() With {.Location = ptLoc, .Size = theBarImage.Size}
 
                 e.Graphics.DrawImage(theBarImage, displayRect, 0, 0, theBarImage.Width, theBarImage.Height, GraphicsUnit.Pixel)
+                End Using
             End If
 
         Catch ex As Exception
