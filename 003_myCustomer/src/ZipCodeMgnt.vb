@@ -1348,15 +1348,15 @@ Public Module ZipCodeMgnt
 
                                 Case ZipType.City
                                     theId = ZipList(aKey).aCity
-                                    If AutoUpCaseCity Then theId = theId.ToUpper()
+                                    If AutoUpCaseCity Then theId = UCase(theId)
 
                                 Case ZipType.Region
                                     theId = ZipList(aKey).aRegion
-                                    If AutoUpCaseRegion Then theId = theId.ToUpper()
+                                    If AutoUpCaseRegion Then theId = UCase(theId)
 
                                 Case ZipType.Country
                                     theId = ZipList(aKey).aCountry
-                                    If AutoUpCaseCountry Then theId = theId.ToUpper()
+                                    If AutoUpCaseCountry Then theId = UCase(theId)
 
                             End Select
 
@@ -1364,9 +1364,9 @@ Public Module ZipCodeMgnt
                             Select Case getTwo
 
                                 Case ZipType.ZipCode : theId &= theSeparator & ZipList(aKey).aZipCode
-                                Case ZipType.City : theId &= theSeparator & If(AutoUpCaseCity, ZipList(aKey).aCity.ToUpper(), ZipList(aKey).aCity)
-                                Case ZipType.Region : theId &= theSeparator & If(AutoUpCaseRegion, ZipList(aKey).aRegion.ToUpper(), ZipList(aKey).aRegion)
-                                Case ZipType.Country : theId &= theSeparator & If(AutoUpCaseCountry, ZipList(aKey).aCountry.ToUpper(), ZipList(aKey).aCountry)
+                                Case ZipType.City : theId &= theSeparator & If(AutoUpCaseCity, UCase(ZipList(aKey).aCity), ZipList(aKey).aCity)
+                                Case ZipType.Region : theId &= theSeparator & If(AutoUpCaseRegion, UCase(ZipList(aKey).aRegion), ZipList(aKey).aRegion)
+                                Case ZipType.Country : theId &= theSeparator & If(AutoUpCaseCountry, UCase(ZipList(aKey).aCountry), ZipList(aKey).aCountry)
 
                             End Select
 
@@ -1464,9 +1464,9 @@ Public Module ZipCodeMgnt
                 For Each aKey As String In ZipList.Keys
 
                     myGridRowValues(0) = ZipList(aKey).aZipCode
-                    myGridRowValues(1) = If(AutoUpCaseCity, ZipList(aKey).aCity.ToUpper(), ZipList(aKey).aCity)
-                    myGridRowValues(2) = If(AutoUpCaseRegion, ZipList(aKey).aRegion.ToUpper(), ZipList(aKey).aRegion)
-                    myGridRowValues(3) = If(AutoUpCaseCountry, ZipList(aKey).aCountry.ToUpper(), ZipList(aKey).aCountry)
+                    myGridRowValues(1) = If(AutoUpCaseCity, UCase(ZipList(aKey).aCity), ZipList(aKey).aCity)
+                    myGridRowValues(2) = If(AutoUpCaseRegion, UCase(ZipList(aKey).aRegion), ZipList(aKey).aRegion)
+                    myGridRowValues(3) = If(AutoUpCaseCountry, UCase(ZipList(aKey).aCountry), ZipList(aKey).aCountry)
 
                     ' Add row items
                     theTable.Rows.Add(myGridRowValues)
