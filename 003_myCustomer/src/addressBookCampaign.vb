@@ -325,8 +325,8 @@ Public Class AddressBookCampaign
             TextInfo.Enabled = CheckAddHistoryCampaign.Checked
             ' Checking the box holds back validation until some text is entered. The next lines
             ' lift that at once if TextInfo already has text.
-            ButtonCallValid.Enabled = Not CheckAddHistoryCampaign.Checked
-            If Len(TextInfo.Text) > 0 And Not ButtonCallValid.Enabled Then
+            ButtonCallValid.Enabled = Not CheckAddHistoryCampaign.Checked And Not ButtonCallStart.Enabled And Not ButtonCallEnd.Enabled
+            If Len(TextInfo.Text) > 0 And Not ButtonCallValid.Enabled And Not ButtonCallStart.Enabled And Not ButtonCallEnd.Enabled Then
                 ButtonCallValid.Enabled = True
             End If
         Catch ex As Exception
@@ -601,9 +601,9 @@ Public Class AddressBookCampaign
         Try
             ' Adds the current time at the cursor position in the notes.
             Clipboard.Clear()
-            ' "hh" is the 12-hour clock with no AM/PM marker, so 15:04:05 is written as
-            ' [03:04:05].
-            Clipboard.SetData(DataFormats.Text, " [" & Format(Now, "hh:mm:ss") & "] ")
+            ' "HH" is the 24-hour clock, so 15:04:05 is written as
+            ' [15:04:05].
+            Clipboard.SetData(DataFormats.Text, " [" & Format(Now, "HH:mm:ss") & "] ")
             ' Copy Information
             TextNotes.Paste()
 
@@ -1048,7 +1048,7 @@ Public Class AddressBookCampaign
             If PreferencesMgnt.GetPreferences("Splitter", True, "Global") Then
                 ' The image is drawn only while the global "Splitter" preference is on, which
                 ' defaults to True.
-                Dim theM16Image As Image = My.Resources.SplitVertical
+                Using theM16Image As Image = My.Resources.SplitVertical
                 ' Get size of the Splitter
                 ' Compute the X and Y coordinate of the point to draw the splitter's image
                 Dim thePoint As Point = theSplitControl.SplitterRectangle.Location
@@ -1062,6 +1062,7 @@ Public Class AddressBookCampaign
                     .Size = theM16Image.Size
                 }
                 e.Graphics.DrawImage(theM16Image, theRectangle, 0, 0, theM16Image.Width, theM16Image.Height, GraphicsUnit.Pixel)
+                End Using
             End If
         Catch ex As Exception
             AddError("CampaignContactDlg- painting vertical splitter content operation failed." & "|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
