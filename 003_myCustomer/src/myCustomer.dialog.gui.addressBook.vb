@@ -136,9 +136,8 @@ Partial Public Class AddressBookForm
             ToolContactCount.Text = DataGridContact.RowCount.ToString
 
             If DataGridContact.Rows.Count > 0 And Not DataGridContact.SortedColumn Is Nothing Then
-                ' New rows are re-sorted on the current sort column, always Ascending. A
-                ' descending sort therefore becomes ascending whenever rows are added.
-                DataGridContact.Sort(DataGridContact.SortedColumn, System.ComponentModel.ListSortDirection.Ascending)
+                ' New rows are re-sorted on the current sort column, in its current direction.
+                DataGridContact.Sort(DataGridContact.SortedColumn, If(DataGridContact.SortOrder = SortOrder.Descending, System.ComponentModel.ListSortDirection.Descending, System.ComponentModel.ListSortDirection.Ascending))
             End If
 
         Catch ex As Exception
@@ -459,6 +458,7 @@ Partial Public Class AddressBookForm
             EnableDisableCompanyGUI()
             SetCompanyMetrics()
             StopTimer = False
+            NotBusy()
         End Try
     End Sub
     Private Sub ToolCompanyStatistic_Click(sender As Object, e As EventArgs) Handles ToolCompanyStatistic.Click
