@@ -195,7 +195,7 @@ Partial Public Class AddressBookClient
                             End Select
 
                         Else
-                            AddError("Unable to import Xml content from remote databases: " & theId, True)
+                            AddError("Unable to import Xml content from remote databases: " & theSelectedID, True)
 
                         End If
 
