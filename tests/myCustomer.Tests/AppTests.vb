@@ -151,8 +151,19 @@ Public Class AppTests
         Assert.True(theMain.TimerInstant.Enabled)
         Harness.Pump(600)
         Assert.Equal(theBook, theMain.LabelStatusDir.Text)
-        ' On: the second tick closes it.
+        ' On: while a card is open the ticks wait, and its record is kept.
         LibraryGlobal.PreferencesMgnt.SetPreferences("AutomaticClose", True, "Global")
+        Dim theOpen As String = Nothing
+        Harness.Answer(Of ContactDialog)(Sub(d)
+                                             Harness.Pump(600)
+                                             theOpen = theMain.LabelStatusDir.Text
+                                             d.TextLastname.Text = "Martin"
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.ToolContactAdd.PerformClick()
+        Assert.Equal(theBook, theOpen)
+        Assert.Contains("MARTIN", File.ReadAllText(theBook & "Contact.xml"))
+        ' Then the second tick closes it.
         theMain.TimerInstant.Tag = 0
         Harness.Pump(600)
         Assert.Equal(Harness.MainDir, theMain.LabelStatusDir.Text)
@@ -361,6 +372,19 @@ Public Class AppTests
         Harness.AnswerFolder(Nothing, theText)
         theMain.ToolApplicationNew.PerformClick()
         Assert.StartsWith("Sélectionnez le dossier", theText.Single())
+    End Sub
+
+    <Fact>
+    Public Sub A20_AStoredEnglishMessageOfTheMainWindowIsKept()
+        Dim theLabels As String = Harness.MainDir & "Language.xml"
+        File.WriteAllText(theLabels, "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Labels><Label kind=""Form"" owner=""AddressBookForm"" id=""1"" culture=""English"">" &
+                          "Choose the folder of the new book</Label></Labels></Root>")
+        LibraryGlobal.LanguageMgnt.LoadAppLanguage(theLabels)
+        Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
+        Dim theText As New List(Of String)
+        Harness.AnswerFolder(Nothing, theText)
+        theMain.ToolApplicationNew.PerformClick()
+        Assert.Equal("Choose the folder of the new book", theText.Single())
     End Sub
 
     <Fact>

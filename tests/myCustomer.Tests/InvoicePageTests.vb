@@ -124,6 +124,17 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
+    Public Sub E01_TheAmountIsListedUnderATranslatedHeader()
+        AddInvoice("Repair")
+        Dim theLabels As String = Harness.MainDir & "Language.xml"
+        File.WriteAllText(theLabels, "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Labels><Label kind=""Class"" owner=""AddressBook"" id=""67"" culture=""English"">" &
+                          "Net amount</Label></Labels></Root>")
+        LibraryGlobal.LanguageMgnt.LoadAppLanguage(theLabels)
+        theMain = Harness.ShowMain(theBook)
+        Assert.Equal({FormatCurrency(0)}, Harness.Values(theMain.DataGridInvoice, "Net amount"))
+    End Sub
+
+    <Fact>
     Public Sub E02_AnInvoiceAddedShowsInTheGridInTheFileAndOnTheCard()
         AddInvoice("Repair")
         Assert.Equal({"Repair"}, Titles())
