@@ -181,6 +181,9 @@ Public Class AppTests
         ' The book's first state, kept when it was made, is chosen among its backups and restored.
         Dim theBackup As String = Nothing
         Harness.Answer(Of AddressBookRestore)(Sub(d)
+                                                  ' A folder given without its ending separator lists each backup once.
+                                                  d.FolderDbText.Text = theBook.TrimEnd(Path.DirectorySeparatorChar)
+                                                  Assert.Single(d.ListViewRestore.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = "AddressBook" AndAlso i.SubItems(1).Text = "1"))
                                                   d.ListDatabase.SelectedIndex = 0
                                                   Dim theItem As ListViewItem = d.ListViewRestore.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "AddressBook" AndAlso i.SubItems(1).Text = "1")
                                                   theBackup = theItem.Tag.ToString

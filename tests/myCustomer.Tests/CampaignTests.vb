@@ -81,6 +81,10 @@ Public Class CampaignTests
                                                    d.DataGridCampaign.Rows(0).Selected = True
                                                    d.ButtonCallStart.PerformClick()
                                                    d.TextNotes.Text = "Not saved"
+                                                   ' Unticking the history box during the call offers no recording.
+                                                   d.CheckAddHistoryCampaign.Checked = True
+                                                   d.CheckAddHistoryCampaign.Checked = False
+                                                   If d.ButtonCallValid.Enabled Then d.ButtonCallValid.PerformClick()
                                                    Harness.Press("No_Button")
                                                    d.OK_Button.PerformClick()
                                                    ' Once the window has seen the click, it is still open.

@@ -121,7 +121,8 @@ Public Class ImportExportTests
                           "<address_book><address_book_properties><release>2.0.80</release></address_book_properties>" &
                           "<address_record id=""11"" category=""Friends"" private=""1""><main_info><firstname>Anne</firstname><lastname>Martin</lastname>" &
                           "<street>3 rue Basse</street><zipcode>07200</zipcode><city>Aubenas</city></main_info></address_record>" &
-                          "<address_record id=""12"" category=""Family""><main_info><firstname>Paul</firstname><lastname>Martin</lastname></main_info></address_record>" &
+                          "<address_record id=""12"" category=""Family""><main_info><firstname>Paul</firstname><lastname>Martin</lastname></main_info>" &
+                          "<internet_info><web_list><web nb=""2"">paul.example.org/blog</web><web nb=""1"">paul.example.org</web></web_list></internet_info></address_record>" &
                           "<address_record id=""13"" category=""Suppliers""><main_info><company>Acme</company></main_info></address_record>" &
                           "</address_book>")
         theMain.TabDatabase.SelectedTab = theMain.TabPageContact
@@ -131,6 +132,8 @@ Public Class ImportExportTests
         Dim theXml As Xml.XmlDocument = Harness.LoadXml(theBook & "Contact.xml")
         Assert.Equal({"Anne", "Paul"}, theXml.SelectNodes("/Root/Contacts/Contact/Contact[Lastname='Martin']/Firstname").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText).OrderBy(Function(n) n))
         Assert.Equal("Aubenas", theXml.SelectSingleNode("//Contact[Contact/Firstname='Anne']//City").InnerText)
+        ' Every web address is kept as a link, also one listed before the main one.
+        Assert.Contains("paul.example.org/blog", theXml.SelectSingleNode("//Contact[Contact/Firstname='Paul']").InnerXml)
         Assert.Equal({"Acme"}, XmlNames(theBook & "Company.xml"))
         ' Anne, private in the file, is private here too (the page hides the private contacts).
         Assert.Equal("True", theXml.SelectSingleNode("//Contact/Contact[Firstname='Anne']/@Personal").Value)

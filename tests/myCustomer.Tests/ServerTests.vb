@@ -346,6 +346,8 @@ Public Class ServerTests
             theClient.CheckNetworkConfSetAutoBackup.Checked = True
             theClient.NetworkConfNumberAutoBackup.Value = 5
             theClient.CheckNetworkConfSetTrace.Checked = True
+            ' A first new password of blanks, not confirmed, leaves the password in use unchanged.
+            theClient.TextNetworkConfPasswordNew1.Text = "   "
             theClient.ButtonNetworkConfSave.PerformClick()
             Dim theSettings As String = Post("ADMIN]|[ACCESS=]|[", "ADMIN")
             For Each theSetting In {"BACKUP=True", "BACKUPVALUE=5", "TRACE=True", "PORT=" & port}
