@@ -513,12 +513,11 @@ Partial Public Module ClassContactMgnt
                     Exit Function
                 End If
 
-                ' Removind Contact statistics values
-                ' Must be called before deletion
-                SubstractStatistics(aContact)
-
                 ' Deleting contact branches
                 If aContact.DeleteXmlNode(Me, XmlCustomers) Then
+
+                    ' Removind Contact statistics values
+                    SubstractStatistics(aContact)
 
                     ' With dontSaveDB the removal stays in memory and True is returned without
                     ' writing. The caller must call Save later.
