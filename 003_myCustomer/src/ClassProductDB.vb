@@ -367,6 +367,14 @@ Partial Public Module ClassProductMgnt
         End Function
 
         ''' <summary>
+        ''' Adds back the statistics of the product as stored in XML.
+        ''' </summary>
+        Private Sub RestoreStatistics(ByVal idProduct As Long)
+            Dim storedProduct As New ClassProductView(logActivity,,, 0, 0, "Service")
+            If storedProduct.SetFromXml(Me, idProduct) Then AddStatistics(storedProduct)
+        End Sub
+
+        ''' <summary>
         ''' Removes an object's contribution, and no counter drops below zero. Callers pass the
         ''' object as it was stored, before it is edited or deleted, so the values match what
         ''' AddStatistics counted.
@@ -1325,9 +1333,8 @@ Partial Public Module ClassProductMgnt
                     Exit Try
                 End If
 
-                SubstractStatistics(theCurrentProduct)
-
                 If theCurrentProduct.DeleteXmlNode(Me) Then
+                    SubstractStatistics(theCurrentProduct)
                     If dontSaveDB Then
                         FunctionResult = True
                         Exit Try
@@ -1669,6 +1676,7 @@ Partial Public Module ClassProductMgnt
                                     SetXmlColumns(theWindow.customValueList)
                                 End If
                                 If Not (Import(theProductView)) Then
+                                    RestoreStatistics(idProduct)
                                     Exit Try
                                 End If
                                 logIt("Successful of Product card setting from Winow interface.", False)
@@ -1676,16 +1684,17 @@ Partial Public Module ClassProductMgnt
                                 FunctionResult = theProductView.Id.ToString
                             Else
                                 ErrorListMgnt.AddError("Set Product from Window dialog." & "|" & "Unable to update Product values from Window dialog", True, False, True, True)
+                                RestoreStatistics(idProduct)
                             End If
 
                         Case VbGUImgnt.displayDialogType.deleteDialog
                             If theProductView Is Nothing Then Exit Try
 
                             logIt("Deleting product/service card.", False)
-                            SubstractStatistics(theProductView)
                             If Not (theProductView.DeleteXmlNode(Me)) Then
                                 Exit Try
                             End If
+                            SubstractStatistics(theProductView)
                             ' The deleted record's Id is not returned, so this mode always returns
                             ' Nothing.
                             Call Save()
