@@ -62,11 +62,8 @@ Partial Public Module InvoiceMgnt
                     logIt("Deletion cancelled. Unable to set object from Xml Invoice values with this Id: " & idInvoice)
                     Exit Function
                 End If
-                ' Statistics are subtracted using the values just loaded, before the node is
-                ' removed and those values can no longer be read.
-                SubstractStatistics(newInvoice)
-
                 If newInvoice.DeleteXmlNode(Me, XmlInvoices) Then
+                    SubstractStatistics(newInvoice)
                     ' With dontSaveDB set, a caller can remove several invoices and save the
                     ' database once at the end.
                     If dontSaveDB Then
@@ -80,6 +77,14 @@ Partial Public Module InvoiceMgnt
             End Try
             Return resultOK
         End Function
+
+        ''' <summary>
+        ''' Adds back the statistics of the invoice as stored in XML.
+        ''' </summary>
+        Private Sub RestoreStatistics(ByVal idInvoice As Long)
+            Dim storedInvoice As New ClassInvoiceView(logActivity)
+            If storedInvoice.SetFromXml(Me, idInvoice, XmlInvoices) Then AddStatistics(storedInvoice)
+        End Sub
 
         ''' <summary>
         ''' Select an Invoice and display it acording a display type to change it with its own dialogBox
@@ -357,8 +362,8 @@ Partial Public Module InvoiceMgnt
                         ' first delete stat of old one
                         SubstractStatistics(newInvoice)
 
-                        ' Statistics were already subtracted from the old values, and a failure
-                        ' from here on does not add them back.
+                        ' Statistics were already subtracted from the old values, so a failure
+                        ' from here on adds back those stored.
                         If newInvoice.SetFromWindow(theWindow) Then
                             If theWindow.customValueList IsNot Nothing Then
                                 logIt("Exist Invoice custom values: use it to update columns view.")
@@ -368,13 +373,17 @@ Partial Public Module InvoiceMgnt
                             End If
                             ' The record is saved, the history note is written and the Id is
                             ' returned only after Import succeeds.
-                            If Not Import(newInvoice) Then Exit Select
+                            If Not Import(newInvoice) Then
+                                RestoreStatistics(idBilling)
+                                Exit Select
+                            End If
                             logIt("Successful of Invoice values setting from GUI. Now recording it.")
                             Save()
                             AddHistoryToRecicient(theWindow, theCustomers, theCompanies, theWindow.OK_Button.Text)
                             Display = newInvoice.Id.ToString
                         Else
                             AddError("Set From Window Dialog." & "|" & "Unable to update Invoice values from Window dialog", True)
+                            RestoreStatistics(idBilling)
                             Exit Select
                         End If
 
@@ -382,8 +391,8 @@ Partial Public Module InvoiceMgnt
 
                         If newInvoice Is Nothing Then Exit Select
                         logIt("Deleting Invoice card.")
-                        SubstractStatistics(newInvoice)
                         If Not newInvoice.DeleteXmlNode(Me, XmlInvoices) Then Exit Select
+                        SubstractStatistics(newInvoice)
                         Save()
                         ' After a delete, the return value stays Nothing even on success.
                         AddHistoryToRecicient(theWindow, theCustomers, theCompanies, theWindow.OK_Button.Text)
