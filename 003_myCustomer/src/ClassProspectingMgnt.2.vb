@@ -243,8 +243,10 @@ Partial Public Module ClassProspectingMgnt
             Try
                 Dim theProspect As ClassProspectView = GetProspect(idProspect)
                 If theProspect Is Nothing Then Exit Function
-                SubstractStatistics(theProspect)
-                If theProspect.DeleteXmlNode(Me) Then DeleteProspect = dontSaveDB OrElse Save()
+                If theProspect.DeleteXmlNode(Me) Then
+                    SubstractStatistics(theProspect)
+                    DeleteProspect = dontSaveDB OrElse Save()
+                End If
             Catch ex As Exception
                 LibraryGlobal.ErrorListMgnt.AddError(InfoLabel & "- deleting Prospect record operation failed: " & idProspect & "|" & ex.Message)
             End Try
@@ -290,13 +292,22 @@ Partial Public Module ClassProspectingMgnt
                 Select Case displayType
                     Case LibraryGlobal.VbGUImgnt.displayDialogType.displayView
                     Case LibraryGlobal.VbGUImgnt.displayDialogType.displayDelete
-                        SubstractStatistics(theProspect)
-                        If theProspect.DeleteXmlNode(Me) Then Save()
+                        If theProspect.DeleteXmlNode(Me) Then
+                            SubstractStatistics(theProspect)
+                            Save()
+                        End If
                     Case Else
                         If displayType = LibraryGlobal.VbGUImgnt.displayDialogType.displayChange Then SubstractStatistics(theProspect)
-                        If Not theProspect.SetFromWindow(theWindow) Then Exit Function
+                        If Not theProspect.SetFromWindow(theWindow) Then
+                            If displayType = LibraryGlobal.VbGUImgnt.displayDialogType.displayChange Then AddStatistics(GetProspect(idProspect))
+                            Exit Function
+                        End If
                         If displayType <> LibraryGlobal.VbGUImgnt.displayDialogType.displayChange AndAlso CheckUniqueId(theProspect.Id) Then theProspect.GenerateId()
-                        If Import(theProspect) AndAlso Save() Then Display = theProspect.Id.ToString
+                        If Import(theProspect) Then
+                            If Save() Then Display = theProspect.Id.ToString
+                        ElseIf displayType = LibraryGlobal.VbGUImgnt.displayDialogType.displayChange Then
+                            AddStatistics(GetProspect(idProspect))
+                        End If
                 End Select
             Catch ex As Exception
                 LibraryGlobal.ErrorListMgnt.AddError(InfoLabel & "- displaying Prospect operation failed: " & displayType.ToString & "|" & ex.Message)
