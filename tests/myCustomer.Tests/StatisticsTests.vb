@@ -65,6 +65,15 @@ Public Class StatisticsTests
         Assert.Equal({"1:# Rank 4", "0: ", "1:# Rank 2", "0: ", "1:# no Rank"}, theMain.ChartProduct.Series(0).Points.Select(Function(p) p.YValues(0) & ":" & p.Label))
     End Sub
 
+    <Fact>
+    Public Sub K01_AContactOfThreeDaysAgoCountsInTheLastSevenDays()
+        Dim theBook As String = Harness.NewBook("Recent")
+        Dim theStamp As String = " created=""" & Now.AddDays(-3).ToString & """ changed=""" & Now.AddDays(-3).ToString & """ "
+        Harness.WriteRecords(theBook, "Contact", "<Contacts><Contact id=""300""" & theStamp & "><Contact id=""301""" & theStamp & "><Lastname>MARTIN</Lastname></Contact></Contact></Contacts>")
+        Dim theContacts As Dictionary(Of String, String) = Metrics(Harness.ShowMain(theBook).ListContactMetric)
+        Assert.Equal({"1", "1"}, {theContacts("Created/7 last days"), theContacts("Changed/7 last days")})
+    End Sub
+
     ' Opens the statistics window of theButton, checks theChoice (a radio button of it), exports
     ' the values shown to a CSV file; gives back the label of the choice, the values of the chart's
     ' points, its legend, how many of the points' colours it paints, and the file's lines.
