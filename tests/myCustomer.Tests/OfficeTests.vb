@@ -208,6 +208,8 @@ Public Class OfficeTests
         theCard.TextNotes.Text = "Back in Paris"
         Harness.Run(theCard, "OutlookLinkedSynchronize_Click", Nothing, EventArgs.Empty)
         Assert.Equal("Back in Paris", OutlookItems.Single.Body)
+        ' Its category is not written twice in Outlook.
+        Assert.Equal("Service", OutlookItems.Single.Categories)
     End Sub
 
     <Fact>
