@@ -89,6 +89,8 @@ Public Class ProductsTests
         Assert.Equal("L-7", theNode.SelectSingleNode("Reference").InnerText)
         Assert.Equal(30D, CDec(theNode.SelectSingleNode("Price").InnerText))
         Assert.Equal(20D, CDec(theNode.SelectSingleNode("Tax").InnerText))
+        ' The total follows the price and tax typed in the card: 30 plus 20% tax.
+        Assert.Equal(36D, CDec(theNode.SelectSingleNode("Total").InnerText))
     End Sub
 
     <Fact>
