@@ -26,6 +26,27 @@ Public Class ZipTests
     End Sub
 
     <Fact>
+    Public Sub G01_AnEntryWithoutACityKeepsTheOthersWhenSaved()
+        Dim theBook As String = Harness.NewBook()
+        Dim theFile As String = theBook & "Zipcode.xml"
+        Dim theZips As New ZipCodeMgnt.ClassZipCodeDB(theFile)
+        Assert.True(theZips.SetIt("07200", "Aubenas", "Ardeche", "France", True))
+        Assert.True(theZips.SetIt("26000", "Valence", "Drome", "France", True))
+        ' The first entry of the file has no city.
+        Dim theXml As Xml.XmlDocument = Harness.LoadXml(theFile)
+        Dim theCity As Xml.XmlNode = theXml.SelectSingleNode("//ziplist/zipdata/city")
+        theCity.ParentNode.RemoveChild(theCity)
+        theXml.Save(theFile)
+        Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
+        Harness.Answer(Of ZipCodeDialog)(Sub(d)
+                                             d.DataGridZipCod.Rows.Add("38000", "Grenoble", "Isere", "France")
+                                             d.OK_Button.PerformClick()
+                                         End Sub)
+        theMain.BaseMenuItemZipCod.PerformClick()
+        Assert.Equal({"07200;;ARDECHE;FRANCE", "26000;VALENCE;DROME;FRANCE", "38000;GRENOBLE;ISERE;FRANCE"}, Entries(theFile))
+    End Sub
+
+    <Fact>
     Public Sub G02_ZipCodesAreBuiltFromTheAddressesOfTheBook()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "07200;Saint Privat;Ardeche;France", "26000;Valence;Drome;France")
