@@ -1007,7 +1007,7 @@ Optional linkType As LibraryGlobal.ExternalLinkMgnt.ExternalType = Nothing) As B
                 If dontDeletePrevious = False Then
                     ' A failed delete stops the push before anything new is created, so the old
                     ' element stays as it was.
-                    If DeleteXmlNode(theXml) = False Then
+                    If DeleteXmlNode(theXml, theRoot) = False Then
                         AddError(InfoLabel & "- unable to push values to Xml Company database" & "|deleting operation failed from: " & theValue, False, False, True, True)
                         Exit Function
                     End If
