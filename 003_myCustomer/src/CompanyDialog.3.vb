@@ -126,7 +126,7 @@ Done:
             'get category listing from phone book
             If myAddressBook IsNot Nothing Then
                 Dim theCategoryList As String = myAddressBook.GetCategories("Company")
-                If Split(theCategoryList, ";").Length > 0 Then
+                If Len(theCategoryList) > 0 Then
                     For Each cat As String In Split(theCategoryList, ";")
                         If Not theTempCategory.Contains(cat) Then theTempCategory.Add(cat & "]#[" & False, cat)
                     Next
@@ -360,7 +360,7 @@ Done:
                 ToolInvoiceTypeList.Items.Add(LanguageMgnt.GetControlLabel("InvoiceDialog", "LabelShipper"))
                 ToolInvoiceTypeList.Items.Add(LanguageMgnt.GetControlLabel("InvoiceDialog", "LabelRecipient"))
                 ToolInvoiceTypeList.Items.Add(LanguageMgnt.GetControlLabel("InvoiceDialog", "LabelDelivry"))
-                ToolInvoiceTypeList.SelectedItem = ToolInvoiceTypeList.Items.Add("")
+                ToolInvoiceTypeList.SelectedIndex = ToolInvoiceTypeList.Items.Add("")
                 ' The handler is called directly so the display matches the initial empty
                 ' selection.
                 ToolInvoiceTypeList_SelectedIndexChanged(sender, e)
