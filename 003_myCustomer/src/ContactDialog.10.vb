@@ -116,8 +116,7 @@ Partial Public Class ContactDialog
 
     ''' <summary>
     ''' RowsAdded can report a batch of rows, so the label takes the grid total rather than counting
-    ''' events. New rows are re-sorted on the current sort column, always ascending, whatever
-    ''' direction the user picked.
+    ''' events. New rows are re-sorted on the current sort column, in its current direction.
     ''' </summary>
     Private Sub DataGridInvoice_RowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles DataGridInvoice.RowsAdded
         Try
@@ -126,7 +125,7 @@ Partial Public Class ContactDialog
 
             ' Only if there is some rows
             If DataGridInvoice.Rows IsNot Nothing And DataGridInvoice.SortedColumn IsNot Nothing Then
-                DataGridInvoice.Sort(DataGridInvoice.SortedColumn, ListSortDirection.Ascending)
+                DataGridInvoice.Sort(DataGridInvoice.SortedColumn, If(DataGridInvoice.SortOrder = SortOrder.Descending, ListSortDirection.Descending, ListSortDirection.Ascending))
             End If
         Catch ex As Exception
             ErrorListMgnt.AddError("ContactDialog- adding Invoice row operation failed." & "|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
