@@ -696,13 +696,13 @@ Partial Public Class AddressBookForm
 
     ''' <summary>
     ''' The count label of the grid follows its rows; added rows are sorted on the current sort
-    ''' column, ascending.
+    ''' column, in its current direction.
     ''' </summary>
     Private Sub DataGrid_RowsChanged(sender As Object, e As EventArgs) Handles DataGridInvoice.RowsAdded, DataGridInvoice.RowsRemoved, DataGridCompany.RowsAdded, DataGridCompany.RowsRemoved
         Try
             Dim theGrid As DataGridView = CType(sender, DataGridView)
             If theGrid Is DataGridInvoice Then ToolInvoiceCount.Text = theGrid.RowCount.ToString Else ToolCompanyCount.Text = theGrid.RowCount.ToString
-            If TypeOf e Is DataGridViewRowsAddedEventArgs AndAlso theGrid.SortedColumn IsNot Nothing Then theGrid.Sort(theGrid.SortedColumn, System.ComponentModel.ListSortDirection.Ascending)
+            If TypeOf e Is DataGridViewRowsAddedEventArgs AndAlso theGrid.SortedColumn IsNot Nothing Then theGrid.Sort(theGrid.SortedColumn, If(theGrid.SortOrder = SortOrder.Descending, System.ComponentModel.ListSortDirection.Descending, System.ComponentModel.ListSortDirection.Ascending))
         Catch ex As Exception
             LibraryGlobal.ErrorListMgnt.AddError("AddressBookDlg- counting rows operation failed." & "|" & ex.Message)
         End Try
