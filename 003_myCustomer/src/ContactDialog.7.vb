@@ -165,7 +165,7 @@ Partial Public Class ContactDialog
          ' container and would otherwise do so on every paint.
          If container.SplitterWidth <> 9 Then container.SplitterWidth = 9
          If PreferencesMgnt.GetPreferences("Splitter") Then
-            Dim splitterImage As Image = My.Resources.SplitVertical
+            Using splitterImage As Image = My.Resources.SplitVertical
             Dim locationSplit As Point = container.SplitterRectangle.Location
             ' Centers the grip vertically on the splitter. For example, a splitter 300 high and an
             ' image 20 high give Y += 140. The "/" yields a Double that is rounded when assigned,
@@ -176,6 +176,7 @@ Partial Public Class ContactDialog
             rect.Size = splitterImage.Size
             ' Draws the whole source image at its own size, measured in pixels.
             e.Graphics.DrawImage(splitterImage, rect, 0, 0, splitterImage.Width, splitterImage.Height, GraphicsUnit.Pixel)
+            End Using
          End If
 
       Catch ex As Exception
