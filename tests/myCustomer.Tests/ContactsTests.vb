@@ -419,6 +419,9 @@ Public Class ContactsTests
                                          Harness.AnswerText("Home")
                                          d.ToolAddressAdd.PerformClick()
                                          d.TextStreet.Text = "1 rue de Rivoli"
+                                         ' A zip code that is not known finds nothing, and the next one is still looked up.
+                                         d.TextZipCode.Text = "75999"
+                                         Harness.Run(d.TextZipCode, "OnLostFocus", EventArgs.Empty)
                                          d.TextZipCode.Text = "75001"
                                          Harness.Run(d.TextZipCode, "OnLostFocus", EventArgs.Empty)
                                          Assert.Equal("PARIS", d.TextCity.Text)
