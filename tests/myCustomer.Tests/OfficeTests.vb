@@ -112,6 +112,20 @@ Public Class OfficeTests
     End Sub
 
     <Fact>
+    Public Sub B31_B32_The_mailer_and_a_negative_longitude_of_a_card_go_through_a_vcard()
+        Dim theFile As String = Harness.MainDir & "mailer.vcf"
+        Dim theCard As ContactDialog = ContactCard(NewContact())
+        theCard.DataGridCustom.Rows.Add("Mailer", "Thunderbird")
+        theCard.DataGridCustom.Rows.Add("Longitude", "-2")
+        Harness.AnswerFile(theFile)
+        Harness.Run(theCard, "ButtonExportVCard_Click", Nothing, EventArgs.Empty)
+        theCard = ContactCard()
+        Harness.AnswerFile(theFile)
+        Harness.Run(theCard, "ButtonImportVCard_Click", Nothing, EventArgs.Empty)
+        Assert.Equal({"Mailer=Thunderbird", "Longitude=-2"}, theCard.DataGridCustom.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(0).Value & "=" & r.Cells(1).Value))
+    End Sub
+
+    <Fact>
     Public Sub I09_The_contacts_and_companies_selected_go_to_one_vcard_file_read_back_by_their_cards()
         Dim theDir As String = Harness.NewBook()
         ' Each record stored in the book as its card saves it.
