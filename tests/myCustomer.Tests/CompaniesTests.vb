@@ -648,6 +648,22 @@ Public Class CompaniesTests
                                Assert.Equal({"Price offer"}, d.ComboLink.Items.Cast(Of String).ToArray)
                            End Sub)
         Assert.DoesNotContain("acme.example/shop", SavedCompany("Acme").SelectSingleNode("ExternalLinks").InnerXml)
+        ' A command link runs its program with its parameters.
+        Dim theTool As String = Harness.MainDir & "tool.sh"
+        File.WriteAllText(theTool, "#!/bin/sh" & vbLf & "echo ""$@"" > """ & theTool & ".tmp"" && mv """ & theTool & ".tmp"" """ & theTool & ".out""" & vbLf)
+        Process.Start("chmod", "+x """ & theTool & """").WaitForExit()
+        ChangeCard("Acme", Sub(d)
+                               d.ButtonDetails.PerformClick()
+                               Harness.AnswerText("Tool")
+                               Harness.AnswerRecord("ComboType", "Command", "TextData", theTool, "TextParameters", "--quote 12")
+                               d.ButtonLinkNew.PerformClick()
+                               d.ButtonLinkOpen.PerformClick()
+                           End Sub)
+        Dim theEnd As Date = Now.AddSeconds(3)
+        Do While Not File.Exists(theTool & ".out") AndAlso Now < theEnd
+            Harness.Pump(50)
+        Loop
+        Assert.Equal("--quote 12", File.ReadAllText(theTool & ".out").Trim)
     End Sub
 
     <Fact>
