@@ -45,10 +45,11 @@ Public Class InvoiceCardTests
     <Fact>
     Public Sub E11_HeaderTypeStatusCategoryDateAndId()
         Dim theId As String = Nothing
+        Dim theOffered As New List(Of String)
         AddInvoice(Sub(d)
                                 d.ListInvoiceType.SelectedIndex = InvoiceMgnt.InvoiceType.Quote
                                 d.ListInvoiceStatus.SelectedIndex = InvoiceMgnt.InvoiceStatus.Finished
-                                Harness.AnswerChecks(theNew:={"Repair"})
+                                Harness.AnswerChecks(theNew:={"Repair"}, theOffered:=theOffered)
                                 d.ButtonCategory.PerformClick()
                                 d.DateTimeBilling.Value = New Date(2026, 3, 5)
                                 d.ButtonCreateID.PerformClick()
@@ -61,6 +62,9 @@ Public Class InvoiceCardTests
         Assert.Equal("Quote", theNode.Attributes("type").Value)
         Assert.Equal("Finished", theNode.Attributes("status").Value)
         Assert.Contains("Repair", theNode.SelectNodes("Categories/Category").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
+        ' A book with no invoice categories of its own offers the default ones.
+        Assert.Equal(AddressBookMgnt.GetDefaultInvoiceCategories().OrderBy(Function(c) c), theOffered.Intersect(AddressBookMgnt.GetDefaultInvoiceCategories()).OrderBy(Function(c) c))
+        Assert.DoesNotContain("", theOffered)
         Assert.Equal(New Date(2026, 3, 5).ToShortDateString, theNode.SelectSingleNode("Date").InnerText)
         ' The id: year-month of the date, first letters of type and status, then a number of now.
         Assert.StartsWith("2026-3QF", theId)
@@ -230,6 +234,11 @@ Public Class InvoiceCardTests
                                 d.TextDiscountTotalPercent.Text = "10"
                                 d.TextInsuranceAmount.Text = "10"
                                 d.TextDelivryCostAmount.Text = "20"
+                                ' A delivery tax of 10% ticked then unticked leaves no tax.
+                                d.CheckDelivryTax.Checked = True
+                                d.TextDelivryTaxPercent.Text = "10"
+                                d.CheckDelivryTax.Checked = False
+                                theTotals("delivery") = CDec(d.TextDelivryAmountTax.Text) & "/" & CDec(d.TextDelivryCostTotal.Text)
                                 d.TextDepositAmount.Text = "50"
                                 theTotals("total") = CDec(d.TextTotal.Text) & "/" & CDec(d.TextTotalTotal.Text)
                                 d.OK_Button.PerformClick()
@@ -240,6 +249,7 @@ Public Class InvoiceCardTests
         Assert.Equal("3.0/276.00/20.00/46.00", theTotals("lines"))
         ' 276 - 27.60 + 12.42 = 260.82; 260.82 - 26.08 + 10 + 20 - 50 = 214.74
         Assert.Equal("260.82/214.74", theTotals("total"))
+        Assert.Equal("0/20.00", theTotals("delivery"))
         Dim theNode As Xml.XmlNode = Stored("Chairs")
         Assert.Equal({"Delivery", "Chair"}, theNode.SelectNodes("Grid/Row/LabelProduct").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
         Assert.Equal(214.74D, CDec(theNode.SelectSingleNode("TotalAmount/Amount").InnerText))
