@@ -3274,14 +3274,14 @@ Public Module CompanyMgnt
                     AddError(MyBase.InfoLabel & "- creating VCF file operation failed." & "|" & fileName, False, False, True, True, TypeOfLog.ERROR)
                 Else
                     For Each nodeId As String In idList
-                        Dim photoNode As XmlNode = FindElement(XmlCompanyPath, XmlCompany, "id", nodeId)
-                        If photoNode IsNot Nothing Then
-                            Dim keepPicture As ClassCompanyView = New ClassCompanyView(Me, photoNode, MyBase.logActivity)
-                            If keepPicture IsNot Nothing Then
-                                listWriter.WriteLine(keepPicture.GetBasicVCard(includeImage))
+                        Dim companyNode As XmlNode = FindElement(XmlCompanyPath, XmlCompany, "id", nodeId)
+                        If companyNode IsNot Nothing Then
+                            Dim company As ClassCompanyView = New ClassCompanyView(Me, companyNode, MyBase.logActivity)
+                            If company IsNot Nothing Then
+                                listWriter.WriteLine(company.GetBasicVCard(includeImage))
                             End If
-                            keepPicture = Nothing
-                            photoNode = Nothing
+                            company = Nothing
+                            companyNode = Nothing
                         End If
                     Next
                     SaveVCardNodes = True
