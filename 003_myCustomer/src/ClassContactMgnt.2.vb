@@ -424,7 +424,7 @@ Partial Public Module ClassContactMgnt
 
         Public Function GetDefaultAddress(ByVal idContact As Long) As String
 
-            Dim isDone As String = Nothing
+            Dim theAddress As String = Nothing
 
             Dim customerView As ClassContactView = Nothing
 
@@ -445,7 +445,7 @@ Partial Public Module ClassContactMgnt
                 End If
 
                 ' A null Contact part raises here and is caught, giving a Nothing result.
-                isDone = customerView.Contact.GetDefaultAddress()
+                theAddress = customerView.Contact.GetDefaultAddress()
 
             Catch nExec As Exception
                 AddError(InfoLabel & "- getting default Contact address operation failed: " & CStr(idContact) & "|" & nExec.Message)
@@ -453,7 +453,7 @@ Partial Public Module ClassContactMgnt
                 customerView = Nothing
             End Try
 
-            Return isDone
+            Return theAddress
 
         End Function
 
