@@ -535,12 +535,12 @@ Optional linkType As LibraryGlobal.ExternalLinkMgnt.ExternalType = Nothing) As B
                 ' At most four non-empty custom values are written, as X-MS-TEXT;CUSTOM1 to
                 ' CUSTOM4, in the dictionary's enumeration order. Six values give CUSTOM1 to
                 ' CUSTOM4, and the last two are left out.
-                Dim isOver As Integer = 1
+                Dim theIndex As Integer = 1
                 For Each theContent In customDetail.Values
                     If Len(theContent) > 0 Then
-                        theValue &= "X-MS-TEXT;CUSTOM" & isOver & ":" & theContent & vbCrLf
-                        isOver += 1
-                        If isOver > 4 Then Exit For
+                        theValue &= "X-MS-TEXT;CUSTOM" & theIndex & ":" & theContent & vbCrLf
+                        theIndex += 1
+                        If theIndex > 4 Then Exit For
                     End If
                 Next
             End If
