@@ -878,9 +878,9 @@ Public Module ClassProspectingMgnt
 
                     ''' Set default DataBase format 
                     ''' For Identification of each prospect
-                    Dim Row0 As DataColumn = .Columns.Add("id", Type.GetType("System.String"))
+                    Dim idColumn As DataColumn = .Columns.Add("id", Type.GetType("System.String"))
 
-                    If addCaptionColumn Then Row0.Caption = "Id"
+                    If addCaptionColumn Then idColumn.Caption = "Id"
 
                     ' A unique id column makes adding a second row with the same id throw a
                     ' ConstraintException.
