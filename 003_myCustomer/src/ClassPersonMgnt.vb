@@ -1252,25 +1252,25 @@ Public Module ClassPersonMgnt
 
         Public Function GetStreetValue(ByVal theAddressKey As String, ByVal theValue As String) As String
             Dim retn As String = Nothing
-            Dim strStep As Integer = 0
+            Dim errorStep As Integer = 0
 
             Try
 
-                strStep = 5
+                errorStep = 5
                 If Streets IsNot Nothing And Len(theAddressKey) > 0 Then
 
-                    strStep = 10
+                    errorStep = 10
                     If Not Streets.ContainsKey(theAddressKey) Then
-                        strStep = 20
+                        errorStep = 20
                         retn = GetDefaultStreetValue(theValue)
                     Else
-                        strStep = 30
+                        errorStep = 30
                         retn = GetStreetValueKey(theAddressKey, theValue)
                     End If
                 End If
 
             Catch ex As Exception
-                ErrorListMgnt.AddError(infoLabel & "- getting street value address operation failed: " & theValue & " - " & strStep & "|" & ex.Message, False, False, True, True, TypeOfLog.[Error])
+                ErrorListMgnt.AddError(infoLabel & "- getting street value address operation failed: " & theValue & " - " & errorStep & "|" & ex.Message, False, False, True, True, TypeOfLog.[Error])
             End Try
 
             Return retn
