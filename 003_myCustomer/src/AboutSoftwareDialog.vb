@@ -625,7 +625,7 @@ Public NotInheritable Class AboutSoftwareDialog
             End If
 
             ' The designer also sets OKButton as CancelButton, so Esc uses this same button.
-            OKButton.Text = LanguageMgnt.GetMessage(33, Nothing)
+            OKButton.Text = LanguageMgnt.GetMessage(userMessageID.okButton, Nothing)
 
             ' GetEntryAssembly can return Nothing, for example when the process was not started
             ' from a managed executable. In that case the executing assembly is used.

@@ -121,7 +121,7 @@ Partial Public Module ClassContactMgnt
                         theContact.Created = Now
 
                         ' Complete dialog interface
-                        theDialog.OK_Button.Text = LanguageMgnt.GetMessage(35)
+                        theDialog.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.duplicatedButton)
 
                     ' VIEW hides OK, so the dialog closes only through Cancel. The processing
                     ' Select below has no VIEW_CARD branch, so nothing is ever saved for a view.
@@ -134,7 +134,7 @@ Partial Public Module ClassContactMgnt
 
                         ' Complete dialog interface
                         theDialog.OK_Button.Visible = False
-                        theDialog.Cancel_Button.Text = LanguageMgnt.GetMessage(33)
+                        theDialog.Cancel_Button.Text = LanguageMgnt.GetMessage(userMessageID.okButton)
 
                     Case displayDialogType.DELETE_CARD
 
@@ -144,7 +144,7 @@ Partial Public Module ClassContactMgnt
                         End If
 
                         ' Complete dialog interface
-                        theDialog.OK_Button.Text = LanguageMgnt.GetMessage(32)
+                        theDialog.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.deleteButton)
 
                     Case displayDialogType.EDIT_CARD
 
@@ -154,11 +154,11 @@ Partial Public Module ClassContactMgnt
                         End If
 
                         ' Complete dialog interface
-                        theDialog.OK_Button.Text = LanguageMgnt.GetMessage(31)
+                        theDialog.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.changeButton)
 
                     Case displayDialogType.ADD_CARD
 
-                        theDialog.OK_Button.Text = LanguageMgnt.GetMessage(30)
+                        theDialog.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.newButton)
 
                         ' The custom column list is created here only for a new card. In the other
                         ' cases it is whatever the dialog already holds, and the save branches

@@ -1591,7 +1591,7 @@ Partial Public Module ClassProductMgnt
                         theProductView.Name &= "*"
                         theProductView.Created = Now
 
-                        theWindow.OK_Button.Text = LanguageMgnt.GetMessage(35)
+                        theWindow.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.duplicatedButton)
                     Case VbGUImgnt.displayDialogType.viewDialog
                         theProductView = New ClassProductView(logActivity,,, 0, 0, "Service")
                         If theProductView Is Nothing Then
@@ -1604,7 +1604,7 @@ Partial Public Module ClassProductMgnt
                         End If
 
                         theWindow.OK_Button.Visible = False
-                        theWindow.Cancel_Button.Text = LanguageMgnt.GetMessage(33)
+                        theWindow.Cancel_Button.Text = LanguageMgnt.GetMessage(userMessageID.okButton)
                     Case VbGUImgnt.displayDialogType.deleteDialog
                         theProductView = New ClassProductView(logActivity,,, 0, 0, "Service")
                         If theProductView Is Nothing Then
@@ -1616,7 +1616,7 @@ Partial Public Module ClassProductMgnt
                             Exit Try
                         End If
 
-                        theWindow.OK_Button.Text = LanguageMgnt.GetMessage(32)
+                        theWindow.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.deleteButton)
                     Case VbGUImgnt.displayDialogType.changeDialog
                         theProductView = New ClassProductView(logActivity,,, 0, 0, "Service")
                         If theProductView Is Nothing Then
@@ -1628,14 +1628,14 @@ Partial Public Module ClassProductMgnt
                             Exit Try
                         End If
 
-                        theWindow.OK_Button.Text = LanguageMgnt.GetMessage(31)
+                        theWindow.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.changeButton)
                     Case VbGUImgnt.displayDialogType.addDialog
                         theProductView = New ClassProductView(logActivity,,, 0, 0, "Service")
                         If theProductView Is Nothing Then
                             ErrorListMgnt.AddError(InfoLabel & "- unable to allocate new Product object.|" & displayType.ToString, True, False, True, True)
                             Exit Try
                         End If
-                        theWindow.OK_Button.Text = LanguageMgnt.GetMessage(30)
+                        theWindow.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.newButton)
 
                         ' A new product starts with every stored column marked as a custom value
                         ' to show.

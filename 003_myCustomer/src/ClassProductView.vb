@@ -521,28 +521,28 @@ Partial Module ClassProductMgnt
                         ' and keeps it if accepted.
                         Description = Description & "*"
                         If Not (LanguageMgnt.currentLanguage Is Nothing) Then
-                            theWindow.OK_Button.Text = LanguageMgnt.GetMessage(35)
+                            theWindow.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.duplicatedButton)
                         End If
 
                     Case VbGUImgnt.displayDialogType.viewDialog
                         theWindow.OK_Button.Visible = False
                         If Not (LanguageMgnt.currentLanguage Is Nothing) Then
-                            theWindow.Cancel_Button.Text = LanguageMgnt.GetMessage(33)
+                            theWindow.Cancel_Button.Text = LanguageMgnt.GetMessage(userMessageID.okButton)
                         End If
 
                     Case VbGUImgnt.displayDialogType.deleteDialog
                         If Not (LanguageMgnt.currentLanguage Is Nothing) Then
-                            theWindow.OK_Button.Text = LanguageMgnt.GetMessage(32)
+                            theWindow.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.deleteButton)
                         End If
 
                     Case VbGUImgnt.displayDialogType.changeDialog
                         If Not (LanguageMgnt.currentLanguage Is Nothing) Then
-                            theWindow.OK_Button.Text = LanguageMgnt.GetMessage(31)
+                            theWindow.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.changeButton)
                         End If
 
                     Case VbGUImgnt.displayDialogType.addDialog
                         If Not (LanguageMgnt.currentLanguage Is Nothing) Then
-                            theWindow.OK_Button.Text = LanguageMgnt.GetMessage(30)
+                            theWindow.OK_Button.Text = LanguageMgnt.GetMessage(userMessageID.newButton)
                         End If
                 End Select
 

@@ -2579,7 +2579,7 @@ Public Module CompanyMgnt
                         ' copy apart from its source in lists and in the date statistics.
                         theCompany.groupName &= "*"
                         theCompany.Created = Now
-                        companyDialog.OK_Button.Text = GetMessage(35, Nothing)
+                        companyDialog.OK_Button.Text = GetMessage(userMessageID.duplicatedButton, Nothing)
 
                     Case displayDialogType.DISPLAY
                         theCompany = New ClassCompanyView(MyBase.logActivity)
@@ -2596,7 +2596,7 @@ Public Module CompanyMgnt
                         ' In display mode only the cancel button remains, so the result is never
                         ' OK and nothing is applied when the window is shown.
                         companyDialog.OK_Button.Visible = False
-                        companyDialog.Cancel_Button.Text = GetMessage(33, Nothing)
+                        companyDialog.Cancel_Button.Text = GetMessage(userMessageID.okButton, Nothing)
 
                     Case displayDialogType.DELETE
                         theCompany = New ClassCompanyView(MyBase.logActivity)
@@ -2610,7 +2610,7 @@ Public Module CompanyMgnt
 
                         End If
 
-                        companyDialog.OK_Button.Text = GetMessage(32, Nothing)
+                        companyDialog.OK_Button.Text = GetMessage(userMessageID.deleteButton, Nothing)
 
                     Case displayDialogType.CHANGE
                         theCompany = New ClassCompanyView(MyBase.logActivity)
@@ -2624,7 +2624,7 @@ Public Module CompanyMgnt
 
                         End If
 
-                        companyDialog.OK_Button.Text = GetMessage(31, Nothing)
+                        companyDialog.OK_Button.Text = GetMessage(userMessageID.changeButton, Nothing)
 
                     Case displayDialogType.NEW
                         theCompany = New ClassCompanyView(MyBase.logActivity)
@@ -2632,7 +2632,7 @@ Public Module CompanyMgnt
                             AddError(MyBase.InfoLabel & "- unable to allocate new Company object." & "|" & displayType.ToString, True, False, True, True, TypeOfLog.ERROR)
                             Exit Function
                         Else
-                            companyDialog.OK_Button.Text = GetMessage(30, Nothing)
+                            companyDialog.OK_Button.Text = GetMessage(userMessageID.newButton, Nothing)
 
                             ' columns custom values
                             companyDialog.customValueList = New Dictionary(Of String, Boolean)
