@@ -662,7 +662,7 @@ Partial Public Class AddressBookForm
         StopTimer = True
         Try
             LogIt("Ask to clear Contact table: " & ToolContactCount.Text)
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(12)) _
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgsure)) _
             Then
                 LibraryGlobal.BusyMgnt.Busy(ToolContactClear.ToolTipText & "...")  ' Cursor
 

@@ -46,7 +46,7 @@ Partial Public Class AddressBookForm
         Try
             LogIt("Ask to clear Product table: " & ToolProductCount.Text, False)
 
-            If DialogTrueFalse(currentLanguage.GetMessage(12, Nothing, False), Nothing) Then
+            If DialogTrueFalse(currentLanguage.GetMessage(LibraryGlobal.MsgId.msgsure, Nothing, False), Nothing) Then
                 Busy(ToolProductClear.ToolTipText & "...", False, False)
                 For Each TheRow As DataGridViewRow In DataGridProduct.Rows
                     CurrentProduct = TheRow.Cells("id").Value.ToString

@@ -245,7 +245,7 @@ Partial Public Class AddressBookForm
         StopTimer = True
         Try
             LogIt("Ask to clear Invoice table: " & ToolInvoiceCount.Text)
-            If TheAddressBook.theBills Is Nothing OrElse Not LibraryGlobal.DialogMgnt.DialogTrueFalse(LibraryGlobal.LanguageMgnt.currentLanguage.GetMessage(12)) Then Exit Try
+            If TheAddressBook.theBills Is Nothing OrElse Not LibraryGlobal.DialogMgnt.DialogTrueFalse(LibraryGlobal.LanguageMgnt.currentLanguage.GetMessage(LibraryGlobal.MsgId.msgsure)) Then Exit Try
             LibraryGlobal.BusyMgnt.Busy(ToolInvoiceClear.ToolTipText & "...")
             For Each theRow As DataGridViewRow In DataGridInvoice.Rows
                 CurrentInvoice = theRow.Cells("id").Value.ToString
@@ -868,7 +868,7 @@ Partial Public Class AddressBookForm
         StopTimer = True
         Try
             LogIt("Ask to clear Prospect table: " & ToolProspectCount.Text)
-            If TheAddressBook.theProspects Is Nothing OrElse Not LibraryGlobal.DialogMgnt.DialogTrueFalse(LibraryGlobal.LanguageMgnt.currentLanguage.GetMessage(12)) Then Exit Try
+            If TheAddressBook.theProspects Is Nothing OrElse Not LibraryGlobal.DialogMgnt.DialogTrueFalse(LibraryGlobal.LanguageMgnt.currentLanguage.GetMessage(LibraryGlobal.MsgId.msgsure)) Then Exit Try
             LibraryGlobal.BusyMgnt.Busy(ToolProspectClear.ToolTipText & "...")
             For Each theRow As DataGridViewRow In DataGridProspect.Rows
                 CurrentProspect = theRow.Cells("id").Value.ToString

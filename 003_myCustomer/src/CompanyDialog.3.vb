@@ -403,7 +403,7 @@ Done:
     Private Sub ButtonPhoneClear_Click(sender As Object, e As EventArgs) Handles ButtonPhoneClear.Click
         Try
             logIt("Ask to clear grid phone content")
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(12) & "[BR][BR][TAB]" & LabelPhone.Text) = True Then DataGridPhone.Rows.Clear()
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgsure) & "[BR][BR][TAB]" & LabelPhone.Text) = True Then DataGridPhone.Rows.Clear()
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel + "- clearing company phone list operation failed." & "|" & ex.Message)
         End Try
@@ -412,7 +412,7 @@ Done:
     '----- Event export button on phone
     Private Sub ButtonPhoneExport_Click(sender As Object, e As EventArgs) Handles ButtonPhoneExport.Click
         Try
-            GridViewMgnt.ExportGridToCSV(DataGridPhone, "CompanyPhoneExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13)))
+            GridViewMgnt.ExportGridToCSV(DataGridPhone, "CompanyPhoneExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell)))
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel + "- exporting phone data operation failed." & "|" & ex.Message)
         End Try
@@ -421,7 +421,7 @@ Done:
     '----- Event import button on phone
     Private Sub ButtonPhoneImport_Click(sender As Object, e As EventArgs) Handles ButtonPhoneImport.Click
         Try
-            GridViewMgnt.ImportGridFromCSV(DataGridPhone, "CompanyPhoneImport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13)))
+            GridViewMgnt.ImportGridFromCSV(DataGridPhone, "CompanyPhoneImport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell)))
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel + "- importing phone data operation failed." & "|" & ex.Message)
         End Try

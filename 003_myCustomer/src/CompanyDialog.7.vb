@@ -240,7 +240,7 @@ Partial Public Class CompanyDialog
         DeleteHistoryRows = False
         Try
             If DataGridHistory.SelectedRows.Count > 0 Then
-                If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(18, Nothing, False) & _
+                If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgclearselected, Nothing, False) & _
                                           "[BR][BR][TAB]" & ToolLabelAction.Text, Nothing) Then
 
                     For Each OneRow As DataGridViewRow In DataGridHistory.SelectedRows
@@ -330,7 +330,7 @@ Partial Public Class CompanyDialog
         Try
             ' The clear happens only after the user confirms. The toolbar is refreshed straight
             ' away because the grid is now empty.
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(12, Nothing, False) & _
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgsure, Nothing, False) & _
                                       "[BR][BR][TAB]" & ToolLabelAction.Text, Nothing) Then
                 DataGridHistory.Rows.Clear()
                 EnableToolBarHistory()
@@ -346,7 +346,7 @@ Partial Public Class CompanyDialog
 
             ' The Yes/No answer is asked before the export starts and is passed to it as an
             ' argument.
-            GridViewMgnt.ExportGridToCSV(DataGridHistory, "HistoryExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13, Nothing, False), Nothing), False)
+            GridViewMgnt.ExportGridToCSV(DataGridHistory, "HistoryExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell, Nothing, False), Nothing), False)
 
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- exporting history value operation failed." & "|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)

@@ -194,7 +194,7 @@ Partial Public Class CompanyDialog
 
     Private Sub ToolColleagueClear_Click(sender As Object, e As EventArgs) Handles ToolColleagueClear.Click
         Try
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(12, Nothing, False) & "[BR][BR][TAB]" & ToolColleagueLabel.Text, Nothing) Then
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgsure, Nothing, False) & "[BR][BR][TAB]" & ToolColleagueLabel.Text, Nothing) Then
                 DataGridColleague.Rows.Clear()
                 ' Refreshes the toolbar because the grid is now empty.
                 EnableToolBarColleague()
@@ -208,7 +208,7 @@ Partial Public Class CompanyDialog
         Try
             ' The answer to message 13 is asked before the export starts and passed as the third
             ' argument.
-            GridViewMgnt.ExportGridToCSV(DataGridColleague, "RelationExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13, Nothing, False), Nothing), False)
+            GridViewMgnt.ExportGridToCSV(DataGridColleague, "RelationExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell, Nothing, False), Nothing), False)
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- exporting Colleague grid operation failed.|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
         End Try
@@ -302,7 +302,7 @@ Partial Public Class CompanyDialog
         Try
             ' UserDeletingRow is raised for each row the user deletes, so the confirmation is
             ' asked per row. Answering no cancels only that row.
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(18, Nothing, False) & "[BR][BR][TAB]" & ToolColleagueLabel.Text, Nothing) = False Then e.Cancel = True
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgclearselected, Nothing, False) & "[BR][BR][TAB]" & ToolColleagueLabel.Text, Nothing) = False Then e.Cancel = True
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- deleting Colleague row operation failed.|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
         End Try
@@ -330,7 +330,7 @@ Partial Public Class CompanyDialog
 
     Private Sub ButtonCustomClear_Click(sender As Object, e As EventArgs) Handles ButtonCustomClear.Click
         Try
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(12, Nothing, False) & "[BR][BR][TAB]" & LabelCustom.Text, Nothing) Then
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgsure, Nothing, False) & "[BR][BR][TAB]" & LabelCustom.Text, Nothing) Then
                 DataGridCustom.Rows.Clear()
                 ' Refreshes the buttons because the grid is now empty.
                 EnableToolBarCustom()
@@ -342,7 +342,7 @@ Partial Public Class CompanyDialog
 
     Private Sub ButtonCustomExport_Click(sender As Object, e As EventArgs) Handles ButtonCustomExport.Click
         Try
-            GridViewMgnt.ExportGridToCSV(DataGridCustom, "CustomExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13, Nothing, False), Nothing), False)
+            GridViewMgnt.ExportGridToCSV(DataGridCustom, "CustomExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell, Nothing, False), Nothing), False)
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- Custom export operation failed.|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
         End Try
@@ -352,7 +352,7 @@ Partial Public Class CompanyDialog
         Try
             ' Here the answer to message 13 is asked first and passed as the third argument. The
             ' separator is ";".
-            GridViewMgnt.ImportGridFromCSV(DataGridCustom, "CustomImport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13, Nothing, False), Nothing), ";", False, True, True, False)
+            GridViewMgnt.ImportGridFromCSV(DataGridCustom, "CustomImport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell, Nothing, False), Nothing), ";", False, True, True, False)
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- Custom import operation failed.|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
         End Try

@@ -7,7 +7,7 @@ Partial Public Class CompanyDialog
         Try
             ' The file name is the invoice button text plus "Export". The third argument is the
             ' user's yes/no answer to message 13.
-            GridViewMgnt.ExportGridToCSV(DataGridInvoice, ButtonInvoice.Text & "Export", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13)))
+            GridViewMgnt.ExportGridToCSV(DataGridInvoice, ButtonInvoice.Text & "Export", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell)))
         Catch ex As Exception
             ErrorListMgnt.AddError(Me.InfoLabel & "- exporting bills data operation failed|" & ex.Message)
         End Try

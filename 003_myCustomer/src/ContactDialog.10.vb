@@ -11,7 +11,7 @@ Partial Public Class ContactDialog
     Private Sub ToolInvoiceExport_Click(sender As Object, e As EventArgs) Handles ToolInvoiceExport.Click
         Try
             ' Call general function to export bill grid view into CSV file
-            Call GridViewMgnt.ExportGridToCSV(DataGridInvoice, ButtonInvoice.Text & "Export", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13, vbNullString, False), vbNullString), False)
+            Call GridViewMgnt.ExportGridToCSV(DataGridInvoice, ButtonInvoice.Text & "Export", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell, vbNullString, False), vbNullString), False)
         Catch ex As Exception
             ErrorListMgnt.AddError("ContactDialog- exporting bills data operation failed|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
         End Try

@@ -399,7 +399,7 @@ Partial Public Class ContactDialog
     Private Sub ToolCustomClear_Click(sender As Object, e As EventArgs) Handles ToolCustomClear.Click
         Try
             ' Si contenu, alors proposer l'effacement à l'utilisateur
-            If DialogTrueFalse(currentLanguage.GetMessage(12, Nothing, False) & "[BR][BR][TAB]" & ToolCustomLabel.Text, Nothing) Then
+            If DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgsure, Nothing, False) & "[BR][BR][TAB]" & ToolCustomLabel.Text, Nothing) Then
                 ' Rows.Clear leaves the new-row placeholder, so the toolbar is re-evaluated
                 ' straight after.
                 DataGridCustom.Rows.Clear()
@@ -418,7 +418,7 @@ Partial Public Class ContactDialog
             ' The Yes/No prompt is answered before the export starts, and its answer is passed as
             ' the third argument. The file name is built from the header, for example "Field"
             ' gives "FieldExport".
-            ExportGridToCSV(DataGridCustom, DataGridCustom.Columns(0).HeaderText & "Export", DialogTrueFalse(currentLanguage.GetMessage(13, Nothing, False), Nothing), False)
+            ExportGridToCSV(DataGridCustom, DataGridCustom.Columns(0).HeaderText & "Export", DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgdosplitcell, Nothing, False), Nothing), False)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("ContactDialog- Custom export operation failed.|" & ex.Message, True, False, True, True, TypeOfLog.Error)
@@ -428,7 +428,7 @@ Partial Public Class ContactDialog
     Private Sub ToolCustomImport_Click(sender As Object, e As EventArgs) Handles ToolCustomImport.Click
         Try
             ' Imported lines are split on ";".
-            ImportGridFromCSV(DataGridCustom, DataGridCustom.Columns(0).HeaderText & "Import", DialogTrueFalse(currentLanguage.GetMessage(13, Nothing, False), Nothing), ";", False, True, True, False)
+            ImportGridFromCSV(DataGridCustom, DataGridCustom.Columns(0).HeaderText & "Import", DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgdosplitcell, Nothing, False), Nothing), ";", False, True, True, False)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("ContactDialog- Custom import operation failed.|" & ex.Message, True, False, True, True, TypeOfLog.Error)

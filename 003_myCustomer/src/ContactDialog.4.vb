@@ -85,7 +85,7 @@ Partial Public Class ContactDialog
             If DataGridHistory.SelectedRows.Count > 0 Then
                 ' Message 18 is joined with the grid label, and the user must confirm before
                 ' anything is removed.
-                If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(18) + "[BR][BR][TAB]" + ToolLabelAction.Text) Then
+                If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgclearselected) + "[BR][BR][TAB]" + ToolLabelAction.Text) Then
                     For Each row As DataGridViewRow In DataGridHistory.SelectedRows
                         DataGridHistory.Rows.Remove(row)
                     Next row
@@ -173,7 +173,7 @@ Partial Public Class ContactDialog
         Try
             ' Clearing removes every row, so it needs confirmation with message 12 and the grid
             ' label.
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(12) + "[BR][BR][TAB]" + ToolLabelAction.Text) Then
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgsure) + "[BR][BR][TAB]" + ToolLabelAction.Text) Then
                 DataGridHistory.Rows.Clear()
                 EnableToolBarHistory()
             End If
@@ -186,7 +186,7 @@ Partial Public Class ContactDialog
         Try
             ' The yes/no answer to message 13 is taken before the export starts, because arguments
             ' are evaluated first. That answer is passed as the third argument.
-            GridViewMgnt.ExportGridToCSV(DataGridHistory, ButtonHistory.Text + "Export", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13)))
+            GridViewMgnt.ExportGridToCSV(DataGridHistory, ButtonHistory.Text + "Export", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell)))
         Catch ex As Exception
             ErrorListMgnt.AddError("ContactDialog- exporting history value operation failed.|" + ex.Message)
         End Try
@@ -335,7 +335,7 @@ Partial Public Class ContactDialog
             If DataGridLink.SelectedRows.Count > 0 Then
                 ' The confirmation lists the content of the selected rows, so the user sees which
                 ' links will go.
-                If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(18) + "[TAB]" + ToolLabelLink.Text + "[BR][TAB]" + GridViewMgnt.GetSelectedRowsContent(DataGridLink) + "[BR][TAB]...") Then
+                If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgclearselected) + "[TAB]" + ToolLabelLink.Text + "[BR][TAB]" + GridViewMgnt.GetSelectedRowsContent(DataGridLink) + "[BR][TAB]...") Then
                     For Each row As DataGridViewRow In DataGridLink.SelectedRows
                         DataGridLink.Rows.Remove(row)
                     Next row
@@ -429,7 +429,7 @@ Partial Public Class ContactDialog
         Try
             ' Same confirmation as clearing the history, using message 12 with the link grid
             ' label.
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(12) + "[BR][BR][TAB]" + ToolLabelLink.Text) Then
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgsure) + "[BR][BR][TAB]" + ToolLabelLink.Text) Then
                 DataGridLink.Rows.Clear()
                 EnableToolBarLink()
             End If
@@ -441,7 +441,7 @@ Partial Public Class ContactDialog
     Private Sub ToolLinkExport_Click(sender As System.Object, e As System.EventArgs) Handles ToolLinkExport.Click
         Try
             ' As with the history export, the message 13 answer is taken before the export runs.
-            GridViewMgnt.ExportGridToCSV(DataGridLink, ButtonLink.Text + "Export", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13)))
+            GridViewMgnt.ExportGridToCSV(DataGridLink, ButtonLink.Text + "Export", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell)))
         Catch ex As Exception
             ErrorListMgnt.AddError("ContactDialog- exporting link data operation failed|" + ex.Message)
         End Try

@@ -19,7 +19,7 @@ Partial Public Class ContactDialog
     ''' </summary>
     Private Sub DataGridPhone_UserDeletingRow(sender As Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles DataGridPhone.UserDeletingRow
         Try
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(18)) = True Then
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgclearselected)) = True Then
             Else
                 e.Cancel = True
             End If

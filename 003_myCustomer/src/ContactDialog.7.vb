@@ -14,7 +14,7 @@ Partial Public Class ContactDialog
 
          ' Clears only after the user confirms. The toolbar is refreshed explicitly after the rows
          ' are removed.
-         If DialogTrueFalse(currentLanguage.GetMessage(12) & "[BR][BR][TAB]" & ToolColleagueLabel.Text) Then
+         If DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgsure) & "[BR][BR][TAB]" & ToolColleagueLabel.Text) Then
             DataGridColleague.Rows.Clear()
             EnableToolBarColleague()
          End If
@@ -30,7 +30,7 @@ Partial Public Class ContactDialog
       Try
          ' The file name comes from the header of column 1, so "Name" gives "NameExport". The grid
          ' must have at least two columns. The third argument is the user's answer to message 13.
-         GridViewMgnt.ExportGridToCSV(DataGridColleague, DataGridColleague.Columns(1).HeaderText & "Export", DialogTrueFalse(currentLanguage.GetMessage(13)))
+         GridViewMgnt.ExportGridToCSV(DataGridColleague, DataGridColleague.Columns(1).HeaderText & "Export", DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgdosplitcell)))
       Catch ex As Exception
          ErrorListMgnt.AddError("ContactDialog- exporting Colleague grid operation failed." & "|" & ex.Message)
       End Try
@@ -147,7 +147,7 @@ Partial Public Class ContactDialog
       Try
          ' The grid raises UserDeletingRow once per selected row, so deleting several rows asks
          ' once for each. Declining cancels only that row.
-         If Not DialogTrueFalse(currentLanguage.GetMessage(18) & "[BR][BR][TAB]" & ToolColleagueLabel.Text) Then e.Cancel = True
+         If Not DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgclearselected) & "[BR][BR][TAB]" & ToolColleagueLabel.Text) Then e.Cancel = True
       Catch ex As Exception
          ErrorListMgnt.AddError("ContactDialog- deleting Colleague row operation failed." & "|" & ex.Message, True)
       End Try

@@ -177,7 +177,7 @@ Partial Public Class InvoiceDialog
         Try
             If Me.DataGridProductService.SelectedRows.Count > 0 Then
                 ' If the user declines, no row is removed and the function returns False.
-                If Not DialogMgnt.DialogTrueFalse(ToolProductServiceLabel.Text & "[BR]" & LanguageMgnt.currentLanguage.GetMessage(18) & "[BR][TAB]" & GridViewMgnt.GetSelectedRowsContent(Me.DataGridProductService) & "[BR][TAB]...") Then Exit Try
+                If Not DialogMgnt.DialogTrueFalse(ToolProductServiceLabel.Text & "[BR]" & LanguageMgnt.currentLanguage.GetMessage(MsgId.msgclearselected) & "[BR][TAB]" & GridViewMgnt.GetSelectedRowsContent(Me.DataGridProductService) & "[BR][TAB]...") Then Exit Try
                 For Each tmpRow As DataGridViewRow In Me.DataGridProductService.SelectedRows
                     Me.DataGridProductService.Rows.Remove(tmpRow)
                 Next

@@ -309,7 +309,7 @@ Partial Public Class InvoiceDialog
         Try
             ' The toolbar is refreshed even when the user declines, so its state always follows
             ' the grid.
-            If DialogTrueFalse(currentLanguage.GetMessage(12)) Then DataGridCustom.Rows.Clear()
+            If DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgsure)) Then DataGridCustom.Rows.Clear()
             EnableToolBarCustom()
         Catch ex As Exception
             AddError("InvoiceDlg- custom clear list operation failed.|" & ex.Message)
@@ -320,7 +320,7 @@ Partial Public Class InvoiceDialog
         Try
             ' The yes/no answer to message 13 is taken before the export starts and is passed as
             ' its third argument.
-            ExportGridToCSV(DataGridCustom, "CustomExportInvoice", DialogTrueFalse(currentLanguage.GetMessage(13)))
+            ExportGridToCSV(DataGridCustom, "CustomExportInvoice", DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgdosplitcell)))
         Catch ex As Exception
             AddError("InvoiceDlg- Custom export operation failed.|" & ex.Message)
         End Try
@@ -329,7 +329,7 @@ Partial Public Class InvoiceDialog
     Private Sub ToolCustomImport_Click(sender As Object, e As EventArgs) Handles ToolCustomImport.Click
         Try
             ' Same prompt and argument as export, with the import file name prefix.
-            ImportGridFromCSV(DataGridCustom, "CustomImportInvoice", DialogTrueFalse(currentLanguage.GetMessage(13)))
+            ImportGridFromCSV(DataGridCustom, "CustomImportInvoice", DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgdosplitcell)))
         Catch ex As Exception
             AddError("InvoiceDlg- Custom import operation failed.|" & ex.Message)
         End Try

@@ -41,7 +41,7 @@ Partial Public Class InvoiceDialog
     Private Sub ToolProductServiceClear_Click(sender As Object, e As EventArgs) Handles ToolProductServiceClear.Click
         Try
             ' Clear All Row Question
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(12)) Then
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgsure)) Then
                 DataGridProductService.Rows.Clear()
                 EnableToolBarProductService()
             End If

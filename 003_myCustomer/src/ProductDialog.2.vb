@@ -452,7 +452,7 @@ Partial Public Class ProductDialog
         Try
             ' After confirmation every row is removed, including the default label rows; the
             ' toolbar is then refreshed to match the empty grid.
-            If DialogTrueFalse(currentLanguage.GetMessage(12) + "[BR][BR][TAB]" + ToolCustomLabel.Text) Then
+            If DialogTrueFalse(currentLanguage.GetMessage(LibraryGlobal.MsgId.msgsure) + "[BR][BR][TAB]" + ToolCustomLabel.Text) Then
                 DataGridCustom.Rows.Clear()
                 EnableToolBarCustom()
             End If
@@ -466,7 +466,7 @@ Partial Public Class ProductDialog
     Private Sub ToolCustomExport_Click(sender As Object, e As EventArgs) Handles ButtonCustomExport.Click
         Try
             ' manage export of custom list to a CSV file
-            Dim defaultNewFile As Boolean = DialogTrueFalse(currentLanguage.GetMessage(13))
+            Dim defaultNewFile As Boolean = DialogTrueFalse(currentLanguage.GetMessage(LibraryGlobal.MsgId.msgdosplitcell))
 
             ExportGridToCSV(DataGridCustom, "CustomExport", defaultNewFile)
         Catch excep As Exception
@@ -478,7 +478,7 @@ Partial Public Class ProductDialog
     Private Sub ToolCustomImport_Click(sender As Object, e As EventArgs) Handles ButtonCustomImport.Click
         Try
             ' manage import of custom list from a CSV file
-            Dim defaultNewFile As Boolean = DialogTrueFalse(currentLanguage.GetMessage(13))
+            Dim defaultNewFile As Boolean = DialogTrueFalse(currentLanguage.GetMessage(LibraryGlobal.MsgId.msgdosplitcell))
 
             ' add the Customs to the list
             ImportGridFromCSV(DataGridCustom, "CustomImport", defaultNewFile)

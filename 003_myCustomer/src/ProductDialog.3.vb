@@ -436,7 +436,7 @@ Partial Public Class ProductDialog
         DeleteHistoryRows = False
         Try
             If DataGridHistory.SelectedRows.Count > 0 Then
-                If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(18, Nothing, False) & "[BR][BR][TAB]" & ToolLabelAction.Text, Nothing) Then
+                If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgclearselected, Nothing, False) & "[BR][BR][TAB]" & ToolLabelAction.Text, Nothing) Then
                     For Each row As DataGridViewRow In DataGridHistory.SelectedRows
                         DataGridHistory.Rows.Remove(row)
                     Next
@@ -540,7 +540,7 @@ Partial Public Class ProductDialog
     ''' </summary>
     Private Sub ToolActionClear_Click(sender As Object, e As EventArgs) Handles ToolActionClear.Click
         Try
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(12, Nothing, False) & "[BR][BR][TAB]" & ToolLabelAction.Text, Nothing) Then
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgsure, Nothing, False) & "[BR][BR][TAB]" & ToolLabelAction.Text, Nothing) Then
                 ' Rows are removed only after confirmation, and the toolbar is refreshed only in
                 ' that case.
                 DataGridHistory.Rows.Clear()
@@ -558,7 +558,7 @@ Partial Public Class ProductDialog
         Try
             ' The question is asked on every export before the file is written, and its answer is
             ' passed as the third argument. Answering no still exports.
-            GridViewMgnt.ExportGridToCSV(DataGridHistory, "HistoryExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13, Nothing, False), Nothing), False)
+            GridViewMgnt.ExportGridToCSV(DataGridHistory, "HistoryExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell, Nothing, False), Nothing), False)
         Catch ex As Exception
             Call ErrorListMgnt.AddError(InfoLabel & "- exporting history value operation failed.|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
         End Try

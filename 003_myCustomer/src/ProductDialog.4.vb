@@ -109,7 +109,7 @@ Partial Public Class ProductDialog
         Try
             If DataGridLink.SelectedRows.Count > 0 Then
 
-                If DialogTrueFalse(currentLanguage.GetMessage(18, Nothing, False) &
+                If DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgclearselected, Nothing, False) &
                                    "[TAB]" & ToolLabelLink.Text &
                                    "[BR][TAB]" & GetSelectedRowsContent(DataGridLink, False, True, " ", False, -1) &
                                    "[BR][TAB]...", Nothing) Then
@@ -208,7 +208,7 @@ Partial Public Class ProductDialog
     Private Sub ToolLinkClear_Click(sender As Object, e As EventArgs) Handles ToolLinkClear.Click
 
         Try
-            If DialogTrueFalse(currentLanguage.GetMessage(12, Nothing, False) & "[BR][BR][TAB]" & ToolLabelLink.Text, Nothing) Then
+            If DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgsure, Nothing, False) & "[BR][BR][TAB]" & ToolLabelLink.Text, Nothing) Then
                 DataGridLink.Rows.Clear()
                 EnableToolBarLink()
             End If
@@ -222,7 +222,7 @@ Partial Public Class ProductDialog
     Private Sub ToolLinkExport_Click(sender As Object, e As EventArgs) Handles ToolLinkExport.Click
 
         Try
-            ExportGridToCSV(DataGridLink, "LinkExport", DialogTrueFalse(currentLanguage.GetMessage(13, Nothing, False), Nothing), False)
+            ExportGridToCSV(DataGridLink, "LinkExport", DialogTrueFalse(currentLanguage.GetMessage(MsgId.msgdosplitcell, Nothing, False), Nothing), False)
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- exporting data operation failed|" & ex.Message, True)
         Finally

@@ -418,7 +418,7 @@ EndOperation:
         Try
             ' Rows are removed only after confirmation, but the toolbar and graph are refreshed
             ' either way.
-            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(12) & "[BR][BR][TAB]" & ToolLabelZipCod.Text) Then
+            If DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgsure) & "[BR][BR][TAB]" & ToolLabelZipCod.Text) Then
                 DataGridZipCod.Rows.Clear()
             End If
 
@@ -431,7 +431,7 @@ EndOperation:
     Private Sub ToolZipCodExport_Click(sender As Object, e As EventArgs) Handles ToolZipCodExport.Click
         Try
             'Export form records
-            GridViewMgnt.ExportGridToCSV(DataGridZipCod, "ZipCodExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13)), False)
+            GridViewMgnt.ExportGridToCSV(DataGridZipCod, "ZipCodExport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell)), False)
 
         Catch ex As Exception
             ErrorListMgnt.AddError("ZipCodeDlg- exporting operation failed" & "|" & ex.Message, True)
@@ -519,7 +519,7 @@ EndOperation:
     Private Sub TSVToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TSVToolStripMenuItem.Click
         Try
             ' The graph is redrawn only when the import reports success.
-            If GridViewMgnt.ImportGridFromTSV(DataGridZipCod, "ZipCodImport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13)), False) Then
+            If GridViewMgnt.ImportGridFromTSV(DataGridZipCod, "ZipCodImport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell)), False) Then
                 'Update graph
                 UpdateGraph()
             End If
@@ -531,7 +531,7 @@ EndOperation:
     Private Sub CSVFormatToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CSVFormatToolStripMenuItem.Click
         Try
             ' CSV files are read with a semicolon separator.
-            If GridViewMgnt.ImportGridFromCSV(DataGridZipCod, "ZipCodImport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(13)), ";", False, True, True, False) Then
+            If GridViewMgnt.ImportGridFromCSV(DataGridZipCod, "ZipCodImport", DialogMgnt.DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgdosplitcell)), ";", False, True, True, False) Then
                 'Update graph
                 UpdateGraph()
             End If

@@ -435,7 +435,7 @@ Partial Public Class AddressBookForm
             LogIt("Ask to clear Company table: " & ToolCompanyCount.Text)
 
             ' display dialog Company
-            If DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(12)) = False Then Exit Try
+            If DialogTrueFalse(LanguageMgnt.currentLanguage.GetMessage(MsgId.msgsure)) = False Then Exit Try
 
             Busy(ToolCompanyClear.ToolTipText)
             ' Every row is deleted with False as the second argument. The grid is cleared
