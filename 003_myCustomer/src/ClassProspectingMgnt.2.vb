@@ -265,7 +265,7 @@ Partial Public Module ClassProspectingMgnt
                 Select Case displayType
                     Case LibraryGlobal.VbGUImgnt.displayDialogType.displayNew
                         theProspect.theCategory = New LibraryGlobal.ClassCategoryMgnt.ClassCategory(logActivity, XmlProspect)
-                        theWindow.OK_Button.Text = LibraryGlobal.LanguageMgnt.GetMessage(CInt(LibraryGlobal.LanguageMgnt.userMessageID.newButton))
+                        theWindow.OK_Button.Text = LibraryGlobal.LanguageMgnt.GetMessage(LibraryGlobal.LanguageMgnt.userMessageID.newButton)
                     Case Else
                         ' A duplicate keeps the fresh Id the new object was given.
                         If Not theProspect.SetFromXml(Me, Nothing, idProspect, XmlProspects, If(displayType = LibraryGlobal.VbGUImgnt.displayDialogType.displayDuplicate, theProspect.Id, 0)) Then
@@ -275,13 +275,13 @@ Partial Public Module ClassProspectingMgnt
                         Select Case displayType
                             Case LibraryGlobal.VbGUImgnt.displayDialogType.displayDuplicate
                                 theProspect.Created = Now
-                                theWindow.OK_Button.Text = LibraryGlobal.LanguageMgnt.GetMessage(CInt(LibraryGlobal.LanguageMgnt.userMessageID.duplicatedButton))
+                                theWindow.OK_Button.Text = LibraryGlobal.LanguageMgnt.GetMessage(LibraryGlobal.LanguageMgnt.userMessageID.duplicatedButton)
                             Case LibraryGlobal.VbGUImgnt.displayDialogType.displayDelete
-                                theWindow.OK_Button.Text = LibraryGlobal.LanguageMgnt.GetMessage(CInt(LibraryGlobal.LanguageMgnt.userMessageID.deleteButton))
+                                theWindow.OK_Button.Text = LibraryGlobal.LanguageMgnt.GetMessage(LibraryGlobal.LanguageMgnt.userMessageID.deleteButton)
                             Case LibraryGlobal.VbGUImgnt.displayDialogType.displayView
                                 theWindow.OK_Button.Visible = False
                             Case Else
-                                theWindow.OK_Button.Text = LibraryGlobal.LanguageMgnt.GetMessage(CInt(LibraryGlobal.LanguageMgnt.userMessageID.changeButton))
+                                theWindow.OK_Button.Text = LibraryGlobal.LanguageMgnt.GetMessage(LibraryGlobal.LanguageMgnt.userMessageID.changeButton)
                         End Select
                 End Select
                 If Not theProspect.PushToWindow(theWindow) Then Exit Function

@@ -140,7 +140,7 @@ Partial Public Module InvoiceMgnt
                     ' creation time is reset to now.
                     newInvoice.Title &= "*"
                     newInvoice.Created = Now
-                    theWindow.OK_Button.Text = LanguageMgnt.GetMessage(CInt(LanguageMgnt.userMessageID.duplicatedButton))
+                    theWindow.OK_Button.Text = LanguageMgnt.GetMessage(LanguageMgnt.userMessageID.duplicatedButton)
 
                 Case VbGUImgnt.displayDialogType.displayView
 
@@ -151,14 +151,14 @@ Partial Public Module InvoiceMgnt
                     ' View hides OK, and the second Select has no view case, so this mode never
                     ' writes anything even when displayWindow is False.
                     theWindow.OK_Button.Visible = False
-                    theWindow.Cancel_Button.Text = LanguageMgnt.GetMessage(CInt(LanguageMgnt.userMessageID.okButton))
+                    theWindow.Cancel_Button.Text = LanguageMgnt.GetMessage(LanguageMgnt.userMessageID.okButton)
 
                 Case VbGUImgnt.displayDialogType.displayDelete
                     If Not newInvoice.SetFromXml(Me, idBilling, XmlInvoices) Then
                         logIt("Unable to set object from Xml Invoice values with this Id: " & idBilling)
                         Exit Function
                     End If
-                    theWindow.OK_Button.Text = LanguageMgnt.GetMessage(CInt(LanguageMgnt.userMessageID.deleteButton))
+                    theWindow.OK_Button.Text = LanguageMgnt.GetMessage(LanguageMgnt.userMessageID.deleteButton)
 
                 Case VbGUImgnt.displayDialogType.displayChange
 
@@ -166,11 +166,11 @@ Partial Public Module InvoiceMgnt
                         logIt("Unable to set object from Xml Invoice values with this Id: " & idBilling)
                         Exit Function
                     End If
-                    theWindow.OK_Button.Text = LanguageMgnt.GetMessage(CInt(LanguageMgnt.userMessageID.changeButton))
+                    theWindow.OK_Button.Text = LanguageMgnt.GetMessage(LanguageMgnt.userMessageID.changeButton)
 
                 Case VbGUImgnt.displayDialogType.displayNew
 
-                    theWindow.OK_Button.Text = LanguageMgnt.GetMessage(CInt(LanguageMgnt.userMessageID.newButton))
+                    theWindow.OK_Button.Text = LanguageMgnt.GetMessage(LanguageMgnt.userMessageID.newButton)
 
                     ' initialize Custom list before use
                     theWindow.customValueList = New Dictionary(Of String, Boolean)
