@@ -410,7 +410,7 @@ namespace WindowsService
 				else
 				{
 					EventLog.Source = gCAM_SERVER;
-					System.Diagnostics.EventLog.WriteEntry("Null Object.", System.Convert.ToString("Unable to start " + gCAM_SERVER + ": " + theDataPath),EventLogEntryType.Warning);
+					System.Diagnostics.EventLog.WriteEntry("Null Object.", "Unable to start " + gCAM_SERVER + ": " + theDataPath,EventLogEntryType.Warning);
 				}
 			} //try1
 			catch (System.Exception ex) //catch
@@ -437,7 +437,7 @@ namespace WindowsService
 			catch (System.Exception ex) //catch
 			{
 				EventLog.Source = gCAM_SERVER;
-				EventLog.WriteEntry(System.Convert.ToString("Operation failed to stop Service.") + System.Convert.ToString(ex.ToString()), EventLogEntryType.Error);
+				EventLog.WriteEntry("Operation failed to stop Service." + ex.ToString(), EventLogEntryType.Error);
 			} //catch
 		} // OnStop
 
@@ -458,7 +458,7 @@ namespace WindowsService
 			catch (System.Exception ex) //catch
 			{
 				EventLog.Source = gCAM_SERVER;
-				EventLog.WriteEntry(System.Convert.ToString("Operation failed to pause Service.") + System.Convert.ToString(ex.ToString()), EventLogEntryType.Error);
+				EventLog.WriteEntry("Operation failed to pause Service." + ex.ToString(), EventLogEntryType.Error);
 			} //catch
 		} // OnPause
 
@@ -480,7 +480,7 @@ namespace WindowsService
 			{
 				// log Event
 				EventLog.Source = gCAM_SERVER;
-				EventLog.WriteEntry(System.Convert.ToString("Operation failed to continue Service.") + System.Convert.ToString(ex.ToString()), EventLogEntryType.Error);
+				EventLog.WriteEntry("Operation failed to continue Service." + ex.ToString(), EventLogEntryType.Error);
 			} //catch
 		} // OnContinue
 
@@ -499,7 +499,7 @@ namespace WindowsService
 			{
 				// Log Event
 				EventLog.Source = gCAM_SERVER;
-				EventLog.WriteEntry(System.Convert.ToString("Operation failed to shutdown Service.") + System.Convert.ToString(ex.ToString()), EventLogEntryType.Error);
+				EventLog.WriteEntry("Operation failed to shutdown Service." + ex.ToString(), EventLogEntryType.Error);
 			} //catch
 		} // OnShutdown
 
@@ -515,7 +515,7 @@ namespace WindowsService
 			{
 				// Log Event
 				EventLog.Source = gCAM_SERVER;
-				EventLog.WriteEntry(System.Convert.ToString("Operation failed to push Service command.") + System.Convert.ToString(ex.ToString()), EventLogEntryType.Error);
+				EventLog.WriteEntry("Operation failed to push Service command." + ex.ToString(), EventLogEntryType.Error);
 			} //catch
 		} // OnCustomCommand
 
@@ -538,7 +538,7 @@ namespace WindowsService
 			{
 				// Log Event
 				EventLog.Source = gCAM_SERVER;
-				EventLog.WriteEntry(System.Convert.ToString("Operation failed to push power event to Service.") + System.Convert.ToString(ex.ToString()), EventLogEntryType.Error);
+				EventLog.WriteEntry("Operation failed to push power event to Service." + ex.ToString(), EventLogEntryType.Error);
 				// Returning false on failure tells the system the power event was not handled.
 				return false;
 			} //catch
@@ -556,7 +556,7 @@ namespace WindowsService
 			{
 				// Log Event
 				EventLog.Source = gCAM_SERVER;
-				EventLog.WriteEntry(System.Convert.ToString("Operation failed to push session changing to Service.") + System.Convert.ToString(ex.ToString()), EventLogEntryType.Error);
+				EventLog.WriteEntry("Operation failed to push session changing to Service." + ex.ToString(), EventLogEntryType.Error);
 			} //catch
 		} // OnSessionChange
 
