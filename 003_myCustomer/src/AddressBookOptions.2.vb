@@ -48,7 +48,7 @@ Partial Public Class AddressBookOptions
             Call SetLocalMessage(forceLabels)
 
             ' Read window's labels and messages.
-            If Not LanguageMgnt.ReadLabelWindow(CType(Me, Form), components) Then
+            If Not LanguageMgnt.ReadLabelWindow(Me, components) Then
                 logIt("Unable to read Window's labels and messages: " & Me.Name)
             End If
 
@@ -297,7 +297,7 @@ Partial Public Class AddressBookOptions
     Private Sub AddressBookOptions_KeyUp(sender As Object, e As KeyEventArgs) Handles MyBase.KeyUp
         Try
             ' addTitleInfo is passed through to the key handling. A False result is only logged.
-            If Not LanguageMgnt.CheckDisplayLanguageKeyPress(CType(Me, Form), components, e, addTitleInfo) Then
+            If Not LanguageMgnt.CheckDisplayLanguageKeyPress(Me, components, e, addTitleInfo) Then
                 logIt("Unable to reload Windows' Labels: " & Me.Name)
             End If
         Catch exp As Exception

@@ -45,13 +45,13 @@ Public Class ProductViewDialog
 
                 ' Runs after InitializeComponent because it works on controls that must already
                 ' exist.
-                If Not LanguageMgnt.GetObjectForm(CType(Me, Form), Me.components, Nothing, True, False) Then
+                If Not LanguageMgnt.GetObjectForm(Me, Me.components, Nothing, True, False) Then
                     logIt("Unable to force current Form's labels loading: " & Me.Name)
                 End If
             End If
 
             ' Load languages for labels / message / tooltip / controls / menus in Form
-            If Not LanguageMgnt.ReadLabelWindow(CType(Me, Form), Me.components, Nothing, True, False) Then
+            If Not LanguageMgnt.ReadLabelWindow(Me, Me.components, Nothing, True, False) Then
                 logIt("Unable to read labels' List dialog")
             End If
         Catch ex As Exception
@@ -112,7 +112,7 @@ Public Class ProductViewDialog
         Try
             ' KeyPreview is set on the form, so key presses reach this handler even while the list
             ' has focus.
-            If Not LanguageMgnt.CheckDisplayLanguageKeyPress(CType(Me, Form), Me.components, e, False, False) Then logIt("Unable to reload Windows' Labels: " & Me.Name)
+            If Not LanguageMgnt.CheckDisplayLanguageKeyPress(Me, Me.components, e, False, False) Then logIt("Unable to reload Windows' Labels: " & Me.Name)
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel & "- checking language display operation failed." & "|" & ex.Message, True, False, True, True, LogEventManagement.TypeOfLog.Error)
         Finally
