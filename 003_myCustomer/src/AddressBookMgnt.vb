@@ -165,7 +165,6 @@ Partial Public Module AddressBookMgnt
             If Not (mainForm Is Nothing) Then
                 ' Avoids that the form is closed by the user based
                 ' on busy values
-                ' Task 2.3.9 issue
                 BusyMgnt.Busy(Nothing, False, False)
 
                 ' Shows the address book
