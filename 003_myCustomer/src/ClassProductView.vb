@@ -1255,7 +1255,7 @@ Partial Module ClassProductMgnt
                         If Len(theHeader) <= 0 Then theHeader = dataRow.DataGridView.Columns(CellColumnIndex).HeaderText
 
                         Select Case theHeader
-                            Case "Column" & CStr(1)
+                            Case "Column1"
                                 ' The constructor already creates a category, so Column1 normally
                                 ' adds to the selected list rather than setting the main category.
                                 If theCategory Is Nothing Then
@@ -1265,62 +1265,62 @@ Partial Module ClassProductMgnt
                                     If Not (theCategory.CategorySelected Is Nothing) Then theCategory.CategorySelected.Add(theCellValue)
                                 End If
 
-                            Case "Column" & CStr(2)
+                            Case "Column2"
                                 If IsDate(theCellValue) Then
                                     Created = CDate(theCellValue)
                                 End If
 
-                            Case "Column" & CStr(3)
+                            Case "Column3"
                                 ' CBool throws on text that is neither a boolean nor a number.
                                 ' That ends the whole row in the Catch with a False result.
                                 Personal = CBool(theCellValue)
 
-                            Case "Column" & CStr(4)
+                            Case "Column4"
                                 Reminder = CBool(theCellValue)
 
-                            Case "Column" & CStr(5)
+                            Case "Column5"
                                 Reference = theCellValue
 
-                            Case "Column" & CStr(6)
+                            Case "Column6"
                                 Name = theCellValue
 
-                            Case "Column" & CStr(7)
+                            Case "Column7"
                                 Code = theCellValue
 
-                            Case "Column" & CStr(8)
+                            Case "Column8"
                                 If IsNumeric(theCellValue) Then
                                     UnitPrice = CDec(theCellValue)
                                 End If
 
-                            Case "Column" & CStr(9)
+                            Case "Column9"
                                 Description = theCellValue
 
-                            Case "Column" & CStr(10)
+                            Case "Column10"
                                 If IsNumeric(theCellValue) Then
                                     Tax = CDec(theCellValue)
                                 End If
 
-                            Case "Column" & CStr(11)
+                            Case "Column11"
                                 Web = theCellValue
                                 If Not (StrIn(Web, "://")) And Len(Web) > 0 Then
                                     Web = "https://" & Web
                                 End If
 
-                            Case "Column" & CStr(12)
+                            Case "Column12"
                                 Notes = theCellValue
 
-                            Case "Column" & CStr(13)
+                            Case "Column13"
                                 If IsNumeric(theCellValue) Then Rank = CInt(theCellValue)
 
                             ' Columns 14 to 16 become three links of type myself, labelled with
                             ' the localized label followed by 1, 2 or 3.
-                            Case "Column" & CStr(14)
+                            Case "Column14"
                                 SetExternalLink(theCellValue, LanguageMgnt.GetClassLabel("Contact", 26) & " 1", ExternalLinkMgnt.ExternalType.myself)
 
-                            Case "Column" & CStr(15)
+                            Case "Column15"
                                 SetExternalLink(theCellValue, LanguageMgnt.GetClassLabel("Contact", 26) & " 2", ExternalLinkMgnt.ExternalType.myself)
 
-                            Case "Column" & CStr(16)
+                            Case "Column16"
                                 SetExternalLink(theCellValue, LanguageMgnt.GetClassLabel("Contact", 26) & " 3", ExternalLinkMgnt.ExternalType.myself)
 
                         End Select
