@@ -26,11 +26,11 @@ Partial Public Class AddressBookForm
                 theForm.CurrentAddressBook = TheAddressBook
 
                 'Default help page
-                Dim helpFilename As String = "https://" & LanguageMgnt.GetMessage(100, Nothing) & "/ContactManager/network-EN.html"
+                Dim helpFilename As String = "https://" & LanguageMgnt.GetMessage(eMsg.ProjectURL, Nothing) & "/ContactManager/network-EN.html"
                 ' The English page is the default, and the French page replaces it when French
                 ' is active.
                 If LanguageMgnt.isFrenchLanguage(False) Then
-                    helpFilename = "https://" & LanguageMgnt.GetMessage(100, Nothing) & "/ContactManager/network.html"
+                    helpFilename = "https://" & LanguageMgnt.GetMessage(eMsg.ProjectURL, Nothing) & "/ContactManager/network.html"
                 End If
 
                 'Check if help trouble page exists
@@ -106,7 +106,7 @@ Partial Public Class AddressBookForm
                 If LanguageMgnt.isFrenchLanguage(False) = True Then
                     ' Only the French page exists here. In any other language helpFilename
                     ' stays Nothing, Len gives 0 and the help button stays hidden.
-                    helpFilename = "https://" & LanguageMgnt.GetMessage(100, Nothing) & "/ContactManager/restore.html#restore"
+                    helpFilename = "https://" & LanguageMgnt.GetMessage(eMsg.ProjectURL, Nothing) & "/ContactManager/restore.html#restore"
                 End If
 
                 ' Check if help trouble page exists

@@ -327,7 +327,7 @@ Partial Public Class AddressBookForm
                 ' The help button is set up only for French; every other language leaves it
                 ' hidden.
                 If LanguageMgnt.isFrenchLanguage(False) Then
-                    TheURL = "https://" & LanguageMgnt.GetMessage(100, Nothing) & "/ContactManager/campaign.html"
+                    TheURL = "https://" & LanguageMgnt.GetMessage(eMsg.ProjectURL, Nothing) & "/ContactManager/campaign.html"
                 End If
 
                 If Len(TheURL) > 0 Then

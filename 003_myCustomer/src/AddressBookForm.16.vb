@@ -141,7 +141,7 @@ Partial Public Class AddressBookForm
                 Dim CampaignHelpUrl As String = Nothing
                 ' A help link is set only for French. Otherwise the help button keeps whatever
                 ' state the campaign form gives it.
-                If LanguageMgnt.isFrenchLanguage(False) Then CampaignHelpUrl = "https://" & LanguageMgnt.GetMessage(100, Nothing) & "/ContactManager/campaign.html"
+                If LanguageMgnt.isFrenchLanguage(False) Then CampaignHelpUrl = "https://" & LanguageMgnt.GetMessage(eMsg.ProjectURL, Nothing) & "/ContactManager/campaign.html"
                 If Len(CampaignHelpUrl) > 0 Then
                     Form.ButtonHelp.Tag = CampaignHelpUrl
                     Form.ButtonHelp.Visible = True

@@ -90,7 +90,7 @@ Partial Public Class AddressBookForm
 			If LanguageMgnt.isFrenchLanguage(False) Then
 				' For any language other than French, helpLink stays Nothing and the dialog gets
 				' no help link.
-				helpLink = "https://" & LanguageMgnt.GetMessage(100, Nothing) & "/ContactManager/importCSV.html"
+				helpLink = "https://" & LanguageMgnt.GetMessage(eMsg.ProjectURL, Nothing) & "/ContactManager/importCSV.html"
 			End If
 
 			' show the dialog to get parameters

@@ -543,9 +543,9 @@ Public Module AddressBookGeneric
     Try
       ' Any language other than French gets the English page.
       If Not LanguageMgnt.isFrenchLanguage Then
-        AppMgnt.OpenWithDefaultHandler($"https://{LanguageMgnt.GetMessage(100)}/ContactManager/index-EN.html")
+        AppMgnt.OpenWithDefaultHandler($"https://{LanguageMgnt.GetMessage(eMsg.ProjectURL)}/ContactManager/index-EN.html")
       Else
-        AppMgnt.OpenWithDefaultHandler($"https://{LanguageMgnt.GetMessage(100)}/ContactManager/")
+        AppMgnt.OpenWithDefaultHandler($"https://{LanguageMgnt.GetMessage(eMsg.ProjectURL)}/ContactManager/")
       End If
 
     Catch ex As Exception

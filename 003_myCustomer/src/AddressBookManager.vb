@@ -785,8 +785,8 @@ Public Class AddressBookManager
             Dim tmpLink As String = Nothing
             Dim tmpLinkCat As String = Nothing
             If isFrenchLanguage() Then
-                tmpLink = "https://" & GetMessage(100) & "/ContactManager/option.html#properties"
-                tmpLinkCat = "https://" & GetMessage(100) & "/ContactManager/category.html"
+                tmpLink = "https://" & GetMessage(eMsg.ProjectURL) & "/ContactManager/option.html#properties"
+                tmpLinkCat = "https://" & GetMessage(eMsg.ProjectURL) & "/ContactManager/category.html"
             End If
             If Len(tmpLink) > 0 Then
                 imp.ButtonHelp.Tag = tmpLink

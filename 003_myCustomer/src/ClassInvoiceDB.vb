@@ -162,7 +162,7 @@ Partial Public Module InvoiceMgnt
                 ' The help button is shown only for French, because theHelpFile stays Nothing
                 ' otherwise.
                 If isFrenchLanguage(False) Then
-                    theHelpFile = "https://" & GetMessage(100, Nothing) & "/ContactManager/invoiceExcel.html"
+                    theHelpFile = "https://" & GetMessage(eMsg.ProjectURL, Nothing) & "/ContactManager/invoiceExcel.html"
                 End If
                 If Len(theHelpFile) > 0 Then
                     theTemplate.ButtonHelp.Tag = theHelpFile

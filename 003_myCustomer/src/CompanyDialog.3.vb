@@ -141,7 +141,7 @@ Done:
             Dim urlData As String = vbNullString
             ' Only the French interface gets a help page address; other languages pass an empty
             ' string.
-            If LanguageMgnt.isFrenchLanguage = True Then urlData = "https://" & LanguageMgnt.GetMessage(100) & "/ContactManager/category.html#edit"
+            If LanguageMgnt.isFrenchLanguage = True Then urlData = "https://" & LanguageMgnt.GetMessage(eMsg.ProjectURL) & "/ContactManager/category.html#edit"
             ' A return of -1 means nothing was chosen. Otherwise the combo is rebuilt from
             ' theTempCategory alone, so the choice has to come back through that collection, not
             ' just through the returned index.

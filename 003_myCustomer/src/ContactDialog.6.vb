@@ -139,7 +139,7 @@ Partial Public Class ContactDialog
 
             myStr = Nothing
             ' A help link is passed only for French; every other language passes Nothing.
-            If LanguageMgnt.isFrenchLanguage Then myStr = "https://" & LanguageMgnt.GetMessage(100) & "/ContactManager/category.html#edit"
+            If LanguageMgnt.isFrenchLanguage Then myStr = "https://" & LanguageMgnt.GetMessage(eMsg.ProjectURL) & "/ContactManager/category.html#edit"
             ' Where the nationality picker passes True, this call passes acceptNewCategories in
             ' the same position.
             myResultBoxInt = DialogMgnt.DialogCheckList(myReturn, Nothing, LabelCategory.Text, False, False, True, acceptNewCategories, Nothing, ComboCategory.Text, myStr)

@@ -260,7 +260,7 @@ Partial Public Class InvoiceDialog
             Dim specificUrl As String = Nothing
             ' The help link is offered only for French.
             If isFrenchLanguage() Then
-                specificUrl = "https://" & GetMessage(100) & "/ContactManager/category.html#edit"
+                specificUrl = "https://" & GetMessage(eMsg.ProjectURL) & "/ContactManager/category.html#edit"
             End If
             ' A result of -1 means the choice was abandoned, and the combo is then left untouched.
             aResult = DialogCheckList(theList,,,,, True, acceptNewCategories,,, specificUrl)

@@ -144,7 +144,7 @@ Public Module OutlookLib
 
             Dim lnk As String = Nothing
             ' Set Help link
-            If LanguageMgnt.isFrenchLanguage() Then lnk = "https://" & LanguageMgnt.GetMessage(100) & "/ContactManager/importOutlook.html"
+            If LanguageMgnt.isFrenchLanguage() Then lnk = "https://" & LanguageMgnt.GetMessage(eMsg.ProjectURL) & "/ContactManager/importOutlook.html"
             ' Help is offered only when a link was built, which happens only for French. Otherwise
             ' the button keeps its designer state.
             If Len(lnk) > 0 Then

@@ -404,7 +404,7 @@ Partial Public Class ProductDialog
             ' The help link is set only for French; otherwise docURL stays Nothing. The host comes
             ' from message 100.
             If isFrenchLanguage() Then
-                docURL = "https://" + GetMessage(100) + "/ContactManager/category.html#edit"
+                docURL = "https://" + GetMessage(eMsg.ProjectURL) + "/ContactManager/category.html#edit"
             End If
 
             'manage default order list

@@ -79,7 +79,7 @@ Namespace LibraryGlobal
 
         ''' <summary>Opens the program's blog (on the host of the language message 100).</summary>
         Public Sub DisplayBlog()
-            OpenWithDefaultHandler($"https://{LanguageMgnt.GetMessage(100)}/blog/")
+            OpenWithDefaultHandler($"https://{LanguageMgnt.GetMessage(eMsg.ProjectURL)}/blog/")
         End Sub
 
         ''' <summary>Opens the program's video channel (a search of the program's name).</summary>
