@@ -448,7 +448,7 @@ Partial Public Class AddressBookForm
                 Then Return
 
                 ' display new Contact and return new id record displayed (if any)
-                Dim myContact As String = TheAddressBook.theContacts.Display(0, 1, TheAddressBook, True,
+                Dim myContact As String = TheAddressBook.theContacts.Display(0, VbGUImgnt.displayDialogType.displayNew, TheAddressBook, True,
                                                                              DataGridContact.BackgroundColor.ToArgb.ToString(),
                                                                              TheAddressBook.AcceptToAddDirectory, myAccess)
                 ' An empty result means nothing was added, so no refresh follows.
@@ -556,7 +556,7 @@ Partial Public Class AddressBookForm
                         ' duplicate current Contact record
                         CurrentContact = .Cells("id").Value.ToString
                         myView = TheAddressBook.theContacts.Display(CLng(CurrentContact),
-                                                                    3, Nothing, False,
+                                                                    VbGUImgnt.displayDialogType.Duplicate, Nothing, False,
                                                                     DataGridContact.BackgroundColor.ToArgb.ToString(),
                                                                     True)
                         If Len(myView) <= 0 _
