@@ -119,7 +119,7 @@ Partial Public Class InvoiceDialog
 
 #Region "Class to manage data details"
 
-    Private Function DisplayRowProductService(Optional displayType As LibraryGlobal.VbGUImgnt.displayDialogType = 0) As Boolean
+    Private Function DisplayRowProductService(Optional displayType As LibraryGlobal.VbGUImgnt.displayDialogType = displayDialogType.changeDialog) As Boolean
         DisplayRowProductService = False
         Dim tmpCategories As List(Of String) = Nothing
         Dim tmpContact As ClassProductMgnt.ClassProductView = Nothing
