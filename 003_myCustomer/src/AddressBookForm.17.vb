@@ -183,7 +183,7 @@ Partial Public Class AddressBookForm
             GridViewMgnt.ReadSortConfDGV(Me.DataGridCompany)
 
             For Each row As DataGridViewRow In Me.DataGridCompany.Rows
-                If CStr(row.Cells("id").Value.ToString) = currentCompany Then
+                If row.Cells("id").Value.ToString = currentCompany Then
                     row.Selected = True
                     ' Leaving here still runs Finally, so the busy state is always cleared.
                     If row.Displayed Then Exit Sub
