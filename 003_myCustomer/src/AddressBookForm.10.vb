@@ -547,10 +547,10 @@ Partial Public Class AddressBookForm
         ' "TabPageContact" gives "DisplayMenuMetricsListTabPageContact".
         Try
             ' Save position 
-            PreferencesMgnt.SetPreferences(DisplayMenuMetricsList.Name.ToString & TabDatabase.SelectedTab.Name, DisplayMenuMetricsList.Checked, "Global")
+            PreferencesMgnt.SetPreferences(DisplayMenuMetricsList.Name & TabDatabase.SelectedTab.Name, DisplayMenuMetricsList.Checked, "Global")
             ' The graph overview check is saved under the same per-tab key scheme, in the
             ' "Global" section.
-            PreferencesMgnt.SetPreferences(DisplayMenuGraphOverview.Name.ToString & TabDatabase.SelectedTab.Name, DisplayMenuGraphOverview.Checked, "Global")
+            PreferencesMgnt.SetPreferences(DisplayMenuGraphOverview.Name & TabDatabase.SelectedTab.Name, DisplayMenuGraphOverview.Checked, "Global")
 
         Catch ex As Exception
             ErrorListMgnt.AddError("AddressBookDlg- saving contact metrics aera position operation failed.|" & ex.Message, False, False, True, True, TypeOfLog.Error)

@@ -243,7 +243,7 @@ Partial Public Class AddressBookForm
             ' The key joins the menu item name and the tab name, so each tab keeps its own setting
             ' in the "Category" section. For example, a tab named TabPageContact gives the key
             ' DisplayMenuCategoryContentListTabPageContact.
-            PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentList.Name.ToString() & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentList.Checked, "Category")
+            PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentList.Name & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentList.Checked, "Category")
 
         Catch ex As Exception
             ErrorListMgnt.AddError("AddressBookDlg- setting categories view operation failed: " & If(TabDatabase.SelectedTab IsNot Nothing, TabDatabase.SelectedTab.Name, "") & "|" & ex.Message)
@@ -317,11 +317,11 @@ Partial Public Class AddressBookForm
             Select Case TabDatabase.SelectedTab.Name
                 ' The key joins the menu item name and the tab name in the "Content" section, so
                 ' each tab stores its own value. A tab matching no Case stores nothing.
-                Case TabPageContact.Name : PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentSelection.Name.ToString() & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentSelection.Checked, "Content")
-                Case TabPageCompany.Name : PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentSelection.Name.ToString() & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentSelection.Checked, "Content")
-                Case TabPageInvoice.Name : PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentSelection.Name.ToString() & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentSelection.Checked, "Content")
-                Case TabPageProspect.Name : PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentSelection.Name.ToString() & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentSelection.Checked, "Content")
-                Case TabPageProduct.Name : PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentSelection.Name.ToString() & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentSelection.Checked, "Content")
+                Case TabPageContact.Name : PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentSelection.Name & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentSelection.Checked, "Content")
+                Case TabPageCompany.Name : PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentSelection.Name & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentSelection.Checked, "Content")
+                Case TabPageInvoice.Name : PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentSelection.Name & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentSelection.Checked, "Content")
+                Case TabPageProspect.Name : PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentSelection.Name & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentSelection.Checked, "Content")
+                Case TabPageProduct.Name : PreferencesMgnt.SetPreferences(DisplayMenuCategoryContentSelection.Name & TabDatabase.SelectedTab.Name, DisplayMenuCategoryContentSelection.Checked, "Content")
             End Select
 
         Catch ex As Exception
@@ -351,7 +351,7 @@ Partial Public Class AddressBookForm
             ' saved.
             DisplayMenuIconBar.Checked = Not DisplayMenuIconBar.Checked
             ' This is saved under "Global" with no tab suffix, so one setting covers every tab.
-            PreferencesMgnt.SetPreferences(DisplayMenuIconBar.Name.ToString, DisplayMenuIconBar.Checked, "Global")
+            PreferencesMgnt.SetPreferences(DisplayMenuIconBar.Name, DisplayMenuIconBar.Checked, "Global")
 
         Catch ex As Exception
             ErrorListMgnt.AddError("AddressBookDlg- displaying main icon bar operation failed.|" & ex.Message)
@@ -374,7 +374,7 @@ Partial Public Class AddressBookForm
         Try
             DisplayMenuStatusBar.Checked = Not DisplayMenuStatusBar.Checked
             ' This is saved under "Global" with no tab suffix, so it applies to every tab.
-            PreferencesMgnt.SetPreferences(DisplayMenuStatusBar.Name.ToString, DisplayMenuStatusBar.Checked, "Global")
+            PreferencesMgnt.SetPreferences(DisplayMenuStatusBar.Name, DisplayMenuStatusBar.Checked, "Global")
 
         Catch ex As Exception
             ErrorListMgnt.AddError("AddressBookDlg- displaying main status bar operation failed.|" & ex.Message)

@@ -784,7 +784,7 @@ Partial Public Class AddressBookForm
 
             'Record preference
             ButtonStatusMyDocuments.Checked = Not ButtonStatusMyDocuments.Checked
-            SetPreferences(ButtonStatusMyDocuments.Name.ToString, ButtonStatusMyDocuments.Checked)
+            SetPreferences(ButtonStatusMyDocuments.Name, ButtonStatusMyDocuments.Checked)
             SetPreferences("DefaultMainDirectory", DocumentsMainDir)
 
             LabelStatusDir.Text = DocumentsMainDir

@@ -184,13 +184,13 @@ Partial Public Class AddressBookForm
             LogIt("Tab Database selected: " & theTabPage.Name)
 
             ' get prefs
-            DisplayMenuMetricsList.Checked = PreferencesMgnt.GetPreferences(DisplayMenuMetricsList.Name.ToString & theTabPage.Name,
+            DisplayMenuMetricsList.Checked = PreferencesMgnt.GetPreferences(DisplayMenuMetricsList.Name & theTabPage.Name,
                                                                             DisplayMenuMetricsList.Checked)
-            DisplayMenuGraphOverview.Checked = PreferencesMgnt.GetPreferences(DisplayMenuGraphOverview.Name.ToString & theTabPage.Name,
+            DisplayMenuGraphOverview.Checked = PreferencesMgnt.GetPreferences(DisplayMenuGraphOverview.Name & theTabPage.Name,
                                                                               DisplayMenuGraphOverview.Checked)
-            DisplayMenuCategoryContentList.Checked = PreferencesMgnt.GetPreferences(DisplayMenuCategoryContentList.Name.ToString & theTabPage.Name,
+            DisplayMenuCategoryContentList.Checked = PreferencesMgnt.GetPreferences(DisplayMenuCategoryContentList.Name & theTabPage.Name,
                                                                                     DisplayMenuCategoryContentList.Checked, "Category")
-            DisplayMenuCategoryContentSelection.Checked = PreferencesMgnt.GetPreferences(DisplayMenuCategoryContentSelection.Name.ToString & theTabPage.Name,
+            DisplayMenuCategoryContentSelection.Checked = PreferencesMgnt.GetPreferences(DisplayMenuCategoryContentSelection.Name & theTabPage.Name,
                                                                                          DisplayMenuCategoryContentSelection.Checked, "Content")
 
             ' apply setting

@@ -252,7 +252,7 @@ Partial Public Class AddressBookForm
             ' The menu item's check state is toggled here and stored under the item's name in the
             ' "Global" preferences.
             ToolContactOptionHidePrivate.Checked = Not ToolContactOptionHidePrivate.Checked
-            SetPreferences(ToolContactOptionHidePrivate.Name.ToString, ToolContactOptionHidePrivate.Checked, "Global")
+            SetPreferences(ToolContactOptionHidePrivate.Name, ToolContactOptionHidePrivate.Checked, "Global")
             itemId = Nothing
             ' get selected item
             If DataGridContact.SelectedRows.Count > 0 Then itemId = DataGridContact.SelectedRows(0).Cells("id").Value.ToString
@@ -407,7 +407,7 @@ Partial Public Class AddressBookForm
     Private Sub SetContactCategory(Optional ByVal forceReload As Boolean = False)
         Try
             ' Check states are stored before the table is refreshed.
-            SetPreferencesCheck(ListCategoryContact.Name.ToString, ListCategoryContact, "Category", True)
+            SetPreferencesCheck(ListCategoryContact.Name, ListCategoryContact, "Category", True)
             ' forceReload rebuilds the whole table; otherwise only its content is refilled.
             If forceReload Then
                 SetContactTable(False, Nothing, Nothing, True, False)

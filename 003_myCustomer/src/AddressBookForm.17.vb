@@ -170,7 +170,7 @@ Partial Public Class AddressBookForm
             Me.ToolCompanyOptionHidePrivate.Checked = Not Me.ToolCompanyOptionHidePrivate.Checked
             ' The preference key is the menu item's Name, so renaming the control changes where
             ' this setting is stored.
-            PreferencesMgnt.SetPreferences(Me.ToolCompanyOptionHidePrivate.Name.ToString, Me.ToolCompanyOptionHidePrivate.Checked)
+            PreferencesMgnt.SetPreferences(Me.ToolCompanyOptionHidePrivate.Name, Me.ToolCompanyOptionHidePrivate.Checked)
             currentCompany = Nothing
             If Me.DataGridCompany.SelectedRows.Count > 0 Then
                 ' Keep the selected id before the reload, because rebuilding the table content
@@ -323,7 +323,7 @@ Partial Public Class AddressBookForm
         Try
             ' Store the checked categories before reloading, so the saved preference matches what
             ' the table shows.
-            PreferencesMgnt.SetPreferencesCheck(ListCategoryCompany.Name.ToString, ListCategoryCompany, "Category")
+            PreferencesMgnt.SetPreferencesCheck(ListCategoryCompany.Name, ListCategoryCompany, "Category")
 
             ' forceReload rebuilds the whole table; otherwise only its content is refreshed.
             If forceReload Then

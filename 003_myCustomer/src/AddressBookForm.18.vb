@@ -16,7 +16,7 @@ Partial Public Class AddressBookForm
             ' The check state is flipped here and saved under the menu item's name in the Global
             ' section.
             ToolProspectOptionHidePrivate.Checked = Not (ToolProspectOptionHidePrivate.Checked)
-            PreferencesMgnt.SetPreferences(ToolProspectOptionHidePrivate.Name.ToString, ToolProspectOptionHidePrivate.Checked, "Global")
+            PreferencesMgnt.SetPreferences(ToolProspectOptionHidePrivate.Name, ToolProspectOptionHidePrivate.Checked, "Global")
             ' Saving first the current line selection
             Dim ProspectToSelect As String = Nothing
             ' The id of the selected row is kept because SetProspectTable rebuilds the rows. The
@@ -78,7 +78,7 @@ Partial Public Class AddressBookForm
         Try
             ' The checked categories are stored in preferences before the table is rebuilt from
             ' them.
-            PreferencesMgnt.SetPreferencesCheck(ListCategoryProspect.Name.ToString, ListCategoryProspect, "Category", True)
+            PreferencesMgnt.SetPreferencesCheck(ListCategoryProspect.Name, ListCategoryProspect, "Category", True)
             SetProspectTable(False)
         Catch ex As Exception
             ErrorListMgnt.AddError("AddressBookDlg- setting Prospect category operation failed." & "|" & ex.Message)

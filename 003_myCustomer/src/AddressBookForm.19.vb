@@ -578,7 +578,7 @@ Quit_Today:
             ' The new state is saved to preferences under the menu item's name, in the "Global"
             ' section.
             ToolProductOptionHidePrivate.Checked = Not ToolProductOptionHidePrivate.Checked
-            SetPreferences(ToolProductOptionHidePrivate.Name.ToString, ToolProductOptionHidePrivate.Checked, "Global")
+            SetPreferences(ToolProductOptionHidePrivate.Name, ToolProductOptionHidePrivate.Checked, "Global")
             ' The selected id is captured before the reload, because SetProductTableContent
             ' rebuilds the rows and the selection would be lost.
             If DataGridProduct.SelectedRows.Count > 0 Then ThisProduct = DataGridProduct.SelectedRows(0).Cells("id").Value.ToString

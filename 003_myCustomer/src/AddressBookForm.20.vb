@@ -224,7 +224,7 @@ Partial Public Class AddressBookForm
         Try
 
             ' record selection
-            PreferencesMgnt.SetPreferencesCheck(ListCategoryProduct.Name.ToString, ListCategoryProduct, "Category", True)
+            PreferencesMgnt.SetPreferencesCheck(ListCategoryProduct.Name, ListCategoryProduct, "Category", True)
 
             ' display Product based on category
             If forceReload = True Then

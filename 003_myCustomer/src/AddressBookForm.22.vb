@@ -96,7 +96,7 @@ Partial Public Class AddressBookForm
     ''' </summary>
     Private Sub SetInvoiceCategory(Optional ByVal forceReload As Boolean = False)
         Try
-            LibraryGlobal.PreferencesMgnt.SetPreferencesCheck(ListCategoryInvoice.Name.ToString, ListCategoryInvoice, "Category")
+            LibraryGlobal.PreferencesMgnt.SetPreferencesCheck(ListCategoryInvoice.Name, ListCategoryInvoice, "Category")
             If forceReload Then
                 SetInvoiceTable(False, Nothing, Nothing, True)
             Else
@@ -536,7 +536,7 @@ Partial Public Class AddressBookForm
         Try
             LibraryGlobal.BusyMgnt.Busy()
             ToolInvoiceOptionHidePrivate.Checked = Not ToolInvoiceOptionHidePrivate.Checked
-            LibraryGlobal.PreferencesMgnt.SetPreferences(ToolInvoiceOptionHidePrivate.Name.ToString, ToolInvoiceOptionHidePrivate.Checked)
+            LibraryGlobal.PreferencesMgnt.SetPreferences(ToolInvoiceOptionHidePrivate.Name, ToolInvoiceOptionHidePrivate.Checked)
             Dim theId As String = If(DataGridInvoice.SelectedRows.Count > 0, DataGridInvoice.SelectedRows(0).Cells("id").Value.ToString, Nothing)
             ' Read again: the private marks set since the table was read count.
             SetInvoiceTable(False)

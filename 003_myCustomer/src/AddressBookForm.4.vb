@@ -295,7 +295,7 @@ Partial Public Class AddressBookForm
 
                 ' Check states are restored from preferences keyed by the control name, after the
                 ' items have been replaced.
-                PreferencesMgnt.GetPreferencesCheck(Me.ListCategoryProduct.Name.ToString, Me.ListCategoryProduct)
+                PreferencesMgnt.GetPreferencesCheck(Me.ListCategoryProduct.Name, Me.ListCategoryProduct)
 
             End If
 
@@ -425,7 +425,7 @@ Partial Public Class AddressBookForm
             Dim CategOk As String = TheAddressBook.GetCategories(ClassProspectingMgnt.XmlProspect)
             If Not ListViewMgnt.ListVtoString(Me.ListCategoryProspect, ";", 0) = CategOk Then
                 ListViewMgnt.SetListVfromString(Me.ListCategoryProspect, CategOk, ";", True)
-                PreferencesMgnt.GetPreferencesCheck(Me.ListCategoryProspect.Name.ToString, Me.ListCategoryProspect, "Category")
+                PreferencesMgnt.GetPreferencesCheck(Me.ListCategoryProspect.Name, Me.ListCategoryProspect, "Category")
             End If
 
             If TheAddressBook.theProspects.GetTable(True, , , idProspect) Then
@@ -670,7 +670,7 @@ Partial Public Class AddressBookForm
                     ListViewMgnt.SetListVfromList(Me.ListCategoryInvoice, GetDefaultInvoiceCategories, True)
                 End If
 
-                PreferencesMgnt.GetPreferencesCheck(Me.ListCategoryInvoice.Name.ToString, Me.ListCategoryInvoice)
+                PreferencesMgnt.GetPreferencesCheck(Me.ListCategoryInvoice.Name, Me.ListCategoryInvoice)
 
             End If
 

@@ -216,7 +216,7 @@ Partial Public Class AddressBookForm
                     ListViewMgnt.SetListVfromList(ListCategoryCompany, AddressBookMgnt.GetDefaultCompanyCategories)
                 End If
                 ' Checked states are reapplied because rebuilding the items drops them.
-                PreferencesMgnt.GetPreferencesCheck(ListCategoryCompany.Name.ToString, ListCategoryCompany, "Category")
+                PreferencesMgnt.GetPreferencesCheck(ListCategoryCompany.Name, ListCategoryCompany, "Category")
             End If
             ' True also when the list was already up to date.
             IsOperationOK = True
@@ -446,7 +446,7 @@ Partial Public Class AddressBookForm
                     ListViewMgnt.SetListVfromList(ListCategoryContact, AddressBookMgnt.GetDefaultContactCategories)
                 End If
                 ' Checked states are restored after the items are replaced.
-                PreferencesMgnt.GetPreferencesCheck(ListCategoryContact.Name.ToString, ListCategoryContact, "Category")
+                PreferencesMgnt.GetPreferencesCheck(ListCategoryContact.Name, ListCategoryContact, "Category")
             End If
             IsOperationOK = True
         Catch ex As Exception

@@ -242,14 +242,14 @@ Partial Public Class AddressBookForm
             'load stored relevant option values
 
             'default value---------------------------------------------------------
-            DisplayMenuIconBar.Checked = PreferencesMgnt.GetPreferences(DisplayMenuIconBar.Name.ToString, DisplayMenuIconBar.Checked, "Global")
-            DisplayMenuStatusBar.Checked = PreferencesMgnt.GetPreferences(DisplayMenuStatusBar.Name.ToString, DisplayMenuStatusBar.Checked, "Global")
+            DisplayMenuIconBar.Checked = PreferencesMgnt.GetPreferences(DisplayMenuIconBar.Name, DisplayMenuIconBar.Checked, "Global")
+            DisplayMenuStatusBar.Checked = PreferencesMgnt.GetPreferences(DisplayMenuStatusBar.Name, DisplayMenuStatusBar.Checked, "Global")
 
-            ToolContactOptionHidePrivate.Checked = PreferencesMgnt.GetPreferences(ToolContactOptionHidePrivate.Name.ToString, ToolContactOptionHidePrivate.Checked, "Global")
-            ToolCompanyOptionHidePrivate.Checked = PreferencesMgnt.GetPreferences(ToolCompanyOptionHidePrivate.Name.ToString, ToolCompanyOptionHidePrivate.Checked, "Global")
-            ToolInvoiceOptionHidePrivate.Checked = PreferencesMgnt.GetPreferences(ToolInvoiceOptionHidePrivate.Name.ToString, ToolInvoiceOptionHidePrivate.Checked, "Global")
-            ToolProspectOptionHidePrivate.Checked = PreferencesMgnt.GetPreferences(ToolProspectOptionHidePrivate.Name.ToString, ToolProspectOptionHidePrivate.Checked, "Global")
-            ToolProductOptionHidePrivate.Checked = PreferencesMgnt.GetPreferences(ToolProductOptionHidePrivate.Name.ToString, ToolProductOptionHidePrivate.Checked, "Global")
+            ToolContactOptionHidePrivate.Checked = PreferencesMgnt.GetPreferences(ToolContactOptionHidePrivate.Name, ToolContactOptionHidePrivate.Checked, "Global")
+            ToolCompanyOptionHidePrivate.Checked = PreferencesMgnt.GetPreferences(ToolCompanyOptionHidePrivate.Name, ToolCompanyOptionHidePrivate.Checked, "Global")
+            ToolInvoiceOptionHidePrivate.Checked = PreferencesMgnt.GetPreferences(ToolInvoiceOptionHidePrivate.Name, ToolInvoiceOptionHidePrivate.Checked, "Global")
+            ToolProspectOptionHidePrivate.Checked = PreferencesMgnt.GetPreferences(ToolProspectOptionHidePrivate.Name, ToolProspectOptionHidePrivate.Checked, "Global")
+            ToolProductOptionHidePrivate.Checked = PreferencesMgnt.GetPreferences(ToolProductOptionHidePrivate.Name, ToolProductOptionHidePrivate.Checked, "Global")
 
             If Not LicenceKeyManagement.currentLicence Is Nothing Then
                 BaseMenuItemSearchNetwork.Visible = LicenceKeyManagement.currentLicence.IsEnterprise
@@ -277,29 +277,29 @@ Partial Public Class AddressBookForm
             Application.DoEvents()
 
             'splitter distance
-            SplitContainerContact.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerContact.Name.ToString, SplitContainerContact.SplitterDistance, "Splitter")
-            SplitContainerContactTable.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerContactTable.Name.ToString, SplitContainerContactTable.SplitterDistance, "Splitter")
-            SplitContainerContactMetric.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerContactMetric.Name.ToString, SplitContainerContactMetric.SplitterDistance, "Splitter")
-            SplitContainerContactData.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerContactData.Name.ToString, SplitContainerContactData.SplitterDistance, "Splitter")
+            SplitContainerContact.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerContact.Name, SplitContainerContact.SplitterDistance, "Splitter")
+            SplitContainerContactTable.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerContactTable.Name, SplitContainerContactTable.SplitterDistance, "Splitter")
+            SplitContainerContactMetric.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerContactMetric.Name, SplitContainerContactMetric.SplitterDistance, "Splitter")
+            SplitContainerContactData.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerContactData.Name, SplitContainerContactData.SplitterDistance, "Splitter")
 
-            SplitContainerCompany.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerCompany.Name.ToString, SplitContainerCompany.SplitterDistance, "Splitter")
-            SplitContainerCompanyTable.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerCompanyTable.Name.ToString, SplitContainerCompanyTable.SplitterDistance, "Splitter")
-            SplitContainerCompanyMetric.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerCompanyMetric.Name.ToString, SplitContainerCompanyMetric.SplitterDistance, "Splitter")
-            SplitContainerCompanyData.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerCompanyData.Name.ToString, SplitContainerCompanyData.SplitterDistance, "Splitter")
+            SplitContainerCompany.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerCompany.Name, SplitContainerCompany.SplitterDistance, "Splitter")
+            SplitContainerCompanyTable.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerCompanyTable.Name, SplitContainerCompanyTable.SplitterDistance, "Splitter")
+            SplitContainerCompanyMetric.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerCompanyMetric.Name, SplitContainerCompanyMetric.SplitterDistance, "Splitter")
+            SplitContainerCompanyData.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerCompanyData.Name, SplitContainerCompanyData.SplitterDistance, "Splitter")
 
-            SplitContainerInvoice.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerInvoice.Name.ToString, SplitContainerInvoice.SplitterDistance, "Splitter")
-            SplitContainerInvoiceTable.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerInvoiceTable.Name.ToString, SplitContainerInvoiceTable.SplitterDistance, "Splitter")
-            SplitContainerInvoiceMetric.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerInvoiceMetric.Name.ToString, SplitContainerInvoiceMetric.SplitterDistance, "Splitter")
-            SplitContainerInvoiceData.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerInvoiceData.Name.ToString, SplitContainerInvoiceData.SplitterDistance, "Splitter")
+            SplitContainerInvoice.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerInvoice.Name, SplitContainerInvoice.SplitterDistance, "Splitter")
+            SplitContainerInvoiceTable.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerInvoiceTable.Name, SplitContainerInvoiceTable.SplitterDistance, "Splitter")
+            SplitContainerInvoiceMetric.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerInvoiceMetric.Name, SplitContainerInvoiceMetric.SplitterDistance, "Splitter")
+            SplitContainerInvoiceData.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerInvoiceData.Name, SplitContainerInvoiceData.SplitterDistance, "Splitter")
 
-            SplitContainerProspect.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProspect.Name.ToString, SplitContainerProspect.SplitterDistance, "Splitter")
-            SplitContainerProspectTable.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProspectTable.Name.ToString, SplitContainerProspectTable.SplitterDistance, "Splitter")
-            SplitContainerProspectMetric.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProspectMetric.Name.ToString, SplitContainerProspectMetric.SplitterDistance, "Splitter")
+            SplitContainerProspect.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProspect.Name, SplitContainerProspect.SplitterDistance, "Splitter")
+            SplitContainerProspectTable.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProspectTable.Name, SplitContainerProspectTable.SplitterDistance, "Splitter")
+            SplitContainerProspectMetric.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProspectMetric.Name, SplitContainerProspectMetric.SplitterDistance, "Splitter")
 
-            SplitContainerProduct.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProduct.Name.ToString, SplitContainerProduct.SplitterDistance, "Splitter")
-            SplitContainerProductTable.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProductTable.Name.ToString, SplitContainerProductTable.SplitterDistance, "Splitter")
-            SplitContainerProductMetric.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProductMetric.Name.ToString, SplitContainerProductMetric.SplitterDistance, "Splitter")
-            SplitContainerProductData.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProductData.Name.ToString, SplitContainerProductData.SplitterDistance, "Splitter")
+            SplitContainerProduct.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProduct.Name, SplitContainerProduct.SplitterDistance, "Splitter")
+            SplitContainerProductTable.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProductTable.Name, SplitContainerProductTable.SplitterDistance, "Splitter")
+            SplitContainerProductMetric.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProductMetric.Name, SplitContainerProductMetric.SplitterDistance, "Splitter")
+            SplitContainerProductData.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerProductData.Name, SplitContainerProductData.SplitterDistance, "Splitter")
 
             ' Split icons are set after the distances so they match the restored layout.
             SetIconContactSplit()

@@ -275,7 +275,7 @@ Done:
             PreferencesMgnt.SaveFormSizePrefs(Me)
 
             'save panel settings
-            PreferencesMgnt.SetPreferences(AddressContainer.Name.ToString, AddressContainer.SplitterDistance)
+            PreferencesMgnt.SetPreferences(AddressContainer.Name, AddressContainer.SplitterDistance)
         Catch ex As Exception
             ErrorListMgnt.AddError(InfoLabel + "- closing Form operation failed." & "|" & ex.Message)
         End Try
@@ -309,7 +309,7 @@ Done:
             GridViewMgnt.SetGridViewStyle(DataGridInvoice)
 
             'panel settings
-            AddressContainer.SplitterDistance = PreferencesMgnt.GetPreferences(AddressContainer.Name.ToString, AddressContainer.SplitterDistance)
+            AddressContainer.SplitterDistance = PreferencesMgnt.GetPreferences(AddressContainer.Name, AddressContainer.SplitterDistance)
 
             CheckEmail.Visible = True
 

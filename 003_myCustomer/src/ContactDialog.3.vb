@@ -274,7 +274,7 @@ Partial Public Class ContactDialog
         Try
             ' Enregistrer les préférences de dimensions de la fenêtre
             SaveFormSizePrefs(Me)
-            SetPreferences(AddressContainer.Name.ToString, AddressContainer.SplitterDistance, "Global")
+            SetPreferences(AddressContainer.Name, AddressContainer.SplitterDistance, "Global")
 
         Catch ex As Exception
             ErrorListMgnt.AddError("ContactDialog- closing Form operation failed.|" & ex.Message, True, False, True, True, TypeOfLog.Error)
@@ -300,7 +300,7 @@ Partial Public Class ContactDialog
             LoadFormSizePrefs(Me)
             ' The current distance is the fallback when nothing is saved. The key is the control
             ' name written on closing, so renaming AddressContainer loses the saved value.
-            AddressContainer.SplitterDistance = GetPreferences(AddressContainer.Name.ToString, AddressContainer.SplitterDistance, "Global")
+            AddressContainer.SplitterDistance = GetPreferences(AddressContainer.Name, AddressContainer.SplitterDistance, "Global")
 
             ' Setting Grid style
             SetGridViewStyle(DataGridEmail)

@@ -210,7 +210,7 @@ Partial Public Class ProductDialog
         Try
             ' Size and splitter distance are saved on every close, whether OK or Cancel.
             SaveFormSizePrefs(Me)
-            SetPreferences(IdentityContainer.Name.ToString, IdentityContainer.SplitterDistance)
+            SetPreferences(IdentityContainer.Name, IdentityContainer.SplitterDistance)
         Catch excep As Exception
             AddError(InfoLabel + "- closing Form operation failed.|" + excep.Message, True, False, True, True)
         End Try
@@ -238,7 +238,7 @@ Partial Public Class ProductDialog
             SetGridViewStyle(DataGridLink)
 
             ' define splitter value
-            IdentityContainer.SplitterDistance = GetPreferences(IdentityContainer.Name.ToString, IdentityContainer.SplitterDistance)
+            IdentityContainer.SplitterDistance = GetPreferences(IdentityContainer.Name, IdentityContainer.SplitterDistance)
 
             If currentLicence IsNot Nothing Then
                 Dim currentNone As Boolean = currentLicence.IsNone

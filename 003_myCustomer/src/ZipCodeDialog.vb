@@ -295,7 +295,7 @@ EndOperation:
     Private Sub ZipCodeDialog_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             'Save Parameters
-            PreferencesMgnt.SetPreferences(SplitContainerZip.Name.ToString, SplitContainerZip.SplitterDistance, "Global")
+            PreferencesMgnt.SetPreferences(SplitContainerZip.Name, SplitContainerZip.SplitterDistance, "Global")
 
             PreferencesMgnt.SaveFormSizePrefs(Me)
         Catch ex As Exception
@@ -322,17 +322,17 @@ EndOperation:
 
 
             'Parameters
-            SplitContainerZip.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerZip.Name.ToString, SplitContainerZip.SplitterDistance, "Global")
+            SplitContainerZip.SplitterDistance = PreferencesMgnt.GetPreferences(SplitContainerZip.Name, SplitContainerZip.SplitterDistance, "Global")
 
-            ToolZipCodDisplayColumnCity.Checked = PreferencesMgnt.GetPreferences(ToolZipCodDisplayColumnCity.Name.ToString, ToolZipCodDisplayColumnCity.Checked, "Global")
+            ToolZipCodDisplayColumnCity.Checked = PreferencesMgnt.GetPreferences(ToolZipCodDisplayColumnCity.Name, ToolZipCodDisplayColumnCity.Checked, "Global")
             ' Column visibility is applied right after each preference is read so the grid matches
             ' the menu check state. Columns 1 to 3 are city, region and country.
             DataGridZipCod.Columns.Item(1).Visible = ToolZipCodDisplayColumnCity.Checked
 
-            ToolZipCodDisplayColumnRegion.Checked = PreferencesMgnt.GetPreferences(ToolZipCodDisplayColumnRegion.Name.ToString, ToolZipCodDisplayColumnRegion.Checked, "Global")
+            ToolZipCodDisplayColumnRegion.Checked = PreferencesMgnt.GetPreferences(ToolZipCodDisplayColumnRegion.Name, ToolZipCodDisplayColumnRegion.Checked, "Global")
             DataGridZipCod.Columns.Item(2).Visible = ToolZipCodDisplayColumnRegion.Checked
 
-            ToolZipCodDisplayColumnCountry.Checked = PreferencesMgnt.GetPreferences(ToolZipCodDisplayColumnCountry.Name.ToString, ToolZipCodDisplayColumnCountry.Checked, "Global")
+            ToolZipCodDisplayColumnCountry.Checked = PreferencesMgnt.GetPreferences(ToolZipCodDisplayColumnCountry.Name, ToolZipCodDisplayColumnCountry.Checked, "Global")
             DataGridZipCod.Columns.Item(3).Visible = ToolZipCodDisplayColumnCountry.Checked
 
             GridViewMgnt.SetGridViewStyle(DataGridZipCod)
@@ -547,7 +547,7 @@ EndOperation:
             ToolZipCodDisplayColumnCity.Checked = Not ToolZipCodDisplayColumnCity.Checked
             DataGridZipCod.Columns.Item(1).Visible = ToolZipCodDisplayColumnCity.Checked
 
-            PreferencesMgnt.SetPreferences(ToolZipCodDisplayColumnCity.Name.ToString, ToolZipCodDisplayColumnCity.Checked, "Global")
+            PreferencesMgnt.SetPreferences(ToolZipCodDisplayColumnCity.Name, ToolZipCodDisplayColumnCity.Checked, "Global")
         Catch ex As Exception
             ErrorListMgnt.AddError("ZipCodeDlg- displaying City option operation failed." & "|" & ex.Message)
         End Try
@@ -558,7 +558,7 @@ EndOperation:
             ToolZipCodDisplayColumnRegion.Checked = Not ToolZipCodDisplayColumnRegion.Checked
             DataGridZipCod.Columns.Item(2).Visible = ToolZipCodDisplayColumnRegion.Checked
 
-            PreferencesMgnt.SetPreferences(ToolZipCodDisplayColumnRegion.Name.ToString, ToolZipCodDisplayColumnRegion.Checked, "Global")
+            PreferencesMgnt.SetPreferences(ToolZipCodDisplayColumnRegion.Name, ToolZipCodDisplayColumnRegion.Checked, "Global")
         Catch ex As Exception
             ErrorListMgnt.AddError("ZipCodeDlg- displaying Region option operation failed." & "|" & ex.Message)
         End Try
@@ -569,7 +569,7 @@ EndOperation:
             ToolZipCodDisplayColumnCountry.Checked = Not ToolZipCodDisplayColumnCountry.Checked
             DataGridZipCod.Columns.Item(3).Visible = ToolZipCodDisplayColumnCountry.Checked
 
-            PreferencesMgnt.SetPreferences(ToolZipCodDisplayColumnCountry.Name.ToString, ToolZipCodDisplayColumnCountry.Checked, "Global")
+            PreferencesMgnt.SetPreferences(ToolZipCodDisplayColumnCountry.Name, ToolZipCodDisplayColumnCountry.Checked, "Global")
         Catch ex As Exception
             ErrorListMgnt.AddError("ZipCodeDlg- displaying Country option operation failed." & "|" & ex.Message)
         End Try

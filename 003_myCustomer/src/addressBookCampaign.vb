@@ -251,7 +251,7 @@ Public Class AddressBookCampaign
         Try
             ' The splitter position is saved under the splitter's name in the "Splitter" section
             ' and read back on Load.
-            PreferencesMgnt.SetPreferences(SplitCall.Name.ToString, SplitCall.SplitterDistance, "Splitter")
+            PreferencesMgnt.SetPreferences(SplitCall.Name, SplitCall.SplitterDistance, "Splitter")
         Catch ex As Exception
             ' Store the error & go on
             AddError("CampaignContactDlg- closing window operation failed." & "|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
@@ -303,7 +303,7 @@ Public Class AddressBookCampaign
             End If
 
             ' Retrieve previous Splitter's setting
-            SplitCall.SplitterDistance = PreferencesMgnt.GetPreferences(SplitCall.Name.ToString, SplitCall.SplitterDistance, "Splitter")
+            SplitCall.SplitterDistance = PreferencesMgnt.GetPreferences(SplitCall.Name, SplitCall.SplitterDistance, "Splitter")
         Catch ex As Exception
             ' Store the error and quit.
             AddError("CampaignContactDlg- loading window operation failed." & "|" & ex.Message, False, False, True, True, LogEventManagement.TypeOfLog.Error)
