@@ -1,12 +1,12 @@
 ''' <summary>
-''' The jobs of the address book file, the view and help menus and the status bar (jobs.md A01-A27), run
+''' The jobs of the address book file, the view and help menus and the status bar, run
 ''' from the program's start on books that each test makes, through the main window's own handlers.
 ''' </summary>
 Public Class AppTests
     Inherits ProgramTest
 
     <Fact>
-    Public Sub A01_CreateAnAddressBook()
+    Public Sub CreateAnAddressBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Dim theDir As String = Harness.MainDir & "New" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(theDir)
@@ -28,7 +28,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A02_OpenAnAddressBook()
+    Public Sub OpenAnAddressBook()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Harness.AnswerFolder(theBook)
@@ -49,7 +49,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A03_A05_CloseAndReopenFromTheRecentFiles()
+    Public Sub CloseAndReopenFromTheRecentFiles()
         Dim theOld As String = Harness.NewBook("Old")
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theOld)
@@ -75,7 +75,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A07_DeleteTheAddressBook()
+    Public Sub DeleteTheAddressBook()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         ' Not confirmed: nothing is deleted.
@@ -94,7 +94,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A00_TheProgramStartsOnItsDocumentsFolder()
+    Public Sub TheProgramStartsOnItsDocumentsFolder()
         ' The program itself, in a home of its own: it sets its documents folder with the preferences,
         ' the language and the log, opens its main window and runs until it is ended.
         Dim theHome As String = Directory.CreateDirectory(Harness.MainDir & "home").FullName
@@ -118,7 +118,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A04_TheLastBookOpensAtStartWhenAsked()
+    Public Sub TheLastBookOpensAtStartWhenAsked()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Assert.True(theMain.ButtonStatusOpenLastFile.Checked)
@@ -140,7 +140,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A06_TheBookClosesAfterInactivity()
+    Public Sub TheBookClosesAfterInactivity()
         LibraryGlobal.PreferencesMgnt.SetPreferences("AutomaticCloseDuration", 2, "Global")
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
@@ -172,7 +172,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A08_RestoreAFileFromItsBackup()
+    Public Sub RestoreAFileFromItsBackup()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Harness.AnswerProperties("My customers")
@@ -203,7 +203,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A09_A10_QuitTheWindowThenExitTheProgram()
+    Public Sub QuitTheWindowThenExitTheProgram()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         ' Quit: the window goes, its layout is kept; the program goes on and shows a new window.
@@ -237,7 +237,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A12_A15_TheViewMenuShowsAndHidesThePanels()
+    Public Sub TheViewMenuShowsAndHidesThePanels()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
         ' Pages.
         theMain.ToolButtonCompany.PerformClick()
@@ -273,7 +273,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A16_TheStatusBarTools()
+    Public Sub TheStatusBarTools()
         Dim theBook As String = Harness.NewBook()
         Harness.AnswerShareware()
         ShowAddressBook(theBook, True)
@@ -312,7 +312,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A17_TheDocumentsFolderIsChosen()
+    Public Sub TheDocumentsFolderIsChosen()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Assert.True(theMain.ButtonStatusMyDocuments.Checked)
         ' Cancelled: nothing changes.
@@ -333,7 +333,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A18_A19_TheBrowserAndTheReleaseCheckOptions()
+    Public Sub TheBrowserAndTheReleaseCheckOptions()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         ' The system's browser, then a browser program chosen.
         Assert.False(theMain.ButtonStatusBrowser.Checked)
@@ -361,7 +361,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A20_TheLanguageIsChangedInTheOptions()
+    Public Sub TheLanguageIsChangedInTheOptions()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Harness.Answer(Of AddressBookOptions)(Sub(d)
                                                   d.ListLanguage.SelectedItem = "France"
@@ -378,7 +378,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A20_AStoredEnglishMessageOfTheMainWindowIsKept()
+    Public Sub AStoredEnglishMessageOfTheMainWindowIsKept()
         Dim theLabels As String = Harness.MainDir & "Language.xml"
         File.WriteAllText(theLabels, "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Labels><Label kind=""Form"" owner=""AddressBookForm"" id=""1"" culture=""English"">" &
                           "Choose the folder of the new book</Label></Labels></Root>")
@@ -391,7 +391,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A21_A24_HelpPagesAndOpinionGoToTheSystemOpener()
+    Public Sub HelpPagesAndOpinionGoToTheSystemOpener()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         theMain.HelpMenuManual.PerformClick()
         theMain.ToolApplicationHelp.PerformClick()
@@ -411,7 +411,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A22_TheReleaseCheckAsksTheHostOfTheLabels()
+    Public Sub TheReleaseCheckAsksTheHostOfTheLabels()
         ' The host of the program's pages is a label (message 100): here a listener of the test.
         Dim theListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         theListener.Start()
@@ -431,7 +431,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A23_AboutTheProgramAndTheSystem()
+    Public Sub AboutTheProgramAndTheSystem()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         Dim theAssemblies As New List(Of String)
         Dim theSystem As String = Nothing
@@ -455,7 +455,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A25_A26_AKeyEnteredIsRefused()
+    Public Sub AKeyEnteredIsRefused()
         Dim theMain As AddressBookForm = Harness.ShowMain(Nothing)
         AnswerLicence("AAAA-BBBB")
         theMain.HelpMenuLicense.PerformClick()
@@ -492,7 +492,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub A27_AnEditionIsTriedInMemoryOnly()
+    Public Sub AnEditionIsTriedInMemoryOnly()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         ' A product, an invoice and a prospect of the free edition.

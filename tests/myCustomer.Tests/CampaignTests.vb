@@ -1,5 +1,5 @@
 ''' <summary>
-''' The phone campaign (jobs.md F01-F02) over the selected contacts and over the selected
+''' The phone campaign over the selected contacts and over the selected
 ''' companies, run from the program's start on a book that each test makes.
 ''' </summary>
 Public Class CampaignTests
@@ -56,7 +56,7 @@ Public Class CampaignTests
     End Function
 
     <Fact>
-    Public Sub F01_PhoneCampaignOverSelectedContacts()
+    Public Sub PhoneCampaignOverSelectedContacts()
         theMain.DataGridContact.SelectAll()
         Dim theList As List(Of String) = CallTheFirst("Lastname")
         theMain.ToolContactPhoneCampaign.PerformClick()
@@ -70,7 +70,7 @@ Public Class CampaignTests
     End Sub
 
     <Fact>
-    Public Sub F01_CampaignNeedsPhonesAndAskBeforeClosingDuringACall()
+    Public Sub CampaignNeedsPhonesAndAskBeforeClosingDuringACall()
         ' Only people with a phone are called: no campaign for a contact without.
         Harness.SelectOnly(theMain.DataGridContact, "id", "303")
         theMain.ToolContactPhoneCampaign.PerformClick()
@@ -103,7 +103,7 @@ Public Class CampaignTests
     End Sub
 
     <Fact>
-    Public Sub F02_PhoneCampaignOverSelectedCompanies()
+    Public Sub PhoneCampaignOverSelectedCompanies()
         theMain.DataGridCompany.SelectAll()
         Dim theList As List(Of String) = CallTheFirst(CompanyMgnt.XmlCpyName)
         theMain.ToolCompanyPhoneCampaign.PerformClick()

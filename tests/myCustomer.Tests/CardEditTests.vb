@@ -1,5 +1,5 @@
 ''' <summary>
-''' Cards opened again (issue 21): what was typed in a contact, company or product card is kept and
+''' Cards opened again: what was typed in a contact, company or product card is kept and
 ''' shown, from the program's start on a book of each test's own, through the main window's buttons.
 ''' </summary>
 Public Class CardEditTests

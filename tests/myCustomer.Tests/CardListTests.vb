@@ -1,5 +1,5 @@
 ''' <summary>
-''' What the cards and the import keep and the pages show (issue 21): the program's own columns after
+''' What the cards and the import keep and the pages show: the program's own columns after
 ''' a column choice, the main category among the chosen ones, a vCard's phone and address types, an
 ''' imported address as the default one; run from the program's start on a book that each test makes.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The jobs of the Companies page and of the company card (jobs.md C01, C03-C18, C20-C25, C29), run
+''' The jobs of the Companies page and of the company card, run
 ''' from the program's start on a book that each test makes, through the main window's and the
 ''' card's own handlers; then the rules (the free edition's 25 companies) and error paths.
 ''' </summary>
@@ -54,7 +54,7 @@ Public Class CompaniesTests
     End Function
 
     <Fact>
-    Public Sub C01_ListCompaniesOnOpening()
+    Public Sub ListCompaniesOnOpening()
         StartOnNewBook()
         theMain.ToolCompanyOptionHidePrivate.PerformClick() ' private companies shown (hidden at first)
         AddCompany("Beta", Sub(d) d.CheckPersonal.Checked = True)
@@ -67,7 +67,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C03_CompanyWebPage()
+    Public Sub CompanyWebPage()
         StartOnNewBook()
         AddCompany("Acme")
         SelectOnly("Acme")
@@ -77,7 +77,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C04_AddCompany()
+    Public Sub AddACompany()
         StartOnNewBook()
         AddCompany("Acme", Sub(d) d.TextGroup.Text = "Acme Group")
         Assert.Equal(1, theMain.DataGridCompany.Rows.Count)
@@ -95,7 +95,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C05_ChangeCompany()
+    Public Sub ChangeCompany()
         StartOnNewBook()
         AddCompany("Acme")
         ChangeCard("Acme", Sub(d)
@@ -109,7 +109,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C06_DuplicateCompanies()
+    Public Sub DuplicateCompanies()
         StartOnNewBook()
         AddCompany("Acme", Sub(d) d.TextGroup.Text = "G")
         AddCompany("Beta")
@@ -127,7 +127,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C07_DeleteCompanies()
+    Public Sub DeleteCompanies()
         StartOnNewBook()
         AddCompany("Acme")
         AddCompany("Beta")
@@ -145,7 +145,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C08_ClearCompanies()
+    Public Sub ClearCompanies()
         StartOnNewBook()
         AddCompany("Acme")
         AddCompany("Beta")
@@ -161,7 +161,7 @@ Public Class CompaniesTests
     End Function
 
     <Fact>
-    Public Sub C09_QuickAndAdvancedSearch()
+    Public Sub QuickAndAdvancedSearch()
         StartOnNewBook()
         AddCompany("Acme", Sub(d) d.TextGroup.Text = "North")
         AddCompany("Beta", Sub(d) d.TextGroup.Text = "South")
@@ -179,7 +179,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C10_ExtendedSearchOpensTheChosenCompany()
+    Public Sub ExtendedSearchOpensTheChosenCompany()
         StartOnNewBook()
         AddCompany("Acme", Sub(d) d.TextNotes.Text = "makes anvils")
         AddCompany("Beta")
@@ -200,7 +200,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C11_SearchByTagAndFindDuplicates()
+    Public Sub SearchByTagAndFindDuplicates()
         StartOnNewBook()
         AddCompany("Acme", Sub(d) d.TextTags.Text = "vip;paris")
         AddCompany("Beta", Sub(d) d.TextTags.Text = "VIP lyon")
@@ -217,7 +217,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C12_PrintCompanyList()
+    Public Sub PrintCompanyList()
         StartOnNewBook()
         AddCompany("Acme")
         Dim theTitle As Func(Of String) = Harness.AnswerPrint()
@@ -226,7 +226,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C13_ColumnSetOfTheList()
+    Public Sub ColumnSetOfTheList()
         StartOnNewBook()
         AddCompany("Acme", Sub(d)
                                d.ComboAddressType.Text = "Office"
@@ -245,7 +245,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C13_CustomFieldChosenAsAColumnShowsEachCompanysValue()
+    Public Sub CustomFieldChosenAsAColumnShowsEachCompanysValue()
         StartOnNewBook()
         For Each theCompany As String() In {({"Acme", "Retail"}), ({"Beta", "Bank"})}
             AddCompany(theCompany(0), Sub(d)
@@ -265,7 +265,7 @@ Public Class CompaniesTests
     End Function
 
     <Fact>
-    Public Sub C14_FilterByCategories()
+    Public Sub FilterByCategories()
         StartOnNewBook()
         AddCompany("Acme", Sub(d) d.ComboCategory.Text = "Customer")
         AddCompany("Beta", Sub(d) d.ComboCategory.Text = "Supplier")
@@ -285,7 +285,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C15_PrivateAndReminder()
+    Public Sub PrivateAndReminder()
         StartOnNewBook()
         theMain.ToolCompanyOptionHidePrivate.PerformClick() ' private companies shown (hidden at first)
         AddCompany("Acme")
@@ -312,7 +312,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C16_EmailTheSelectedCompanies()
+    Public Sub EmailTheSelectedCompanies()
         StartOnNewBook()
         AddCompany("Acme", Sub(d) d.TextEmail.Text = "info@acme.example")
         AddCompany("Beta", Sub(d) d.TextEmail.Text = "desk@beta.example")
@@ -334,7 +334,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C17_MassEmailing()
+    Public Sub MassEmailing()
         StartOnNewBook()
         AddCompany("Acme", Sub(d)
                                d.TextEmail.Text = "info@acme.example"
@@ -379,7 +379,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C18_CallAndCopyPhones()
+    Public Sub CallAndCopyPhones()
         StartOnNewBook()
         AddCompany("Acme", Sub(d) d.DataGridPhone.Rows.Add("01 23 45 67 89", Nothing))
         AddCompany("Beta", Sub(d) d.DataGridPhone.Rows.Add("+33 4 00 00 00 00", Nothing))
@@ -426,7 +426,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C20_CardIdentityGroupCategoryRankLogoNotes()
+    Public Sub CardIdentityGroupCategoryRankLogoNotes()
         StartOnNewBook()
         theMain.ToolCompanyOptionHidePrivate.PerformClick() ' private companies shown (hidden at first)
         AddCompany("Acme", Sub(d) d.TextGroup.Text = "Acme Holding")
@@ -479,7 +479,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C21_CardAddressesZipLookupAndMap()
+    Public Sub CardAddressesZipLookupAndMap()
         StartOnNewBook()
         AddCompany("Acme", Sub(d)
                                Harness.AnswerText("Office")
@@ -544,7 +544,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C22_CardPhones()
+    Public Sub CardPhones()
         StartOnNewBook()
         Dim theExport As String = Harness.MainDir & "phones.csv"
         AddCompany("Acme", Sub(d)
@@ -574,7 +574,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C23_CardEmailAndWebLinks()
+    Public Sub CardEmailAndWebLinks()
         StartOnNewBook()
         AddCompany("Acme", Sub(d)
                                Harness.AnswerText("info@acme.example")
@@ -606,7 +606,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C24_CardExternalLinks()
+    Public Sub CardExternalLinks()
         StartOnNewBook()
         Dim theDocument As String = Harness.MainDir & "offer.pdf"
         File.WriteAllText(theDocument, "offer")
@@ -667,7 +667,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C25_CardColleaguesHistoryAndCustomFields()
+    Public Sub CardColleaguesHistoryAndCustomFields()
         StartOnNewBook()
         Harness.Answer(Of ContactDialog)(Sub(d)
                                              d.TextLastname.Text = "Martin"
@@ -734,7 +734,7 @@ Public Class CompaniesTests
     End Sub
 
     <Fact>
-    Public Sub C29_CardInvoiceListAndItsExport()
+    Public Sub CardInvoiceListAndItsExport()
         StartOnNewBook()
         AddCompany("Acme")
         AddCompany("Beta")

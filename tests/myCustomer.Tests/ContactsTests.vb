@@ -1,5 +1,5 @@
 ''' <summary>
-''' The jobs of the Contacts page and of the contact card (jobs.md B01-B30), run from the program's start
+''' The jobs of the Contacts page and of the contact card, run from the program's start
 ''' on a book that each test makes, through the main window's and the card's own handlers.
 ''' </summary>
 Public Class ContactsTests
@@ -51,7 +51,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B01_ContactsAreListedWithTheColoursOfPrivateAndReminder()
+    Public Sub ContactsAreListedWithTheColoursOfPrivateAndReminder()
         AddContact("Martin", "Anne")
         AddContact("Durand", "Paul", Sub(d) d.CheckPersonal.Checked = True)
         AddContact("Petit", "Lea", Sub(d) d.CheckReminder.Checked = True)
@@ -68,7 +68,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B02_TheCardOfTheSelectedContactIsBuiltFromItsNode()
+    Public Sub TheCardOfTheSelectedContactIsBuiltFromItsNode()
         AddContact("Martin", "Anne")
         AddContact("Durand", "Paul", Sub(d) d.TextJob.Text = "Buyer")
         SelectRows("DURAND")
@@ -85,7 +85,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B03_TheSelectedContactOpensAsAWebPage()
+    Public Sub TheSelectedContactOpensAsAWebPage()
         AddContact("Martin", "Anne", Sub(d) d.TextJob.Text = "Florist")
         SelectRows("MARTIN")
         theMain.ToolContactDisplayWeb.PerformClick()
@@ -94,7 +94,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B19_B20_B22_B23_MailCopyAndCallTheSelectedContacts()
+    Public Sub MailCopyAndCallTheSelectedContacts()
         AddContact("Martin", "Anne", Sub(d) AddEmailAndPhone(d, "anne@example.org", "+33 1 23 45 67 89"))
         AddContact("Durand", "Paul", Sub(d) AddEmailAndPhone(d, "paul@example.org", "01.02.03.04.05"))
         AddContact("Petit", "Lea")
@@ -144,7 +144,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B05_ChangeTheSelectedContactInItsCard()
+    Public Sub ChangeTheSelectedContactInItsCard()
         AddContact("Martin", "Anne")
         SelectRows("MARTIN")
         Harness.Answer(Of ContactDialog)(Sub(d)
@@ -167,7 +167,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B06_B07_B08_DuplicateDeleteAndClear()
+    Public Sub DuplicateDeleteAndClear()
         AddContact("Martin", "Anne")
         AddContact("Durand", "Paul")
         SelectRows("MARTIN")
@@ -194,7 +194,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B16_B17_B18_PrivateContactsAreShownOnDemandAndSelectionsMarked()
+    Public Sub PrivateContactsAreShownOnDemandAndSelectionsMarked()
         AddContact("Martin", "Anne")
         AddContact("Durand", "Paul", Sub(d) d.CheckPersonal.Checked = True)
         ' Private contacts are not listed until asked for; the choice is kept in the preferences.
@@ -226,7 +226,7 @@ Public Class ContactsTests
     End Function
 
     <Fact>
-    Public Sub B09_QuickAdvancedAndTypeAheadSearchSelectTheRows()
+    Public Sub QuickAdvancedAndTypeAheadSearchSelectTheRows()
         AddContact("Martin", "Anne", Sub(d) d.TextJob.Text = "Baker")
         AddContact("Durand", "Paul", Sub(d) d.TextJob.Text = "Banker")
         AddContact("Petit", "Lea", Sub(d) d.TextJob.Text = "Florist")
@@ -250,7 +250,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B10_ExtendedSearchOpensTheChosenContact()
+    Public Sub ExtendedSearchOpensTheChosenContact()
         AddContact("Martin", "Anne", Sub(d) d.TextNotes.Text = "met at the flower show")
         AddContact("Durand", "Paul")
         ' The words asked in the system's input box.
@@ -268,7 +268,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B11_B12_TagSearchAndDuplicatesSelectTheRows()
+    Public Sub TagSearchAndDuplicatesSelectTheRows()
         AddContact("Martin", "Anne", Sub(d) d.TextTags.Text = "vip client")
         AddContact("Durand", "Paul", Sub(d) d.TextTags.Text = "supplier;VIP")
         AddContact("Petit", "Lea", Sub(d) d.TextTags.Text = "vips")
@@ -286,7 +286,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B13_ThePrintOfTheListIsOffered()
+    Public Sub ThePrintOfTheListIsOffered()
         AddContact("Martin", "Anne")
         Dim theTitle As Func(Of String) = Harness.AnswerPrint()
         theMain.ToolContactPrint.PerformClick()
@@ -294,7 +294,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B14_TheChosenColumnsAreShownAndKeptInTheBook()
+    Public Sub TheChosenColumnsAreShownAndKeptInTheBook()
         AddContact("Martin", "Anne", Sub(d) AddEmailAndPhone(d, "anne@example.org", "0102"))
         Harness.AnswerChecks({"Lastname", "Email"}, uncheckOthers:=True)
         theMain.ToolContactOption.PerformButtonClick()
@@ -309,7 +309,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B15_CheckedCategoriesFilterTheList()
+    Public Sub CheckedCategoriesFilterTheList()
         AddContact("Martin", "Anne", Sub(d) d.ComboCategory.Text = "Client")
         AddContact("Durand", "Paul", Sub(d) d.ComboCategory.Text = "Supplier")
         Dim theCategories As List(Of String) = theMain.ListCategoryContact.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList
@@ -325,7 +325,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B21_MassMailingReachesTheContactsWhoAcceptIt()
+    Public Sub MassMailingReachesTheContactsWhoAcceptIt()
         AddContact("Martin", "Anne", Sub(d)
                                          AddEmailAndPhone(d, "anne@example.org", "0102")
                                          d.CheckEmail.Checked = True
@@ -352,7 +352,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B25_TheIdentityEnteredInTheCardIsStored()
+    Public Sub TheIdentityEnteredInTheCardIsStored()
         AddContact("Durand", "Paul")
         Harness.Answer(Of CompanyDialog)(Sub(d)
                                              d.TextCompany.Text = "Flowers Ltd"
@@ -406,7 +406,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B26_AddressesWithTheZipLookupAndTheMap()
+    Public Sub AddressesWithTheZipLookupAndTheMap()
         ' A zip code known to the book's postal codes (entered in their window from the main menu).
         Harness.Answer(Of ZipCodeDialog)(Sub(z)
                                              z.DataGridZipCod.Rows.Add("75001", "PARIS", "ILE-DE-FRANCE", "FRANCE")
@@ -460,7 +460,7 @@ Public Class ContactsTests
     End Function
 
     <Fact>
-    Public Sub B27_PhonesAndEmailsAreCalledMailedAndGoThroughCsv()
+    Public Sub PhonesAndEmailsAreCalledMailedAndGoThroughCsv()
         Dim thePhones As String() = Nothing, theEmails As String() = Nothing
         AddContact("Martin", "Anne", Sub(d)
                                          d.DataGridPhone.Rows.Add("+33 1 11 11 11 11")
@@ -485,7 +485,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B28_HistoryEntriesAreAddedChangedDeletedAndGoThroughCsv()
+    Public Sub HistoryEntriesAreAddedChangedDeletedAndGoThroughCsv()
         Dim theLines As String() = Nothing
         AddContact("Martin", "Anne", Sub(d)
                                          d.ButtonHistory.PerformClick()
@@ -508,7 +508,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B29_LinksAndColleaguesOfTheCard()
+    Public Sub LinksAndColleaguesOfTheCard()
         AddContact("Durand", "Paul", Sub(d) d.DataGridPhone.Rows.Add("01 44 44 44 44"))
         Dim theLinks As String() = Nothing
         AddContact("Martin", "Anne", Sub(d)
@@ -532,7 +532,7 @@ Public Class ContactsTests
     End Sub
 
     <Fact>
-    Public Sub B30_CustomFieldsAreStoredAndTheirLabelsOfferedToTheNextCard()
+    Public Sub CustomFieldsAreStoredAndTheirLabelsOfferedToTheNextCard()
         Dim theLines As String() = Nothing
         AddContact("Martin", "Anne", Sub(d)
                                          d.ButtonDetails.PerformClick()

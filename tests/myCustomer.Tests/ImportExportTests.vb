@@ -1,5 +1,5 @@
 ''' <summary>
-''' The book's import and export jobs (jobs.md I01-I03, I05, I07, I08), run from the program's start
+''' The book's import and export jobs, run from the program's start
 ''' on a book and files that each test makes, through the main window's and the import and export
 ''' windows' own handlers.
 ''' </summary>
@@ -31,7 +31,7 @@ Public Class ImportExportTests
     End Function
 
     <Fact>
-    Public Sub I01_CsvAndTsvFilesAreImportedIntoContactsCompaniesAndProducts()
+    Public Sub CsvAndTsvFilesAreImportedIntoContactsCompaniesAndProducts()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theFile As String = Harness.MainDir & "people.csv"
@@ -76,7 +76,7 @@ Public Class ImportExportTests
     End Function
 
     <Fact>
-    Public Sub I02_AnXmlFileOfTheProgramIsImportedIntoTheShownPage()
+    Public Sub AnXmlFileOfTheProgramIsImportedIntoTheShownPage()
         Dim theSource As String = Harness.NewBook("Source")
         Harness.AddContacts(theSource, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
         Harness.AddCompanies(theSource, "Acme")
@@ -113,7 +113,7 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
-    Public Sub I03_AnOlderReleaseFileGivesContactsCompaniesAndCategories()
+    Public Sub AnOlderReleaseFileGivesContactsCompaniesAndCategories()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theFile As String = Harness.MainDir & "old.xml"
@@ -147,7 +147,7 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
-    Public Sub I03_AFileOfAnotherReleaseIsRefused()
+    Public Sub AFileOfAnotherReleaseIsRefused()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theFile As String = Harness.MainDir & "old.xml"
@@ -161,7 +161,7 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
-    Public Sub I05_ContactsOfTheCategoriesChosenAreExportedToCsvOrTsv()
+    Public Sub ContactsOfTheCategoriesChosenAreExportedToCsvOrTsv()
         Dim theBook As String = Harness.NewBook()
         Dim theCategories As New List(Of String) From {"Friends", "Family"}
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France;Friends", "26000;Valence;Drome;France;Family")
@@ -205,7 +205,7 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
-    Public Sub I07_TheShownGridIsExportedToCsv()
+    Public Sub TheShownGridIsExportedToCsv()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France")
         Harness.AddCompanies(theBook, "Acme; and Co")
@@ -232,7 +232,7 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
-    Public Sub I08_TheSelectedRecordsAreExportedToXml()
+    Public Sub TheSelectedRecordsAreExportedToXml()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "38000;Grenoble;Isere;France")
         Harness.AddCompanies(theBook, "Acme", "Bolt")

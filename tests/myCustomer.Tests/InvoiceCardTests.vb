@@ -1,5 +1,5 @@
 ''' <summary>
-''' The jobs of the invoice card (jobs.md E11-E14, H06, and D20 its product lines), run from the
+''' The jobs of the invoice card, run from the
 ''' program's start on a book that each test makes, through the card's own handlers.
 ''' </summary>
 Public Class InvoiceCardTests
@@ -43,7 +43,7 @@ Public Class InvoiceCardTests
     End Function
 
     <Fact>
-    Public Sub E11_HeaderTypeStatusCategoryDateAndId()
+    Public Sub HeaderTypeStatusCategoryDateAndId()
         Dim theId As String = Nothing
         Dim theOffered As New List(Of String)
         AddInvoice(Sub(d)
@@ -74,7 +74,7 @@ Public Class InvoiceCardTests
     End Sub
 
     <Fact>
-    Public Sub E11_TitleRequiredAndCancelStoresNothing()
+    Public Sub TitleRequiredAndCancelStoresNothing()
         Dim theStates As New List(Of Boolean)
         AddInvoice(Sub(d)
                                 d.TextTitle.Text = "Chairs"
@@ -101,7 +101,7 @@ Public Class InvoiceCardTests
     End Function
 
     <Fact>
-    Public Sub E12_ShipperRecipientAndDeliveryPicked()
+    Public Sub ShipperRecipientAndDeliveryPicked()
         Dim theShown As New Dictionary(Of String, List(Of String))
         AddInvoice(Sub(d)
                                 d.TextTitle.Text = "Chairs"
@@ -164,7 +164,7 @@ Public Class InvoiceCardTests
     End Function
 
     <Fact>
-    Public Sub E12_AddressLinesEditedDeletedAndCleared()
+    Public Sub AddressLinesEditedDeletedAndCleared()
         Dim theSteps As New List(Of String)
         AddInvoice(Sub(d)
                                 d.TextTitle.Text = "Chairs"
@@ -200,7 +200,7 @@ Public Class InvoiceCardTests
     End Sub
 
     <Fact>
-    Public Sub E13_D20_ProductAndServiceLinesWithTotals()
+    Public Sub ProductAndServiceLinesWithTotals()
         Dim theTotals As New Dictionary(Of String, String)
         Dim theLine As String = Nothing
         AddInvoice(Sub(d)
@@ -267,7 +267,7 @@ Public Class InvoiceCardTests
     End Sub
 
     <Fact>
-    Public Sub E13_LinesChangedDuplicatedDeletedClearedAndCsv()
+    Public Sub LinesChangedDuplicatedDeletedClearedAndCsv()
         Dim theCsv As String = Harness.MainDir & "lines.csv"
         Dim theSteps As New List(Of String)
         Dim lineNames = Function(d As InvoiceDialog) String.Join(",", d.DataGridProductService.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("LabelProduct").Value)))
@@ -314,7 +314,7 @@ Public Class InvoiceCardTests
     End Sub
 
     <Fact>
-    Public Sub E14_NotesPrivateNotesCustomFieldsAndLogo()
+    Public Sub NotesPrivateNotesCustomFieldsAndLogo()
         Dim theLogo As String = Harness.MainDir & "logo.png"
         Using theImage As New Drawing.Bitmap(30, 20)
             theImage.Save(theLogo, Drawing.Imaging.ImageFormat.Png)
@@ -358,7 +358,7 @@ Public Class InvoiceCardTests
     End Sub
 
     <Fact>
-    Public Sub H06_CardDefaultsKeptForTheNextInvoice()
+    Public Sub CardDefaultsKeptForTheNextInvoice()
         AddInvoice(Sub(d)
                                 d.TextTitle.Text = "First"
                                 d.ListInvoiceType.SelectedIndex = InvoiceMgnt.InvoiceType.Order

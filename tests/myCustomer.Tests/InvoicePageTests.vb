@@ -1,6 +1,6 @@
 ''' <summary>
-''' The jobs of the Invoices page (jobs.md E01-E10), an invoice for a contact or a company (B24, C19)
-''' and the company card (C02), run from the program's start on a book that each test makes, through
+''' The jobs of the Invoices page, an invoice for a contact or a company
+''' and the company card, run from the program's start on a book that each test makes, through
 ''' the main window's own handlers.
 ''' </summary>
 Public Class InvoicePageTests
@@ -53,7 +53,7 @@ Public Class InvoicePageTests
     End Function
 
     <Fact>
-    Public Sub B24_AnInvoiceForAContactIsAddressedToIt()
+    Public Sub AnInvoiceForAContactIsAddressedToIt()
         Harness.Answer(Of ContactDialog)(Sub(d)
                                              d.TextLastname.Text = "Martin"
                                              d.OK_Button.PerformClick()
@@ -76,7 +76,7 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub C19_AnInvoiceForACompanyIsAddressedToIt()
+    Public Sub AnInvoiceForACompanyIsAddressedToIt()
         Harness.Answer(Of CompanyDialog)(Sub(d)
                                              d.TextCompany.Text = "Acme"
                                              d.OK_Button.PerformClick()
@@ -93,7 +93,7 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub C02_TheCompanyCardFollowsTheSelectedRowAndTheCountTheGrid()
+    Public Sub TheCompanyCardFollowsTheSelectedRowAndTheCountTheGrid()
         theMain.ToolButtonCompany.PerformClick()
         For Each theName As String In {"Acme", "Bolt"}
             Harness.Answer(Of CompanyDialog)(Sub(d)
@@ -114,7 +114,7 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub E01_TheInvoicesOfTheBookAreListedOnOpening()
+    Public Sub TheInvoicesOfTheBookAreListedOnOpening()
         AddInvoice("Repair")
         AddInvoice("Audit")
         theMain = Harness.ShowMain(theBook)
@@ -124,7 +124,7 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub E01_TheAmountIsListedUnderATranslatedHeader()
+    Public Sub TheAmountIsListedUnderATranslatedHeader()
         AddInvoice("Repair")
         Dim theLabels As String = Harness.MainDir & "Language.xml"
         File.WriteAllText(theLabels, "<?xml version=""1.0"" encoding=""UTF-8""?><Root><Labels><Label kind=""Class"" owner=""AddressBook"" id=""67"" culture=""English"">" &
@@ -135,7 +135,7 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub E02_AnInvoiceAddedShowsInTheGridInTheFileAndOnTheCard()
+    Public Sub AnInvoiceAddedShowsInTheGridInTheFileAndOnTheCard()
         AddInvoice("Repair")
         Assert.Equal({"Repair"}, Titles())
         Assert.Equal({"Repair"}, StoredTitles())
@@ -153,7 +153,7 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub E03_AnInvoiceIsChangedInPlace()
+    Public Sub AnInvoiceIsChangedInPlace()
         AddInvoice("Repair")
         AddInvoice("Audit")
         SelectOnly("Repair")
@@ -180,7 +180,7 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub E04_InvoicesAreDuplicatedDeletedAndCleared()
+    Public Sub InvoicesAreDuplicatedDeletedAndCleared()
         AddInvoice("Repair")
         Harness.Press("Yes_Button")
         theMain.ToolInvoiceDuplicate.PerformClick()
@@ -205,7 +205,7 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub E05_TheInvoiceCardFollowsTheSelectionAndOpensAsAPage()
+    Public Sub TheInvoiceCardFollowsTheSelectionAndOpensAsAPage()
         AddInvoice("Repair")
         AddInvoice("Audit")
         For Each theTitle As String In {"Repair", "Audit", "Repair"}
@@ -239,7 +239,7 @@ Public Class InvoicePageTests
     End Function
 
     <Fact>
-    Public Sub E06_E07_AnInvoiceIsExportedIntoTheCellsOfItsExcelTemplate()
+    Public Sub AnInvoiceIsExportedIntoTheCellsOfItsExcelTemplate()
         ' An invoice of the book, written by the program's invoice store while the program is closed;
         ' the program started again opens the last book by itself first.
         theMain.Dispose()
@@ -295,7 +295,7 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub E08_InvoicesAreSearchedQuicklyInAColumnAndInTheFile()
+    Public Sub InvoicesAreSearchedQuicklyInAColumnAndInTheFile()
         AddInvoice("Repair")
         AddInvoice("Audit")
         Dim theSelected = Function() Harness.Values(theMain.DataGridInvoice, "Title", True)
@@ -324,7 +324,7 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub E09_InvoicesArePrintedAndExportedToCsvAndXml()
+    Public Sub InvoicesArePrintedAndExportedToCsvAndXml()
         AddInvoice("Repair")
         AddInvoice("Audit")
         Dim theTitle As Func(Of String) = Harness.AnswerPrint()
@@ -346,7 +346,7 @@ Public Class InvoicePageTests
     End Sub
 
     <Fact>
-    Public Sub E10_PrivateReminderColumnsAndCategories()
+    Public Sub PrivateReminderColumnsAndCategories()
         AddInvoice("Repair")
         Harness.Answer(Of InvoiceDialog)(Sub(d)
                                              d.TextTitle.Text = "Audit"

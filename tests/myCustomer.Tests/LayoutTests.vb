@@ -1,5 +1,5 @@
 ''' <summary>
-''' The layouts of the main window, the contact card and the company card (issue 10): each is built from the
+''' The layouts of the main window, the contact card and the company card: each is built from the
 ''' program's start and shows each of its pages, with the page's grids on screen, without an error.
 ''' </summary>
 Public Class LayoutTests
@@ -34,7 +34,7 @@ Public Class LayoutTests
     End Sub
 
     ' Companies' Email, on its tool bar's second row, opens its menu from its arrow, pressed through the
-    ' bar's own mouse handling (issue 29).
+    ' bar's own mouse handling.
     <Fact>
     Public Sub ASplitButtonOnTheToolBarsSecondRowOpensItsMenuFromItsArrow()
         Dim theBook As String = Harness.NewBook()
@@ -99,7 +99,7 @@ Public Class LayoutTests
 
     ' The invoice card's and the product card's command bars, docked left, stack Cancel at the bottom, OK
     ' above it and the separator above OK, each in its own place, so a click on OK validates; the product
-    ' card's name and reference boxes are wide enough to type in (issue 32).
+    ' card's name and reference boxes are wide enough to type in.
     <Fact>
     Public Sub TheInvoiceAndProductCardsShowOKAboveCancelAndTheProductsNameBox()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
@@ -122,7 +122,7 @@ Public Class LayoutTests
     End Sub
 
     ' The network client's command bar, docked left, keeps Fermer and Aide apart, so a click on Aide opens the
-    ' help page; the phone campaign's name box is wide enough to type in (issue 35).
+    ' help page; the phone campaign's name box is wide enough to type in.
     <Fact>
     Public Sub TheNetworkClientShowsHelpApartFromCloseAndTheCampaignsNameBox()
         Dim theBook As String = Harness.NewBook()

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The program's office jobs (jobs.md B31-B33, C26-C28, I09): cards to and from vCard files and the
+''' The program's office jobs: cards to and from vCard files and the
 ''' cards' Outlook menu, through the program's own handlers, on the harness's program start.
 ''' </summary>
 Public Class OfficeTests
@@ -90,7 +90,7 @@ Public Class OfficeTests
     End Function
 
     <Fact>
-    Public Sub B31_B32_C26_C27_A_card_exported_to_a_vcard_is_imported_back_with_the_same_fields()
+    Public Sub A_card_exported_to_a_vcard_is_imported_back_with_the_same_fields()
         Dim theFile As String = Harness.MainDir & "alice.vcf"
         Harness.AnswerFile(theFile)
         Harness.Run(ContactCard(NewContact()), "ButtonExportVCard_Click", Nothing, EventArgs.Empty)
@@ -112,7 +112,7 @@ Public Class OfficeTests
     End Sub
 
     <Fact>
-    Public Sub B31_B32_The_mailer_and_a_negative_longitude_of_a_card_go_through_a_vcard()
+    Public Sub The_mailer_and_a_negative_longitude_of_a_card_go_through_a_vcard()
         Dim theFile As String = Harness.MainDir & "mailer.vcf"
         Dim theCard As ContactDialog = ContactCard(NewContact())
         theCard.DataGridCustom.Rows.Add("Mailer", "Thunderbird")
@@ -126,7 +126,7 @@ Public Class OfficeTests
     End Sub
 
     <Fact>
-    Public Sub I09_The_contacts_and_companies_selected_go_to_one_vcard_file_read_back_by_their_cards()
+    Public Sub The_contacts_and_companies_selected_go_to_one_vcard_file_read_back_by_their_cards()
         Dim theDir As String = Harness.NewBook()
         ' Each record stored in the book as its card saves it.
         Dim theContacts As New ClassContactMgnt.ClassContactDB(theDir & "Contact.xml")
@@ -196,7 +196,7 @@ Public Class OfficeTests
     End Sub
 
     <Fact>
-    Public Sub B33_A_contact_card_exported_to_Outlook_is_imported_into_a_card_and_synchronized_both_ways()
+    Public Sub A_contact_card_exported_to_Outlook_is_imported_into_a_card_and_synchronized_both_ways()
         Dim theQuestion As Func(Of String) = Harness.Press("No_Button")
         Harness.Run(ContactCard(NewContact()), "OutlookLinkedExport_Click", Nothing, EventArgs.Empty)
         Assert.StartsWith("Successful export.", theQuestion())
@@ -227,7 +227,7 @@ Public Class OfficeTests
     End Sub
 
     <Fact>
-    Public Sub C28_A_company_card_exported_to_Outlook_is_imported_into_a_card_and_synchronized_both_ways()
+    Public Sub A_company_card_exported_to_Outlook_is_imported_into_a_card_and_synchronized_both_ways()
         Harness.Press("No_Button")
         Harness.Run(CompanyCard(NewCompany()), "OutlookLinkedExport_Click", Nothing, EventArgs.Empty)
         Dim theItem As Microsoft.Office.Interop.Outlook.ContactItem = OutlookItems.Single

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The options and properties jobs (jobs.md H01-H06), run from the program's start on a book that
+''' The options and properties jobs, run from the program's start on a book that
 ''' each test makes, through the options, launcher and properties windows' own handlers.
 ''' </summary>
 Public Class OptionsTests
@@ -23,7 +23,7 @@ Public Class OptionsTests
     End Function
 
     <Fact>
-    Public Sub H01_EachOptionIsSaved()
+    Public Sub EachOptionIsSaved()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
         Dim theXsl As String = NewFolder("xsl")
         Dim theBackup As String = NewFolder("Backup")
@@ -89,7 +89,7 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
-    Public Sub H02_TheLauncherOpensTheProgramAndTheRecentBooks()
+    Public Sub TheLauncherOpensTheProgramAndTheRecentBooks()
         Dim theFirst As String = Harness.NewBook("First")
         Dim theSecond As String = Harness.NewBook("Second")
         Harness.ShowMain(theFirst)
@@ -149,7 +149,7 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
-    Public Sub H01_TheOptionsAreUsed()
+    Public Sub TheOptionsAreUsed()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
@@ -209,7 +209,7 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
-    Public Sub H03_APasswordEncryptsEveryFileOfTheBookThatThenOpensWithIt()
+    Public Sub APasswordEncryptsEveryFileOfTheBookThatThenOpensWithIt()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
@@ -253,7 +253,7 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
-    Public Sub H03_AWrongPasswordOrNoneOpensNothing()
+    Public Sub AWrongPasswordOrNoneOpensNothing()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
@@ -279,7 +279,7 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
-    Public Sub H04_TheCategoriesOfABookAreChosenAndShown()
+    Public Sub TheCategoriesOfABookAreChosenAndShown()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theTexts As New List(Of String)
@@ -317,7 +317,7 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
-    Public Sub H05_TheHistoryStatusLabelsAreRenamedAndReset()
+    Public Sub TheHistoryStatusLabelsAreRenamedAndReset()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theLabels As New List(Of String)

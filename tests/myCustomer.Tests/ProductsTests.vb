@@ -1,5 +1,5 @@
 ''' <summary>
-''' The jobs of the Products page and of the product card (jobs.md D01-D20), run from the program's
+''' The jobs of the Products page and of the product card, run from the program's
 ''' start on a book that each test makes, through the main window's and the card's own handlers.
 ''' </summary>
 Public Class ProductsTests
@@ -40,7 +40,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D01_ListProductsOfTheBook()
+    Public Sub ListProductsOfTheBook()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", "20", theMore:="<Reference>R-1</Reference>") &
                                                   ProductNode(101, "Desk", "99", isReminder:=True))
         Assert.Equal({"Chair", "Desk"}, Names(theMain).OrderBy(Function(n) n))
@@ -55,7 +55,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D02_CardOfTheSelectedProduct()
+    Public Sub CardOfTheSelectedProduct()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "99"))
         SelectRow(theMain, "Desk")
         ' The card is made from the product's node (ProductNode.xml) through the book's XSL; the row
@@ -65,7 +65,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D03_WebPageOfTheSelectedProduct()
+    Public Sub WebPageOfTheSelectedProduct()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "99"))
         SelectRow(theMain, "Chair")
         theMain.ToolProductDisplayWeb.PerformClick()
@@ -74,7 +74,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D04_AddProduct()
+    Public Sub AddProduct()
         Dim theMain As AddressBookForm = OpenWith(Nothing)
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              d.TextProduct.Text = "Lamp"
@@ -94,7 +94,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D04_FreeEditionAddsNoProductPast25()
+    Public Sub FreeEditionAddsNoProductPast25()
         ' 25 products: the free edition still lets one more in.
         Dim theMain As AddressBookForm = OpenWith(String.Concat(Enumerable.Range(1, 25).Select(Function(i) ProductNode(100 + i, "P" & i, "1"))))
         Harness.Answer(Of ProductDialog)(Sub(d)
@@ -114,7 +114,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D05_ChangeProduct()
+    Public Sub ChangeProduct()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", "20"))
         SelectRow(theMain, "Chair")
         Dim theShown As String = Nothing
@@ -133,7 +133,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D06_DuplicateProduct()
+    Public Sub DuplicateProduct()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", "20"))
         SelectRow(theMain, "Chair")
         ' The copy is made once the question is confirmed, without its card.
@@ -147,7 +147,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D07_DeleteSelectedProducts()
+    Public Sub DeleteSelectedProducts()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2") & ProductNode(102, "Lamp", "3"))
         SelectRow(theMain, "Chair", "Lamp")
         Harness.Press("Yes_Button")
@@ -157,7 +157,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D08_ClearProducts()
+    Public Sub ClearProducts()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2"))
         Harness.Press("Yes_Button")
         theMain.ToolProductClear.PerformClick()
@@ -166,7 +166,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D09_QuickTagAndAdvancedSearch()
+    Public Sub QuickTagAndAdvancedSearch()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Tags>wood;red</Tags>") &
                                                   ProductNode(101, "Desk", "2", theMore:="<Tags>wood</Tags>") & ProductNode(102, "Lamp", "3", theMore:="<Reference>DESK-1</Reference>"))
         ' Quick search: the rows holding the text are selected and counted.
@@ -187,7 +187,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D09_SearchExtendedOpensTheFoundCard()
+    Public Sub SearchExtendedOpensTheFoundCard()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Description>oak wood</Description>") &
                                                   ProductNode(101, "Desk", "2"))
         Harness.AnswerInput("oak wood")
@@ -204,7 +204,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D10_PrintTheList()
+    Public Sub PrintTheList()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2"))
         Dim theTitle As Func(Of String) = Harness.AnswerPrint()
         theMain.ToolProductPrint.PerformClick()
@@ -212,7 +212,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D11_ExportTheListToCsv()
+    Public Sub ExportTheListToCsv()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", theMore:="<Reference>R;1</Reference>") & ProductNode(101, "Desk", "2"))
         Dim theFile As String = Harness.MainDir & "products.csv"
         Harness.Press("No_Button")
@@ -226,7 +226,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D12_ExportSelectedProductsToXml()
+    Public Sub ExportSelectedProductsToXml()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50") & ProductNode(101, "Desk", "2"))
         SelectRow(theMain, "Desk")
         Dim theFile As String = Harness.MainDir & "products.xml"
@@ -236,7 +236,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D13_ChooseTheColumns()
+    Public Sub ChooseTheColumns()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "12.50", theMore:="<Code>C-9</Code>"))
         Dim theCategory As String = LibraryGlobal.LanguageMgnt.GetClassLabel("Contact", 30)
         Harness.AnswerChecks({theCategory}, {"Code"})
@@ -250,7 +250,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D14_FilterByCategory()
+    Public Sub FilterByCategory()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1", theMore:="<Categories><Category>Furniture</Category></Categories>") &
                                                   ProductNode(101, "Bulb", "2", theMore:="<Categories><Category>Light</Category></Categories>") &
                                                   ProductNode(102, "Lamp", "3", theMore:="<Categories><Category>Light</Category><Category>Furniture</Category></Categories>"),
@@ -268,7 +268,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D15_PrivateAndReminderFlags()
+    Public Sub PrivateAndReminderFlags()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1") & ProductNode(101, "Desk", "2") & ProductNode(102, "Safe", "3", isPrivate:=True))
         ' The private products are left out of the list until the option shows them.
         Assert.Equal({"Chair", "Desk"}, Names(theMain).OrderBy(Function(n) n))
@@ -287,7 +287,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D16_CardFieldsCategoryCustomNotesAndLink()
+    Public Sub CardFieldsCategoryCustomNotesAndLink()
         Dim theMain As AddressBookForm = OpenWith(Nothing, "Furniture;Light")
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              d.TextProduct.Text = "Chair"
@@ -326,7 +326,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D16_CustomFieldsDefaultsColumnsAndCsv()
+    Public Sub CustomFieldsDefaultsColumnsAndCsv()
         Dim theMain As AddressBookForm = OpenWith(Nothing)
         Dim theCsv As String = Harness.MainDir & "custom.csv"
         ' First card: its labels become the default ones, its fields go to a CSV file, and the
@@ -362,7 +362,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D17_ProductImage()
+    Public Sub ProductImage()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1"))
         Dim thePicture As String = Harness.MainDir & "chair.png"
         Using theImage As New Drawing.Bitmap(20, 10)
@@ -390,7 +390,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D17_LargeImageIsKeptWithAWarning()
+    Public Sub LargeImageIsKeptWithAWarning()
         Dim theMain As AddressBookForm = OpenWith(Nothing)
         Dim thePicture As String = Harness.MainDir & "big.png"
         Using theImage As New Drawing.Bitmap(1200, 800)
@@ -410,7 +410,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D18_HistoryAndLinks()
+    Public Sub HistoryAndLinks()
         Dim theMain As AddressBookForm = OpenWith(Nothing)
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              d.TextProduct.Text = "Chair"
@@ -440,7 +440,7 @@ Public Class ProductsTests
     End Sub
 
     <Fact>
-    Public Sub D19_RankStars()
+    Public Sub RankStars()
         Dim theMain As AddressBookForm = OpenWith(ProductNode(100, "Chair", "1"))
         SelectRow(theMain, "Chair")
         Harness.Answer(Of ProductDialog)(Sub(d)

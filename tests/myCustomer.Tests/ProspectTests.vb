@@ -1,5 +1,5 @@
 ''' <summary>
-''' The jobs of the Prospects page and of the prospect dialog (jobs.md F03-F06), run from the program's
+''' The jobs of the Prospects page and of the prospect dialog, run from the program's
 ''' start on a book that each test makes, through the main window's and the dialog's own handlers.
 ''' </summary>
 Public Class ProspectTests
@@ -37,7 +37,7 @@ Public Class ProspectTests
     End Function
 
     <Fact>
-    Public Sub F03_TheProspectsOfTheBookAreListedOnOpening()
+    Public Sub TheProspectsOfTheBookAreListedOnOpening()
         AddProspect("Spring")
         AddProspect("Autumn")
         theMain = Harness.ShowMain(theBook)
@@ -46,7 +46,7 @@ Public Class ProspectTests
     End Sub
 
     <Fact>
-    Public Sub F04_AProspectIsAddedChangedDuplicatedDeletedAndCleared()
+    Public Sub AProspectIsAddedChangedDuplicatedDeletedAndCleared()
         ' OK waits for a campaign; a dialog cancelled adds nothing.
         Dim theOkAtFirst As Boolean = True
         Harness.Answer(Of ProspectingDialog)(Sub(d)
@@ -94,7 +94,7 @@ Public Class ProspectTests
     End Sub
 
     <Fact>
-    Public Sub F04_ProspectsAreSearchedPrintedExportedAndOpenedAsAPage()
+    Public Sub ProspectsAreSearchedPrintedExportedAndOpenedAsAPage()
         AddProspect("Spring")
         AddProspect("Autumn")
         Dim theSelected = Function() Harness.Values(theMain.DataGridProspect, "Campaign", True)
@@ -135,7 +135,7 @@ Public Class ProspectTests
     End Sub
 
     <Fact>
-    Public Sub F04_TheProspectColumnsChosenAreTheGrids()
+    Public Sub TheProspectColumnsChosenAreTheGrids()
         AddProspect("Spring")
         Dim theGrid As DataGridView = theMain.DataGridProspect
         Dim theOffered As New List(Of String)
@@ -151,7 +151,7 @@ Public Class ProspectTests
     End Sub
 
     <Fact>
-    Public Sub F04_TheCategoriesChosenFilterTheProspectsAndThePanelsShowAndHide()
+    Public Sub TheCategoriesChosenFilterTheProspectsAndThePanelsShowAndHide()
         ' A prospect of a category that its card's category button adds to the book.
         Harness.Answer(Of ProspectingDialog)(Sub(d)
                                                  d.TextProspectCampaign.Text = "Spring"
@@ -185,7 +185,7 @@ Public Class ProspectTests
     End Sub
 
     <Fact>
-    Public Sub F05_TheProspectDialogKeepsTheProspectedContactAndItsDetails()
+    Public Sub TheProspectDialogKeepsTheProspectedContactAndItsDetails()
         Harness.Answer(Of ContactDialog)(Sub(d)
                                              d.TextLastname.Text = "Martin"
                                              d.OK_Button.PerformClick()
@@ -225,7 +225,7 @@ Public Class ProspectTests
     End Sub
 
     <Fact>
-    Public Sub F06_PrivateAndReminderProspects()
+    Public Sub PrivateAndReminderProspects()
         AddProspect("Spring")
         AddProspect("Autumn")
         Harness.SelectOnly(theMain.DataGridProspect, "Campaign", "Autumn")
@@ -244,7 +244,7 @@ Public Class ProspectTests
     End Sub
 
     <Fact>
-    Public Sub F06_TheRecordCountFollowsAnAddAndASetReminder()
+    Public Sub TheRecordCountFollowsAnAddAndASetReminder()
         Dim theCount = Function() theMain.ListProspectMetric.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "# Record").SubItems(1).Text
         AddProspect("Spring")
         Assert.Equal("1", theCount())

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The program's SQLite export (I06): the contacts and the companies of the open book go to a new
+''' The program's SQLite export: the contacts and the companies of the open book go to a new
 ''' SQLite file, made from the schema scripts of My.Resources, through the main menu's item.
 ''' </summary>
 Public Class SqliteExportTests
@@ -20,7 +20,7 @@ Public Class SqliteExportTests
     End Function
 
     <Fact>
-    Public Sub I06_TheContactsOfTheCategoriesChosenAndTheCompaniesGoToTheSQLiteFile()
+    Public Sub TheContactsOfTheCategoriesChosenAndTheCompaniesGoToTheSQLiteFile()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France;Friends", "26000;Valence;Drome;France;Family", "38000;Grenoble;Isere;France;Friends")
         Harness.AddCompanies(theBook, "Acme", "Bolt")

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The statistics (jobs.md K01-K06): the metrics list and chart of each page, the statistics
+''' The statistics: the metrics list and chart of each page, the statistics
 ''' windows with their CSV export, the record counts kept in AddressBook.xml; run from the
 ''' program's start on a book that each test makes.
 ''' </summary>
@@ -40,7 +40,7 @@ Public Class StatisticsTests
     End Function
 
     <Fact>
-    Public Sub K01_MetricsListAndChartOfEachPage()
+    Public Sub MetricsListAndChartOfEachPage()
         Dim theProducts As Dictionary(Of String, String) = Metrics(theMain.ListProductMetric)
         Assert.Equal("3", theProducts("Global metrics/# Record"))
         Assert.Equal("1", theProducts("Global metrics/# Private"))
@@ -66,7 +66,7 @@ Public Class StatisticsTests
     End Sub
 
     <Fact>
-    Public Sub K01_AContactOfThreeDaysAgoCountsInTheLastSevenDays()
+    Public Sub AContactOfThreeDaysAgoCountsInTheLastSevenDays()
         Dim theBook As String = Harness.NewBook("Recent")
         Dim theStamp As String = " created=""" & Now.AddDays(-3).ToString & """ changed=""" & Now.AddDays(-3).ToString & """ "
         Harness.WriteRecords(theBook, "Contact", "<Contacts><Contact id=""300""" & theStamp & "><Contact id=""301""" & theStamp & "><Lastname>MARTIN</Lastname></Contact></Contact></Contacts>")
@@ -102,7 +102,7 @@ Public Class StatisticsTests
     End Function
 
     <Fact>
-    Public Sub K02_ContactStatisticsAndExport()
+    Public Sub ContactStatisticsAndExport()
         Dim theResult = Statistics(theMain.ToolContactStatistic, "RadioButtonReminder")
         Assert.Equal("100,0", theResult.Points)
         Assert.Equal({"Label;Value;%", theResult.Label & ";1;100%", "without;0;0%"}, theResult.Lines)
@@ -111,14 +111,14 @@ Public Class StatisticsTests
     End Sub
 
     <Fact>
-    Public Sub K03_CompanyStatisticsAndExport()
+    Public Sub CompanyStatisticsAndExport()
         Dim theResult = Statistics(theMain.ToolCompanyStatistic, "RadioButtonCategory")
         Assert.Equal("50,50", theResult.Points)
         Assert.Equal({"Label;Value;%", "Client;1;50%", "Supplier;1;50%"}, theResult.Lines)
     End Sub
 
     <Fact>
-    Public Sub K04_ProductStatisticsAndExport()
+    Public Sub ProductStatisticsAndExport()
         Dim theResult = Statistics(theMain.ToolProductStatistic, "RadioButtonCategory")
         Assert.Equal("66.7,33.3", theResult.Points)
         Assert.Equal({"Furniture;2;66.7", "Light;1;33.3"}, theResult.Lines)
@@ -130,7 +130,7 @@ Public Class StatisticsTests
     End Sub
 
     <Fact>
-    Public Sub K05_InvoiceStatisticsAndExport()
+    Public Sub InvoiceStatisticsAndExport()
         Dim theResult = Statistics(theMain.ToolInvoiceStatistic, "RadioButtonStatus")
         Assert.Equal("0,50,0,50,0,0", theResult.Points)
         Assert.Contains("Working;1;50%", theResult.Lines)
@@ -140,7 +140,7 @@ Public Class StatisticsTests
     End Sub
 
     <Fact>
-    Public Sub K06_RecordCountsKeptInTheBook()
+    Public Sub RecordCountsKeptInTheBook()
         ' A product more, then the book's properties are confirmed: they keep the counts.
         Harness.Answer(Of ProductDialog)(Sub(d)
                                              d.TextProduct.Text = "Lamp"
@@ -154,7 +154,7 @@ Public Class StatisticsTests
     End Sub
 
     <Fact>
-    Public Sub K01_TheAddressCountFollowsTheContactsAddedChangedAndDeleted()
+    Public Sub TheAddressCountFollowsTheContactsAddedChangedAndDeleted()
         ' Durand has no address, Petit one; both are changed, then deleted. Opening the book
         ' counts 1 address while both are in, 0 after.
         For Each theName As String In {"Durand", "Petit"}

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The postal code jobs (jobs.md G01-G06), run from the program's start on a book that each test
+''' The postal code jobs, run from the program's start on a book that each test
 ''' makes, through the main window's, the cards' and the zip dialog's own handlers.
 ''' </summary>
 Public Class ZipTests
@@ -12,7 +12,7 @@ Public Class ZipTests
     End Function
 
     <Fact>
-    Public Sub G01_TheZipDatabaseIsShownChangedAndSaved()
+    Public Sub TheZipDatabaseIsShownChangedAndSaved()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Harness.Answer(Of ZipCodeDialog)(Sub(d)
@@ -26,7 +26,7 @@ Public Class ZipTests
     End Sub
 
     <Fact>
-    Public Sub G01_AnEntryWithoutACityKeepsTheOthersWhenSaved()
+    Public Sub AnEntryWithoutACityKeepsTheOthersWhenSaved()
         Dim theBook As String = Harness.NewBook()
         Dim theFile As String = theBook & "Zipcode.xml"
         Dim theZips As New ZipCodeMgnt.ClassZipCodeDB(theFile)
@@ -47,7 +47,7 @@ Public Class ZipTests
     End Sub
 
     <Fact>
-    Public Sub G02_ZipCodesAreBuiltFromTheAddressesOfTheBook()
+    Public Sub ZipCodesAreBuiltFromTheAddressesOfTheBook()
         Dim theBook As String = Harness.NewBook()
         Harness.AddContacts(theBook, "07200;Aubenas;Ardeche;France", "26000;Valence;Drome;France", "07200;Saint Privat;Ardeche;France", "26000;Valence;Drome;France")
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
@@ -66,7 +66,7 @@ Public Class ZipTests
     End Sub
 
     <Fact>
-    Public Sub G03_TheCompanyCardPicksAZipAndFillsTheCity()
+    Public Sub TheCompanyCardPicksAZipAndFillsTheCity()
         Dim theBook As String = Harness.NewBook()
         Dim theZips As New ZipCodeMgnt.ClassZipCodeDB(theBook & "Zipcode.xml")
         Assert.True(theZips.SetIt("07200", "Aubenas", "Ardeche", "France", True) AndAlso theZips.SetIt("26000", "Valence", "Drome", "France", True))
@@ -95,7 +95,7 @@ Public Class ZipTests
     End Sub
 
     <Fact>
-    Public Sub G05_ZipCodesAreImportedFromTsvAndCsvAndExportedToCsv()
+    Public Sub ZipCodesAreImportedFromTsvAndCsvAndExportedToCsv()
         Dim theBook As String = Harness.NewBook()
         Dim theMain As AddressBookForm = Harness.ShowMain(theBook)
         Dim theTsv As String = Harness.MainDir & "zips.tsv"
@@ -136,7 +136,7 @@ Public Class ZipTests
     End Sub
 
     <Fact>
-    Public Sub G06_TheBookTakesAZipFileChosenInItsProperties()
+    Public Sub TheBookTakesAZipFileChosenInItsProperties()
         Dim theBook As String = Harness.NewBook()
         Directory.CreateDirectory(Harness.MainDir & "Shared")
         Dim theChosen As String = Harness.MainDir & "Shared" & Path.DirectorySeparatorChar & "Alps.xml"
@@ -174,7 +174,7 @@ Public Class ZipTests
     End Sub
 
     <Fact>
-    Public Sub G01_ANewBookWithoutASeedFileStartsAnEmptyListOfItsOwn()
+    Public Sub ANewBookWithoutASeedFileStartsAnEmptyListOfItsOwn()
         ' No Zipcode-backup.xml ships beside the program: a new book's zip list starts empty and
         ' is saved, once filled, in the book's folder (no shared file in the documents main folder).
         Assert.False(File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Zipcode-backup.xml")))
@@ -196,7 +196,7 @@ Public Class ZipTests
     End Sub
 
     <Fact>
-    Public Sub G04_TheZipDialogSearchesMapsChangesInBulkAndKeepsItsOptions()
+    Public Sub TheZipDialogSearchesMapsChangesInBulkAndKeepsItsOptions()
         Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
         Dim theFound As New List(Of Integer)
         Dim theLegend As String = Nothing
