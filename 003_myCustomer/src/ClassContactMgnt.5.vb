@@ -235,7 +235,7 @@ Partial Public Module ClassContactMgnt
 
                                     ' Save data into XML file
                                     If Not Import(theContact) Then
-                                        RestoreStatistics(idContact)
+                                        AddStatistics(GetContact(idContact))
                                         Exit Function
                                     End If
 
@@ -249,7 +249,7 @@ Partial Public Module ClassContactMgnt
                                     ErrorListMgnt.AddError("Set From Window Dialog." & "|" &
                                                "Unable to update Contact values from Window dialog",
                                                True, , True, True)
-                                    RestoreStatistics(idContact)
+                                    AddStatistics(GetContact(idContact))
                                     Exit Function
                                 End If
 
@@ -330,15 +330,6 @@ Partial Public Module ClassContactMgnt
             Return customerId
 
         End Function
-
-        '********************************************************
-        ' Purpose   : Adds back the statistics of the contact as stored in XML
-        ' Inputs    : idContact = the contact Id to read
-        '********************************************************
-        Private Sub RestoreStatistics(ByVal idContact As Long)
-            Dim storedContact As New ClassContactView(logActivity)
-            If storedContact.SetFromXml(Me, idContact, XmlCustomers) Then AddStatistics(storedContact)
-        End Sub
 
 
         '********************************************************

@@ -575,14 +575,6 @@ Public Module CompanyMgnt
 
         End Function
 
-        ''' <summary>
-        ''' Adds back the statistics of the company as stored in XML.
-        ''' </summary>
-        Private Sub RestoreStatistics(ByVal idCompany As Long)
-            Dim storedCompany As New ClassCompanyView(MyBase.logActivity)
-            If storedCompany.SetFromXml(Me, idCompany, XmlCompanies, 0) Then AddStatistics(storedCompany)
-        End Sub
-
         Private Sub SubstractStatistics(ByVal theCompany As ClassCompanyView)
 
             ' Every counter here is floored at 0: removing 3 phones from a total of 2 leaves 0,
@@ -2706,11 +2698,11 @@ Public Module CompanyMgnt
                                         Save()
                                         Display = theCompany.Id.ToString
                                     Else
-                                        RestoreStatistics(idCompany)
+                                        AddStatistics(GetCompany(idCompany))
                                     End If
                                 Else
                                     AddError("Set From Window Dialog." & "|" & "Unable to update Company values from Window dialog", True, False, True, True, TypeOfLog.ERROR)
-                                    RestoreStatistics(idCompany)
+                                    AddStatistics(GetCompany(idCompany))
                                     Exit Function
                                 End If
                             End If

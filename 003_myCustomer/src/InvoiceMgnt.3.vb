@@ -79,14 +79,6 @@ Partial Public Module InvoiceMgnt
         End Function
 
         ''' <summary>
-        ''' Adds back the statistics of the invoice as stored in XML.
-        ''' </summary>
-        Private Sub RestoreStatistics(ByVal idInvoice As Long)
-            Dim storedInvoice As New ClassInvoiceView(logActivity)
-            If storedInvoice.SetFromXml(Me, idInvoice, XmlInvoices) Then AddStatistics(storedInvoice)
-        End Sub
-
-        ''' <summary>
         ''' Select an Invoice and display it acording a display type to change it with its own dialogBox
         ''' </summary>
         ''' <param name="idBilling">Id of Invoice to display</param>
@@ -374,7 +366,7 @@ Partial Public Module InvoiceMgnt
                             ' The record is saved, the history note is written and the Id is
                             ' returned only after Import succeeds.
                             If Not Import(newInvoice) Then
-                                RestoreStatistics(idBilling)
+                                AddStatistics(GetInvoice(idBilling))
                                 Exit Select
                             End If
                             logIt("Successful of Invoice values setting from GUI. Now recording it.")
@@ -383,7 +375,7 @@ Partial Public Module InvoiceMgnt
                             Display = newInvoice.Id.ToString
                         Else
                             AddError("Set From Window Dialog." & "|" & "Unable to update Invoice values from Window dialog", True)
-                            RestoreStatistics(idBilling)
+                            AddStatistics(GetInvoice(idBilling))
                             Exit Select
                         End If
 
