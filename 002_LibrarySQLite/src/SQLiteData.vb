@@ -733,12 +733,20 @@ Public Module SQLiteData
 
         Dim functionReturnValue As Boolean = False
 
+        Dim mySQLconnection As SQLiteConnection = Nothing
+
         Try
             If Len(theDBfile) <= 0 Then Exit Try
-            functionReturnValue = SQLiteDeleteRecord(GetSQLiteConnection(theDBfile, passwordDB), tableName, columnName, recordID)
+            mySQLconnection = GetSQLiteConnection(theDBfile, passwordDB)
+            functionReturnValue = SQLiteDeleteRecord(mySQLconnection, tableName, columnName, recordID)
 
         Catch ex As Exception
             AddError("SQLite- deleting SQLite record operation failed: " & tableName & "/" & columnName & "/" & recordID & "|" & ex.Message, False, False, True, True, TypeOfLog.Error)
+        Finally
+            If mySQLconnection IsNot Nothing Then
+                mySQLconnection.Close()
+            End If
+            mySQLconnection = Nothing
         End Try
 
         Return functionReturnValue

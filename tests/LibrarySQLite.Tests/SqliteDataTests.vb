@@ -164,6 +164,11 @@ Public Class SqliteDataTests
         Assert.True(SQLiteData.SetSQListValuesUpdate(theDBfile, Nothing, "items", "qty", "0"))
         Assert.Equal({"2;blue ink;0"}, Rows(theDBfile, "SELECT * FROM items"))
         Assert.False(SQLiteData.SetSQListValuesUpdate(Path.Combine(theDir, "missing", "none.db"), Nothing, "items", "qty", "0"))
+
+        ' the delete by file closes the file again: in WAL mode its log goes with the last connection
+        Exec(theDBfile, "PRAGMA journal_mode=WAL")
+        Assert.True(SQLiteData.SQLiteDeleteRecord(theDBfile, Nothing, "items", "id", "2"))
+        Assert.False(File.Exists(theDBfile & "-wal"))
     End Sub
 
     <Fact>
