@@ -446,7 +446,7 @@ Public Module SQLiteData
                         ' The INSERT has no column list, so SQLite binds these parameters by
                         ' position. The CSV columns must be in table column order, and the columns
                         ' appended above come last.
-                        fields &= If(y = 0, "", ",") & "@" & myrow.Table.Columns(y).ColumnName
+                        fields &= If(Len(fields) > 0, ",", "") & "@" & myrow.Table.Columns(y).ColumnName
 
                         ' check if column is ID SQLite table column
                         ' if some record ID DB already exist, rebuild a ID number avoiding duplication

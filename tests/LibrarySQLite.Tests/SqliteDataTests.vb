@@ -126,6 +126,9 @@ Public Class SqliteDataTests
         Exec(theDBfile, "INSERT INTO person VALUES (@p0,@p1)", 1, "Old")
         File.WriteAllLines(Path.Combine(theDir, "person.csv"), {"id;name", "1;New", "2;Two"})
         File.WriteAllLines(Path.Combine(theDir, "phone.csv"), {"pid;personid;number", "10;1;555", "11;2;666"})
+        ' a first column the table lacks is left out
+        Exec(theDBfile, "CREATE TABLE `note` (`nid`INTEGER,`text`TEXT)")
+        File.WriteAllLines(Path.Combine(theDir, "note.csv"), {"extra;nid;text", "x;5;hi"})
 
         Assert.True(SQLiteData.SQLiteImportCSV(theDBfile, Nothing, theDir, ";", Nothing, {"id", "personid"}, {"id]|[person", "personid]|[person"}))
 
@@ -136,6 +139,7 @@ Public Class SqliteDataTests
         Assert.Equal(newId & ";New", people(1))
         Assert.NotEqual("1", newId)
         Assert.Equal({"10;" & newId & ";555", "11;2;666"}, Rows(theDBfile, "SELECT * FROM phone ORDER BY pid"))
+        Assert.Equal({"5;hi"}, Rows(theDBfile, "SELECT * FROM note"))
     End Sub
 
     <Fact>
