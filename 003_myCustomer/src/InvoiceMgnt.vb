@@ -57,7 +57,7 @@ Partial Public Module InvoiceMgnt
         ''' </summary>
         ''' <param name="theList">An existing array of labels. If none, the array is created and filled.</param>
         ''' <returns><c>true</c> if successfull, <c>false</c> otherwise.</returns>
-        Public Function GetLabelType(ByVal theList As String()) As Boolean
+        Public Function GetLabelType(ByRef theList As String()) As Boolean
             Dim bRet As Boolean = False
 
             Try
@@ -91,7 +91,7 @@ Partial Public Module InvoiceMgnt
         ''' </summary>
         ''' <param name="theList">An existing array of labels. If none, the array is created and filled.</param>
         ''' <returns><c>true</c> if successfull, <c>false</c> otherwise.</returns>
-        Public Function GetLabelStatus(ByVal theList As String()) As Boolean
+        Public Function GetLabelStatus(ByRef theList As String()) As Boolean
             Dim bRet As Boolean = False
 
             Try
