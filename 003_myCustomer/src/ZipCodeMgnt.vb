@@ -29,7 +29,7 @@ Public Module ZipCodeMgnt
 
             ' Add street if any
             If Len(theStreet) > 0 Then
-                myString &= theStreet
+                myString &= "&txtAddress=" & theStreet
             End If
 
             ' Set City name

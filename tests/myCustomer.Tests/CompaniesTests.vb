@@ -506,6 +506,8 @@ Public Class CompaniesTests
         Assert.Contains("69001", theLinks(0))
         Assert.StartsWith("https://www.mapquest.fr/", theLinks(1))
         Assert.Contains("txtCity=LYON", theLinks(1))
+        ' The street is a parameter of its own, after the whole country.
+        Assert.Contains("cboCountry=France&txtAddress=1 rue Neuve&", theLinks(1))
         Dim theAddress As Xml.XmlNode = SavedCompany("Acme").SelectSingleNode("Addresses")
         Assert.Contains("1 rue Neuve", theAddress.InnerXml)
         Assert.Contains("Head office", theAddress.InnerXml)
