@@ -224,7 +224,9 @@ Partial Public Module AddressBookMgnt
                 ElseIf theDataRow.Table.Columns.Contains(c.Name) Then
                     theRow(theIndex) = theDataRow(c.Name).ToString
                 ElseIf srcData.Tables.Contains("Customs") AndAlso srcData.Tables("Customs").Columns.Contains(c.HeaderText.ToUpper) Then
-                    theRow(theIndex) = srcData.Tables("Customs").Columns(c.HeaderText.ToUpper).ToString
+                    For Each customRow As DataRow In theDataRow.GetChildRows("customID")
+                        If Not IsDBNull(customRow(c.HeaderText.ToUpper)) Then theRow(theIndex) = customRow(c.HeaderText.ToUpper).ToString
+                    Next
                 End If
                 theIndex += 1
             Next
