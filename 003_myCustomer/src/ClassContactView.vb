@@ -1224,7 +1224,7 @@ Public Class ClassContactView
             cptField = 30
             Dim theItem As ListViewItem = Nothing
 
-            theItem = theList.Items.Add(Me.Professional.CompanyName)
+            theItem = theList.Items.Add(If(Me.Professional Is Nothing, Nothing, Me.Professional.CompanyName))
             theItem.Group = theGroupCom
             theItem.SubItems.Add(GetClassLabel("Company", 2))
             ' The Tag of the label sub item names the field, so a row can be mapped back. Joined

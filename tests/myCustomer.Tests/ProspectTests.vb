@@ -254,4 +254,25 @@ Public Class ProspectTests
         Assert.Equal("2", theCount())
     End Sub
 
+    <Fact>
+    Public Sub AContactImportedWithoutAJobIsShownWhole()
+        Dim theFile As String = Harness.MainDir & "people.csv"
+        File.WriteAllText(theFile, "Martin;Lyon" & vbCrLf)
+        theMain.TabDatabase.SelectedTab = theMain.TabPageContact
+        ' Last name (field 8) and city (24), no job title.
+        ImportExportTests.ImportFile(theMain, theFile, False, 8, 1, 24, 2)
+        theMain.ToolButtonProspect.PerformClick()
+        Dim theShown As String = Nothing
+        Harness.Answer(Of ProspectingDialog)(Sub(d)
+                                                 d.TextProspectCampaign.Text = "Spring"
+                                                 Harness.AnswerPick()
+                                                 d.ToolProspectContact.PerformClick()
+                                                 theShown = String.Join(" ", d.SetProspect.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                                                 d.OK_Button.PerformClick()
+                                             End Sub)
+        theMain.ToolProspectAdd.PerformClick()
+        Assert.Contains("Martin", theShown)
+        Assert.Contains("Lyon", theShown)
+    End Sub
+
 End Class
