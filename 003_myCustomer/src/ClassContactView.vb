@@ -653,9 +653,9 @@ Public Class ClassContactView
                     GetBasicVCard &= "TEL;PREF:" & Me.Contact.GetDefaultPhone & vbNewLine
 
                     For Each thePhone As ClassPhoneView In Me.Contact.Phones.Values
-                        ' Exact label matches are tried first. The Case Else then looks for a
-                        ' partial match with InStr. A type matching none of the six labels is left
-                        ' out.
+                        ' Exact label matches are tried first. The Case Else then looks with InStr
+                        ' for a type that holds a label, such as one with a numbered suffix. A type
+                        ' holding none of the six labels is left out.
                         Select Case thePhone.aType
                             Case GetClassLabel("Phone", 1)
                                 GetBasicVCard &= "TEL;HOME:" & thePhone.aPhone & vbNewLine
@@ -670,17 +670,17 @@ Public Class ClassContactView
                             Case GetClassLabel("Phone", 22)
                                 GetBasicVCard &= "X-MS-TEL;VOICE;ASSISTANT:" & thePhone.aPhone & vbNewLine
                             Case Else
-                                If InStr(GetClassLabel("Phone", 1), thePhone.aType) > 0 Then
+                                If InStr(thePhone.aType, GetClassLabel("Phone", 1)) > 0 Then
                                     GetBasicVCard &= "TEL;HOME:" & thePhone.aPhone & vbNewLine
-                                ElseIf InStr(GetClassLabel("Phone", 2), thePhone.aType) > 0 Then
+                                ElseIf InStr(thePhone.aType, GetClassLabel("Phone", 2)) > 0 Then
                                     GetBasicVCard &= "TEL;CELL;VOICE:" & thePhone.aPhone & vbNewLine
-                                ElseIf InStr(GetClassLabel("Phone", 3), thePhone.aType) > 0 Then
+                                ElseIf InStr(thePhone.aType, GetClassLabel("Phone", 3)) > 0 Then
                                     GetBasicVCard &= "TEL;WORK;VOICE:" & thePhone.aPhone & vbNewLine
-                                ElseIf InStr(GetClassLabel("Phone", 6), thePhone.aType) > 0 Then
+                                ElseIf InStr(thePhone.aType, GetClassLabel("Phone", 6)) > 0 Then
                                     GetBasicVCard &= "TEL;WORK;FAX:" & thePhone.aPhone & vbNewLine
-                                ElseIf InStr(GetClassLabel("Phone", 19), thePhone.aType) > 0 Then
+                                ElseIf InStr(thePhone.aType, GetClassLabel("Phone", 19)) > 0 Then
                                     GetBasicVCard &= "X-MS-TEL;VOICE;COMPANY:" & thePhone.aPhone & vbNewLine
-                                ElseIf InStr(GetClassLabel("Phone", 22), thePhone.aType) > 0 Then
+                                ElseIf InStr(thePhone.aType, GetClassLabel("Phone", 22)) > 0 Then
                                     GetBasicVCard &= "X-MS-TEL;VOICE;ASSISTANT:" & thePhone.aPhone & vbNewLine
                                 End If
 

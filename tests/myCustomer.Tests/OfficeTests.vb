@@ -255,4 +255,19 @@ Public Class OfficeTests
         Assert.Equal("Pays at once", OutlookItems.Single.Body)
     End Sub
 
+    <Fact>
+    Public Sub A_phone_imported_from_a_file_goes_to_the_vcard_with_its_type()
+        Dim theMain As AddressBookForm = Harness.ShowMain(Harness.NewBook())
+        Dim theFile As String = Harness.MainDir & "phones.csv"
+        File.WriteAllText(theFile, "Martin;0102030405" & vbCrLf)
+        theMain.TabDatabase.SelectedTab = theMain.TabPageContact
+        ' Last name (field 8) and the first home phone (27), typed with the suffix " 1".
+        ImportExportTests.ImportFile(theMain, theFile, False, 8, 1, 27, 2)
+        Harness.SelectOnly(theMain.DataGridContact, 0, "Martin")
+        theFile = Harness.MainDir & "phones.vcf"
+        Harness.AnswerFile(theFile)
+        theMain.ToolContactExportVCard.PerformClick()
+        Assert.Contains("TEL;HOME:0102030405", File.ReadAllText(theFile))
+    End Sub
+
 End Class
