@@ -1919,9 +1919,9 @@ Public Class ClassContactView
 
 
         If Not theCompany.Streets is nothing Then
-            ' A new dictionary is made whenever the company has streets, so the contact then holds
-            ' exactly the company's streets.
-            Me.Contact.Streets = New Dictionary(Of String, ClassStreetView)
+            ' Merged, the contact keeps its own streets; a company street under the same label
+            ' replaces the contact's.
+            If Me.Contact.Streets Is Nothing Then Me.Contact.Streets = New Dictionary(Of String, ClassStreetView)
 
             If Not Me.Contact.Streets is nothing Then
                 for each theLabel as string in theCompany.Streets.Keys
