@@ -1405,7 +1405,7 @@ Public Class ClassContactView
                                 If Not theWindow.ToolAddressListType.Items.Contains(theAddressKey) _
                                     Then theWindow.ToolAddressListType.Items.Add(theAddressKey)
 
-                                theWindow.addressList.Add(theAddressKey, New ClassStreetView(Me.logActivity))
+                                theWindow.addressList(theAddressKey) = New ClassStreetView(Me.logActivity)
                                 Me.Contact.Streets(theAddressKey).copyTo(theWindow.addressList(theAddressKey))
 
                                 ' The default street becomes the selected type. With no default,
